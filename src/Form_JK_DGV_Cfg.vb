@@ -1,0 +1,479 @@
+Public Class Form_JK_DGV_Cfg
+    ''' <summary>
+    ''' Stays True until Form_Load finishes. Handlers check it so that values set while the form is
+    ''' built do not reach Me.Tag and do not raise the data-source warnings.
+    ''' </summary>
+    Private _Load As Boolean = True
+    Public _Nadrzedny_Obiekt As Object
+    Public _FontName As String = "Microsoft Sans Serif"
+
+
+    ''' <summary>
+    ''' Escape closes without saving. Ctrl+Enter goes through the same path as the save button.
+    ''' </summary>
+    Private Sub Form_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode = Keys.Escape Then
+            Me.Close()
+        ElseIf e.KeyData = Keys.Enter + Keys.Control Then
+            Button_Zapisz.PerformClick()
+        End If
+    End Sub
+
+    Private Sub Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+        Module_JK_Funkcje.oo()
+        ' Cleared only after the load-time call, so from here on every user change is pushed to
+        ' Me.Tag.
+        _Load = False
+
+    End Sub
+
+    Private Sub Button_Zapisz_Click(sender As Object, e As EventArgs) Handles Button_Zapisz.Click
+        Module_JK_Funkcje.oo()
+    End Sub
+
+    Private Sub Button_Dodaj_Click(sender As Object, e As EventArgs) Handles Button_Dodaj.Click
+        Module_JK_Funkcje.oo()
+    End Sub
+
+    Private Sub Button_Usun_Click(sender As Object, e As EventArgs) Handles Button_Usun.Click
+        If ListView_Lista_Opcji.SelectedItems.Count > -1 Then
+            ListView_Lista_Opcji.Items.Remove(ListView_Lista_Opcji.SelectedItems(0))
+        End If
+        Button_Usun.Enabled = ListView_Lista_Opcji.SelectedItems.Count > 0
+    End Sub
+
+    ''' <summary>
+    ''' Tag layout of a column item: Tag(0) is a list of (language description, caption) pairs,
+    ''' Tag(1) is the field name or SQL text, Tag(2) is "1" when linked to the parent, Tag(3) is "1"
+    ''' when visible, and Tag(4) is "1" for an object field, otherwise SQL.
+    ''' </summary>
+    Private Sub ListView_Lista_Opcji_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView_Lista_Opcji.SelectedIndexChanged
+        If ListView_Lista_Opcji.SelectedItems.Count > 0 Then
+
+            ' Clear every caption first, so a language missing from the item's list shows empty
+            ' instead of the previously selected column's text.
+            For Each Wiersz As System.Windows.Forms.DataGridViewRow In DGV_Jezyk_Opcje.Rows
+                Wiersz.Cells("DGV_Jezyk_Opcje_Wartosc").Value = ""
+            Next
+
+            Dim test As New ArrayList
+            ' Tag(0) must be an enumerable of indexable pairs, where it(0) is the language
+            ' description and it(1) is the caption.
+            test = ListView_Lista_Opcji.SelectedItems(0).Tag(0)
+
+            For Each Wiersz As System.Windows.Forms.DataGridViewRow In DGV_Jezyk_Opcje.Rows
+                For Each it In test
+                    ' Pairs are matched on the language description shown in the grid, not on the
+                    ' hidden language code. The first matching pair wins.
+                    If it(0) = Wiersz.Cells("DGV_Jezyk_Opcje_Opis").Value Then
+                        Wiersz.Cells("DGV_Jezyk_Opcje_Wartosc").Value = it(1)
+                        Exit For
+                    End If
+                Next
+            Next
+
+            ' Tag(4) chooses between the two sources. The unused source is cleared so that only
+            ' one of them holds a value.
+            If ListView_Lista_Opcji.SelectedItems(0).Tag(4) = "1" Then
+                RB_ZawartoscKolumnyPoleObiektu.Checked = True
+                Label_ZawartoscKolumnyPoleObiektu.Text = ListView_Lista_Opcji.SelectedItems(0).Tag(1)
+                TextBox_ZawartoscKolumnySQL.Text = ""
+            Else
+                RB_ZawartoscKolumnySQL.Checked = True
+                Label_ZawartoscKolumnyPoleObiektu.Text = ""
+                TextBox_ZawartoscKolumnySQL.Text = ListView_Lista_Opcji.SelectedItems(0).Tag(1)
+            End If
+
+            ' Any Tag(2) or Tag(3) value other than "1" counts as unchecked.
+            CheckBox_Glowny_Index.Checked = IIf(ListView_Lista_Opcji.SelectedItems(0).Tag(2) = "1", True, False)
+            CheckBox_Kolumna_Widoczna.Checked = IIf(ListView_Lista_Opcji.SelectedItems(0).Tag(3) = "1", True, False)
+
+            Button_Usun.Enabled = True
+            Button_Opcje_Zapisz.Enabled = True
+            GroupBox13.Enabled = True
+            CheckBox_Kolumna_Widoczna.Enabled = True
+            CheckBox_Glowny_Index.Enabled = True
+        Else
+            For Each Wiersz As System.Windows.Forms.DataGridViewRow In DGV_Jezyk_Opcje.Rows
+                Wiersz.Cells("DGV_Jezyk_Opcje_Wartosc").Value = ""
+            Next
+
+            Label_ZawartoscKolumnyPoleObiektu.Text = ""
+            RB_ZawartoscKolumnySQL.Checked = True
+            TextBox_ZawartoscKolumnySQL.Text = ""
+            CheckBox_Glowny_Index.Checked = False
+            CheckBox_Kolumna_Widoczna.Checked = False
+
+            Button_Dodaj.Enabled = False
+            Button_Usun.Enabled = False
+            Button_Opcje_Zapisz.Enabled = False
+            GroupBox13.Enabled = False
+            CheckBox_Kolumna_Widoczna.Enabled = False
+            CheckBox_Glowny_Index.Enabled = False
+
+        End If
+
+    End Sub
+
+    Private Sub CheckBox_Anchor_Bottom_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Anchor_Bottom.CheckedChanged
+
+        If _Load Then Exit Sub
+
+        ' Me.Tag must hold an object with Anchor, Top, Left, Width and Height members. These calls
+        ' are late-bound and fail only at run time if it does not. The full Anchor is rebuilt from
+        ' all four boxes rather than toggling one flag, so it always matches the boxes. For
+        ' example, Top and Left checked gives Top Or Left, and no boxes checked gives 0 (None).
+        ' Keep the four anchor handlers identical.
+        Me.Tag.Anchor = IIf(CheckBox_Anchor_Bottom.Checked, System.Windows.Forms.AnchorStyles.Bottom, Nothing) Or
+                        IIf(CheckBox_Anchor_Left.Checked, System.Windows.Forms.AnchorStyles.Left, Nothing) Or
+                        IIf(CheckBox_Anchor_Right.Checked, System.Windows.Forms.AnchorStyles.Right, Nothing) Or
+                        IIf(CheckBox_Anchor_Top.Checked, System.Windows.Forms.AnchorStyles.Top, Nothing)
+
+    End Sub
+
+    Private Sub CheckBox_Anchor_Left_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Anchor_Left.CheckedChanged
+
+        If _Load Then Exit Sub
+
+        Me.Tag.Anchor = IIf(CheckBox_Anchor_Bottom.Checked, System.Windows.Forms.AnchorStyles.Bottom, Nothing) Or
+                        IIf(CheckBox_Anchor_Left.Checked, System.Windows.Forms.AnchorStyles.Left, Nothing) Or
+                        IIf(CheckBox_Anchor_Right.Checked, System.Windows.Forms.AnchorStyles.Right, Nothing) Or
+                        IIf(CheckBox_Anchor_Top.Checked, System.Windows.Forms.AnchorStyles.Top, Nothing)
+
+    End Sub
+
+    Private Sub CheckBox_Anchor_Top_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Anchor_Top.CheckedChanged
+
+        If _Load Then Exit Sub
+
+        Me.Tag.Anchor = IIf(CheckBox_Anchor_Bottom.Checked, System.Windows.Forms.AnchorStyles.Bottom, Nothing) Or
+                        IIf(CheckBox_Anchor_Left.Checked, System.Windows.Forms.AnchorStyles.Left, Nothing) Or
+                        IIf(CheckBox_Anchor_Right.Checked, System.Windows.Forms.AnchorStyles.Right, Nothing) Or
+                        IIf(CheckBox_Anchor_Top.Checked, System.Windows.Forms.AnchorStyles.Top, Nothing)
+
+    End Sub
+
+    Private Sub CheckBox_Anchor_Right_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Anchor_Right.CheckedChanged
+
+        If _Load Then Exit Sub
+
+        Me.Tag.Anchor = IIf(CheckBox_Anchor_Bottom.Checked, System.Windows.Forms.AnchorStyles.Bottom, Nothing) Or
+                        IIf(CheckBox_Anchor_Left.Checked, System.Windows.Forms.AnchorStyles.Left, Nothing) Or
+                        IIf(CheckBox_Anchor_Right.Checked, System.Windows.Forms.AnchorStyles.Right, Nothing) Or
+                        IIf(CheckBox_Anchor_Top.Checked, System.Windows.Forms.AnchorStyles.Top, Nothing)
+
+    End Sub
+
+    Private Sub Button_Opcje_Zapisz_Click(sender As Object, e As EventArgs) Handles Button_Opcje_Zapisz.Click
+        Module_JK_Funkcje.oo()
+    End Sub
+
+    Private Sub TextBox_Zawartosc_TextChanged(sender As Object, e As EventArgs) Handles TextBox_ZawartoscKolumnySQL.TextChanged
+
+    End Sub
+
+    Private Sub NumericUpDown_Gora_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDown_Gora.ValueChanged
+        If _Load Then Exit Sub
+
+        ' NumericUpDown gives a Decimal, which is converted on the late-bound assignment. Top and
+        ' Left range from 0 to 999999.
+        Me.Tag.Top = NumericUpDown_Gora.Value
+    End Sub
+
+    Private Sub NumericUpDown_Lewa_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDown_Lewa.ValueChanged
+
+        If _Load Then Exit Sub
+
+        Me.Tag.Left = NumericUpDown_Lewa.Value
+    End Sub
+
+    Private Sub NumericUpDown_Szerokosc_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDown_Szerokosc.ValueChanged
+
+        If _Load Then Exit Sub
+
+        ' Width and Height have a minimum of 10 in the designer, so the control never shrinks
+        ' below 10.
+        Me.Tag.Width = NumericUpDown_Szerokosc.Value
+    End Sub
+
+    Private Sub NumericUpDown_Wysokosc_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDown_Wysokosc.ValueChanged
+
+        If _Load Then Exit Sub
+
+        Me.Tag.Height = NumericUpDown_Wysokosc.Value
+    End Sub
+
+    Private Sub TextBox_from_LostFocus(sender As Object, e As EventArgs) Handles TextBox_ZawartoscSQLfrom.LostFocus
+
+    End Sub
+
+    Private Sub Button_Dzialanie_Dodaj_Click(sender As Object, e As EventArgs) Handles Button_Dzialanie_Dodaj.Click
+        Module_JK_Funkcje.oo()
+    End Sub
+
+    Private Sub Button_Dzialanie_Edytuj_Click(sender As Object, e As EventArgs) Handles Button_Dzialanie_Edytuj.Click
+        Module_JK_Funkcje.oo()
+    End Sub
+
+    ''' <summary>
+    ''' Button4 and Button5 together form the preview of a colouring rule. Each colour pick is
+    ''' applied to both so they never differ, and Button4's colours are the ones stored.
+    ''' </summary>
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
+        If ColorDialog1.ShowDialog() = DialogResult.OK Then
+            Button4.ForeColor = ColorDialog1.Color
+            Button5.ForeColor = ColorDialog1.Color
+        End If
+    End Sub
+
+    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
+        If ColorDialog1.ShowDialog() = DialogResult.OK Then
+            Button4.BackColor = ColorDialog1.Color
+            Button5.BackColor = ColorDialog1.Color
+        End If
+    End Sub
+
+    Private Sub CheckBox_Podkreslenie_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Podkreslenie.CheckedChanged
+        Dim MyFontStyle As New System.Drawing.FontStyle
+        ' The style is rebuilt from all four boxes on every change, e.g. Bold and Italic give 1 Or
+        ' 2 = 3. Keep the four font-style handlers identical.
+        MyFontStyle = IIf(CheckBox_Podkreslenie.Checked, System.Drawing.FontStyle.Underline, 0) Or
+                      IIf(CheckBox_Pogrubienie.Checked, System.Drawing.FontStyle.Bold, 0) Or
+                      IIf(CheckBox_Kursywa.Checked, System.Drawing.FontStyle.Italic, 0) Or
+                      IIf(CheckBox_Przekreslenie.Checked, System.Drawing.FontStyle.Strikeout, 0)
+        Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+    End Sub
+
+    Private Sub CheckBox_Pogrubienie_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Pogrubienie.CheckedChanged
+        Dim MyFontStyle As New System.Drawing.FontStyle
+        MyFontStyle = IIf(CheckBox_Podkreslenie.Checked, System.Drawing.FontStyle.Underline, 0) Or
+                      IIf(CheckBox_Pogrubienie.Checked, System.Drawing.FontStyle.Bold, 0) Or
+                      IIf(CheckBox_Kursywa.Checked, System.Drawing.FontStyle.Italic, 0) Or
+                      IIf(CheckBox_Przekreslenie.Checked, System.Drawing.FontStyle.Strikeout, 0)
+        Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+
+    End Sub
+
+    Private Sub CheckBox_Kursywa_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Kursywa.CheckedChanged
+        Dim MyFontStyle As New System.Drawing.FontStyle
+        MyFontStyle = IIf(CheckBox_Podkreslenie.Checked, System.Drawing.FontStyle.Underline, 0) Or
+                      IIf(CheckBox_Pogrubienie.Checked, System.Drawing.FontStyle.Bold, 0) Or
+                      IIf(CheckBox_Kursywa.Checked, System.Drawing.FontStyle.Italic, 0) Or
+                      IIf(CheckBox_Przekreslenie.Checked, System.Drawing.FontStyle.Strikeout, 0)
+        Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+    End Sub
+
+    Private Sub CheckBox_Przekreslenie_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Przekreslenie.CheckedChanged
+        Dim MyFontStyle As New System.Drawing.FontStyle
+        MyFontStyle = IIf(CheckBox_Podkreslenie.Checked, System.Drawing.FontStyle.Underline, 0) Or
+                      IIf(CheckBox_Pogrubienie.Checked, System.Drawing.FontStyle.Bold, 0) Or
+                      IIf(CheckBox_Kursywa.Checked, System.Drawing.FontStyle.Italic, 0) Or
+                      IIf(CheckBox_Przekreslenie.Checked, System.Drawing.FontStyle.Strikeout, 0)
+        Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+    End Sub
+
+    ''' <summary>
+    ''' Tag layout of a colour rule: {condition text, underline, bold, italic, strikeout as 1/0,
+    ''' fore ARGB, back ARGB}. The selection handler reads these same indices, so the order must not
+    ''' change.
+    ''' </summary>
+    Private Sub Button_Dodaj_Kolor_Click(sender As Object, e As EventArgs) Handles Button_Dodaj_Kolor.Click
+        Dim MyFontStyle As New System.Drawing.FontStyle
+        MyFontStyle = IIf(CheckBox_Podkreslenie.Checked, System.Drawing.FontStyle.Underline, 0) Or
+                      IIf(CheckBox_Pogrubienie.Checked, System.Drawing.FontStyle.Bold, 0) Or
+                      IIf(CheckBox_Kursywa.Checked, System.Drawing.FontStyle.Italic, 0) Or
+                      IIf(CheckBox_Przekreslenie.Checked, System.Drawing.FontStyle.Strikeout, 0)
+
+        Dim kolor As New ListViewItem
+        kolor.Text = "Przykladowy tekst"
+        kolor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        kolor.ForeColor = Button4.ForeColor
+        kolor.BackColor = Button4.BackColor
+        ' ToArgb gives a signed Int32, so opaque colours are negative. White is -1 and Black is
+        ' -16777216. FromArgb turns these back into the same colour.
+        kolor.Tag = New Object() {TextBox_Zawartosc_Koloru.Text,
+                                  IIf(CheckBox_Podkreslenie.Checked, 1, 0),
+                                  IIf(CheckBox_Pogrubienie.Checked, 1, 0),
+                                  IIf(CheckBox_Kursywa.Checked, 1, 0),
+                                  IIf(CheckBox_Przekreslenie.Checked, 1, 0),
+                                  Button4.ForeColor.ToArgb,
+                                  Button4.BackColor.ToArgb}
+        ListView_Lista_Kolorow.Items.Add(kolor)
+
+        ' Only the condition and styles are reset. The colours stay on Button4 and Button5, so the
+        ' next rule starts from them. Clearing the text also disables the add button through
+        ' TextChanged.
+        TextBox_Zawartosc_Koloru.Text = ""
+        CheckBox_Podkreslenie.Checked = False
+        CheckBox_Pogrubienie.Checked = False
+        CheckBox_Kursywa.Checked = False
+        CheckBox_Przekreslenie.Checked = False
+    End Sub
+
+    Private Sub Button_Opcje_Zapisz_Kolor_Click(sender As Object, e As EventArgs) Handles Button_Opcje_Zapisz_Kolor.Click
+        ' Precondition: one item is selected. This button is enabled only by the selection
+        ' handler, and deselecting disables it again.
+        ListView_Lista_Kolorow.SelectedItems(0).Tag = New Object() {TextBox_Zawartosc_Koloru.Text,
+                                                                    IIf(CheckBox_Podkreslenie.Checked, 1, 0),
+                                                                    IIf(CheckBox_Pogrubienie.Checked, 1, 0),
+                                                                    IIf(CheckBox_Kursywa.Checked, 1, 0),
+                                                                    IIf(CheckBox_Przekreslenie.Checked, 1, 0),
+                                                                    Button4.ForeColor.ToArgb,
+                                                                    Button4.BackColor.ToArgb}
+        ListView_Lista_Kolorow.SelectedItems(0).ForeColor = Button4.ForeColor
+        ListView_Lista_Kolorow.SelectedItems(0).BackColor = Button4.BackColor
+
+        ' Re-enabled only by selecting an item again.
+        Button_Opcje_Zapisz_Kolor.Enabled = False
+
+    End Sub
+
+    Private Sub Button_Usun_Kolor_Click(sender As Object, e As EventArgs) Handles Button_Usun_Kolor.Click
+        If ListView_Lista_Kolorow.SelectedItems.Count > -1 Then
+            ListView_Lista_Kolorow.Items.Remove(ListView_Lista_Kolorow.SelectedItems(0))
+        End If
+        Button_Usun_Kolor.Enabled = ListView_Lista_Kolorow.SelectedItems.Count > 0
+
+    End Sub
+
+    Private Sub ListView_Lista_Kolorow_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView_Lista_Kolorow.SelectedIndexChanged
+        If ListView_Lista_Kolorow.SelectedItems.Count > 0 Then
+            TextBox_Zawartosc_Koloru.Text = ListView_Lista_Kolorow.SelectedItems(0).Tag(0)
+            ' Flags are stored as Integer 1/0. The late-bound comparison with "1" converts the
+            ' string to a number, so both integer and string flags match.
+            CheckBox_Podkreslenie.Checked = IIf(ListView_Lista_Kolorow.SelectedItems(0).Tag(1) = "1", True, False)
+            CheckBox_Pogrubienie.Checked = IIf(ListView_Lista_Kolorow.SelectedItems(0).Tag(2) = "1", True, False)
+            CheckBox_Kursywa.Checked = IIf(ListView_Lista_Kolorow.SelectedItems(0).Tag(3) = "1", True, False)
+            CheckBox_Przekreslenie.Checked = IIf(ListView_Lista_Kolorow.SelectedItems(0).Tag(4) = "1", True, False)
+
+            Button4.ForeColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(5)))
+            Button4.BackColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(6)))
+
+            Button5.ForeColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(5)))
+            Button5.BackColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(6)))
+
+            Button_Usun_Kolor.Enabled = True
+            Button_Opcje_Zapisz_Kolor.Enabled = True
+        Else
+            TextBox_Zawartosc_Koloru.Text = ""
+            CheckBox_Podkreslenie.Checked = False
+            CheckBox_Pogrubienie.Checked = False
+            CheckBox_Kursywa.Checked = False
+            CheckBox_Przekreslenie.Checked = False
+            ' With no selection, the preview falls back to black text on white.
+            Button4.ForeColor = System.Drawing.Color.Black
+            Button4.BackColor = System.Drawing.Color.White
+            Button5.ForeColor = System.Drawing.Color.Black
+            Button5.BackColor = System.Drawing.Color.White
+
+            Button_Dodaj_Kolor.Enabled = False
+            Button_Usun_Kolor.Enabled = False
+            Button_Opcje_Zapisz_Kolor.Enabled = False
+        End If
+    End Sub
+
+    Private Sub TextBox_Zawartosc_Koloru_TextChanged(sender As Object, e As EventArgs) Handles TextBox_Zawartosc_Koloru.TextChanged
+        ' A blank or whitespace-only condition cannot be added. Loading a selected rule's text
+        ' also passes through here and enables adding.
+        Button_Dodaj_Kolor.Enabled = TextBox_Zawartosc_Koloru.Text.Trim <> ""
+    End Sub
+
+    Private Sub RB_nadrzednySQL_CheckedChanged(sender As Object, e As EventArgs) Handles RB_nadrzednySQL.CheckedChanged
+        ' Only the side that becomes checked acts, so each switch of the parent kind runs once.
+        ' The column-content option is relabelled to match the parent's kind.
+        If RB_nadrzednySQL.Checked Then
+            RB_ZawartoscKolumnyPoleObiektu.Text = "Kolumna SQL"
+            Button_ZawartoscKolumnyPoleObiektu.Text = "Kolumna"
+            GR_nadrzednyObiekt.Enabled = False
+            GR_nadrzednySQL.Enabled = True
+        End If
+    End Sub
+
+    Private Sub RB_nadrzednyObiekt_CheckedChanged(sender As Object, e As EventArgs) Handles RB_nadrzednyObiekt.CheckedChanged
+        If RB_nadrzednyObiekt.Checked Then
+            RB_ZawartoscKolumnyPoleObiektu.Text = "Pole obiektu"
+            Button_ZawartoscKolumnyPoleObiektu.Text = "Pole"
+            GR_nadrzednyObiekt.Enabled = True
+            GR_nadrzednySQL.Enabled = False
+        End If
+    End Sub
+
+    Private Sub Button_nadrzednyObiekt_Click(sender As Object, e As EventArgs) Handles Button_nadrzednyObiekt.Click
+        Module_JK_Funkcje.oo()
+    End Sub
+
+    Private Sub RB_ZawartoscSQL_CheckedChanged(sender As Object, e As EventArgs) Handles RB_ZawartoscSQL.CheckedChanged
+        If RB_ZawartoscSQL.Checked Then
+            ' Radio buttons raise CheckedChanged while the form is being built as well. The _Load
+            ' check keeps the warning for those changes.
+            If Not _Load Then
+                Module_Komunikat.JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Informacja, "", "||Po zmianie źródła danych, należy zamienić w Kolumny grida pola obiektu na kolumny SQL!", "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, False, -1, DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
+            End If
+            GR_ZawartoscObiekt.Enabled = False
+            GR_ZawartoscSQL.Enabled = True
+        End If
+    End Sub
+
+    Private Sub RB_ZawartoscObiekt_CheckedChanged(sender As Object, e As EventArgs) Handles RB_ZawartoscObiekt.CheckedChanged
+        If RB_ZawartoscObiekt.Checked Then
+            ' Same guard as for the SQL option. The warning appears only when the user changes the
+            ' source.
+            If Not _Load Then Module_Komunikat.JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Informacja, "", "||Po zmianie źródła danych, należy zamienić w Kolumny grida kolumny SQL na pola obiektu!", "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, False, -1, DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
+            GR_ZawartoscObiekt.Enabled = True
+            GR_ZawartoscSQL.Enabled = False
+        End If
+    End Sub
+
+    Private Sub Button_ZawartoscObiekt_Click(sender As Object, e As EventArgs) Handles Button_ZawartoscObiekt.Click
+        Module_JK_Funkcje.oo()
+    End Sub
+
+    Private Sub RB_ZawartoscKolumnyPoleObiektu_CheckedChanged(sender As Object, e As EventArgs) Handles RB_ZawartoscKolumnyPoleObiektu.CheckedChanged
+        ' The two column-content panels are mutually exclusive. Only the checked option's panel is
+        ' enabled.
+        If RB_ZawartoscKolumnyPoleObiektu.Checked Then
+            GB_ZawartoscKolumnyPoleObiektu.Enabled = True
+            GB_ZawartoscKolumnySQL.Enabled = False
+        End If
+    End Sub
+
+    Private Sub Button_ZawartoscKolumnyPoleObiektu_Click(sender As Object, e As EventArgs) Handles Button_ZawartoscKolumnyPoleObiektu.Click
+        Module_JK_Funkcje.oo()
+    End Sub
+
+    Private Sub RB_ZawartoscKolumnySQL_CheckedChanged(sender As Object, e As EventArgs) Handles RB_ZawartoscKolumnySQL.CheckedChanged
+        If RB_ZawartoscKolumnySQL.Checked Then
+            GB_ZawartoscKolumnyPoleObiektu.Enabled = False
+            GB_ZawartoscKolumnySQL.Enabled = True
+        End If
+    End Sub
+
+    Private Sub Button_nadrzednyPole_Click(sender As Object, e As EventArgs) Handles Button_nadrzednyPole.Click
+        Module_JK_Funkcje.oo()
+    End Sub
+
+    Private Sub DGV_Jezyk_Opcje_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGV_Jezyk_Opcje.CellContentClick
+
+    End Sub
+
+    Private Sub DGV_Jezyk_Opcje_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DGV_Jezyk_Opcje.CellEndEdit
+        ' Adding a column is allowed once at least one language has a non-blank caption.
+        Dim Opis As Boolean = False
+        For Each Wiersz As System.Windows.Forms.DataGridViewRow In DGV_Jezyk_Opcje.Rows
+            ' Index 2 is the caption column (DGV_Jezyk_Opcje_Wartosc), based on the column order
+            ' in the designer's AddRange. Reordering the columns changes what this reads.
+            If Wiersz.Cells(2).Value.ToString.Trim <> "" Then
+                Opis = True
+                Exit For
+            End If
+        Next
+
+        Button_Dodaj.Enabled = Opis
+
+    End Sub
+End Class

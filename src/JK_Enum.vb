@@ -1,0 +1,78 @@
+Public Module JK_ENUM
+    ''' <summary>
+    ''' Wyszukuje nazwe podanego ENUM'a
+    ''' </summary>
+    ''' <param name="_EnumID">Numer ENUM'a, którego nazwe ma zwrócić</param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function JK_Enum_GetName(_EnumID As Object) As String
+        Dim _NazwaEnum As String = ""
+        For Each foo As Object In System.Enum.GetValues(_EnumID.GetType)
+            If _EnumID = CInt(foo) Then
+                _NazwaEnum = foo.ToString
+                Exit For
+            End If
+        Next
+
+        Return _NazwaEnum
+    End Function
+
+    Public Function JK_Enum_GetOpis(_EnumID As Object) As String
+        Dim _NazwaEnum As String = ""
+        For Each foo As Object In System.Enum.GetValues(_EnumID.GetType)
+            If _EnumID = CInt(foo) Then
+
+                ' The field is looked up by the argument's own name, so the description comes from
+                ' the member that ToString picks.
+                Dim memInfo As System.Reflection.FieldInfo = _EnumID.GetType().GetField(_EnumID.ToString)
+                Dim attributes() As Object = memInfo.GetCustomAttributes(True)
+                Dim _EnumOpis As String = ""
+                For _i = 0 To attributes.Length - 1
+                    If TypeOf (attributes(_i)) Is JK_Struktury.AttributeOpis Then
+                        Dim att As JK_Struktury.AttributeOpis = attributes(_i)
+                        ' Several Opis attributes are joined with line breaks; the Trim below
+                        ' drops the leading break, and the member name is used when no description
+                        ' is found.
+                        _EnumOpis &= vbCrLf & att.Opis
+                    End If
+                Next
+                _EnumOpis = _EnumOpis.Trim
+                If _EnumOpis <> "" Then
+                    _NazwaEnum = _EnumOpis
+                Else
+                    _NazwaEnum = foo.ToString
+                End If
+
+                Exit For
+            End If
+        Next
+
+        Return _NazwaEnum
+    End Function
+    ''' <summary>
+    ''' Pobiera nazwy ENUM-ów w liście 
+    ''' </summary>
+    ''' <param name="_Enum"></param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function JK_Enum_GetNames(_Enum As [Enum]) As List(Of String)
+        Dim _NazwyENUM As String()
+        _NazwyENUM = [Enum].GetNames(_Enum.GetType)
+        Return _NazwyENUM.ToList
+    End Function
+    ''' <summary>
+    ''' Pobiera nazwy i wartości Enum-ów w Dictionary - Klucz=nazwa Enuma , Wartość=Numer Enuma
+    ''' </summary>
+    ''' <param name="_Enum"></param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function JK_Enum_GetNames_WithValues(_Enum As [Enum]) As Dictionary(Of String, Integer)
+        Dim _WyjscioweDictionary As New Dictionary(Of String, Integer)
+        For Each value In [Enum].GetValues(_Enum.GetType)
+            ' Members sharing a numeric value produce the same name here, so Add throws on the
+            ' second one.
+            _WyjscioweDictionary.Add(value.ToString, CInt(value))
+        Next
+        Return _WyjscioweDictionary
+    End Function
+End Module
