@@ -463,7 +463,6 @@ Partial Public Class JKDGV_Class
         ''' The Tick handler means this is a Windows Forms timer. Ticks arrive on the UI thread, so
         ''' the filter code can touch controls directly.
         ''' </summary>
-        Private WithEvents TimerAutomatycznegoFiltrowania As Timer
         Private Sub TimerAutomatycznegoFiltrowania_Tick(sender As Object, e As EventArgs) Handles TimerAutomatycznegoFiltrowania.Tick
             ' The timer is stopped before filtering, so one pause gives exactly one run.
             TimerAutomatycznegoFiltrowania.Stop()

@@ -13,8 +13,6 @@ Partial Public Class JKDGV_Class
         Inherits DataGridView
 
 
-        Private Property JKDGV_Header__parentDGV As DataGridView
-        Private Property JKDGV_Header__Filtruj_TextBox As TextBox
 
 
         Private Function Oddaj_Filtr_DataSource_Type_Enum_SQLDataTable() As String

@@ -25,8 +25,6 @@ Partial Public Class JKDGV_Class
 
     Dim Filtrowanie_po_Kolorach_KoloryWKolumnach As System.Collections.Concurrent.ConcurrentDictionary(Of Integer, System.Collections.Concurrent.ConcurrentDictionary(Of Color, Boolean)) = New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, System.Collections.Concurrent.ConcurrentDictionary(Of Color, Boolean))
 
-    Dim btnScrollToBottom As New Button
-    Dim btnScrollToTop As New Button
 
 
     Public Sub New(ByRef __DGV As DataGridView,

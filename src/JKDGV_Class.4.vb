@@ -24,8 +24,6 @@ Partial Public Class JKDGV_Class
             _DGV_Czy_EditOnGrid = value
         End Set
     End Property
-    Protected Friend Property _Footer As JKDGV_Footer
-    Protected Friend Property _Header As JKDGV_Header
 
     Protected Friend WithEvents _Filtruj_TextBox As TextBox
     Protected Friend WithEvents _Odswiez_Button As Button

@@ -129,8 +129,8 @@ Partial Public Class JKDGV_Class
 
 
 
-    Private WithEvents btnScrollToBottom As Button
-    Private WithEvents btnScrollToTop As Button
+    Private WithEvents btnScrollToBottom As New Button
+    Private WithEvents btnScrollToTop As New Button
 
     Private Sub JKDGV_HeaderCellChanged() Handles _LocalDGV.ColumnHeaderCellChanged
         ' Header texts are refreshed only when both grids have columns and rows.

@@ -15,9 +15,6 @@ Partial Public Class JKDGV_Class
 
     Private _Przekazany_Obiekt_Struktury As Object
     Private _DataSource_Type As DataSource_Type_Enum
-    Private _DataSource_From As String
-    Private _DataSource_Where As String
-    Private _DataSource_OrderBy As String
 
     Private _Kolumny_New As Kolumny_Class
 

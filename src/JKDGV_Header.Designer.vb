@@ -288,7 +288,7 @@ Partial Public Class JKDGV_Class
 
         Private JKDGV_Header__Kolumny As Kolumny_Class
 
-        Private TimerAutomatycznegoFiltrowania As New Timer With {.Enabled = False, .Interval = 1500}
+        Private WithEvents TimerAutomatycznegoFiltrowania As New Timer With {.Enabled = False, .Interval = 1500}
         Private _idDoOdswiezenia As Integer = -1
 
         Private pHistoriaSzukania As New System.Collections.Generic.Dictionary(Of String, String)

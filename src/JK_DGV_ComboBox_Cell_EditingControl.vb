@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-Module JK_DGV_Module
+Public Module JK_DGV_Module
     Public Structure Warunki_Kolorowanie_Cel_Class
         Public Priorytet As Integer
         Public Warunek As String

@@ -101,7 +101,7 @@ Friend Class JK_DGV_HTML_Cell_EditingControl
             Me.valueIsChanged = value
         End Set
     End Property
-    Public ReadOnly Property EditingPanelCursor As Cursor
+    Public ReadOnly Property EditingPanelCursor As Cursor Implements IDataGridViewEditingControl.EditingPanelCursor
         Get
             Return MyBase.Cursor
         End Get

@@ -4,7 +4,7 @@ Imports System.Drawing.Drawing2D
 Imports System.IO
 
 
-Module JK_Funkcje_Graficzne
+Public Module JK_Funkcje_Graficzne
 
     ''' <summary>
     ''' These three instances are the ones JK_MouseLeave compares against by reference. Keep them as

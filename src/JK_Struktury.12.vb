@@ -221,7 +221,6 @@ Partial Public Class JK_Struktury
 
 
         Partial Public Structure Dokument_HA_Czynsze_Class
-            <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="GUID", DGV_Zablokuj_Pokazanie_Kolumny:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=0)> Public GUID As Guid
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="DDf_Symbol", DGV_WrapMode:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=1)> Public DDf_Symbol As String
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Typ Dokumentu"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=1)> Public Typ_Dokumentu As String
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Rodzaj Dokumentu"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=1)> Public Rodzaj_Dokumentu As String
@@ -234,16 +233,10 @@ Partial Public Class JK_Struktury
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Data dokumentu", DGV_DomyslnieWidoczna:=True, DGV_Display_Format:="yyyy-MM-dd"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=3)> Public Data_Dokumentu As Date
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Platnik", DGV_Zablokuj_Pokazanie_Kolumny:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=4)> Public Platnik As Podmiot
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Odbiorca", DGV_Zablokuj_Pokazanie_Kolumny:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=4)> Public Odbiorca As Podmiot
-            <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Sprzedawca", DGV_Zablokuj_Pokazanie_Kolumny:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=4)> Public Sprzedawca As Podmiot
-            <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Nabywca", DGV_Zablokuj_Pokazanie_Kolumny:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=4)> Public Nabywca As Podmiot
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Waluta", DGV_DomyslnieWidoczna:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=5)> Public Waluta As String
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Forma płatności"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=6)> Public FormaPlat As String
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Termin", DGV_DomyslnieWidoczna:=True, DGV_Display_Format:="yyyy-MM-dd"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=7)> Public Termin As Date
-            <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Typ_NB"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=8)> Public Typ_NB As Dokument_Typ_NB_Enum
 
-            <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Razem netto", DGV_CellAlignment:=System.Windows.Forms.DataGridViewContentAlignment.MiddleRight, DGV_Display_Format:="### ### ##0.00"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public RazemNetto As Double
-            <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Razem VAT", DGV_CellAlignment:=System.Windows.Forms.DataGridViewContentAlignment.MiddleRight, DGV_Display_Format:="### ### ##0.00"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public RazemVAT As Double
-            <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Razem brutto", DGV_CellAlignment:=System.Windows.Forms.DataGridViewContentAlignment.MiddleRight, DGV_Display_Format:="### ### ##0.00"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public RazemBrutto As Double
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Numer pełny", DGV_DomyslnieWidoczna:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public NumerPelny As String
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Opis dokumentu"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public Opis As String
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Pochodzenie Dokumentu"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public Pochodzenie_Dokumentu As String
@@ -256,13 +249,10 @@ Partial Public Class JK_Struktury
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Identyfikator3"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public Identyfikator3 As String
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Identyfikator4"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public Identyfikator4 As String
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Identyfikator5"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public Identyfikator5 As String
-            <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Atrybuty dokumentu", DGV_DomyslnieWidoczna:=True, DGV_WrapMode:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public Atrybuty() As Atrybuty_Class.Atrybut
-            <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Kody JPK", DGV_DomyslnieWidoczna:=True, DGV_WrapMode:=True)> Public JPK_Kody() As JPK_Kod_Class
 
             ''' <summary>
             ''' Line items are kept out of the document grid and are shown separately.
             ''' </summary>
-            <JK_Struktury.Attribute_Parametry_Struktury(DGV_Zablokuj_Pokazanie_Kolumny:=True, DGV_ColumnHeaderText:="Pozycje", DGV_WrapMode:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=888)> Public Pozycje As List(Of Pozycja_HA_Czynsze)
 
             ''' <summary>
             ''' Builds the grid text for the payer, for example Kod "A1", Nazwa "X Y", NIP "123"

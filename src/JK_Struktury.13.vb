@@ -82,17 +82,11 @@ Partial Public Class JK_Struktury
             ''' Typ_NB decides how CenaT and CenaWWD are read: as net prices for Liczony_Od_Netto,
             ''' as gross prices for Liczony_Od_Brutto. Every total below branches on it.
             ''' </summary>
-            <Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Typ_NB")>
-            <KolejnoscUzyciaPola(Kolejnosc:=8)>
-            Public Typ_NB As Dokument_Typ_NB_Enum
 
             ''' <summary>
             ''' Nothing is allowed here. Every total getter replaces it with an empty list before
             ''' reading it.
             ''' </summary>
-            <Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Pozycje", DGV_Zablokuj_Pokazanie_Kolumny:=True, DGV_WrapMode:=True)>
-            <KolejnoscUzyciaPola(Kolejnosc:=888)>
-            Public Pozycje As List(Of Pozycja_HA_Czynsze)
 
             ''' <summary>
             ''' Suma wartości netto dla wszystkich pozycji
