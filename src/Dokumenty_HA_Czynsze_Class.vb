@@ -15,7 +15,9 @@ Partial Public Class JK_Struktury
             <KolejnoscUzyciaPola(Kolejnosc:=0)>
             Public GUID As Guid
             ''' <summary>
-            ''' 0 - Liczony od netto, 1 - Liczony od brutto
+            ''' 0 - Liczony od netto, 1 - Liczony od brutto. Typ_NB decides how CenaT and CenaWWD are
+            ''' read: as net prices for Liczony_Od_Netto, as gross prices for Liczony_Od_Brutto. Every
+            ''' total branches on it.
             ''' </summary>
             <Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Typ_NB")>
             <KolejnoscUzyciaPola(Kolejnosc:=8)>
@@ -51,7 +53,8 @@ Partial Public Class JK_Struktury
             <Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Kody JPK", DGV_WrapMode:=True, DGV_DomyslnieWidoczna:=True)>
             Public JPK_Kody As JPK_Kod_Class()
             ''' <summary>
-            ''' Typ pozycji dokumentu HA Czynsze
+            ''' Typ pozycji dokumentu HA Czynsze. Nothing is allowed here: every total getter replaces
+            ''' it with an empty list before reading it. Line items are kept out of the document grid.
             ''' </summary>
             <Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Pozycje", DGV_Zablokuj_Pokazanie_Kolumny:=True, DGV_WrapMode:=True)>
             <KolejnoscUzyciaPola(Kolejnosc:=888)>

@@ -25,11 +25,11 @@ Public Module JK_Hydra
         ' above must stay before this block.
         If _Update = True Then
             ' Each of the five language codes gets one row keyed by this assembly's name.
-            Tabela_WykonajPolecenie("insert into dbo.JK_H_Jezyk (JK_H_Jezyk_Aplikacja, JK_H_Jezyk_Jezyk) values ('" & My.Application.Info.AssemblyName & "', 'PL')")
-            Tabela_WykonajPolecenie("insert into dbo.JK_H_Jezyk (JK_H_Jezyk_Aplikacja, JK_H_Jezyk_Jezyk) values ('" & My.Application.Info.AssemblyName & "', 'EN')")
-            Tabela_WykonajPolecenie("insert into dbo.JK_H_Jezyk (JK_H_Jezyk_Aplikacja, JK_H_Jezyk_Jezyk) values ('" & My.Application.Info.AssemblyName & "', 'DE')")
-            Tabela_WykonajPolecenie("insert into dbo.JK_H_Jezyk (JK_H_Jezyk_Aplikacja, JK_H_Jezyk_Jezyk) values ('" & My.Application.Info.AssemblyName & "', 'CZ')")
-            Tabela_WykonajPolecenie("insert into dbo.JK_H_Jezyk (JK_H_Jezyk_Aplikacja, JK_H_Jezyk_Jezyk) values ('" & My.Application.Info.AssemblyName & "', 'UA')")
+            Tabela_WykonajPolecenie("insert into dbo.JK_H_Jezyk (JK_H_Jezyk_Aplikacja, JK_H_Jezyk_Jezyk) values ('" & My.Application.Info.AssemblyName & "', 'PL')", True)
+            Tabela_WykonajPolecenie("insert into dbo.JK_H_Jezyk (JK_H_Jezyk_Aplikacja, JK_H_Jezyk_Jezyk) values ('" & My.Application.Info.AssemblyName & "', 'EN')", True)
+            Tabela_WykonajPolecenie("insert into dbo.JK_H_Jezyk (JK_H_Jezyk_Aplikacja, JK_H_Jezyk_Jezyk) values ('" & My.Application.Info.AssemblyName & "', 'DE')", True)
+            Tabela_WykonajPolecenie("insert into dbo.JK_H_Jezyk (JK_H_Jezyk_Aplikacja, JK_H_Jezyk_Jezyk) values ('" & My.Application.Info.AssemblyName & "', 'CZ')", True)
+            Tabela_WykonajPolecenie("insert into dbo.JK_H_Jezyk (JK_H_Jezyk_Aplikacja, JK_H_Jezyk_Jezyk) values ('" & My.Application.Info.AssemblyName & "', 'UA')", True)
         End If
         ' Operator language rows live on the configuration server, next to JK_H_Jezyk.
         Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Serwer_Konfiguracja, "JK_H_Oper", "JK_H_Oper_ID")
@@ -275,6 +275,7 @@ Public Module JK_Hydra
         NiePuste = 7
         ZaczynaSieOd = 8
         KonczySieNa = 9
+        FiltrowanieKolorami = 10
     End Enum
     Public Enum Rodzaj_Sumowania
         Brak = 0

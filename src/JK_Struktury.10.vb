@@ -307,11 +307,11 @@ Partial Public Class JK_Struktury
                 Next
             End If
 
-            ' UTF8 returns the text as built; only ANSI passes it through
+            ' UTF8 returns the text as built; only Windows (ANSI) passes it through
             ' JK_Konwertuj_Tekst_WIN_UTF8.
             Select Case _Kodowanie_Znakow
                 Case Is = _Kodowanie_Znakow_Enum.UTF8
-                Case Is = _Kodowanie_Znakow_Enum.ANSI
+                Case Is = _Kodowanie_Znakow_Enum.Windows
                     Tabelka = JK_Konwertuj_Tekst_WIN_UTF8(Tabelka)
             End Select
 

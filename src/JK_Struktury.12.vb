@@ -8,6 +8,36 @@ Imports System.Text.Encoding
 
 Partial Public Class JK_Struktury
     Partial Public Structure Dokument_HA_Class
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="GUID", DGV_Zablokuj_Pokazanie_Kolumny:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=0)> Public GUID As Guid
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="DDf_Symbol", DGV_WrapMode:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=1)> Public DDf_Symbol As String
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Data wystawienia", DGV_DomyslnieWidoczna:=True, DGV_Display_Format:="yyyy-MM-dd"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=3)> Public Data_Wystawienia As Date
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Data operacji", DGV_DomyslnieWidoczna:=True, DGV_Display_Format:="yyyy-MM-dd"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=3)> Public Data_Operacji As Date
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Data dokumentu", DGV_DomyslnieWidoczna:=True, DGV_Display_Format:="yyyy-MM-dd"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=3)> Public Data_Dokumentu As Date
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Platnik", DGV_Zablokuj_Pokazanie_Kolumny:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=4)> Public Platnik As Podmiot
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Odbiorca", DGV_Zablokuj_Pokazanie_Kolumny:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=4)> Public Odbiorca As Podmiot
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Waluta", DGV_DomyslnieWidoczna:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=5)> Public Waluta As String
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Forma płatności"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=6)> Public FormaPlat As String
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Termin", DGV_DomyslnieWidoczna:=True, DGV_Display_Format:="yyyy-MM-dd"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=7)> Public Termin As Date
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Numer pełny", DGV_DomyslnieWidoczna:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public NumerPelny As String
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Opis dokumentu"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public Opis As String
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Numer Obcy Dokumentu"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public NumerObcyDokumentu As String
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="StatusDokumentu"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public StatusDokumentu As String
+        ''' <summary>
+        ''' Line items are kept out of the document grid and are shown separately.
+        ''' </summary>
+        <JK_Struktury.Attribute_Parametry_Struktury(DGV_Zablokuj_Pokazanie_Kolumny:=True, DGV_ColumnHeaderText:="Pozycje", DGV_WrapMode:=True), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=888)> Public Pozycje As List(Of Pozycja_HA)
+
+        ''' <summary>
+        ''' Appends a line item. A Pozycja_Lp of 0 becomes the next ordinal (1 for the first
+        ''' item) and the item gets a new GUID.
+        ''' </summary>
+        Public Sub DodajPozycje(Pozycja As Pozycja_HA)
+            If IsNothing(Pozycje) Then Pozycje = New List(Of Pozycja_HA)
+            If Pozycja.Pozycja_Lp = 0 Then Pozycja.Pozycja_Lp = Pozycje.Count + 1
+            Pozycja.GUID = Guid.NewGuid
+            Pozycje.Add(Pozycja)
+        End Sub
+
         Public Structure Pozycja_HA
             ''' <summary>
             ''' The identifier column is never shown in the grid, but it is still the key used by
@@ -249,10 +279,6 @@ Partial Public Class JK_Struktury
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Identyfikator3"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public Identyfikator3 As String
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Identyfikator4"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public Identyfikator4 As String
             <JK_Struktury.Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Identyfikator5"), JK_Struktury.KolejnoscUzyciaPola(Kolejnosc:=999)> Public Identyfikator5 As String
-
-            ''' <summary>
-            ''' Line items are kept out of the document grid and are shown separately.
-            ''' </summary>
 
             ''' <summary>
             ''' Builds the grid text for the payer, for example Kod "A1", Nazwa "X Y", NIP "123"

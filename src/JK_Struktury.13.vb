@@ -79,16 +79,6 @@ Partial Public Class JK_Struktury
             End Property
 
             ''' <summary>
-            ''' Typ_NB decides how CenaT and CenaWWD are read: as net prices for Liczony_Od_Netto,
-            ''' as gross prices for Liczony_Od_Brutto. Every total below branches on it.
-            ''' </summary>
-
-            ''' <summary>
-            ''' Nothing is allowed here. Every total getter replaces it with an empty list before
-            ''' reading it.
-            ''' </summary>
-
-            ''' <summary>
             ''' Suma wartości netto dla wszystkich pozycji
             ''' </summary>
             <Attribute_Parametry_Struktury(DGV_ColumnHeaderText:="Razem netto z pozycji", DGV_CellAlignment:=DataGridViewContentAlignment.MiddleRight, DGV_Display_Format:="### ### ##0.00", DGV_DomyslnieWidoczna:=True)>

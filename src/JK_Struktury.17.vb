@@ -101,11 +101,11 @@ Partial Public Class JK_Struktury
                 ' Appending "" turns a Nothing field into "" before Trim. IIf evaluates both
                 ' branches, so the concatenation runs even for empty parts.
                 _ReturnVal += IIf(Trim(Kraj & "") <> "", Kraj & "", "")
-                _ReturnVal += IIf(Trim(KodPocztowy & "") <> "", JK_Czy_Puste(_ReturnVal, separator, True) + KodPocztowy, "")
-                _ReturnVal += IIf(Trim(Miasto & "") <> "", JK_Czy_Puste(_ReturnVal, separator, True) + Miasto, "")
-                _ReturnVal += IIf(Trim(Ulica & "") <> "", JK_Czy_Puste(_ReturnVal, separator, True) + Ulica, "")
-                _ReturnVal += IIf(Trim(NrDomu & "") <> "", JK_Czy_Puste(_ReturnVal, separator, True) + NrDomu, "")
-                _ReturnVal += IIf(Trim(NrLokalu & "") <> "", JK_Czy_Puste(_ReturnVal, separator, True) + NrLokalu, "")
+                _ReturnVal = IIf(Trim(KodPocztowy & "") <> "", JK_Czy_Puste(_ReturnVal, separator, True) + KodPocztowy, _ReturnVal)
+                _ReturnVal = IIf(Trim(Miasto & "") <> "", JK_Czy_Puste(_ReturnVal, separator, True) + Miasto, _ReturnVal)
+                _ReturnVal = IIf(Trim(Ulica & "") <> "", JK_Czy_Puste(_ReturnVal, separator, True) + Ulica, _ReturnVal)
+                _ReturnVal = IIf(Trim(NrDomu & "") <> "", JK_Czy_Puste(_ReturnVal, separator, True) + NrDomu, _ReturnVal)
+                _ReturnVal = IIf(Trim(NrLokalu & "") <> "", JK_Czy_Puste(_ReturnVal, separator, True) + NrLokalu, _ReturnVal)
                 Return _ReturnVal
             End Function
         End Structure

@@ -540,6 +540,11 @@ Partial Public Class JK_Struktury
         [Opodatkowana] = 2
         [Zanizona] = 3
         [Nie_podlega] = 4
+        ''' <summary>
+        ''' The marker of a field not filled in yet (-Integer.MaxValue, as for the other
+        ''' unset numbers of a line item).
+        ''' </summary>
+        [Nie_przypisano_wartosc_aktualnie] = -2147483647
     End Enum
 
     Public Enum _Rodzaje_Dokumentow

@@ -48,12 +48,12 @@ Public Class JK_Wydruki_Class_XXXX
 
         If _Parametry_W_CFG = False Then
             ' Wydruki
-            MyApp_Par_Dodatkowe.AddNew(False, "Domyślna ścieżka plików wydruków PDF", "C:\" & My.Application.Info.DirectoryPath & "\Wydruki", "Wydruki")
-            MyApp_Par_Dodatkowe.AddNew(False, "Domyślna nazwa pliku, dostępne macro: @@RODZAJ_WYDRUKU@@ ; @@FIRMA@@ ; @@DATA_CZAS@@ ; @@TRNID@@ ; @@PODID@@ ; @@PRAID@@", "Wydruk_@@RODZAJ_WYDRUKU@@_@@FIRMA@@_@@DATA_CZAS@@.pdf", "Wydruki")
-            MyApp_Par_Dodatkowe.AddNew(False, "Domyślny rodzaj wydruku", "Handlowy", "Wydruki", JK_Struktury.MyApp_Par_Dodatkowe_Class.Par_Dodatkowy.MyApp_Par_Dodatkowe_Enum_Typ_Elementow.ListBox, {"Handlowy", "PIT", "Lista Płac", "Potwierdzenie Salda", "IMIR"})
-            MyApp_Par_Dodatkowe.AddNew(False, "Domyślny wydruk: czy standardowy", "Tak", "Wydruki", JK_Struktury.MyApp_Par_Dodatkowe_Class.Par_Dodatkowy.MyApp_Par_Dodatkowe_Enum_Typ_Elementow.ListBox, {"Tak", "Nie"})
-            MyApp_Par_Dodatkowe.AddNew(False, "Domyślny wydruk: ID wydruku", 1834, "Wydruki")
-            MyApp_Par_Dodatkowe.AddNew(False, "IMIR - Zapytanie SQL zwracające MiesOd, RokOd, MiesDo, RokDo", "Select MiesOd=1, RokOd=2020, MiesDo=12, RokDo=2020", "Wydruki")
+            MyApp_Par_Dodatkowe.AddNew("Domyślna ścieżka plików wydruków PDF", "C:\" & My.Application.Info.DirectoryPath & "\Wydruki", "Wydruki")
+            MyApp_Par_Dodatkowe.AddNew("Domyślna nazwa pliku, dostępne macro: @@RODZAJ_WYDRUKU@@ ; @@FIRMA@@ ; @@DATA_CZAS@@ ; @@TRNID@@ ; @@PODID@@ ; @@PRAID@@", "Wydruk_@@RODZAJ_WYDRUKU@@_@@FIRMA@@_@@DATA_CZAS@@.pdf", "Wydruki")
+            MyApp_Par_Dodatkowe.AddNew("Domyślny rodzaj wydruku", "Handlowy", "Wydruki", JK_Struktury.MyApp_Par_Dodatkowe_Class.Par_Dodatkowy.MyApp_Par_Dodatkowe_Enum_Typ_Elementow.ListBox, {"Handlowy", "PIT", "Lista Płac", "Potwierdzenie Salda", "IMIR"})
+            MyApp_Par_Dodatkowe.AddNew("Domyślny wydruk: czy standardowy", "Tak", "Wydruki", JK_Struktury.MyApp_Par_Dodatkowe_Class.Par_Dodatkowy.MyApp_Par_Dodatkowe_Enum_Typ_Elementow.ListBox, {"Tak", "Nie"})
+            MyApp_Par_Dodatkowe.AddNew("Domyślny wydruk: ID wydruku", 1834, "Wydruki")
+            MyApp_Par_Dodatkowe.AddNew("IMIR - Zapytanie SQL zwracające MiesOd, RokOd, MiesDo, RokDo", "Select MiesOd=1, RokOd=2020, MiesDo=12, RokDo=2020", "Wydruki")
         Else
             ' Wydruki
 

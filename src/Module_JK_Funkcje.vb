@@ -562,7 +562,7 @@ Public Module Module_JK_Funkcje
             End If
         End If
     End Sub
-    Public Function JK_Czy_Puste(ByVal _Sprawd As String, ByVal _Dodaj As String, ByVal _Czy_Na_Koncu As Boolean) As String
+    Public Function JK_Czy_Puste(ByVal _Sprawd As String, ByVal _Dodaj As String, Optional ByVal _Czy_Na_Koncu As Boolean = True) As String
         If _Sprawd.Trim <> "" Then
             If _Czy_Na_Koncu Then
                 Return _Sprawd & _Dodaj

@@ -167,7 +167,7 @@ Module Module_JK_Tabele
 
     End Function
 
-    Public Function Tabela_Select(ByVal _select As String, ByVal _from As String, ByVal _filtr As String, ByVal _sortuj As String, ByVal _Czy_Konfiguracja As Boolean,
+    Public Function Tabela_Select(ByVal _select As String, ByVal _from As String, ByVal _filtr As String, Optional ByVal _sortuj As String = "", Optional ByVal _Czy_Konfiguracja As Boolean = False,
          Optional ByVal _proba_Nr As Integer = 0) As DataTable
 
         Dim dtFoundEntry As DataTable = Nothing
@@ -290,7 +290,7 @@ Module Module_JK_Tabele
         End Try
     End Function
 
-    Public Function Tabela_WykonajPolecenie(ByVal Zapytanie As String, ByVal _Czy_Konfiguracja As Boolean,
+    Public Function Tabela_WykonajPolecenie(ByVal Zapytanie As String, Optional ByVal _Czy_Konfiguracja As Boolean = False,
     Optional ByVal _proba_Nr As Integer = 0) As Integer
         Dim strSQLConnection As String = ""
         Dim sDataBase As String = ""
@@ -1333,7 +1333,7 @@ Koniec:
         End If
     End Function
 
-    Public Function Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Nazwa_Kolumny As String, ByVal _Typ_Kolumny As String, ByVal _Czy_Mozna_NULL As Boolean, ByVal _Wartosc_DEFAULT As String) As Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik
+    Public Function Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Nazwa_Kolumny As String, ByVal _Typ_Kolumny As String, Optional ByVal _Czy_Mozna_NULL As Boolean = True, Optional ByVal _Wartosc_DEFAULT As String = "") As Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik
         Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
         If _Ustanowione_Connection = False Then
             Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Nie_Ustanowione_Connection
@@ -1678,7 +1678,7 @@ Koniec:
 
     End Function
 
-    Public Function Tabele_Czy_Jest_Obiekt(ByVal _Obiekt As String, ByVal _Czy_Konfiguracja As Boolean) As Boolean
+    Public Function Tabele_Czy_Jest_Obiekt(ByVal _Obiekt As String, Optional ByVal _Czy_Konfiguracja As Boolean = False) As Boolean
         Dim _Tabela As DataTable = Tabela_Select("*",
                   "sys.objects",
                "object_id = OBJECT_ID(N'" & _Obiekt & "')  ", "", _Czy_Konfiguracja)
