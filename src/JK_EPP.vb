@@ -7,9 +7,11 @@ Imports System.Text
 Module JK_EPP
     ''' <summary>
     ''' "*.epp" is the initial file name; if it is still unchanged after OK, nothing is read.
+    ''' Returns the records read, one a line with fields joined by "^"; Nothing when nothing was
+    ''' read.
     ''' </summary>
     Dim WithEvents OpenFileDialog_Wczytaj_Plik_EPP As New OpenFileDialog With {.Filter = "Plik EPP|*.epp", .FileName = "*.epp"}
-    Public Sub Wczytaj_Plik_EPP()
+    Public Function Wczytaj_Plik_EPP() As String
         If OpenFileDialog_Wczytaj_Plik_EPP.ShowDialog = DialogResult.OK Then
             Dim _Tr As New ArrayList
             _Tr.AddRange(New String() {"PZ", "PW", "PX", "RX", "RW", "WZ", "ZW", "MM", "VWZ", "VPZ", "MMW"})
@@ -51,6 +53,7 @@ Module JK_EPP
                     End Using
                     _Tekst = _CSV
                     _Tekst = _Tekst.Replace(vbCr & vbCr & vbLf, " ")
+                    Wczytaj_Plik_EPP = _Tekst
                     Application.DoEvents()
                 Catch ex As Exception
                     JK_Komunikat(_Tlo.Czerwony, _Ikona.ICO_Uwaga, "Błąd", ex.Message, "", _Button_Ikona.ICO_OK, "", _Button_Ikona.ICO_Brak, True, -1, DialogResult.OK, -1, "", _Button_Ikona.ICO_Brak, Nothing)
@@ -59,5 +62,5 @@ Module JK_EPP
             ' Runs after OK even if reading failed or the name was unchanged.
             JK_Redukuj_Pamiec()
         End If
-    End Sub
+    End Function
 End Module

@@ -85,22 +85,22 @@ Partial Public Class JK_Struktury
                                                     ''' DataOd ''' 
                                                     ''' -------------------------------------------------
                                                     Case "DataOd".ToUpper
-                                                        .KodFormularza = ch1.InnerText
+                                                        .DataOd = CDate(ch1.InnerText)
 
                                                     ''' DataDo ''' 
                                                     ''' -------------------------------------------------
                                                     Case "DataDo".ToUpper
-                                                        .KodFormularza = ch1.InnerText
+                                                        .DataDo = CDate(ch1.InnerText)
 
                                                     ''' DomyslnyKodWaluty ''' 
                                                     ''' -------------------------------------------------
                                                     Case "DomyslnyKodWaluty".ToUpper
-                                                        .KodFormularza = ch1.InnerText
+                                                        .DomyslnyKodWaluty = ch1.InnerText
 
                                                     ''' KodUrzedu ''' 
                                                     ''' -------------------------------------------------
                                                     Case "KodUrzedu".ToUpper
-                                                        .KodFormularza = ch1.InnerText
+                                                        .KodUrzedu = ch1.InnerText
 
 
                                                 End Select

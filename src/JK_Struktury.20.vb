@@ -64,16 +64,16 @@ Partial Public Class JK_Struktury
                                                 Naglowek.DataWytworzeniaJPK = NAGLOWEK_element.Value
 
                                             Case "DATAOD"
-                                                Naglowek.KodFormularza = NAGLOWEK_element.Value
+                                                Naglowek.DataOd = NAGLOWEK_element.Value
 
                                             Case "DATADO"
-                                                Naglowek.KodFormularza = NAGLOWEK_element.Value
+                                                Naglowek.DataDo = NAGLOWEK_element.Value
 
                                             Case "DOMYSLNYKODWALUTY"
-                                                Naglowek.KodFormularza = NAGLOWEK_element.Value
+                                                Naglowek.DomyslnyKodWaluty = NAGLOWEK_element.Value
 
                                             Case "KODURZEDU"
-                                                Naglowek.KodFormularza = NAGLOWEK_element.Value
+                                                Naglowek.KodUrzedu = NAGLOWEK_element.Value
                                         End Select
 
                                     Next

@@ -54,13 +54,13 @@ Partial Public Class JK_Struktury
                                             Case (przedrostek_tns & "DataWytworzeniaJPK").ToUpper
                                                 Naglowek.DataWytworzeniaJPK = det.InnerText.Trim()
                                             Case (przedrostek_tns & "DataOd").ToUpper
-                                                Naglowek.KodFormularza = det.InnerText.Trim()
+                                                Naglowek.DataOd = det.InnerText.Trim()
                                             Case (przedrostek_tns & "DataDo").ToUpper
-                                                Naglowek.KodFormularza = det.InnerText.Trim()
+                                                Naglowek.DataDo = det.InnerText.Trim()
                                             Case (przedrostek_tns & "DomyslnyKodWaluty").ToUpper
-                                                Naglowek.KodFormularza = det.InnerText.Trim()
+                                                Naglowek.DomyslnyKodWaluty = det.InnerText.Trim()
                                             Case (przedrostek_tns & "KodUrzedu").ToUpper
-                                                Naglowek.KodFormularza = det.InnerText.Trim()
+                                                Naglowek.KodUrzedu = det.InnerText.Trim()
                                         End Select
                                         ' licz counts elements across all sections, not per
                                         ' section. Every 501st element yields to the message loop
@@ -198,13 +198,13 @@ Partial Public Class JK_Struktury
                                             Case (przedrostek_tns & "DataWytworzeniaJPK").ToUpper
                                                 Naglowek.DataWytworzeniaJPK = det.InnerText.Trim()
                                             Case (przedrostek_tns & "DataOd").ToUpper
-                                                Naglowek.KodFormularza = det.InnerText.Trim()
+                                                Naglowek.DataOd = det.InnerText.Trim()
                                             Case (przedrostek_tns & "DataDo").ToUpper
-                                                Naglowek.KodFormularza = det.InnerText.Trim()
+                                                Naglowek.DataDo = det.InnerText.Trim()
                                             Case (przedrostek_tns & "DomyslnyKodWaluty").ToUpper
-                                                Naglowek.KodFormularza = det.InnerText.Trim()
+                                                Naglowek.DomyslnyKodWaluty = det.InnerText.Trim()
                                             Case (przedrostek_tns & "KodUrzedu").ToUpper
-                                                Naglowek.KodFormularza = det.InnerText.Trim()
+                                                Naglowek.KodUrzedu = det.InnerText.Trim()
                                         End Select
                                         licz += 1
                                         If licz > 500 Then

@@ -80,16 +80,16 @@ Partial Public Class JK_Struktury
                                                 Naglowek.DataWytworzeniaJPK = CDate(nodehead.InnerText.Trim)
 
                                             Case (przedrostek_tns & "DataOd").ToUpper
-                                                Naglowek.KodFormularza = nodehead.InnerText.Trim
+                                                Naglowek.DataOd = CDate(nodehead.InnerText.Trim)
 
                                             Case (przedrostek_tns & "DataDo").ToUpper
-                                                Naglowek.KodFormularza = nodehead.InnerText.Trim
+                                                Naglowek.DataDo = CDate(nodehead.InnerText.Trim)
 
                                             Case (przedrostek_tns & "DomyslnyKodWaluty").ToUpper
-                                                Naglowek.KodFormularza = nodehead.InnerText.Trim
+                                                Naglowek.DomyslnyKodWaluty = nodehead.InnerText.Trim
 
                                             Case (przedrostek_tns & "KodUrzedu").ToUpper
-                                                Naglowek.KodFormularza = nodehead.InnerText.Trim
+                                                Naglowek.KodUrzedu = nodehead.InnerText.Trim
 
                                         End Select
 

@@ -186,13 +186,13 @@ Partial Public Class JK_Struktury
                     System.Windows.Forms.Application.DoEvents()
 
                     ' Split always returns at least one element, so index 0 exists even for an
-                    ' empty code. Only the text before the first "(" is compared, untrimmed and
-                    ' upper-cased.
+                    ' empty code. Only the text before the first "(" is compared, trimmed and
+                    ' upper-cased: "JPK_ST_KR (1)" gives "JPK_ST_KR".
                     Dim OpisTabeli() As String = KodFormularza_Naglowek.Split(New Char() {"("c})
 
                     ' The variant must be exactly "1" after trimming. Any other form code or
                     ' variant gives the "not recognised" message instead of an exception.
-                    If OpisTabeli(0).ToUpper = "JPK ST KR" And WariantFormularza_Naglowek = "1" Then
+                    If OpisTabeli(0).Trim.ToUpper = "JPK_ST_KR" And WariantFormularza_Naglowek = "1" Then
                         Return Wczytaj_JPK_ST_KR_v01(dok_JPK_ST, przedrostek_tns, przedrostek_etd)
                     Else
                         Return "Nie rozpoznano typu pliku JPK!"
