@@ -1407,7 +1407,7 @@ Koniec:
 
     End Sub
 
-    Public Function Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Nazwa_Kolumny As String, ByVal _Typ_Kolumny As String, ByVal _Czy_Mozna_NULL As Boolean, ByVal _Wartosc_DEFAULT As String) As Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik
+    Public Function Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Nazwa_Kolumny As String, ByVal _Typ_Kolumny As String, ByVal _Czy_Mozna_NULL As Boolean, Optional ByVal _Wartosc_DEFAULT As String = "") As Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik
         Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
         If _Ustanowione_Connection = False Then
             Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Nie_Ustanowione_Connection
