@@ -67,7 +67,7 @@ Public Class Form_PayNow
         pStr = JK_Komunikacja.JK_Komunikacja_OdbierzFakture(JK_Komunikacja._TypFaktury.FV, FenmeRia._Licencja_NIP, Signature_Key, Api_Key)
         pFaktura_FV = JK_Komunikacja.JK_Komunikacja_OdbierzFakture_Dekoduj(pStr)
         ' The invoice button is enabled only if the decoded invoice carries a number.
-        Button_Faktura.Enabled = Not IsNothing(pFaktura_FV.Numer_Pelny)
+        Button_Faktura.Enabled = Not IsNothing(pFaktura_FV.NumerPelny)
 
         pStr = JK_Komunikacja.JK_Komunikacja_OdbierzFakture(JK_Komunikacja._TypFaktury.FPF, FenmeRia._Licencja_NIP, Signature_Key, Api_Key)
         pFaktura_PFP = JK_Komunikacja.JK_Komunikacja_OdbierzFakture_Dekoduj(pStr)
@@ -84,7 +84,7 @@ Public Class Form_PayNow
         Dim pStr As String = _
             "{""Zapis_Faktury"":"""", "
         pStr &= """AFakt_Typ"":""" & _TypFaktury & """, "
-        pStr &= """AFakt_NumerPelny"":""" & JsonTekst(pFaktura.Numer_Pelny) & """, "
+        pStr &= """AFakt_NumerPelny"":""" & JsonTekst(pFaktura.NumerPelny) & """, "
         pStr &= """AFakt_Data"":""" & Format(pFaktura.Data_Dokumentu, "yyyy-MM-dd") & """, "
         pStr &= """AFakt_PodNazwa"":""" & JsonTekst(pFaktura.Platnik.Nazwa) & """, "
         pStr &= """AFakt_PodNIP"":""" & JsonTekst(pFaktura.Platnik.Nip) & """, "
@@ -127,14 +127,14 @@ Public Class Form_PayNow
         pStr &= "}"
 
 
-        Dim pNumerFaktury As String = pFaktura.Numer_Pelny
+        Dim pNumerFaktury As String = pFaktura.NumerPelny
 
         Dim Odpowiedz As String = JK_Komunikacja.JK_Komunikacja_ZapiszFakture(pStr, Signature_Key, Api_Key)
 
         ' On either of these two network messages the local number is kept. Any other reply text
         ' becomes the invoice number, and pFaktura is changed in place.
         If Not Odpowiedz.ToUpper = "The operation has timed out".ToUpper And Not Odpowiedz.ToUpper = "Unable to connect to the remote server".ToUpper Then
-            pFaktura.Numer_Pelny = Odpowiedz
+            pFaktura.NumerPelny = Odpowiedz
             pNumerFaktury = Odpowiedz
         End If
 
@@ -362,7 +362,7 @@ Public Class Form_PayNow
 
                     pStr = JK_Komunikacja.JK_Komunikacja_OdbierzFakture(JK_Komunikacja._TypFaktury.FV, FenmeRia._Licencja_NIP, Signature_Key, Api_Key)
                     pFaktura_FV = JK_Komunikacja.JK_Komunikacja_OdbierzFakture_Dekoduj(pStr)
-                    Button_Faktura.Enabled = Not IsNothing(pFaktura_FV.Numer_Pelny)
+                    Button_Faktura.Enabled = Not IsNothing(pFaktura_FV.NumerPelny)
 
                     Exit While
                 ElseIf _Status = "Brak autoryzacji" Or _Status = "Wygasła" Or _Status = "Porzucona płatność" Then
@@ -554,7 +554,7 @@ Public Class Form_PayNow
         Dim NowaFaktura As New JK_Form_Faktura
         NowaFaktura.TypFaktury = JK_Komunikacja._TypFaktury.FPF
 
-        If Not IsNothing(pFaktura_PFP.Numer_Pelny) Then
+        If Not IsNothing(pFaktura_PFP.NumerPelny) Then
             NowaFaktura.pFaktura = pFaktura_PFP
             NowaFaktura.pFaktura_Zapisana = True
         Else
@@ -582,7 +582,7 @@ Public Class Form_PayNow
         Dim NowaFaktura As New JK_Form_Faktura
         NowaFaktura.TypFaktury = JK_Komunikacja._TypFaktury.FV
 
-        If Not IsNothing(pFaktura_FV.Numer_Pelny) Then
+        If Not IsNothing(pFaktura_FV.NumerPelny) Then
             NowaFaktura.pFaktura = pFaktura_FV
             NowaFaktura.pFaktura_Zapisana = True
         Else
@@ -596,7 +596,7 @@ Public Class Form_PayNow
         ' The final invoice is always reloaded, because the dialog may have saved one.
         Dim pStr As String = JK_Komunikacja.JK_Komunikacja_OdbierzFakture(JK_Komunikacja._TypFaktury.FV, FenmeRia._Licencja_NIP, Signature_Key, Api_Key)
         pFaktura_FV = JK_Komunikacja.JK_Komunikacja_OdbierzFakture_Dekoduj(pStr)
-        Button_Faktura.Enabled = Not IsNothing(pFaktura_FV.Numer_Pelny)
+        Button_Faktura.Enabled = Not IsNothing(pFaktura_FV.NumerPelny)
 
 
         Me.TopMost = True
@@ -613,7 +613,7 @@ Public Class Form_PayNow
 
         ' GUS is queried once per form. Later invoices reuse pPod.
         If IsNothing(pPod.Nazwa) Then
-            pPod = JK_Gus.JK_GUS_PobierzDanePodstawowe(TextBox_NIP.Text.Trim.Replace("-", "").Replace(" ", ""), JK_Gus.ParWyszukiwaniaJeden.Nip)
+            pPod = JK_Gus.JK_GUS_PobierzDaneJedenPodstawowe(TextBox_NIP.Text.Trim.Replace("-", "").Replace(" ", ""), JK_Gus.ParWyszukiwaniaJeden.Nip)
         End If
 
 
@@ -626,7 +626,7 @@ Public Class Form_PayNow
             .FormaPlat = "przelew"
             ' The placeholder number ends with AUTO_NUMER. Zapisz_Fakture replaces it with the
             ' number the server returns.
-            .Numer_Pelny = IIf(_TypFaktury = JK_Komunikacja._TypFaktury.FPF, "FPF", "FV") & "/PN/" & Format(Now(), "yyyy") & "/" & Format(Now(), "MM") & "/AUTO_NUMER"
+            .NumerPelny = IIf(_TypFaktury = JK_Komunikacja._TypFaktury.FPF, "FPF", "FV") & "/PN/" & Format(Now(), "yyyy") & "/" & Format(Now(), "MM") & "/AUTO_NUMER"
             .Platnik = pPod
             .Odbiorca = pPod
             ' Payment term is 7 days from now.

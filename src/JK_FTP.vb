@@ -17,7 +17,36 @@ Public Module JK_FTP
     Private BackgroundWorker_Update_Uzycie_Aplikacji3 As New BackgroundWorker
     Private _Godzina_Startu_FTP_Update_Uzycie_Aplikacji As Date = Now
     Public Sub FTP_Update_Uzycie_Aplikacji(_Tekst As String, _Aplikacja As String)
+        '_Tekst - linia raportu użycia aplikacji, _Aplikacja - nazwa pliku na serwerach
+        _Godzina_Startu_FTP_Update_Uzycie_Aplikacji = Now()
+        _Update_Uzycie_Aplikacji_OK = False
 
+        BackgroundWorker_Update_Uzycie_Aplikacji1 = New BackgroundWorker
+        BackgroundWorker_Update_Uzycie_Aplikacji1.WorkerSupportsCancellation = True
+        BackgroundWorker_Update_Uzycie_Aplikacji2 = New BackgroundWorker
+        BackgroundWorker_Update_Uzycie_Aplikacji2.WorkerSupportsCancellation = True
+        BackgroundWorker_Update_Uzycie_Aplikacji3 = New BackgroundWorker
+        BackgroundWorker_Update_Uzycie_Aplikacji3.WorkerSupportsCancellation = True
+
+        AddHandler BackgroundWorker_Update_Uzycie_Aplikacji1.DoWork, AddressOf BackgroundWorker_Update_Uzycie_Aplikacji1_DoWork
+        AddHandler BackgroundWorker_Update_Uzycie_Aplikacji1.RunWorkerCompleted, AddressOf BackgroundWorker_Update_Uzycie_Aplikacji1_RunWorkerCompleted
+        BackgroundWorker_Update_Uzycie_Aplikacji1.RunWorkerAsync(New Object() {1, "ftp://ftp.licence-server1.example/" & _Aplikacja, _Tekst})
+
+        AddHandler BackgroundWorker_Update_Uzycie_Aplikacji2.DoWork, AddressOf BackgroundWorker_Update_Uzycie_Aplikacji2_DoWork
+        AddHandler BackgroundWorker_Update_Uzycie_Aplikacji2.RunWorkerCompleted, AddressOf BackgroundWorker_Update_Uzycie_Aplikacji2_RunWorkerCompleted
+        BackgroundWorker_Update_Uzycie_Aplikacji2.RunWorkerAsync(New Object() {10, "ftp://ftp.licence-server2.example/" & _Aplikacja, _Tekst})
+
+        AddHandler BackgroundWorker_Update_Uzycie_Aplikacji3.DoWork, AddressOf BackgroundWorker_Update_Uzycie_Aplikacji3_DoWork
+        AddHandler BackgroundWorker_Update_Uzycie_Aplikacji3.RunWorkerCompleted, AddressOf BackgroundWorker_Update_Uzycie_Aplikacji3_RunWorkerCompleted
+        BackgroundWorker_Update_Uzycie_Aplikacji3.RunWorkerAsync(New Object() {100, "ftp://ftp.licence-server3.example/" & _Aplikacja, _Tekst})
+
+        Do While _Update_Uzycie_Aplikacji_OK = False And (BackgroundWorker_Update_Uzycie_Aplikacji1.IsBusy = True Or BackgroundWorker_Update_Uzycie_Aplikacji2.IsBusy = True Or BackgroundWorker_Update_Uzycie_Aplikacji3.IsBusy = True)
+            Threading.Thread.Sleep(100)
+            If DateDiff(DateInterval.Second, _Godzina_Startu_FTP_Update_Uzycie_Aplikacji, Now) > 30 Then
+                'czekam 30 sekund na wysłanie
+                Exit Do
+            End If
+        Loop
     End Sub
     Private Sub BackgroundWorker_Update_Uzycie_Aplikacji1_DoWork(sender As Object, e As DoWorkEventArgs)
         Try
@@ -614,7 +643,7 @@ Public Module JK_FTP
 
             Dim _Tekst As String = ""
 
-            Dim _Licencje As Licencje_Class = Nothing
+            Dim _Licencje As JK_Struktury.Licencje_Class = Nothing
             _Licencje.Odczytaj_Licencje_Z_GarlaTo(1, e.Argument(3), e.Argument(4))
 
             If _Licencje.Licencje.Length > 0 Then
@@ -726,7 +755,7 @@ Public Module JK_FTP
 
             Dim _Tekst As String = ""
 
-            Dim _Licencje As Licencje_Class = Nothing
+            Dim _Licencje As JK_Struktury.Licencje_Class = Nothing
             _Licencje.Odczytaj_Licencje_Z_GarlaTo(2, e.Argument(3), e.Argument(4))
 
             If _Licencje.Licencje.Length > 0 Then
@@ -838,7 +867,7 @@ Public Module JK_FTP
 
             Dim _Tekst As String = ""
 
-            Dim _Licencje As Licencje_Class = Nothing
+            Dim _Licencje As JK_Struktury.Licencje_Class = Nothing
             _Licencje.Odczytaj_Licencje_Z_GarlaTo(3, e.Argument(3), e.Argument(4))
 
 
@@ -1048,7 +1077,7 @@ Public Module JK_FTP
 
             Dim _Tekst As String = ""
 
-            Dim _Licencje As Licencje_Class = Nothing
+            Dim _Licencje As JK_Struktury.Licencje_Class = Nothing
             _Licencje.Odczytaj_Licencje_Z_GarlaTo(2, e.Argument(3), e.Argument(4))
 
             If _Licencje.Licencje.Length > 0 Then
@@ -1161,7 +1190,7 @@ Public Module JK_FTP
 
             Dim _Tekst As String = ""
 
-            Dim _Licencje As Licencje_Class = Nothing
+            Dim _Licencje As JK_Struktury.Licencje_Class = Nothing
             _Licencje.Odczytaj_Licencje_Z_GarlaTo(3, e.Argument(3), e.Argument(4))
 
 

@@ -45,7 +45,7 @@ Public Module JK_Gus
         wsHttpBindingVar.Security.Transport.ClientCredentialType = HttpClientCredentialType.None
         wsHttpBindingVar.MessageEncoding = WSMessageEncoding.Mtom
 
-        Dim wsBIRPubl As EndpointAddress = New EndpointAddress("https://wyszukiwarkaregon.stat.gov.pl/wsBIR/UslugaBIRzewnPubl.svc")
+        Dim wsBIRPubl As EndpointAddress = New EndpointAddress(My.Settings.FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl)
         Dim usluga As FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient = New FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient(wsHttpBindingVar, wsBIRPubl)
         usluga.Open()
         ' The key returned by the login call is sent as the "sid" HTTP header on the later calls.
@@ -182,7 +182,7 @@ Public Module JK_Gus
         wsHttpBindingVar.Security.Transport.ClientCredentialType = HttpClientCredentialType.None
         wsHttpBindingVar.MessageEncoding = WSMessageEncoding.Mtom
 
-        Dim wsBIRPubl As EndpointAddress = New EndpointAddress("https://wyszukiwarkaregon.stat.gov.pl/wsBIR/UslugaBIRzewnPubl.svc")
+        Dim wsBIRPubl As EndpointAddress = New EndpointAddress(My.Settings.FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl)
         Dim usluga As FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient = New FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient(wsHttpBindingVar, wsBIRPubl)
         usluga.Open()
         Dim key As String = usluga.Zaloguj("YOUR_BIR_USER_KEY")

@@ -147,10 +147,8 @@ Public Module Module_JK_Poczta
                     SMTPMail.Body = _Wiadomosc
                 Else
                     If _Convert_RTF2Html = True Then
-                        Dim x As New RTFtoHTML()
-                        x.rtf = _Wiadomosc
                         SMTPMail.IsBodyHtml = True
-                        SMTPMail.Body = x.html
+                        SMTPMail.Body = RtfPipe.Rtf.ToHtml(_Wiadomosc)
                     Else
                         SMTPMail.IsBodyHtml = False
                         SMTPMail.Body = _Wiadomosc
@@ -213,9 +211,7 @@ Public Module Module_JK_Poczta
                 SMTPMail.IsBodyHtml = True
             Else
                 If _Convert_RTF2Html = True Then
-                    Dim x As New RTFtoHTML()
-                    x.rtf = _Wiadomosc
-                    SMTPMail.Body = x.html
+                    SMTPMail.Body = RtfPipe.Rtf.ToHtml(_Wiadomosc)
                     SMTPMail.IsBodyHtml = True
                 Else
                     SMTPMail.Body = _Wiadomosc

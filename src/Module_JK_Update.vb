@@ -170,7 +170,70 @@ Public Module Module_JK_Update
         End If
         Return Wynik
     End Function
+    ''' <summary>
+    ''' Pobiera z serwera aplikacji (rejestr "Serwer_WWW1") plik z numerem najnowszej wersji do Temp. Po jego
+    ''' pobraniu WebClient1_DownloadFileCompleted porównuje wersje i podpina pod TSB_Piorun pobieranie
+    ''' (Aktualizacja_Pobieranie), a po nim program do rozpakowania z serwera wspólnego ("Serwer_WWW2").
+    ''' W trybie cichym okno statusu się nie pokazuje, a o nowej wersji informuje komunikat.
+    ''' </summary>
     Public Sub JK_Update_Start(Czy_Tryb_Cichy As Boolean, ByRef Button_Wolajacy As Object)
+        _Tryb_Cichy = Czy_Tryb_Cichy
+        _Wolajacy = Button_Wolajacy
+        If Not IsNothing(_Wolajacy) Then _Wolajacy.Enabled = False
+        _Serwer1 = JK_LastChar(("" & JK_Rejestry.Rejestr_Odczytaj("Serwer_WWW1", False)).Trim, "/")
+        _Serwer2 = JK_LastChar(("" & JK_Rejestry.Rejestr_Odczytaj("Serwer_WWW2", False)).Trim, "/")
+
+        If _Status.IsDisposed Then _Status = New JK_Form_Status
+        If _Tryb_Cichy = False Then
+            _Status.TSB_Ok.Enabled = False
+            _Status.TSB_Piorun.Visible = False
+            _Status.TSL_StatusBledow.Text = ""
+            _Status.Show()
+            _Status.Form_Status_Dodaj_Opis_Jezyk("Sprawdzanie dostępności nowej wersji...")
+        End If
+
+        ' Plik wersji zostaje pusty, gdy pobranie się nie uda, i WebClient1_DownloadFileCompleted zgłasza wtedy błąd.
+        Dim Plik_Wersji As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & My.Application.Info.AssemblyName & ".txt"
+        My.Computer.FileSystem.WriteAllText(Plik_Wersji, "", False)
+
+        RemoveHandler _WebClient1.DownloadFileCompleted, AddressOf WebClient1_DownloadFileCompleted
+        AddHandler _WebClient1.DownloadFileCompleted, AddressOf WebClient1_DownloadFileCompleted
+        RemoveHandler _WebClient2.DownloadFileCompleted, AddressOf WebClient2_DownloadFileCompleted
+        AddHandler _WebClient2.DownloadFileCompleted, AddressOf WebClient2_DownloadFileCompleted
+        RemoveHandler _Status.TSB_Piorun.Click, AddressOf Aktualizacja_Pobieranie
+        RemoveHandler _Status.TSB_Piorun.Click, AddressOf Unpaker_Pobieranie
+
+        Try
+            _WebClient1.DownloadFileAsync(New System.Uri(_Serwer1 & My.Application.Info.AssemblyName & ".txt"), Plik_Wersji)
+        Catch ex As Exception
+            ' Adres, którego nie da się użyć, kończy się jak nieudane pobranie.
+            WebClient1_DownloadFileCompleted(_WebClient1, New AsyncCompletedEventArgs(ex, False, Nothing))
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Pokazuje wersje programu lepsze od używanej: z cennika serwisu producenta (cena bazowa używanej
+    ''' wersji, potem "#nazwa^opis^cena") bierze te droższe od niej. Przycisk "Nie pokazuj więcej" wyłącza
+    ''' tę informację w rejestrze, do czasu uruchomienia nowszej wersji programu.
+    ''' </summary>
+    Public Sub Sprawdz_Liste_Lepszych_Nowszych_Wersji()
+        Dim _Wynik As String = JK_Komunikacja_Odbierz_JK("Aplikacja:" & My.Application.Info.AssemblyName, "Wersja:" & _Licencja_Wersja, Signature_Key, Api_Key)
+        Dim _Podzial() As String = _Wynik.Split("#")
+        Dim _Cena_Bazowa As Double
+        If Not Double.TryParse(_Podzial(0).Trim, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, _Cena_Bazowa) OrElse _Cena_Bazowa < 0 Then Exit Sub
+
+        Dim _Lista As String = ""
+        For _Wsp As Integer = 1 To _Podzial.Length - 1
+            Dim _Wersja() As String = _Podzial(_Wsp).Split("^")
+            Dim _Cena As Double
+            If _Wersja.Length > 2 AndAlso Double.TryParse(_Wersja(2).Trim, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, _Cena) AndAlso _Cena > _Cena_Bazowa Then
+                _Lista &= "|" & _Wersja(0).Trim & " => " & Format(_Cena, "### ##0.00") & " PLN netto, " & _Wersja(1).Trim
+            End If
+        Next
+        If _Lista = "" Then Exit Sub
+
+        If JK_Komunikat(_Tlo.Czerwony, _Ikona.ICO_Informacja, "", "|Dostępne są lepsze wersje programu " & My.Application.Info.AssemblyName & " niż używana (" & _Licencja_Wersja & "):|" & _Lista, "OK", _Button_Ikona.ICO_OK, "Nie pokazuj więcej", _Button_Ikona.ICO_Zamknij, True, -1, DialogResult.OK, -1, "", _Button_Ikona.ICO_Brak, Nothing) = JK_Komunikat_DialogResult_Enum.Button_Cancel Then
+            JK_Rejestry.Rejestr_Zapisz("Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>", "Nie", False)
+        End If
     End Sub
     Private Sub Aktualizacja_Pobieranie(sender As Object, e As EventArgs)
         ' Enabled is set through late binding, so the object passed in must expose an Enabled

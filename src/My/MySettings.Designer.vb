@@ -52,5 +52,32 @@ Namespace My
                 Return CType(Me("FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl"),String)
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public ReadOnly Property JK_Komunikacja_Serwer1() As String
+            Get
+                Return CType(Me("JK_Komunikacja_Serwer1"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public ReadOnly Property JK_Komunikacja_Serwer2() As String
+            Get
+                Return CType(Me("JK_Komunikacja_Serwer2"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public ReadOnly Property JK_Komunikacja_Serwer3() As String
+            Get
+                Return CType(Me("JK_Komunikacja_Serwer3"),String)
+            End Get
+        End Property
     End Class
 End Namespace
