@@ -214,7 +214,7 @@ Public Class Form_PayNow
         pZapis &= "}"
 
 
-        pStr = JK_Komunikacja.JK_Komunikacja_Wyslij_mBank(pZapis, _Payment_GUID, "https://api.paynow.pl/v1/payments", Signature_Key, Api_Key)
+        pStr = JK_Komunikacja.JK_Komunikacja_Wyslij_mBank(pZapis, _Payment_GUID, My.Settings.PayNow_Adres_Platnosci, Signature_Key, Api_Key)
 
         Application.DoEvents()
 

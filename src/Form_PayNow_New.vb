@@ -212,7 +212,7 @@ Public Class Form_PayNow_New
         End If
         jsonString = jsonString & "    }" & vbCrLf
         jsonString = jsonString & "}"
-        Odpowiedz = JK_Komunikacja.JK_Komunikacja_Wyslij_mBank(jsonString, _Payment_GUID, "https://api.paynow.pl/v1/payments", Signature_Key, Api_Key)
+        Odpowiedz = JK_Komunikacja.JK_Komunikacja_Wyslij_mBank(jsonString, _Payment_GUID, My.Settings.PayNow_Adres_Platnosci, Signature_Key, Api_Key)
         Application.DoEvents()
         If InStr(Odpowiedz, "paymentId"":""") > 0 Then
             ' The id is the text after `paymentId":"` up to the next `",`. This expects another

@@ -27,7 +27,7 @@ Public Module JK_Biala_Lista_Module
 
         Try
             Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 ' Change to TLS 1.2
-            Dim req As WebRequest = WebRequest.Create(New Uri("https://wl-api.mf.gov.pl/api/search/nips/" & String.Join(",", _Szukane_Nipy) & "?date=" & Format(Now, "yyyy-MM-dd")))
+            Dim req As WebRequest = WebRequest.Create(New Uri(My.Settings.JK_Biala_Lista_Adres & "nips/" & String.Join(",", _Szukane_Nipy) & "?date=" & Format(Now, "yyyy-MM-dd")))
 
             req.Method = "GET"
 
@@ -109,7 +109,7 @@ Public Module JK_Biala_Lista_Module
 
         Try
             Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 ' Change to TLS 1.2
-            Dim req As WebRequest = WebRequest.Create(New Uri("https://wl-api.mf.gov.pl/api/search/bank-accounts/" & String.Join(",", _Szukane_RachunkiBankowe) & "?date=" & Format(Now, "yyyy-MM-dd")))
+            Dim req As WebRequest = WebRequest.Create(New Uri(My.Settings.JK_Biala_Lista_Adres & "bank-accounts/" & String.Join(",", _Szukane_RachunkiBankowe) & "?date=" & Format(Now, "yyyy-MM-dd")))
 
             req.Method = "GET"
 

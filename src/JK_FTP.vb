@@ -427,7 +427,7 @@ Public Module JK_FTP
             Dim webClient As New System.Net.WebClient
             webClient.Credentials = New System.Net.NetworkCredential("anonymous", "")
             Dim IP As String
-            IP = webClient.DownloadString(New Uri("http://ip.licence-server1.example/"))
+            IP = webClient.DownloadString(New Uri(My.Settings.JK_Publiczny_IP_Adres))
 
             IP = Mid(IP, InStr(IP, "ip") + 2)
             IP = Mid(IP, 1, InStr(IP, "ip") - 1).Trim

@@ -79,5 +79,32 @@ Namespace My
                 Return CType(Me("JK_Komunikacja_Serwer3"),String)
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://api.paynow.pl/v1/payments")>  _
+        Public ReadOnly Property PayNow_Adres_Platnosci() As String
+            Get
+                Return CType(Me("PayNow_Adres_Platnosci"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://wl-api.mf.gov.pl/api/search/")>  _
+        Public ReadOnly Property JK_Biala_Lista_Adres() As String
+            Get
+                Return CType(Me("JK_Biala_Lista_Adres"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://ip.licence-server1.example/")>  _
+        Public ReadOnly Property JK_Publiczny_IP_Adres() As String
+            Get
+                Return CType(Me("JK_Publiczny_IP_Adres"),String)
+            End Get
+        End Property
     End Class
 End Namespace
