@@ -40,8 +40,8 @@ Public Module JK_Gus
         Obsluga_GUS_Jeden = New JK_Struktury.Podmiot
 
         Dim wsHttpBindingVar As WSHttpBinding = New WSHttpBinding()
-        ' Transport security requires the https address used below. MTOM is the message encoding.
-        wsHttpBindingVar.Security.Mode = SecurityMode.Transport
+        ' Transport security for an https address (the public service); a plain http address goes without it. MTOM is the message encoding.
+        wsHttpBindingVar.Security.Mode = If(My.Settings.FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl.StartsWith("https:", StringComparison.OrdinalIgnoreCase), SecurityMode.Transport, SecurityMode.None)
         wsHttpBindingVar.Security.Transport.ClientCredentialType = HttpClientCredentialType.None
         wsHttpBindingVar.MessageEncoding = WSMessageEncoding.Mtom
 
@@ -178,7 +178,7 @@ Public Module JK_Gus
     Private Function Obsluga_GUS_Wiele(_Szukane As String(), _SzukanyTyp As ParWyszukiwaniaWiele) As List(Of JK_Struktury.Podmiot)
         Obsluga_GUS_Wiele = New List(Of JK_Struktury.Podmiot)
         Dim wsHttpBindingVar As WSHttpBinding = New WSHttpBinding()
-        wsHttpBindingVar.Security.Mode = SecurityMode.Transport
+        wsHttpBindingVar.Security.Mode = If(My.Settings.FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl.StartsWith("https:", StringComparison.OrdinalIgnoreCase), SecurityMode.Transport, SecurityMode.None)
         wsHttpBindingVar.Security.Transport.ClientCredentialType = HttpClientCredentialType.None
         wsHttpBindingVar.MessageEncoding = WSMessageEncoding.Mtom
 
