@@ -214,7 +214,7 @@ Public Class Form_PayNow
         pZapis &= "}"
 
 
-        pStr = JK_Komunikacja.JK_Komunikacja_Wyslij_mBank(pZapis, _Payment_GUID, "https://api.paynow.pl/v1/payments", Signature_Key, Api_Key)
+        pStr = JK_Komunikacja.JK_Komunikacja_Wyslij_mBank(pZapis, _Payment_GUID, My.Settings.PayNow_Adres_Platnosci, Signature_Key, Api_Key)
 
         Application.DoEvents()
 
@@ -613,7 +613,7 @@ Public Class Form_PayNow
 
         ' GUS is queried once per form. Later invoices reuse pPod.
         If IsNothing(pPod.Nazwa) Then
-            pPod = JK_Gus.JK_GUS_PobierzDanePodstawowe(TextBox_NIP.Text.Trim.Replace("-", "").Replace(" ", ""), JK_Gus.ParWyszukiwaniaJeden.Nip)
+            pPod = JK_Gus.JK_GUS_PobierzDaneJedenPodstawowe(TextBox_NIP.Text.Trim.Replace("-", "").Replace(" ", ""), JK_Gus.ParWyszukiwaniaJeden.Nip)
         End If
 
 

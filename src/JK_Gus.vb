@@ -40,12 +40,12 @@ Public Module JK_Gus
         Obsluga_GUS_Jeden = New JK_Struktury.Podmiot
 
         Dim wsHttpBindingVar As WSHttpBinding = New WSHttpBinding()
-        ' Transport security requires the https address used below. MTOM is the message encoding.
-        wsHttpBindingVar.Security.Mode = SecurityMode.Transport
+        ' Transport security for an https address (the public service); a plain http address goes without it. MTOM is the message encoding.
+        wsHttpBindingVar.Security.Mode = If(My.Settings.FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl.StartsWith("https:", StringComparison.OrdinalIgnoreCase), SecurityMode.Transport, SecurityMode.None)
         wsHttpBindingVar.Security.Transport.ClientCredentialType = HttpClientCredentialType.None
         wsHttpBindingVar.MessageEncoding = WSMessageEncoding.Mtom
 
-        Dim wsBIRPubl As EndpointAddress = New EndpointAddress("https://wyszukiwarkaregon.stat.gov.pl/wsBIR/UslugaBIRzewnPubl.svc")
+        Dim wsBIRPubl As EndpointAddress = New EndpointAddress(My.Settings.FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl)
         Dim usluga As FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient = New FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient(wsHttpBindingVar, wsBIRPubl)
         usluga.Open()
         ' The key returned by the login call is sent as the "sid" HTTP header on the later calls.
@@ -178,11 +178,11 @@ Public Module JK_Gus
     Private Function Obsluga_GUS_Wiele(_Szukane As String(), _SzukanyTyp As ParWyszukiwaniaWiele) As List(Of JK_Struktury.Podmiot)
         Obsluga_GUS_Wiele = New List(Of JK_Struktury.Podmiot)
         Dim wsHttpBindingVar As WSHttpBinding = New WSHttpBinding()
-        wsHttpBindingVar.Security.Mode = SecurityMode.Transport
+        wsHttpBindingVar.Security.Mode = If(My.Settings.FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl.StartsWith("https:", StringComparison.OrdinalIgnoreCase), SecurityMode.Transport, SecurityMode.None)
         wsHttpBindingVar.Security.Transport.ClientCredentialType = HttpClientCredentialType.None
         wsHttpBindingVar.MessageEncoding = WSMessageEncoding.Mtom
 
-        Dim wsBIRPubl As EndpointAddress = New EndpointAddress("https://wyszukiwarkaregon.stat.gov.pl/wsBIR/UslugaBIRzewnPubl.svc")
+        Dim wsBIRPubl As EndpointAddress = New EndpointAddress(My.Settings.FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl)
         Dim usluga As FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient = New FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient(wsHttpBindingVar, wsBIRPubl)
         usluga.Open()
         Dim key As String = usluga.Zaloguj("YOUR_BIR_USER_KEY")
