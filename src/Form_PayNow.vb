@@ -613,7 +613,7 @@ Public Class Form_PayNow
 
         ' GUS is queried once per form. Later invoices reuse pPod.
         If IsNothing(pPod.Nazwa) Then
-            pPod = JK_Gus.JK_GUS_PobierzDanePodstawowe(TextBox_NIP.Text.Trim.Replace("-", "").Replace(" ", ""), JK_Gus.ParWyszukiwaniaJeden.Nip)
+            pPod = JK_Gus.JK_GUS_PobierzDaneJedenPodstawowe(TextBox_NIP.Text.Trim.Replace("-", "").Replace(" ", ""), JK_Gus.ParWyszukiwaniaJeden.Nip)
         End If
 
 

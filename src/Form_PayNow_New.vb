@@ -80,7 +80,7 @@ Public Class Form_PayNow_New
                 Dim email2() As String = JK_Split(email1(0), ";", StringSplitOptions.RemoveEmptyEntries)
                 JK_TextBox_eMail_Partnera.Text = email2(0).Trim
             Catch ex As Exception
-                JK_Stop_()
+                JK_Stop("Form_PayNow_Load")
             End Try
         End If
     End Sub

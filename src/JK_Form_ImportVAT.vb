@@ -188,7 +188,7 @@ Public Class JK_Form_ImportVAT
                 Licznik_Dla_Aplikacji = Licznik_Dla_Aplikacji + 1
                 ' Integer division equals true division only when the counter is a multiple of 10
                 ' (e.g. 20 \ 10 = 2 = 20 / 10), so DoEvents runs on every tenth matching entry.
-                If Licznik_Dla_Aplikacji \ 10 = Licznik_Dla_Aplikacji / 10 Then DoEvents()
+                If Licznik_Dla_Aplikacji \ 10 = Licznik_Dla_Aplikacji / 10 Then Application.DoEvents()
             End If
         Next
 

@@ -56,7 +56,7 @@ Public Class JK_Form_Log_Serwer
         Else
             Dim S(-1) As String
             ' Only the first match from another application is used, and it is trimmed.
-            S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Akresy e-mail dla powiadomień o asyście", True)
+            S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Akresy e-mail dla powiadomień o asyście", True)
             If IsNothing(S) = False AndAlso S.Length > 0 Then
                 Me.TextBox_Powiadomienia.Text = S(0).Trim
             End If
@@ -76,7 +76,7 @@ Public Class JK_Form_Log_Serwer
 
                     Try
                         Dim S(-1) As String
-                        S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Serwer_Komputer", True)
+                        S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Serwer_Komputer", True)
                         If IsNothing(S) = False AndAlso S.Length > 0 Then
                             Me.TextBox_Serwer.Text = S(0).Trim
                             ' Skips the KonfigConnectStr parsing when another application already
@@ -110,7 +110,7 @@ Public Class JK_Form_Log_Serwer
             ElseIf _Wspolpraca_Z_Optima = True Then
                 Try
                     Dim S(-1) As String
-                    S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Serwer_Instancja", True)
+                    S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Serwer_Instancja", True)
                     If IsNothing(S) = False AndAlso S.Length > 0 Then
                         Me.TextBox_Serwer.Text = TextBox_Serwer.Text + "\" + S(0).Trim
                     Else
@@ -138,7 +138,7 @@ Public Class JK_Form_Log_Serwer
                 Me.TextBox_Baza.Text = JK_Rejestry.Rejestr_Odczytaj("Serwer_Baza", False)
             Else
                 Dim S(-1) As String
-                S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Serwer_Baza", True)
+                S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Serwer_Baza", True)
                 If IsNothing(S) = False AndAlso S.Length > 0 Then
                     Me.TextBox_Baza.Text = S(0).Trim
                 Else
@@ -155,7 +155,7 @@ Public Class JK_Form_Log_Serwer
                     Me.TextBox_HASP.Text = JK_Rejestry.Rejestr_Odczytaj("Serwer_HASP", False)
                 Else
                     Dim S(-1) As String
-                    S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Serwer_HASP", True)
+                    S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Serwer_HASP", True)
                     If IsNothing(S) = False AndAlso S.Length > 0 Then
                         Me.TextBox_HASP.Text = S(0).Trim
                     Else
@@ -167,7 +167,7 @@ Public Class JK_Form_Log_Serwer
                     Me.TextBox_Baza_Akronim.Text = JK_Rejestry.Rejestr_Odczytaj("Serwer_Baza_Akronim", False)
                 Else
                     Dim S(-1) As String
-                    S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Serwer_Baza_Akronim", True)
+                    S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Serwer_Baza_Akronim", True)
                     If IsNothing(S) = False AndAlso S.Length > 0 Then
                         Me.TextBox_Baza_Akronim.Text = S(0).Trim
                     Else
@@ -180,7 +180,7 @@ Public Class JK_Form_Log_Serwer
                 Else
                     Try
                         Dim S(-1) As String
-                        S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Serwer_Konfiguracja", True)
+                        S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Serwer_Konfiguracja", True)
                         If IsNothing(S) = False AndAlso S.Length > 0 Then
                             Me.TextBox_Baza_KNF.Text = S(0).Trim
                         Else
@@ -214,7 +214,7 @@ Public Class JK_Form_Log_Serwer
                 Me.NumericUpDown1.Value = JK_Rejestry.Rejestr_Odczytaj("Serwer_SQL_CommandTimeout", False)
             Else
                 Dim S(-1) As String
-                S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Serwer_SQL_CommandTimeout", True)
+                S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Serwer_SQL_CommandTimeout", True)
                 If IsNothing(S) = False AndAlso S.Length > 0 Then
                     ' An empty value found in another application counts as 0.
                     Me.NumericUpDown1.Value = IIf(S(0).Trim = "", 0, S(0).Trim)
@@ -237,7 +237,7 @@ Public Class JK_Form_Log_Serwer
                 End If
             Else
                 Dim S(-1) As String
-                S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Serwer_Integrated_Security", True)
+                S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Serwer_Integrated_Security", True)
                 If IsNothing(S) = False AndAlso S.Length > 0 Then
                     If S(0).Trim = "True" Then
                         Me.RadioButton_NT.Checked = True
@@ -257,7 +257,7 @@ Public Class JK_Form_Log_Serwer
                 Me.TextBox_User.Text = JK_Rejestry.Rejestr_Odczytaj("Serwer_User", False)
             Else
                 Dim S(-1) As String
-                S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Serwer_User", True)
+                S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Serwer_User", True)
                 If IsNothing(S) = False AndAlso S.Length > 0 Then
                     Me.TextBox_User.Text = S(0).Trim
                 Else
@@ -270,7 +270,7 @@ Public Class JK_Form_Log_Serwer
                 Me.TextBox_Haslo.Text = JK_Kr(JK_Rejestry.Rejestr_Odczytaj("Serwer_Haslo", False), False, "")
             Else
                 Dim S(-1) As String
-                S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Serwer_Haslo", True)
+                S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Serwer_Haslo", True)
                 If IsNothing(S) = False AndAlso S.Length > 0 Then
                     Me.TextBox_Haslo.Text = S(0).Trim
                 Else
@@ -295,13 +295,13 @@ Public Class JK_Form_Log_Serwer
                     Me.TextBox_Nakladka_Haslo.Text = JK_Kr(JK_Rejestry.Rejestr_Odczytaj("Nakladka_Haslo", False), False, "")
                 Else
                     Dim S(-1) As String
-                    S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Wspolpraca_Z_Optima", True)
+                    S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Wspolpraca_Z_Optima", True)
                     If IsNothing(S) = False AndAlso S.Length > 0 Then
                         If JK_Rejestry.Rejestr_Czy_jest("Nakladka_Operator", False) Then
                             Me.TextBox_Nakladka_Operator.Text = JK_Rejestry.Rejestr_Odczytaj("Nakladka_Operator", False)
                         Else
                             Dim S2(-1) As String
-                            S2 = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Nakladka_Operator", True)
+                            S2 = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Nakladka_Operator", True)
                             If IsNothing(S) = False AndAlso S2.Length > 0 Then
                                 Me.TextBox_Nakladka_Operator.Text = S2(0).Trim
                             Else
@@ -312,7 +312,7 @@ Public Class JK_Form_Log_Serwer
                             Me.TextBox_Nakladka_Haslo.Text = JK_Rejestry.Rejestr_Odczytaj("Nakladka_Haslo", False)
                         Else
                             Dim S2(-1) As String
-                            S2 = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach("Nakladka_Haslo", True)
+                            S2 = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Nakladka_Haslo", True)
                             If IsNothing(S) = False AndAlso S2.Length > 0 Then
                                 Me.TextBox_Nakladka_Haslo.Text = S2(0).Trim
                             Else

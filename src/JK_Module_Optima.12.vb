@@ -63,9 +63,9 @@ Partial Public Module JK_Module_Optima
                                     Podmiot_dane.Adres = Dok.Podmiot.Adres
                                     Podmiot = JK_OPT_Dodaj_KNT(JK_OPT_Login, JK_OPT_Sesja, Podmiot_dane, Jako_Akronim_Uzyj_PodmiotKod, True)
 
-                                    Collect()
+                                    GC.Collect()
                                 Catch ex2 As Exception
-                                    Collect()
+                                    GC.Collect()
                                 End Try
                             Else
                                 Podmiot = JK_OPT_Sesja.CreateObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
@@ -120,7 +120,7 @@ Partial Public Module JK_Module_Optima
                         ' lines added above.
                         EW_D.KwotaRazem = Dok.Kwota
                         JK_OPT_Sesja.Save()
-                        Collect()
+                        GC.Collect()
 
                     Catch ex As Exception
                         If Not IsNothing(ex.InnerException) Then

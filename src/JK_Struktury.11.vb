@@ -99,6 +99,11 @@ Partial Public Class JK_Struktury
             Public Wartosci() As String
             Public ZastepowanyStaryParametr As String
             Public Typ_Wartosci As MyApp_Par_Dodatkowe_Enum_Typ_Elementow
+            ''' <summary>
+            ''' True: the configuration window saves the value with JK_CFG (per database and
+            ''' operator) instead of the registry.
+            ''' </summary>
+            Public Zapisac_Do_CFG As Boolean
         End Structure
 
         Public Par_Dodatkowe() As Par_Dodatkowy
@@ -131,6 +136,18 @@ Partial Public Class JK_Struktury
             If Not CzyJest(Opis) Then
                 If IsNothing(Wartosci) Then Wartosci = {}
                 AddNew1(New Par_Dodatkowy With {.Opis = Opis, .Wartosc_Domyslna = Wartosc_Domyslna, .Grupa = Grupa, .Typ_Wartosci = TypPola, .Wartosci = Wartosci, .ZastepowanyStaryParametr = ZastepowanyStaryParametr})
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Adds the parameter when it is not there yet. With a list of values it is chosen from a
+        ''' ListBox; without one (Nothing) it is added as the 3-argument AddNew adds free text.
+        ''' </summary>
+        Public Sub Dodaj_Valrelio_Nie_Ma(Opis As String, Wartosc_Domyslna As String, Grupa As String, Wartosci() As String)
+            If IsNothing(Wartosci) Then
+                AddNew(Opis, Wartosc_Domyslna, Grupa)
+            Else
+                AddNew(Opis, Wartosc_Domyslna, Grupa, Par_Dodatkowy.MyApp_Par_Dodatkowe_Enum_Typ_Elementow.ListBox, Wartosci)
             End If
         End Sub
 

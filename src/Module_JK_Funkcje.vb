@@ -1472,4 +1472,24 @@ Public Module Module_JK_Funkcje
             JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga, "", "Błąd:||" & ex_Message, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, True, -1, DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
         End If
     End Sub
+
+    ''' <summary>
+    ''' Called from Catch blocks that go on after an error: the Err object still holds the caught
+    ''' exception, and its text goes to the LOG when the error options ask for it (_Bledy_Do_Logu).
+    ''' </summary>
+    Public Sub Opcje_Obsluga_Bledow()
+        If Err.Number <> 0 AndAlso _Bledy_Do_Logu Then LOG_Zapisz_do_LOGu("#P" & Err.Description, "", "Ścieżka do plików LOG")
+    End Sub
+
+    Public Sub JK_Brak_Implementacji()
+        JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_Funkcje_Graficzne._Ikona.ICO_Informacja, "", "||Ta funkcja nie jest jeszcze dostępna (brak implementacji).", "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, True, -1, DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' After JK_Form_Rejestracja_Aplikacji has stored a new NIP and name, the licence held so far
+    ''' belongs to the old data, so the next JK_Licencja fetches it again for the new NIP.
+    ''' </summary>
+    Public Sub Po_Rejestracji_Aplikacji()
+        Module_JK_Licencja._Wymus_Pobranie_Licencji = True
+    End Sub
 End Module
