@@ -182,9 +182,9 @@ Public Class JK_Form_CheckedListBox
         If Me.CheckedListBox.Items.Count = 0 Then
 
             For Each _Line In Lista_ComboBox
-                ' Each stored line holds values joined by "~". For example, "A~B" gives the items
-                ' A and B.
-                Dim _Wartosci() As String = _Line.Split("~")
+                ' Each item of the list is {CFG_Parametr, CFG_Wartosc}; the value holds the names
+                ' joined by "~". For example, "A~B" gives the items A and B, "" gives none.
+                Dim _Wartosci() As String = _Line(1).ToString.Split({"~"c}, StringSplitOptions.RemoveEmptyEntries)
                 For Each _Wartosc In _Wartosci
                     Lista_Return.Add(_Wartosc)
 
@@ -199,8 +199,8 @@ Public Class JK_Form_CheckedListBox
 
         Else
 
-            For Each _Line As String In Lista_ComboBox
-                Dim _Wartosci() As String = _Line.Split("~")
+            For Each _Line As Object In Lista_ComboBox
+                Dim _Wartosci() As String = _Line(1).ToString.Split({"~"c}, StringSplitOptions.RemoveEmptyEntries)
 
                 For Each _Wartosc As Object In _Wartosci
                     If Me.CheckedListBox.Items.Contains(_Wartosc) Then
@@ -236,11 +236,12 @@ Public Class JK_Form_CheckedListBox
 
 
         Dim _Line_Wartosc As String = ""
-        Dim Item As JKDGV_Class.ListItem
+        ' Items read from the CFG are strings, those a caller adds may be ListItems (ToString gives Name).
+        Dim Item As Object
         For Each Item In Me.CheckedListBox.CheckedItems
             ' The checked names are joined with a leading "~". For example, A and B give "~A~B",
             ' and Mid then drops the first character to leave "A~B".
-            _Line_Wartosc = _Line_Wartosc & "~" & Item.Name
+            _Line_Wartosc = _Line_Wartosc & "~" & Item.ToString
 
         Next
         ' With nothing checked, an empty string is saved.

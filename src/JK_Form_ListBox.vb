@@ -46,7 +46,9 @@ Public Class JK_Form_ListBox
     End Function
     Private Sub Me_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        ' Closing by Escape or the window's close label gives Cancel; OK set by the button or a
+        ' double click stays.
+        If Me.DialogResult <> Windows.Forms.DialogResult.OK Then Me.DialogResult = Windows.Forms.DialogResult.Cancel
 
     End Sub
 

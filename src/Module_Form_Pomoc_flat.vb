@@ -4,7 +4,7 @@ Public Module Module_Form_Pomoc_flat
 
         JK_Czy_Demo_DLL("Pokaz_Pomoc")
 
-        Dim JK_Pomoc As New JK_Form_Faktura
+        Dim JK_Pomoc As New JK_Form_Pomoc
 
         ' The path is built from the assembly name in the same way as in JK_Form_Pomoc; the
         ' _Plik_Pomocy argument does not take part in it.
@@ -16,6 +16,7 @@ Public Module Module_Form_Pomoc_flat
         End If
 
         JK_Pomoc.RichTextBox1.Refresh()
+        JK_Pomoc.Show()
 
     End Sub
 
