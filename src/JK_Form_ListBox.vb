@@ -83,7 +83,8 @@ Public Class JK_Form_ListBox
     End Sub
 
     Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox.SelectedIndexChanged
-
+        ' The designer starts Button_OK disabled; like the double click, it needs a selected item.
+        Button_OK.Enabled = ListBox.SelectedIndex > -1
     End Sub
 
 End Class
