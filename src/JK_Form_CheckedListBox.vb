@@ -93,6 +93,8 @@ Public Class JK_Form_CheckedListBox
 
     Private Sub Button_OK_Click(sender As Object, e As EventArgs) Handles Button_OK.Click
         zapisz()
+        ' Saved now, so FormClosing does not ask about these changes again.
+        _Byly_Zmiany = False
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
