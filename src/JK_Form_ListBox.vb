@@ -46,7 +46,9 @@ Public Class JK_Form_ListBox
     End Function
     Private Sub Me_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        ' Closing by Escape or the window's close label gives Cancel; OK set by the button or a
+        ' double click stays.
+        If Me.DialogResult <> Windows.Forms.DialogResult.OK Then Me.DialogResult = Windows.Forms.DialogResult.Cancel
 
     End Sub
 
@@ -81,7 +83,8 @@ Public Class JK_Form_ListBox
     End Sub
 
     Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox.SelectedIndexChanged
-
+        ' The designer starts Button_OK disabled; like the double click, it needs a selected item.
+        Button_OK.Enabled = ListBox.SelectedIndex > -1
     End Sub
 
 End Class
