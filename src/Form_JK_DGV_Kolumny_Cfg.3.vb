@@ -2,8 +2,8 @@ Imports JK_Core._JK_WindowsAPI
 Imports JK_Componentsx_4
 Imports JK_DebugModex_4
 Imports System.Data.SqlClient
-Imports JKDGV_Class.Kolumny_Class
-Imports JKDGV_Class
+Imports FenmeRia.JKDGV_Class.Kolumny_Class
+Imports FenmeRia.JKDGV_Class
 
 Partial Public Class Form_JK_DGV_Kolumny_Cfg
     Inherits Form_Pusta

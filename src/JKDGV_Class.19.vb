@@ -29,7 +29,7 @@ Partial Public Class JKDGV_Class
 
                     ' A column with no header text from Kolumny is skipped entirely, for both the
                     ' search and the cell filter.
-                    Dim _JKDGV_Kolumna = JKDGV_Header__Kolumny.Oddaj_Kolumne(JKDGV_Header__parentDGV.Columns(_cel.ColumnIndex).DataPropertyName.ToUpper).DGV_ColumnHeaderText()
+                    Dim _JKDGV_Kolumna = JKDGV_Header__Kolumny.Oddaj_Kolumne(JKDGV_Header__parentDGV.Columns(_cel.ColumnIndex).DataPropertyName.ToUpper).DGV_ColumnHeaderText
                     If IsNothing(_JKDGV_Kolumna) = False Then
                         If _JKDGV_Kolumna.Trim <> "" Then
 

@@ -247,6 +247,25 @@ Partial Public Class JKDGV_Class
                 Typ_XML
             End Enum
 
+            ''' <summary>
+            ''' Rodzaj danych kolumny w oknie konfiguracji kolumn (Form_JK_DGV_Kolumny_Cfg), w kolejności
+            ''' pozycji listy wyboru: od niego zależy, które grupy ustawień są dostępne.
+            ''' </summary>
+            Public Enum Type_of_Data
+                BOOL_CheckBox = 0
+                BOOL_Image = 1
+                Lista_Values_From_SQL = 2
+                Lista_Values_From_Values_List = 3
+                Tekst_Bez_Szukania = 4
+                Tekst_Ze_Szukaniem = 5
+                Liczba_Naturalna = 6
+                Liczba_Rzeczywista = 7
+                Data = 8
+                Data_Czas = 9
+                SQL_Image = 10
+                Ukryta = 11
+            End Enum
+
             Public SQL_DataColumn_Typ_Danych As SQL_DataColumn_Typ_Danych_Enum
             Public SQL_DataColumn_Alias As String
             Public SQL_DataColumn_Select As String

@@ -10,9 +10,6 @@ Partial Public Class JKDGV_Class
 
     Private WithEvents _LocalDGV As DataGridView
 
-    Protected Friend Property _Footer As JKDGV_Footer
-    Protected Friend Property _Header As JKDGV_Header
-
     Private _Przekazany_Obiekt_Struktury As Object
     Private _DataSource_Type As DataSource_Type_Enum
 

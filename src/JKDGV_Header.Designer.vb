@@ -267,7 +267,7 @@ Partial Public Class JKDGV_Class
 
         Private _Kolumna_Blokada_Podczas_Odczytu_Width As Boolean = False
 
-        Private Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex As New Generic.Dictionary(Of String, Integer)
+        Friend Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex As New Generic.Dictionary(Of String, Integer)
 
         Private Function JKDGV_Header_Kolumna_Oddaj_DisplayIndex(_parent_DGV As DataGridView, _ColumnName As String) As Integer
             If IsNothing(Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex) Then

@@ -140,5 +140,5 @@ Public Class JK_CheckBoxList
         Next
         RaiseEvent LostFocus_CheckBoxList(Me, e)
     End Sub
-    Private _InitializeComponent As Boolean
+    Protected _InitializeComponent As Boolean
 End Class

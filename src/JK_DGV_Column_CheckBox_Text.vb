@@ -1,6 +1,6 @@
 Option Explicit On
 Imports System.Windows.Forms.DataGridViewColumn
-Imports System.Windows.Forms.VisualStyles
+Imports VS = System.Windows.Forms.VisualStyles
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports System.Windows.Forms.DataGridView
 ''' <summary>

@@ -577,7 +577,7 @@ Public Class NUD_Cell
             ByVal dataGridViewCellStyle As DataGridViewCellStyle)
         MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
 
-        Dim editingControl As NUD_EditingControl = DirectCast(DataGridView.EditingControl, NUD_EditingControl)
+        Dim editingControl As JK_DGV_NUD_Cell_EditingControl = DirectCast(DataGridView.EditingControl, JK_DGV_NUD_Cell_EditingControl)
         editingControl.EditMode = True
         ' initialFormattedValue must not be Nothing, or ToString throws. An empty or blank value
         ' is edited as 0.
@@ -592,7 +592,7 @@ Public Class NUD_Cell
 
     Public Overrides ReadOnly Property EditType() As Type
         Get
-            Return GetType(NUD_EditingControl)
+            Return GetType(JK_DGV_NUD_Cell_EditingControl)
         End Get
     End Property
 

@@ -275,6 +275,7 @@ Public Module JK_Hydra
         NiePuste = 7
         ZaczynaSieOd = 8
         KonczySieNa = 9
+        FiltrowanieKolorami = 10
     End Enum
     Public Enum Rodzaj_Sumowania
         Brak = 0
