@@ -29,11 +29,16 @@ Public Class Form_JK_DGV_Cfg
     End Sub
 
     Private Sub Button_Zapisz_Click(sender As Object, e As EventArgs) Handles Button_Zapisz.Click
-        Module_JK_Funkcje.oo()
+        Zapisz_Do_Siatki()
+        Me.DialogResult = DialogResult.OK
+        Me.Close()
     End Sub
 
     Private Sub Button_Dodaj_Click(sender As Object, e As EventArgs) Handles Button_Dodaj.Click
-        Module_JK_Funkcje.oo()
+        Dim pTag As Object() = Oddaj_Tag_Kolumny()
+        Dim pItem As New ListViewItem With {.Text = Oddaj_Podpis_Kolumny(pTag), .Tag = pTag}
+        ListView_Lista_Opcji.Items.Add(pItem)
+        pItem.Selected = True
     End Sub
 
     Private Sub Button_Usun_Click(sender As Object, e As EventArgs) Handles Button_Usun.Click
@@ -166,7 +171,10 @@ Public Class Form_JK_DGV_Cfg
     End Sub
 
     Private Sub Button_Opcje_Zapisz_Click(sender As Object, e As EventArgs) Handles Button_Opcje_Zapisz.Click
-        Module_JK_Funkcje.oo()
+        If ListView_Lista_Opcji.SelectedItems.Count = 0 Then Exit Sub
+        Dim pItem As ListViewItem = ListView_Lista_Opcji.SelectedItems(0)
+        pItem.Tag = Oddaj_Tag_Kolumny()
+        pItem.Text = Oddaj_Podpis_Kolumny(pItem.Tag)
     End Sub
 
     Private Sub TextBox_Zawartosc_TextChanged(sender As Object, e As EventArgs) Handles TextBox_ZawartoscKolumnySQL.TextChanged
@@ -475,5 +483,60 @@ Public Class Form_JK_DGV_Cfg
 
         Button_Dodaj.Enabled = Opis
 
+    End Sub
+
+    ''' <summary>
+    ''' Tag kolumny zbudowany z edytora, w układzie czytanym przez ListView_Lista_Opcji_SelectedIndexChanged:
+    ''' Tag(0) pary (opis języka, podpis) dla języków z niepustym podpisem, Tag(1) pole obiektu albo
+    ''' tekst SQL, Tag(2) i Tag(3) "1"/"0" (powiązana z nad/podrzędnym, widoczna), Tag(4) "1" dla pola obiektu.
+    ''' </summary>
+    Private Function Oddaj_Tag_Kolumny() As Object()
+        Dim pPodpisy As New ArrayList
+        For Each Wiersz As System.Windows.Forms.DataGridViewRow In DGV_Jezyk_Opcje.Rows
+            Dim pPodpis As String = CStr(Wiersz.Cells("DGV_Jezyk_Opcje_Wartosc").Value & "")
+            If pPodpis.Trim <> "" Then pPodpisy.Add(New Object() {Wiersz.Cells("DGV_Jezyk_Opcje_Opis").Value, pPodpis})
+        Next
+        Dim pCzyPoleObiektu As Boolean = RB_ZawartoscKolumnyPoleObiektu.Checked
+        Return New Object() {pPodpisy,
+                             IIf(pCzyPoleObiektu, Label_ZawartoscKolumnyPoleObiektu.Text, TextBox_ZawartoscKolumnySQL.Text),
+                             IIf(CheckBox_Glowny_Index.Checked, "1", "0"),
+                             IIf(CheckBox_Kolumna_Widoczna.Checked, "1", "0"),
+                             IIf(pCzyPoleObiektu, "1", "0")}
+    End Function
+
+    ''' <summary>
+    ''' Pierwszy niepusty podpis kolumny z Tag(0); pusty tekst, gdy kolumna nie ma podpisu.
+    ''' </summary>
+    Private Function Oddaj_Podpis_Kolumny(ByVal _Tag As Object) As String
+        For Each pPara In CType(_Tag(0), ArrayList)
+            If CStr(pPara(1) & "").Trim <> "" Then Return CStr(pPara(1))
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Przenosi listę kolumn na siatkę z Me.Tag: kolumna o nazwie z Tag(1) dostaje podpis i
+    ''' widoczność. JKDGV_Class zmienia przy tym definicję kolumny (nagłówek) i zapisuje widoczność
+    ''' w rejestrze przy zamknięciu swojego okna; zwykłej siatce widoczność zapisuje JK_Funkcje_DGV,
+    ''' skąd odczytuje ją JK_Funkcje_DGV_ColumnsVisible_Read.
+    ''' </summary>
+    Private Sub Zapisz_Do_Siatki()
+        For Each pItem As ListViewItem In ListView_Lista_Opcji.Items
+            Dim pNazwa As String = CStr(pItem.Tag(1) & "")
+            Dim pWidoczna As Boolean = (pItem.Tag(3) = "1")
+            Dim pPodpis As String = Oddaj_Podpis_Kolumny(pItem.Tag)
+            If TypeOf Me.Tag Is JKDGV_Class Then
+                Dim pJKDGV As JKDGV_Class = Me.Tag
+                If pWidoczna Then pJKDGV.Pokaz_Kolumne(pNazwa) Else pJKDGV.Ukryj_Kolumne(pNazwa)
+                If pPodpis <> "" Then pJKDGV.Ustaw_HeaderText_Kolumny(pNazwa, pPodpis)
+            ElseIf TypeOf Me.Tag Is DataGridView Then
+                Dim pDGV As DataGridView = Me.Tag
+                If pDGV.Columns.Contains(pNazwa) Then
+                    pDGV.Columns(pNazwa).Visible = pWidoczna
+                    If pPodpis <> "" Then pDGV.Columns(pNazwa).HeaderText = pPodpis
+                End If
+            End If
+        Next
+        If TypeOf Me.Tag Is DataGridView Then JK_Funkcje_DGV.JK_Funkcje_DGV_ColumnVisibleChanged_Save(Me.Tag, EventArgs.Empty)
     End Sub
 End Class

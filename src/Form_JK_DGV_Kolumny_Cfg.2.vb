@@ -90,7 +90,7 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
             Exit Sub
         End If
 
-        oo()
+        Zapisz_Kolumne()
 
     End Sub
 
@@ -115,6 +115,53 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
 
     Private Sub DGV_Kolumny_KeyDown(sender As Object, e As KeyEventArgs) Handles DGV_Kolumny.KeyDown
 
+    End Sub
+
+    ''' <summary>
+    ''' Zapisuje pola edytora do definicji kolumny, którą pokazuje okno: do listy kolumn przekazanej
+    ''' w konstruktorze (tę samą listę czyta siatka) i do Tag wiersza listy. Pusty numer kolumny
+    ''' oznacza nową kolumnę, dopisaną na końcu listy z kolejnym numerem.
+    ''' </summary>
+    Private Sub Zapisz_Kolumne()
+        Dim pNowa As Boolean = Label_Kolumna_Index.Text.Trim = ""
+        Dim o As New JKDGV_Class.Kolumny_Class.Kolumna_Class
+        Dim pPozycja As Integer = -1
+        If Not pNowa Then
+            pPozycja = _Lista_Kolumn.Kolumny.FindIndex(Function(k) k.Index = CInt(Label_Kolumna_Index.Text))
+            If pPozycja > -1 Then o = _Lista_Kolumn.Kolumny(pPozycja) Else pNowa = True
+        End If
+
+        o.SQL_DataColumn_Typ_Danych = CInt(ComboBox_SQL_DataColumn_Typ_Danych.SelectedValue)
+        o.SQL_DataColumn_Select = JK_TextBox_ZawartoscKolumnySQL.Text
+        o.SQL_DataColumn_Alias = JK_TextBox_SQL_DataColumn_Alias.Text
+        o.SQL_DataColumn_Not_allow_Null = CheckBox_SQL_DataColumn_Not_allow_Null.Checked
+        o.SQL_DataColumn_Wielkosc_Pola = CInt(JK_NumericUpDown_SQL_DataColumn_Wielkosc_Pola.Value)
+        o.DGV_Typ_Kolumny = CInt(ComboBox_DGV_Typ_Kolumny.SelectedValue)
+        o.DGV_ColumnHeaderText = JK_TextBox_DGV_ColumnHeaderText.Text
+        o.DGV_Display_Format = JK_TextBox_DGV_Display_Format.Text
+        o.DGV_ToolTipText = JK_TextBox_DGV_ToolTipText.Text
+        o.DGV_DomyslnieWidoczna = CheckBox_Kolumna_Widoczna.Checked
+        o.DGV_KolumnaUzytkownika = CheckBox_DGV_KolumnaUzytkownika.Checked
+        o.DGV_WrapMode = CheckBox_DGV_WrapMode.Checked
+        o.DGV_TylkoDoOdczytu = CheckBox_DGV_TylkoDoOdczytu.Checked
+        o.DGV_Czy_Wartosc_Jest_Wymagana = CheckBox_DGV_Czy_Wartosc_Jest_Wymagana.Checked
+
+        Dim pWiersz As Integer
+        If pNowa Then
+            ' AddNew gives the column the next free number.
+            _Lista_Kolumn.AddNew(o)
+            o = _Lista_Kolumn.Kolumny(_Lista_Kolumn.Kolumny.Count - 1)
+            pWiersz = DGV_Kolumny.Rows.Add(1)
+        Else
+            _Lista_Kolumn.Kolumny(pPozycja) = o
+            pWiersz = DGV_Kolumny.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.Tag, JKDGV_Class.Kolumny_Class.Kolumna_Class).Index = o.Index).Index
+        End If
+        DGV_Kolumny.Rows(pWiersz).Cells("DGV_Kolumna").Value = o.DGV_ColumnHeaderText
+        DGV_Kolumny.Rows(pWiersz).Tag = o
+        Label_Kolumna_Index.Text = o.Index
+
+        _czy_Byly_Zmiany = False
+        GroupBox_Lista_Kolumn.Enabled = True
     End Sub
 
 End Class

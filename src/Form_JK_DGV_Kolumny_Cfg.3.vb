@@ -57,7 +57,7 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
             ' Minimum..Maximum.
             JK_NumericUpDown_SQL_DataColumn_Wielkosc_Pola.Value = o.SQL_DataColumn_Wielkosc_Pola
 
-            ComboBox_DGV_Typ_Kolumny.SelectedIndex = o.DGV_Typ_Kolumny
+            ComboBox_DGV_Typ_Kolumny.SelectedValue = CInt(o.DGV_Typ_Kolumny)
 
             JK_TextBox_DGV_ColumnHeaderText.Text = o.DGV_ColumnHeaderText
 
