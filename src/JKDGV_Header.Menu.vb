@@ -180,7 +180,9 @@ Partial Public Class JKDGV_Class
             Dim ID() As Integer = DirectCast(Header_ContextMenuStrip_Filtrowanie.Tag, Integer())
             Dim pCell As DataGridViewCell = Rows(ID(1)).Cells(ID(2))
             If IsNothing(pCell.Tag) Then pCell.Tag = New Object() {JK_Hydra.Rodzaj_Filtrowania.Zawiera, False, Nothing}
-            Dim pTag() As Object = pCell.Tag
+            ' A Tag restored from the registry is a String array, so it is copied into an Object array
+            ' before the enum value goes in.
+            Dim pTag() As Object = CType(pCell.Tag, Array).Cast(Of Object).ToArray()
 
             Dim pMenuItem As ToolStripMenuItem = sender
             If pMenuItem Is Header_TSMI_WyczyscFiltrKolumny Then
