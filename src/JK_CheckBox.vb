@@ -65,14 +65,21 @@ Public Class JK_CheckBox
         End Set
     End Property
 
+    ''' <summary>
+    ''' Ustawienie stanu z kodu nie zgłasza ValueChanged: zdarzenie oznacza zmianę dokonaną przez
+    ''' użytkownika (siatka oznacza wtedy komórkę jako zmienioną).
+    ''' </summary>
     Public Property Checked As Boolean
         Get
             Return CheckBox1.Checked
         End Get
         Set(value As Boolean)
+            _Ustawianie_Z_Kodu = True
             CheckBox1.Checked = value
+            _Ustawianie_Z_Kodu = False
         End Set
     End Property
+    Private _Ustawianie_Z_Kodu As Boolean = False
 
     Sub New()
         InitializeComponent()
@@ -80,7 +87,7 @@ Public Class JK_CheckBox
     End Sub
 
     Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox1.CheckedChanged
-        RaiseEvent ValueChanged(e)
+        If Not _Ustawianie_Z_Kodu Then RaiseEvent ValueChanged(e)
     End Sub
 
     ''' <summary>
