@@ -282,7 +282,7 @@ Partial Public Class JKDGV_Class
 
             Header_TSMI_Kolumny_Pokaz.DropDownItems.Clear()
             For Each pKolumna As DataGridViewColumn In JKDGV_Header__parentDGV.Columns
-                If pKolumna.Visible OrElse pKolumna.Name = "Column_CheckBox" Then Continue For
+                If pKolumna.Visible OrElse pKolumna.Name = "Column_CheckBox" OrElse Not Columns.Contains(pKolumna.Name & "_JKDGV_Header") Then Continue For
                 If JKDGV_Header__Kolumny.ContainsKey(pKolumna.Name) AndAlso JKDGV_Header__Kolumny.Oddaj_Kolumne(pKolumna.Name).DGV_Zablokuj_Pokazanie_Kolumny Then Continue For
                 Dim pMenuItem As New ToolStripMenuItem With {.Text = Columns(pKolumna.Name & "_JKDGV_Header").HeaderText, .Name = pKolumna.Name, .Image = My.Resources.Kolumna_Plus_16x16}
                 AddHandler pMenuItem.Click, Sub(s As Object, ev As EventArgs) Pokaz_Kolumne(CType(s, ToolStripMenuItem).Name)
