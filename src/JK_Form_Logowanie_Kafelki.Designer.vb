@@ -42,7 +42,7 @@ Partial Class JK_Form_Logowanie_Kafelki
         '
         'Form_Opcje
         '
-        Me.Form_Opcje.Location = New System.Drawing.Point(154, 154)
+        Me._Form_Opcje.Location = New System.Drawing.Point(154, 154)
         '
         'Button_OK
         '

@@ -49,7 +49,7 @@ Partial Class JK_Form_Poczta_SMTP_Ustawienia
         '
         'Form_Opcje
         '
-        Me.Form_Opcje.Location = New System.Drawing.Point(66, 66)
+        Me._Form_Opcje.Location = New System.Drawing.Point(66, 66)
         '
         'Label_Group
         '
