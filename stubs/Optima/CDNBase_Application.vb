@@ -106,14 +106,7 @@ Namespace CDNBase
         End Sub
 
         Public Function CreateObject(ProgId As String) As Object
-            Dim Korzen As String = GetType(Sesja).Namespace.Substring(0, GetType(Sesja).Namespace.Length - ".CDNBase".Length) & "."
-            Dim Typ As Type = GetType(Sesja).Assembly.GetTypes.FirstOrDefault(
-                Function(t) Not t.IsAbstract AndAlso Not t.IsGenericTypeDefinition AndAlso
-                    (String.Equals(t.FullName, ProgId, StringComparison.OrdinalIgnoreCase) OrElse
-                     String.Equals(t.FullName, Korzen & ProgId, StringComparison.OrdinalIgnoreCase) OrElse
-                     t.GetCustomAttributes(GetType(ProgIdAttribute), False).Cast(Of ProgIdAttribute).Any(Function(a) String.Equals(a.Value, ProgId, StringComparison.OrdinalIgnoreCase))))
-            If Typ Is Nothing Then Throw New COMException("Nie można utworzyć obiektu: " & ProgId)
-            Dim Obiekt As Object = Activator.CreateInstance(Typ)
+            Dim Obiekt As Object = COM_Aktywacja.CreateObject(ProgId)
             If TypeOf Obiekt Is CDN.IKolekcja_Sesji Then DirectCast(Obiekt, CDN.IKolekcja_Sesji).Sesja = Me
             Return Obiekt
         End Function
