@@ -53,11 +53,12 @@ Public Module Module_Form_Status
 
     ''' <summary>
     ''' Technical messages: added only when the setting "Czy w statusie pokazywać informacje
-    ''' techniczne" is Tak. The setting is read once per run.
+    ''' techniczne" is Tak; a missing setting counts as Nie. The setting is
+    ''' read once per run.
     ''' </summary>
     Public Sub Form_Status_Dodaj_Opis_Debug(_Tekst As String, Optional _Ukryj_Liste As Boolean = False, Optional _Naglowek As String = "", Optional _Do_Logu As Boolean = False)
         If IsNothing(_Czy_Pokazywac_Debug) Then
-            _Czy_Pokazywac_Debug = JK_Rejestry.Rejestr_Odczytaj("Czy w statusie pokazywać informacje techniczne <Tak/Nie>", False).ToString.Trim().ToUpper() = "TAK"
+            _Czy_Pokazywac_Debug = If(JK_Rejestry.Rejestr_Odczytaj("Czy w statusie pokazywać informacje techniczne <Tak/Nie>", False), "").ToString.Trim().ToUpper() = "TAK"
         End If
         If CBool(_Czy_Pokazywac_Debug) Then Form_Status_Dodaj_Opis(_Tekst, _Ukryj_Liste, _Naglowek, _Do_Logu, False)
     End Sub

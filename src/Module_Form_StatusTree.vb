@@ -83,7 +83,7 @@ Public Module Module_Form_StatusTree
         End If
         Form_StatusTree_Okno_Przygotuj(_Ukryj_Okno)
 
-        Dim _Wezel_ID As Integer = If(_Poziom = _TN_Poziom.Top_of_Top, JK_StatusTree_Current_TOP_ID, Form_StatusTree_Wezel_ID(_Poziom, _ID))
+        Dim _Wezel_ID As Integer = Form_StatusTree_Wezel_ID(_Poziom, _ID)
         If IsNothing(Form_StatusTree_Tabela.Rows.Find(_Wezel_ID)) Then Exit Sub
 
         Form_StatusTree_Zmien_Wezel(_Wezel_ID, _Status, _Kolor, _Ikona, _Tekst)
