@@ -34,9 +34,9 @@ Module PayNow
                 Platnosc = Uslugi.Json().Deserialize(Of Dictionary(Of String, Object))(Tresc)
             Catch ex As ArgumentException
             End Try
-            If Klucz_Idem = "" OrElse IsNothing(Platnosc) OrElse Not (TypeOf Pole(Platnosc, "amount") Is Integer AndAlso CInt(Platnosc("amount")) > 0) OrElse
-               "" & Pole(Platnosc, "externalId") = "" OrElse "" & Pole(Platnosc, "description") = "" OrElse
-               Not TypeOf Pole(Platnosc, "buyer") Is Dictionary(Of String, Object) OrElse "" & Pole(Platnosc("buyer"), "email") = "" Then
+            ' Pola wymagane przez PayNow: amount (grosze, > 0), externalId, description, buyer.email.
+            If Klucz_Idem = "" OrElse IsNothing(Platnosc) OrElse Not (TypeOf Pole(Platnosc, "amount") Is Integer AndAlso Pole(Platnosc, "amount") > 0) OrElse
+               Pole(Platnosc, "externalId") & "" = "" OrElse Pole(Platnosc, "description") & "" = "" OrElse Pole(Pole(Platnosc, "buyer"), "email") & "" = "" Then
                 Uslugi.Odpowiedz(Kontekst, 400, "application/json", Blad(400, "VALIDATION_ERROR", "Brak albo błędne pole: Idempotency-Key, amount, externalId, description, buyer.email"))
                 Return
             End If
@@ -54,7 +54,7 @@ Module PayNow
 
     Private Function Pole(Obiekt As Object, Nazwa As String) As Object
         Dim Wartosc As Object = Nothing
-        CType(Obiekt, Dictionary(Of String, Object)).TryGetValue(Nazwa, Wartosc)
+        If TypeOf Obiekt Is Dictionary(Of String, Object) Then CType(Obiekt, Dictionary(Of String, Object)).TryGetValue(Nazwa, Wartosc)
         Return Wartosc
     End Function
 
