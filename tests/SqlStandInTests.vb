@@ -82,7 +82,7 @@ Public Class SqlStandInTests
         Assert.Equal(1, Wykonaj("Test_Odczyt", "INSERT INTO dbo.JK_Test (Nazwa, Kwota) VALUES (N'Zażółć', 12.5)"))
         Assert.Equal(1, Wykonaj("Test_Odczyt", "INSERT INTO dbo.JK_Test (Kwota) VALUES (NULL)"))
 
-        Dim t = Wczytaj("Test_Odczyt", "SELECT TOP 1 * FROM JK_Test WHERE Nazwa = N'ZAŻÓŁĆ' OR ID = 1 ORDER BY ID")
+        Dim t = Wczytaj("Test_Odczyt", "SELECT TOP 1 * FROM JK_Test WHERE Nazwa = N'ZAŻÓŁĆ ' AND Nazwa LIKE N'%żÓł%' ORDER BY ID")
 
         Assert.Equal(1, t.Rows.Count)
         Assert.Equal(GetType(Integer), t.Columns("ID").DataType)

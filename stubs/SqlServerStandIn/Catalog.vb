@@ -7,7 +7,7 @@ Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
 Friend Module Catalog
-    Public Const MetaTable = "__tsql_meta(kind TEXT, tbl TEXT COLLATE NOCASE, col TEXT COLLATE NOCASE, name TEXT COLLATE NOCASE, def TEXT)"
+    Public Const MetaTable = "__tsql_meta(kind TEXT, tbl TEXT COLLATE CI, col TEXT COLLATE CI, name TEXT COLLATE CI, def TEXT)"
 
     Function DbFile(name As String) As String
         If String.IsNullOrEmpty(name) Then Return Nothing
@@ -201,7 +201,7 @@ Partial Friend Class Session
                     data.Add({dbName, sn(0), sn(1), If(CStr(tb(1)) = "view", "VIEW", "BASE TABLE")})
                 Next
         End Select
-        Exec("CREATE TEMP TABLE IF NOT EXISTS " & Q(tname) & " (" & Regex.Replace(cols, "(n?varchar\(\d+\))", "$1 COLLATE NOCASE") & ")")
+        Exec("CREATE TEMP TABLE IF NOT EXISTS " & Q(tname) & " (" & Regex.Replace(cols, "(n?varchar\(\d+\))", "$1 COLLATE CI") & ")")
         Exec("DELETE FROM temp." & Q(tname))
         Dim ins = "INSERT INTO temp." & Q(tname) & " VALUES (" & String.Join(", ", Enumerable.Range(0, cols.Split(","c).Length).Select(Function(k) "@" & k)) & ")"
         For Each row In data : Exec(ins, row) : Next
@@ -227,7 +227,7 @@ Partial Friend Class Session
             Return Nothing
         End Try
         Dim dbName = DbOf(ref.Prefix), last = NameParts(name).Last()
-        If Rows("SELECT 1 FROM " & ref.Prefix & "sqlite_master WHERE type IN ('table','view') AND name = @0 COLLATE NOCASE", ref.Name).Count > 0 Then Return Catalog.ObjId(dbName, ref.Name)
+        If Rows("SELECT 1 FROM " & ref.Prefix & "sqlite_master WHERE type IN ('table','view') AND name = @0 COLLATE CI", ref.Name).Count > 0 Then Return Catalog.ObjId(dbName, ref.Name)
         If Rows("SELECT 1 FROM " & ref.Prefix & "__tsql_meta WHERE kind IN ('D','PK') AND name = @0", last).Count > 0 Then Return Catalog.ObjId(dbName, last)
         Return Nothing
     End Function
@@ -263,7 +263,7 @@ Partial Friend Class Session
 
     ''' <summary>The columns of a table in SQL Server's terms; Nothing when it does not exist.</summary>
     Private Function LoadCols(ref As TableRef) As List(Of ColDef)
-        Dim ddl = Rows("SELECT sql FROM " & ref.Prefix & "sqlite_master WHERE type IN ('table','view') AND name = @0 COLLATE NOCASE", ref.Name)
+        Dim ddl = Rows("SELECT sql FROM " & ref.Prefix & "sqlite_master WHERE type IN ('table','view') AND name = @0 COLLATE CI", ref.Name)
         If ddl.Count = 0 Then Return Nothing
         Dim auto = Convert.ToString(ddl(0)(0)).ToUpperInvariant().Contains("AUTOINCREMENT")
         Dim cols As New List(Of ColDef)
@@ -289,7 +289,7 @@ Partial Friend Class Session
                 defs.Add(Q(c.Name) & " INTEGER PRIMARY KEY AUTOINCREMENT")
             Else
                 defs.Add(Q(c.Name) & " " & c.TType.Replace("(max)", "(-1)") & If(c.NotNull, " NOT NULL", "") &
-                         If(c.DefS Is Nothing, "", " DEFAULT (" & c.DefS & ")") & If(Catalog.IsTextType(c.TType), " COLLATE NOCASE", ""))
+                         If(c.DefS Is Nothing, "", " DEFAULT (" & c.DefS & ")") & If(Catalog.IsTextType(c.TType), " COLLATE CI", ""))
             End If
         Next
         Dim pk = cols.Where(Function(c) c.Pk).Select(Function(c) Q(c.Name)).ToList()
@@ -307,10 +307,10 @@ Partial Friend Class Session
     ''' <summary>Makes the table anew with the given columns and copies its rows over (SQLite cannot alter columns).</summary>
     Private Sub Rebuild(ref As TableRef, cols As List(Of ColDef))
         Dim p = ref.Prefix, n = ref.Name, tmp = "__tsql_new"
-        Dim idx = Rows("SELECT sql FROM " & p & "sqlite_master WHERE type = 'index' AND tbl_name = @0 COLLATE NOCASE AND sql IS NOT NULL", n)
+        Dim idx = Rows("SELECT sql FROM " & p & "sqlite_master WHERE type = 'index' AND tbl_name = @0 COLLATE CI AND sql IS NOT NULL", n)
         Dim seq As Object = Nothing
         If Rows("SELECT 1 FROM " & p & "sqlite_master WHERE name = 'sqlite_sequence'").Count > 0 Then
-            Dim s = Rows("SELECT seq FROM " & p & "sqlite_sequence WHERE name = @0 COLLATE NOCASE", n)
+            Dim s = Rows("SELECT seq FROM " & p & "sqlite_sequence WHERE name = @0 COLLATE CI", n)
             If s.Count > 0 Then seq = s(0)(0)
         End If
         Exec("BEGIN")
@@ -541,7 +541,7 @@ Partial Friend Class Session
                     Dim parts = NameParts(ref.Name)
                     name = parts.Last() : ref = RefOf(parts.Take(parts.Count - 1).ToList())
                 End If
-                If Rows("SELECT 1 FROM " & ref.Prefix & "sqlite_master WHERE type = 'index' AND name = @0 COLLATE NOCASE", name).Count = 0 Then
+                If Rows("SELECT 1 FROM " & ref.Prefix & "sqlite_master WHERE type = 'index' AND name = @0 COLLATE CI", name).Count = 0 Then
                     If ifExists Then Return
                     Throw New SqlError(3701, "Cannot drop the index '" & ref.Name & "." & name & "', because it does not exist or you do not have permission.")
                 End If

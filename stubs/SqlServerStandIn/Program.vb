@@ -25,6 +25,8 @@ Module Program
         End If
         DataDir = Path.GetFullPath(args(1))
         Directory.CreateDirectory(DataDir)
+        Mono.Data.Sqlite.SqliteFunction.RegisterFunction(GetType(CiCollation))
+        Mono.Data.Sqlite.SqliteFunction.RegisterFunction(GetType(LikeFunction))
         Catalog.CreateDatabase("master", True)
         Dim listener As New TcpListener(IPAddress.Loopback, CInt(args(0)))
         listener.Start()

@@ -806,7 +806,7 @@ Partial Friend Class Session
                     Case "WITH"
                         If isCall AndAlso t(i + 2).W("NOLOCK", "READUNCOMMITTED", "ROWLOCK", "UPDLOCK", "HOLDLOCK", "TABLOCK", "NOWAIT", "READPAST") Then rep = ""
                     Case "COLLATE"
-                        If i + 1 < t.Count Then rep = "COLLATE NOCASE" : close = i + 1
+                        If i + 1 < t.Count Then rep = "COLLATE CI" : close = i + 1
                 End Select
             End If
             If rep Is Nothing Then
@@ -970,5 +970,46 @@ Partial Friend Class Session
             If d = 1 AndAlso t(j).W("THEN", "ELSE") AndAlso RightText(t, j + 1) Then Return True
         Next
         Return False
+    End Function
+End Class
+
+''' <summary>Text comparison as SQL Server's Polish_CI_AS does it: case-insensitive, trailing spaces ignored.</summary>
+<SqliteFunction(Name:="CI", FuncType:=FunctionType.Collation)>
+Public NotInheritable Class CiCollation
+    Inherits SqliteFunction
+    Private Shared ReadOnly Pl As CultureInfo = CultureInfo.GetCultureInfo("pl-PL")
+    Public Overrides Function Compare(a As String, b As String) As Integer
+        Return String.Compare(If(a, "").TrimEnd(" "c), If(b, "").TrimEnd(" "c), Pl, CompareOptions.IgnoreCase)
+    End Function
+End Class
+
+''' <summary>LIKE with T-SQL patterns (%, _, [a-z], [^x]) and case-insensitive beyond ASCII.</summary>
+<SqliteFunction(Name:="like", Arguments:=-1, FuncType:=FunctionType.Scalar)>
+Public NotInheritable Class LikeFunction
+    Inherits SqliteFunction
+    Public Overrides Function Invoke(args As Object()) As Object
+        If TypeOf args(0) Is DBNull OrElse TypeOf args(1) Is DBNull Then Return DBNull.Value
+        Dim p = Convert.ToString(args(0), CultureInfo.InvariantCulture), esc = If(args.Length > 2, Convert.ToString(args(2)), "")
+        Dim rx As New StringBuilder("^")
+        Dim i = 0
+        While i < p.Length
+            Dim c = p(i)
+            If esc <> "" AndAlso c = esc(0) AndAlso i + 1 < p.Length Then
+                rx.Append(Regex.Escape(p(i + 1).ToString())) : i += 1
+            ElseIf c = "%"c Then
+                rx.Append(".*")
+            ElseIf c = "_"c Then
+                rx.Append(".")
+            ElseIf c = "["c AndAlso p.IndexOf("]"c, i + 1) > i + 1 Then
+                Dim e = p.IndexOf("]"c, i + 1), body = p.Substring(i + 1, e - i - 1)
+                rx.Append("[").Append(If(body.StartsWith("^"), "^" & body.Substring(1).Replace("\", "\\"), body.Replace("\", "\\"))).Append("]")
+                i = e
+            Else
+                rx.Append(Regex.Escape(c.ToString()))
+            End If
+            i += 1
+        End While
+        rx.Append("$")
+        Return If(Regex.IsMatch(Convert.ToString(args(1), CultureInfo.InvariantCulture), rx.ToString(), RegexOptions.IgnoreCase Or RegexOptions.Singleline Or RegexOptions.CultureInvariant), 1L, 0L)
     End Function
 End Class
