@@ -204,7 +204,9 @@ Partial Friend Class Session
         Exec("CREATE TEMP TABLE IF NOT EXISTS " & Q(tname) & " (" & Regex.Replace(cols, "(n?varchar\(\d+\))", "$1 COLLATE CI") & ")")
         Exec("DELETE FROM temp." & Q(tname))
         Dim ins = "INSERT INTO temp." & Q(tname) & " VALUES (" & String.Join(", ", Enumerable.Range(0, cols.Split(","c).Length).Select(Function(k) "@" & k)) & ")"
+        Exec("BEGIN")
         For Each row In data : Exec(ins, row) : Next
+        Exec("COMMIT")
         Return tname
     End Function
 

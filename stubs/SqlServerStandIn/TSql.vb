@@ -212,7 +212,7 @@ Friend Module TSql
 
     Private Function ParseOne(t As List(Of Tok), ByRef i As Integer) As Stmt
         Dim f = t(i)
-        If f.W("IF") OrElse f.W("WHILE") AndAlso False Then
+        If f.W("IF") Then
             i += 1
             Dim s As New Stmt With {.Kind = "if", .Toks = Collect(t, i, True)}
             If i >= t.Count Then Throw New SqlError(102, "Incorrect syntax near '" & t(t.Count - 1).T & "'.")
