@@ -351,6 +351,7 @@ Partial Friend Class Session
         If g.Success Then Return New SqlError(1913, "The operation failed because an index or statistics with name '" & g.Groups(1).Value & "' already exists.")
         g = Regex.Match(m, "near ""(.*)"": syntax error")
         If g.Success Then Return New SqlError(102, "Incorrect syntax near '" & g.Groups(1).Value & "'.")
+        If m.StartsWith("incomplete input") Then Return New SqlError(102, "Incorrect syntax near the end of the statement.")
         Return New SqlError(50000, m)
     End Function
 
