@@ -133,15 +133,9 @@ Partial Public Class JKDGV_Class
 
                     ' Uzupełnia zrodlo Danych na podstawie innego zrodla danych
                     Case DataSource_Type_Enum.LocalDataTable
-                        ' Pobiera Strukture Tabele wzorcowej pubicznej z DataSource określonego od DataSource
-                        JKDGV_Header__LokalneZrodloDanych = JKDGV_Header__PubliczneZrodloDanych.Clone
-
-                        ' Dla Tabeli pobranej ze struktury robie redukcje pamięci, zeby zminimalizowac hafl
+                        ' The local table stays the one bound to the grid (it already has the
+                        ' public table's columns); only its rows are refilled below.
                         JK_Reduktor_Pamieci.JK_Redukuj_Pamiec()
-
-                        ' The local table was just replaced by a structure-only clone of the
-                        ' public table, so the helper columns are added to the clone.
-                        Sprawdz_Czy_Sa_Kolumny_Column_ID_AutoIncrement_Column_CheckBox(JKDGV_Header__LokalneZrodloDanych)
 
                     Case DataSource_Type_Enum.JK_Struktury_Pozycje_Obiekt_Wlasny_Class
 

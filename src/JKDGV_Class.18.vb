@@ -8,7 +8,12 @@ Partial Public Class JKDGV_Class
         Inherits DataGridView
 
 
-        Private Sub Header_ContextMenuStrip_Cells_Click(sender As ToolStripMenuItem, e As EventArgs)
+        Private Sub Header_ContextMenuStrip_Cells_Click(sender As ToolStripMenuItem, e As EventArgs) Handles _
+            Header_TSMI_Cells_Zaznacz.Click, Header_TSMI_Cells_Odznacz.Click, Header_TSMI_Cells_ZaznaczAll.Click, Header_TSMI_Cells_OdznaczAll.Click,
+            Header_TSMI_Cells_OdwrocZaznaczenie.Click, Header_TSMI_Cells_Usun.Click, Header_TSMI_Cells_UsunZaznaczone.Click, Header_TSMI_Cells_Dodaj.Click,
+            Header_TSMI_Cells_DodajKopie.Click, Header_TSMI_Cells_Edytuj.Click, Header_TSMI_Cells_Kopiuj.Click, Header_TSMI_Cells_FiltrujWgCelli.Click,
+            Header_TSMI_Cells_FiltrujWgCelliKasuj.Click, Header_TSMI_WyczyscAllFiltr.Click, Header_TSMI_Cells_Odswiez.Click,
+            Header_TSMI_AutomatycznaWysokoscWierszy.Click, Header_TSMI_CieniujWiersze.Click, Header_TSMI_Wiersz_Sumowania.Click
             ' The menu Tag holds the clicked cell: item 1 is the row and item 2 the column in the
             ' parent grid. The same column index is used on this header's row 0, so header columns
             ' must line up one to one with parent columns.

@@ -393,8 +393,9 @@ Partial Public Class JKDGV_Class
 
         Select Case _DataSource_Type
             Case DataSource_Type_Enum.SQLDataTable
-                ' The three branches differ only in the next-to-last argument. It is Nothing for
-                ' SQL and local tables and the passed object for typed records.
+                ' The header keeps the full data (public) apart from the table bound to the grid
+                ' (local): for SQL the public one is re-queried on each refresh, for local tables
+                ' and typed records it is a copy. The next-to-last argument is the passed object.
                 _Header = New JKDGV_Header(_LocalDGV,
                                     _Kolumny_New,
                                     _Lista_Kolumn_Do_Pokazania,
@@ -427,7 +428,7 @@ Partial Public Class JKDGV_Class
                                     _Lista_Kolumn_Do_Pokazania,
                                     _DataSource_From,
                                     _zaznaczone_Wiersze,
-                                    _ZrodloDanych,
+                                    _ZrodloDanych.Copy,
                                     _ZrodloDanych,
                                     _DataSource_Type,
                                     _DataSource_Where,
@@ -455,7 +456,7 @@ Partial Public Class JKDGV_Class
                                     _Lista_Kolumn_Do_Pokazania,
                                     _DataSource_From,
                                     _zaznaczone_Wiersze,
-                                    _ZrodloDanych,
+                                    _ZrodloDanych.Copy,
                                     _ZrodloDanych,
                                     _DataSource_Type,
                                     _DataSource_Where,
@@ -490,6 +491,9 @@ Partial Public Class JKDGV_Class
 
         _LocalDGV.SuspendLayout()
         For Each obj As System.Windows.Forms.DataGridViewColumn In _LocalDGV.Columns
+            ' .NET gives a bound column the type of its data column; Mono leaves it Nothing, and the
+            ' filter row reads it.
+            If IsNothing(obj.ValueType) AndAlso _ZrodloDanych.Columns.Contains(obj.DataPropertyName) Then obj.ValueType = _ZrodloDanych.Columns(obj.DataPropertyName).DataType
             ' Column definitions are looked up by DataPropertyName in upper case, so the match
             ' ignores case. Columns with no matching definition keep the grid defaults.
             If _Kolumny_New.ContainsKey(obj.DataPropertyName.ToUpper) Then

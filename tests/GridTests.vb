@@ -1,0 +1,246 @@
+Imports FenmeRia
+Imports Microsoft.Win32
+
+''' <summary>
+''' The grid JKDGV_Class as a program window uses it: a DataGridView laid out like the program's
+''' forms (JK_Form_ImportVAT: no row headers, no new row, read-only) on a Form_Pusta, with the
+''' filter text box and buttons handed to the grid.
+''' </summary>
+Public Class GridTests
+
+    Friend Class Okno
+        Implements IDisposable
+        Public F As Form_Pusta
+        Public DGV As DataGridView
+        Public TB As TextBox
+        Public Filtruj As Button
+        Public Kasuj As Button
+        Public G As JKDGV_Class
+
+        Public ReadOnly Property H As JKDGV_Class.JKDGV_Header
+            Get
+                Return G._Header
+            End Get
+        End Property
+        Public ReadOnly Property S As JKDGV_Class.JKDGV_Footer
+            Get
+                Return G._Footer
+            End Get
+        End Property
+
+        ''' <summary>Values of one column in the rows the grid shows.</summary>
+        Public Function Wartosci(kolumna As String) As String()
+            Return DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(kolumna).Value & "")).ToArray
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            F.Dispose()
+        End Sub
+    End Class
+
+    Friend Shared Function Tabela() As DataTable
+        Dim dt As New DataTable
+        dt.Columns.Add("Nazwa", GetType(String))
+        dt.Columns.Add("Kwota", GetType(Decimal))
+        dt.Rows.Add("Alfa", 10D)
+        dt.Rows.Add("Beta", 20.5D)
+        dt.Rows.Add("Gamma", 30D)
+        dt.Rows.Add("Delta", 4D)
+        Return dt
+    End Function
+
+    Friend Shared Function Kolumna(nazwa As String, Optional typ As JKDGV_Class.DGV_Typ_Kolumny_Enum = JKDGV_Class.DGV_Typ_Kolumny_Enum._Text) As JKDGV_Class.Kolumny_Class.Kolumna_Class
+        Return New JKDGV_Class.Kolumny_Class.Kolumna_Class With {.DGV_DomyslnieWidoczna = True, .SQL_DataColumn_Alias = nazwa, .SQL_DataColumn_Select = nazwa, .DGV_ColumnHeaderText = nazwa, .DGV_Typ_Kolumny = typ}
+    End Function
+
+    Friend Shared Function Kolumny() As JKDGV_Class.Kolumny_Class
+        Dim k As New JKDGV_Class.Kolumny_Class
+        k.AddNew(Kolumna("Nazwa"))
+        Dim kw = Kolumna("Kwota")
+        kw.DGV_Display_Format = "N2"
+        k.AddNew(kw)
+        Return k
+    End Function
+
+    ''' <summary>Opens the window and places the grid on it, bound to a copy of the table.</summary>
+    Friend Shared Function Otworz(nazwa As String, Optional k As JKDGV_Class.Kolumny_Class = Nothing, Optional dt As DataTable = Nothing, Optional tylko_odczyt As Boolean = True) As Okno
+        Dim o As New Okno
+        o.F = New Form_Pusta With {.Name = nazwa, .Size = New Size(640, 360), .StartPosition = FormStartPosition.Manual, .Location = New Point(0, 0)}
+        o.DGV = New DataGridView With {.Name = "DGV", .Location = New Point(4, 30), .Size = New Size(620, 260), .AllowUserToAddRows = False, .RowHeadersVisible = False, .MultiSelect = False, .ReadOnly = tylko_odczyt}
+        o.TB = New TextBox With {.Name = "TextBox_Filtruj", .Location = New Point(4, 296), .Width = 300}
+        o.Filtruj = New Button With {.Name = "Button_Filtruj", .Location = New Point(310, 294)}
+        o.Kasuj = New Button With {.Name = "Button_FiltrujKasuj", .Location = New Point(390, 294)}
+        o.F.Controls.AddRange({o.DGV, o.TB, o.Filtruj, o.Kasuj})
+        o.F.Show()
+        o.G = New JKDGV_Class(o.DGV, If(k, Kolumny()), Nothing, o.Filtruj, o.Kasuj, o.TB, Nothing, Nothing, True, Nothing, Nothing, Nothing, Nothing, Nothing,
+                              JKDGV_Class.DataSource_Type_Enum.LocalDataTable, Nothing, Nothing, Nothing, Nothing, False, -1, If(dt, Tabela()), Nothing)
+        Application.DoEvents()
+        Return o
+    End Function
+
+    ''' <summary>Removes what a window of this name left in the registry.</summary>
+    Friend Shared Sub Wyczysc_Rejestr(nazwa As String)
+        Dim sciezka As String = "GarlaTo\" & GetType(JKDGV_Class).Assembly.GetName().Name
+        For Each k As String In {sciezka, sciezka & "\Ustawienia DGV"}
+            Using klucz As RegistryKey = Registry.CurrentUser.OpenSubKey(k, True)
+                If klucz Is Nothing Then Continue For
+                For Each v As String In klucz.GetValueNames()
+                    If v.StartsWith(nazwa & ".") OrElse v.StartsWith(nazwa & "#") Then klucz.DeleteValue(v)
+                Next
+            End Using
+        Next
+    End Sub
+
+    ''' <summary>Types a value into the filter cell of a column, as a user does (click, type, Enter).</summary>
+    Friend Shared Sub Wpisz_Filtr(o As Okno, kolumna As String, tekst As String)
+        o.H.CurrentCell = o.H.Rows(0).Cells(kolumna & "_JKDGV_Header")
+        o.H.BeginEdit(False)
+        o.H.EditingControl.Text = tekst
+        o.H.EndEdit()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Picks an item of a context menu for a cell, as the grid's mouse handler does.</summary>
+    Friend Shared Sub Menu(menu As ContextMenuStrip, wiersz As Integer, kolumna As Integer, pozycja As ToolStripMenuItem)
+        menu.Tag = New Integer() {CInt(MouseButtons.Right), wiersz, kolumna}
+        pozycja.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub Filter_row_narrows_rows_by_the_chosen_operator()
+        Using o = Otworz("Form_Test_Grid_Filtr")
+            Try
+                Assert.Equal({"Alfa", "Beta", "Gamma", "Delta"}, o.Wartosci("Nazwa"))
+                Wpisz_Filtr(o, "Nazwa", "et")
+                Assert.Equal({"Beta"}, o.Wartosci("Nazwa"))
+                ' "is equal" on the amount column
+                Wpisz_Filtr(o, "Nazwa", "")
+                Dim kw As Integer = o.H.Columns("Kwota_JKDGV_Header").Index
+                Menu(o.H.Header_ContextMenuStrip_Filtrowanie, 0, kw, o.H.Header_TSMI_Rowne)
+                Wpisz_Filtr(o, "Kwota", "30")
+                Assert.Equal({"Gamma"}, o.Wartosci("Nazwa"))
+                ' "is greater or equal" compares the text (the grid's rule), here on the name
+                Wpisz_Filtr(o, "Kwota", "")
+                Menu(o.H.Header_ContextMenuStrip_Filtrowanie, 0, o.H.Columns("Nazwa_JKDGV_Header").Index, o.H.Header_TSMI_JestWieksze)
+                Wpisz_Filtr(o, "Nazwa", "C")
+                Assert.Equal({"Gamma", "Delta"}, o.Wartosci("Nazwa"))
+                ' the clear button brings every row back
+                o.Kasuj.PerformClick()
+                Application.DoEvents()
+                Assert.Equal(4, o.DGV.Rows.Count)
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Raises a protected mouse or key event of a control, as the user's click or key does.</summary>
+    Friend Shared Sub Zdarzenie(c As Control, metoda As String, e As EventArgs)
+        GetType(Control).GetMethod(metoda, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub Quick_search_looks_in_the_columns_picked_for_it()
+        Using o = Otworz("Form_Test_Grid_Szukaj")
+            Try
+                ' Right click on the filter button: the user ticks the column to search in and
+                ' closes the picker without saving it to the settings file.
+                Okna.Gdy_Otwarte(Of JK_Form_CheckedListBox)(
+                    Sub(d)
+                        For i As Integer = 0 To d.CheckedListBox.Items.Count - 1
+                            If d.CheckedListBox.Items(i).ToString = "Nazwa" Then d.CheckedListBox.SetItemChecked(i, True)
+                        Next
+                        Okna.Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(k) Okna.Kliknij(k, "NO_Button"))
+                        d.Close()
+                    End Sub)
+                Zdarzenie(o.Filtruj, "OnMouseClick", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+                o.TB.Text = "mm"
+                Zdarzenie(o.TB, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                Assert.Equal({"Gamma"}, o.Wartosci("Nazwa"))
+                ' The search reaches only the picked columns: an amount finds nothing.
+                o.TB.Text = "20"
+                o.Filtruj.PerformClick()
+                Application.DoEvents()
+                Assert.Empty(o.Wartosci("Nazwa"))
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Chooses the kind of total for a column in the footer's menu.</summary>
+    Friend Shared Sub Suma(o As Okno, kolumna As String, pozycja As ToolStripMenuItem)
+        Menu(o.S.JKDGV_Footer_ContextMenuStrip_WierszSum, 0, o.S.Columns(kolumna & "_JKDGV_Footer").Index, pozycja)
+    End Sub
+
+    Friend Shared Function Stopka(o As Okno, kolumna As String) As Object
+        Return o.S.Rows(0).Cells(kolumna & "_JKDGV_Footer").Value
+    End Function
+
+    <Fact>
+    Public Sub Footer_sums_counts_and_finds_min_max_of_all_or_checked_rows()
+        Using o = Otworz("Form_Test_Grid_Suma")
+            Try
+                Suma(o, "Kwota", o.S.JKDGV_Footer_TSMI_WierszSum_Suma)
+                Assert.Equal(64.5D, Stopka(o, "Kwota"))
+                Suma(o, "Kwota", o.S.JKDGV_Footer_TSMI_WierszSum_Maksimum)
+                Assert.Equal(30D, Stopka(o, "Kwota"))
+                Suma(o, "Nazwa", o.S.JKDGV_Footer_TSMI_WierszSum_Minimum)
+                Assert.Equal("Alfa", Stopka(o, "Nazwa"))
+                Suma(o, "Nazwa", o.S.JKDGV_Footer_TSMI_WierszSum_Licznik)
+                Assert.Equal(4, Stopka(o, "Nazwa"))
+                ' Only checked rows: tick Beta and Delta through the row menu.
+                For Each w As Integer In {1, 3}
+                    Menu(o.H.Header_ContextMenuStrip_Cells, w, o.DGV.Columns("Nazwa").Index, o.H.Header_TSMI_Cells_Zaznacz)
+                Next
+                Suma(o, "Kwota", o.S.JKDGV_Footer_TSMI_WierszSum_Zaznaczone)
+                Assert.Equal(20.5D, Stopka(o, "Kwota"))
+                Assert.Equal(2, Stopka(o, "Nazwa"))
+                ' The footer follows the filter row.
+                Suma(o, "Kwota", o.S.JKDGV_Footer_TSMI_WierszSum_Zaznaczone)
+                Suma(o, "Kwota", o.S.JKDGV_Footer_TSMI_WierszSum_Suma)
+                Wpisz_Filtr(o, "Nazwa", "ta")
+                Assert.Equal(24.5D, Stopka(o, "Kwota"))
+                Assert.Equal(2, Stopka(o, "Nazwa"))
+                ' The choice is kept for the next time the window opens.
+                Assert.Equal("4,0", JK_Rejestry.Rejestr_OdczytajPath("Ustawienia DGV", o.F.Name & ".DGV.WierszSum.Kwota_JKDGV_Footer"))
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Checked_rows_are_given_back_and_enable_the_controls_that_need_them()
+        Using o = Otworz("Form_Test_Grid_Zaznacz")
+            Try
+                Dim usun As New Button
+                o.G.Dodaj_Control_Do_EnabledAfterCheck(usun)
+                Menu(o.H.Header_ContextMenuStrip_Cells, 2, o.DGV.Columns("Nazwa").Index, o.H.Header_TSMI_Cells_Zaznacz)
+                Assert.True(usun.Enabled)
+                Assert.Equal({"Gamma"}, o.G.Oddaj_Zaznaczone_Wiersze("Nazwa").Cast(Of String))
+                Dim d = o.G.Oddaj_Zaznaczone_Wiersze()
+                Assert.Equal({2}, d.Keys)
+                Assert.Equal(3, d(2).Column_ID_AutoIncrement_Value)
+                ' Reverse the ticks (Ctrl+R in the grid).
+                Menu(o.H.Header_ContextMenuStrip_Cells, 0, o.DGV.Columns("Nazwa").Index, o.H.Header_TSMI_Cells_OdwrocZaznaczenie)
+                Assert.Equal({"Alfa", "Beta", "Delta"}, o.G.Oddaj_Zaznaczone_Wiersze("Nazwa").Cast(Of String))
+                Assert.Equal(3, o.G.GetChecked_Dictionary.Count)
+                ' Untick all.
+                Menu(o.H.Header_ContextMenuStrip_Cells, 0, o.DGV.Columns("Nazwa").Index, o.H.Header_TSMI_Cells_OdznaczAll)
+                Assert.Empty(o.G.Oddaj_Zaznaczone_Wiersze("Nazwa"))
+                Assert.False(usun.Enabled)
+                ' Tick all from code, as program windows do.
+                o.G.Zaznacz_Wszystkie_Rekordy()
+                Application.DoEvents()
+                Assert.Equal(4, o.G.Oddaj_Zaznaczone_Wiersze().Count)
+                Assert.Equal(4, o.G.Oddaj_Zaznaczone_Wiersze_By_GUID().Distinct.Count)
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+End Class
