@@ -513,20 +513,6 @@ Partial Public Class JKDGV_Class
             End If
         Next
 
-        ' The stored value has the form "ASC~Name" or "DESC~Name". Any prefix other than "ASC"
-        ' sorts descending. Example: "DESC~Kwota" sorts the header column "Kwota_JKDGV_Header"
-        ' descending.
-        Dim _SortowaneHeader As String = CType(Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Sortowanie", ""), String)
-        If _SortowaneHeader.Trim <> "" Then
-            If _Header.Columns.Count > 0 Then
-                If _Header.Columns.Contains(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header") Then
-                    _Header.Sort(_Header.Columns(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header"), IIf(_SortowaneHeader.Split("~")(0) = "ASC", System.ComponentModel.ListSortDirection.Ascending, System.ComponentModel.ListSortDirection.Descending))
-                    _Header.Columns(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header").HeaderCell.SortGlyphDirection = IIf(_SortowaneHeader.Split("~")(0) = "ASC", System.Windows.Forms.SortOrder.Ascending, System.Windows.Forms.SortOrder.Descending)
-                    _Header.Invalidate()
-                End If
-            End If
-        End If
-
         ' Visibility and width are restored from the stored settings before the data is attached.
         For Each column As DataGridViewColumn In _LocalDGV.Columns
             Call JKDGV_Kolumna_Visible_Ustaw1(column.Index, column.Name)
@@ -546,6 +532,21 @@ Partial Public Class JKDGV_Class
 
         ' Display order is applied after binding and before layout resumes.
         Call Kolumny_Ustaw_DisplayIndex()
+
+        ' The stored sort is applied once the data is bound (binding drops an earlier sort).
+        ' The stored value has the form "ASC~Name" or "DESC~Name". Any prefix other than "ASC"
+        ' sorts descending. Example: "DESC~Kwota" sorts the header column "Kwota_JKDGV_Header"
+        ' descending.
+        Dim _SortowaneHeader As String = CType(Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Sortowanie", ""), String)
+        If _SortowaneHeader.Trim <> "" Then
+            If _Header.Columns.Count > 0 Then
+                If _Header.Columns.Contains(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header") Then
+                    _Header.Sort(_Header.Columns(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header"), IIf(_SortowaneHeader.Split("~")(0) = "ASC", System.ComponentModel.ListSortDirection.Ascending, System.ComponentModel.ListSortDirection.Descending))
+                    _Header.Columns(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header").HeaderCell.SortGlyphDirection = IIf(_SortowaneHeader.Split("~")(0) = "ASC", System.Windows.Forms.SortOrder.Ascending, System.Windows.Forms.SortOrder.Descending)
+                    _Header.Invalidate()
+                End If
+            End If
+        End If
 
         _LocalDGV.ResumeLayout()
         Wstrzymaj_Sumowanie_JKDGV_Class = False

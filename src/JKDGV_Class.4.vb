@@ -152,6 +152,8 @@ Partial Public Class JKDGV_Class
 
         Next
 
+        ' Header cells (index -1) carry no row to colour.
+        If e.ColumnIndex < 0 OrElse e.RowIndex < 0 Then Exit Sub
         'Rozwiazanie tymczasowe.
         If _Kolumny_New.ContainsKey(_LocalDGV.Columns(e.ColumnIndex).Name.ToUpper) = True Then
             Dim _Kolumna As Kolumny_Class.Kolumna_Class = _Kolumny_New.Oddaj_Kolumne(_LocalDGV.Columns(e.ColumnIndex).Name.ToUpper)

@@ -115,7 +115,7 @@ Partial Public Class JKDGV_Class
 
                         Case DGV_Typ_Kolumny_Enum._CheckBox
                             Dim NewCheckBoxCell As New JK_DGV_CheckBox_Text_Cell
-                            NewCheckBoxCell.Label_Text_DataPropertyName = pKolumna._CheckBox_Label_Text_DisplayDataColumnSQL
+                            NewCheckBoxCell.Label_Text_DataPropertyName = pKolumna._CheckBox_Label_Text_DisplayDataColumnSQL & ""
                             NewCheckBoxCell.Label_Text = pValue & "" ' Pokazanie w komórce tekstu a nie ID.
                             NewCheckBoxCell.Value = pValue & ""
                             NewCheckBoxCell.FlatStyle = FlatStyle.Flat

@@ -137,7 +137,7 @@ Public Class GridTests
 
     ''' <summary>Raises a protected mouse or key event of a control, as the user's click or key does.</summary>
     Friend Shared Sub Zdarzenie(c As Control, metoda As String, e As EventArgs)
-        GetType(Control).GetMethod(metoda, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+        c.GetType().GetMethod(metoda, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
         Application.DoEvents()
     End Sub
 
@@ -237,6 +237,109 @@ Public Class GridTests
                 Application.DoEvents()
                 Assert.Equal(4, o.G.Oddaj_Zaznaczone_Wiersze().Count)
                 Assert.Equal(4, o.G.Oddaj_Zaznaczone_Wiersze_By_GUID().Distinct.Count)
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Column_layout_is_saved_per_window_and_restored_when_it_opens_again()
+        Const nazwa As String = "Form_Test_Grid_Uklad"
+        Try
+            Using o = Otworz(nazwa)
+                ' The user widens "Nazwa", moves "Kwota" first and hides it, and sorts by name
+                ' downwards, all in the header.
+                o.H.Columns("Nazwa_JKDGV_Header").Width = 177
+                o.H.Columns("Kwota_JKDGV_Header").DisplayIndex = 1
+                Menu(o.H.Header_ContextMenuStrip_Kolumny, -1, o.H.Columns("Kwota_JKDGV_Header").Index, o.H.Header_TSMI_Kolumny_Ukryj)
+                o.H.Sort(o.H.Columns("Nazwa_JKDGV_Header"), ComponentModel.ListSortDirection.Descending)
+                Assert.Equal(177, o.DGV.Columns("Nazwa").Width)
+                Assert.False(o.DGV.Columns("Kwota").Visible)
+                Assert.Equal({"Gamma", "Delta", "Beta", "Alfa"}, o.Wartosci("Nazwa"))
+                o.F.Close()
+            End Using
+            Using o = Otworz(nazwa)
+                Assert.Equal(177, o.DGV.Columns("Nazwa").Width)
+                Assert.False(o.DGV.Columns("Kwota").Visible)
+                Assert.False(o.S.Columns("Kwota_JKDGV_Footer").Visible)
+                ' The moved column's place is read back (Mono's DataGridView itself places columns
+                ' moved to the left one slot off, so the grid's order is not compared here).
+                Assert.Equal(1, o.H.Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex("Kwota"))
+                Assert.Equal({"Gamma", "Delta", "Beta", "Alfa"}, o.Wartosci("Nazwa"))
+                ' "show default columns" brings it back
+                Menu(o.H.Header_ContextMenuStrip_Kolumny, -1, o.H.Columns("Nazwa_JKDGV_Header").Index, o.H.Header_TSMI_Kolumny_Pokaz_Domyslne)
+                Assert.True(o.DGV.Columns("Kwota").Visible)
+            End Using
+        Finally
+            Wyczysc_Rejestr(nazwa)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Cells_are_coloured_by_the_column_conditions()
+        Dim k = Kolumny()
+        Dim kw = k.Oddaj_Kolumne("Kwota")
+        kw.Warunki_Kolorowanie_Cel = New List(Of Warunki_Kolorowanie_Cel_Class) From {
+            New Warunki_Kolorowanie_Cel_Class With {.Warunek = "Kwota > 15", .Kolor_Czcionki_Pola = "Red", .Styl_Czcionki_Pogrubienie = True, .Cell_ToolTipText = "duża kwota"}}
+        k.Kolumny(k.Oddaj_Kolumne_By_SQL_DataColumn_Alias_ret_Index("Kwota")) = kw
+        Dim nz = k.Oddaj_Kolumne("Nazwa")
+        nz.DGV_Display_Font_Color_Warunek = "Blue^@@ like 'A%'^Italic^na A"
+        k.Kolumny(k.Oddaj_Kolumne_By_SQL_DataColumn_Alias_ret_Index("Nazwa")) = nz
+        Using o = Otworz("Form_Test_Grid_Kolory", k)
+            Try
+                o.G.Odswiez_DGV(False)
+                Dim kolory = o.G.Filtrowanie_po_Kolorach_Oddaj_Kolory_Kolumny(o.DGV.Columns("Kwota").Index)
+                Assert.Contains(Color.Red, kolory)
+                Assert.Equal({"", "duża kwota", "duża kwota", ""}, o.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("Kwota").ToolTipText))
+                Assert.Contains(Color.Blue, o.G.Filtrowanie_po_Kolorach_Oddaj_Kolory_Kolumny(o.DGV.Columns("Nazwa").Index))
+                Assert.Equal("na A", o.DGV.Rows(0).Cells("Nazwa").ToolTipText)
+                Assert.Equal("", o.DGV.Rows(1).Cells("Nazwa").ToolTipText)
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Double_click_with_edit_on_grid_opens_the_editor_of_the_column_type()
+        Dim dt As New DataTable
+        For Each n In {"T", "N", "C", "B", "D", "M"} : dt.Columns.Add(n, If(n = "N", GetType(Decimal), If(n = "D", GetType(Date), GetType(String)))) : Next
+        For i As Integer = 1 To 6 : dt.Rows.Add("abc", 1.5D, "A", "1", New Date(2024, 1, 2), "x") : Next
+        Dim k As New JKDGV_Class.Kolumny_Class
+        k.AddNew(Kolumna("T"))
+        k.AddNew(Kolumna("N", JKDGV_Class.DGV_Typ_Kolumny_Enum._NumericUpDown))
+        Dim c = Kolumna("C", JKDGV_Class.DGV_Typ_Kolumny_Enum._ComboBox)
+        c._ComboBox_DisplayDataValues = New List(Of String) From {"A", "B"}
+        k.AddNew(c)
+        k.AddNew(Kolumna("B", JKDGV_Class.DGV_Typ_Kolumny_Enum._CheckBox))
+        k.AddNew(Kolumna("D", JKDGV_Class.DGV_Typ_Kolumny_Enum._Date))
+        k.AddNew(Kolumna("M", JKDGV_Class.DGV_Typ_Kolumny_Enum._TextMultiLine))
+        Using o = Otworz("Form_Test_Grid_Edycja", k, dt, False)
+            Try
+                Dim klik = Sub(r As Integer, n As String)
+                               o.DGV.CurrentCell = o.DGV.Rows(r).Cells(n)
+                               Zdarzenie(o.DGV, "OnCellMouseDoubleClick", New DataGridViewCellMouseEventArgs(o.DGV.Columns(n).Index, r, 5, 5, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)))
+                           End Sub
+                ' Editing in the grid is off until the user ticks it.
+                klik(0, "T")
+                Assert.False(o.DGV.IsCurrentCellInEditMode)
+                o.G._Czy_EditOnGrid.Checked = True
+                ' One row per type: Mono inserts the new cell instead of replacing the old one,
+                ' which shifts the rest of that row (see README).
+                Dim oczekiwane As New Dictionary(Of String, Type) From {
+                    {"T", GetType(JK_DGV_TextBox_Cell)}, {"N", GetType(JK_DGV_NUD_Cell)}, {"C", GetType(JK_DGV_ComboBox_Cell)},
+                    {"B", GetType(JK_DGV_CheckBox_Text_Cell)}, {"D", GetType(JK_DGV_DateTime_Cell)}, {"M", GetType(JK_DGV_TextBox_Cell)}}
+                Dim w As Integer = 0
+                For Each p In oczekiwane
+                    klik(w, p.Key)
+                    Assert.IsType(p.Value, o.DGV.Rows(w).Cells(p.Key))
+                    Assert.True(o.DGV.IsCurrentCellInEditMode, p.Key)
+                    o.DGV.CancelEdit()
+                    w += 1
+                Next
+                Assert.True(CType(o.DGV.Rows(5).Cells("M"), JK_DGV_TextBox_Cell).MultiLine)
+                Assert.Equal("1", JK_Rejestry.Rejestr_OdczytajPath("Ustawienia DGV", o.F.Name & ".DGV.DGV_Czy_EditOnGrid"))
             Finally
                 Wyczysc_Rejestr(o.F.Name)
             End Try
