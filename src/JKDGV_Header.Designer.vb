@@ -24,7 +24,23 @@ Partial Public Class JKDGV_Class
             _DGV_Podrzedne_DGV.Add(_DGV_Podrzedne)
         End Sub
 
+        ''' <summary>
+        ''' Each subordinate grid shows the rows whose Pole_Podrzedne holds the Pole_Nadrzedne value
+        ''' of a checked row here (none while nothing is checked), within its own original filter.
+        ''' </summary>
         Private Sub Odswiez_DGV_Podrzedne()
+            If IsNothing(_DGV_Podrzedne_DGV) OrElse Not JKDGV_Header__parentDGV.Columns.Contains("Column_CheckBox") Then Exit Sub
+            For Each pPodrzedne As DGV_Podrzedne_Class In _DGV_Podrzedne_DGV
+                Dim pWartosci As New List(Of String)
+                For Each pWiersz As DataGridViewRow In JKDGV_Header__parentDGV.Rows
+                    If IsDBNull(pWiersz.Cells("Column_CheckBox").Value) OrElse Not CBool(pWiersz.Cells("Column_CheckBox").Value) Then Continue For
+                    Dim pWartosc As String = "'" & (pWiersz.Cells(pPodrzedne.Pole_Nadrzedne).Value & "").ToString.Replace("'", "''") & "'"
+                    If Not pWartosci.Contains(pWartosc) Then pWartosci.Add(pWartosc)
+                Next
+                Dim pWarunek As String = IIf(pWartosci.Count > 0, " [" & pPodrzedne.Pole_Podrzedne & "] in ( " & String.Join(", ", pWartosci) & " ) ", " 1 = 0 ")
+                pPodrzedne.DGV_Podrzedne.DataSource_Where = IIf(If(pPodrzedne.DGV_Podrzedne_Oryginal_DataSource_Where, "").Trim <> "", " ( " & pPodrzedne.DGV_Podrzedne_Oryginal_DataSource_Where & " ) and ", "") & pWarunek
+                pPodrzedne.DGV_Podrzedne.Odswiez_DGV(False)
+            Next
         End Sub
 
         Private Sub Sprawdz_Czy_Sa_Kolumny_Column_ID_AutoIncrement_Column_CheckBox(ByRef _Zrodlo_Danych As DataTable)

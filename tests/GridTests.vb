@@ -346,4 +346,38 @@ Public Class GridTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Subordinate_grid_shows_the_rows_of_the_checked_master_rows()
+        Dim pozycje As New DataTable
+        pozycje.Columns.Add("Nazwa", GetType(String))
+        pozycje.Columns.Add("Towar", GetType(String))
+        pozycje.Rows.Add("Alfa", "śruba") : pozycje.Rows.Add("Alfa", "nakrętka") : pozycje.Rows.Add("Gamma", "O'Ring")
+        Dim kp As New JKDGV_Class.Kolumny_Class
+        kp.AddNew(Kolumna("Nazwa")) : kp.AddNew(Kolumna("Towar"))
+        Using o = Otworz("Form_Test_Grid_Podrzedne")
+            Try
+                Dim dgv2 As New DataGridView With {.Name = "DGV_Pozycje", .Location = New Point(330, 30), .Size = New Size(290, 200), .AllowUserToAddRows = False, .RowHeadersVisible = False, .ReadOnly = True}
+                o.DGV.Width = 320
+                o.F.Controls.Add(dgv2)
+                Dim g2 As New JKDGV_Class(dgv2, kp, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, True, Nothing, Nothing, Nothing, Nothing, Nothing,
+                                          JKDGV_Class.DataSource_Type_Enum.LocalDataTable, Nothing, Nothing, Nothing, Nothing, False, -1, pozycje, Nothing)
+                o.G.DGV_Podrzedne_DGV_AddNew(New JKDGV_Class.JKDGV_Header.DGV_Podrzedne_Class With {.DGV_Podrzedne = g2, .Pole_Nadrzedne = "Nazwa", .Pole_Podrzedne = "Nazwa"})
+                Dim towary = Function() dgv2.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Towar").Value)).ToArray
+                Assert.Equal(3, towary().Length)
+                Menu(o.H.Header_ContextMenuStrip_Cells, 0, o.DGV.Columns("Nazwa").Index, o.H.Header_TSMI_Cells_Zaznacz)
+                Assert.Equal({"śruba", "nakrętka"}, towary())
+                Menu(o.H.Header_ContextMenuStrip_Cells, 2, o.DGV.Columns("Nazwa").Index, o.H.Header_TSMI_Cells_Zaznacz)
+                Assert.Equal({"śruba", "nakrętka", "O'Ring"}, towary())
+                Menu(o.H.Header_ContextMenuStrip_Cells, 0, o.DGV.Columns("Nazwa").Index, o.H.Header_TSMI_Cells_Odznacz)
+                Assert.Equal({"O'Ring"}, towary())
+                ' A master refresh clears the ticks, and with them the subordinate rows.
+                o.Filtruj.PerformClick()
+                Application.DoEvents()
+                Assert.Empty(towary())
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
 End Class
