@@ -393,8 +393,9 @@ Partial Public Class JKDGV_Class
 
         Select Case _DataSource_Type
             Case DataSource_Type_Enum.SQLDataTable
-                ' The three branches differ only in the next-to-last argument. It is Nothing for
-                ' SQL and local tables and the passed object for typed records.
+                ' The header keeps the full data (public) apart from the table bound to the grid
+                ' (local): for SQL the public one is re-queried on each refresh, for local tables
+                ' and typed records it is a copy. The next-to-last argument is the passed object.
                 _Header = New JKDGV_Header(_LocalDGV,
                                     _Kolumny_New,
                                     _Lista_Kolumn_Do_Pokazania,
@@ -427,7 +428,7 @@ Partial Public Class JKDGV_Class
                                     _Lista_Kolumn_Do_Pokazania,
                                     _DataSource_From,
                                     _zaznaczone_Wiersze,
-                                    _ZrodloDanych,
+                                    _ZrodloDanych.Copy,
                                     _ZrodloDanych,
                                     _DataSource_Type,
                                     _DataSource_Where,
@@ -455,7 +456,7 @@ Partial Public Class JKDGV_Class
                                     _Lista_Kolumn_Do_Pokazania,
                                     _DataSource_From,
                                     _zaznaczone_Wiersze,
-                                    _ZrodloDanych,
+                                    _ZrodloDanych.Copy,
                                     _ZrodloDanych,
                                     _DataSource_Type,
                                     _DataSource_Where,
@@ -490,6 +491,9 @@ Partial Public Class JKDGV_Class
 
         _LocalDGV.SuspendLayout()
         For Each obj As System.Windows.Forms.DataGridViewColumn In _LocalDGV.Columns
+            ' .NET gives a bound column the type of its data column; Mono leaves it Nothing, and the
+            ' filter row reads it.
+            If IsNothing(obj.ValueType) AndAlso _ZrodloDanych.Columns.Contains(obj.DataPropertyName) Then obj.ValueType = _ZrodloDanych.Columns(obj.DataPropertyName).DataType
             ' Column definitions are looked up by DataPropertyName in upper case, so the match
             ' ignores case. Columns with no matching definition keep the grid defaults.
             If _Kolumny_New.ContainsKey(obj.DataPropertyName.ToUpper) Then
@@ -508,20 +512,6 @@ Partial Public Class JKDGV_Class
                 obj.DefaultCellStyle.ApplyStyle(obj.DefaultCellStyle)
             End If
         Next
-
-        ' The stored value has the form "ASC~Name" or "DESC~Name". Any prefix other than "ASC"
-        ' sorts descending. Example: "DESC~Kwota" sorts the header column "Kwota_JKDGV_Header"
-        ' descending.
-        Dim _SortowaneHeader As String = CType(Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Sortowanie", ""), String)
-        If _SortowaneHeader.Trim <> "" Then
-            If _Header.Columns.Count > 0 Then
-                If _Header.Columns.Contains(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header") Then
-                    _Header.Sort(_Header.Columns(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header"), IIf(_SortowaneHeader.Split("~")(0) = "ASC", System.ComponentModel.ListSortDirection.Ascending, System.ComponentModel.ListSortDirection.Descending))
-                    _Header.Columns(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header").HeaderCell.SortGlyphDirection = IIf(_SortowaneHeader.Split("~")(0) = "ASC", System.Windows.Forms.SortOrder.Ascending, System.Windows.Forms.SortOrder.Descending)
-                    _Header.Invalidate()
-                End If
-            End If
-        End If
 
         ' Visibility and width are restored from the stored settings before the data is attached.
         For Each column As DataGridViewColumn In _LocalDGV.Columns
@@ -542,6 +532,21 @@ Partial Public Class JKDGV_Class
 
         ' Display order is applied after binding and before layout resumes.
         Call Kolumny_Ustaw_DisplayIndex()
+
+        ' The stored sort is applied once the data is bound (binding drops an earlier sort).
+        ' The stored value has the form "ASC~Name" or "DESC~Name". Any prefix other than "ASC"
+        ' sorts descending. Example: "DESC~Kwota" sorts the header column "Kwota_JKDGV_Header"
+        ' descending.
+        Dim _SortowaneHeader As String = CType(Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Sortowanie", ""), String)
+        If _SortowaneHeader.Trim <> "" Then
+            If _Header.Columns.Count > 0 Then
+                If _Header.Columns.Contains(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header") Then
+                    _Header.Sort(_Header.Columns(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header"), IIf(_SortowaneHeader.Split("~")(0) = "ASC", System.ComponentModel.ListSortDirection.Ascending, System.ComponentModel.ListSortDirection.Descending))
+                    _Header.Columns(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header").HeaderCell.SortGlyphDirection = IIf(_SortowaneHeader.Split("~")(0) = "ASC", System.Windows.Forms.SortOrder.Ascending, System.Windows.Forms.SortOrder.Descending)
+                    _Header.Invalidate()
+                End If
+            End If
+        End If
 
         _LocalDGV.ResumeLayout()
         Wstrzymaj_Sumowanie_JKDGV_Class = False
