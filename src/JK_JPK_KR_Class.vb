@@ -63,7 +63,7 @@ Partial Public Class JK_Struktury
 				End If
 
 				Dim Podmiot1k As XElement = Root.Elements.
-					FirstOrDefault(Function(x) String.Equals(x.Name.LocalName, "PODMIOT1k", StringComparison.OrdinalIgnoreCase))
+					FirstOrDefault(Function(x) String.Equals(x.Name.LocalName, "PODMIOT1", StringComparison.OrdinalIgnoreCase))
 
 				If Podmiot1k IsNot Nothing Then
 

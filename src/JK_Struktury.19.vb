@@ -41,10 +41,9 @@ Partial Public Class JK_Struktury
                             ' instruction among the records throws InvalidCastException and ends
                             ' in the decoding-error message.
                             For Each ch As Xml.XmlElement In element
-                                ' ch.Name includes any namespace prefix, and the case labels are
-                                ' upper-cased. Whether lower- or mixed-case names match depends on
-                                ' the project's Option Compare setting.
-                                Select Case ch.Name
+                                ' Names are compared by local name, upper-cased like the case
+                                ' labels, so namespace prefixes and letter case do not matter.
+                                Select Case ch.LocalName.ToUpper
                                     ''' NAGLOWEK ''' 
                                     ''' -------------------------------------------------
                                     Case "Naglowek".ToUpper
@@ -54,7 +53,7 @@ Partial Public Class JK_Struktury
                                                 ' Header children without a matching case are
                                                 ' skipped silently, unlike the ZOiS, Dziennik and
                                                 ' KontoZapis branches, which call JK_error.
-                                                Select Case ch1.Name
+                                                Select Case ch1.LocalName.ToUpper
 
                                                     ''' KodFormularza ''' 
                                                     ''' -------------------------------------------------
@@ -117,14 +116,14 @@ Partial Public Class JK_Struktury
                                                 ' Only IdentyfikatorPodmiotu and AdresPodmiotu are
                                                 ' read; other children of Podmiot1 are skipped
                                                 ' silently.
-                                                Select Case ch1.Name
+                                                Select Case ch1.LocalName.ToUpper
 
                                                     ''' IdentyfikatorPodmiotu ''' 
                                                     ''' -------------------------------------------------
                                                     Case "IdentyfikatorPodmiotu".ToUpper
                                                         For Each ch2 As Xml.XmlElement In ch1
 
-                                                            Select Case ch2.Name
+                                                            Select Case ch2.LocalName.ToUpper
 
                                                                 ''' NIP ''' 
                                                                 Case "NIP".ToUpper
@@ -146,7 +145,7 @@ Partial Public Class JK_Struktury
                                                     Case "AdresPodmiotu".ToUpper
                                                         For Each ch2 As Xml.XmlElement In ch1
 
-                                                            Select Case ch2.Name
+                                                            Select Case ch2.LocalName.ToUpper
 
                                                                 ''' KodKraju ''' 
                                                                 Case "KodKraju".ToUpper
@@ -207,7 +206,7 @@ Partial Public Class JK_Struktury
                                         With zois
 
                                             For Each ch1 As Xml.XmlElement In ch
-                                                Select Case ch1.Name
+                                                Select Case ch1.LocalName.ToUpper
 
                                                     ''' KodKonta ''' 
                                                     Case "KodKonta".ToUpper
@@ -314,7 +313,7 @@ Partial Public Class JK_Struktury
 
                                         For Each ch1 As Xml.XmlElement In ch
 
-                                            Select Case ch1.Name
+                                            Select Case ch1.LocalName.ToUpper
 
                                                 ''' LpZapisuDziennika ''' 
                                                 Case "LpZapisuDziennika".ToUpper
@@ -408,7 +407,7 @@ Partial Public Class JK_Struktury
                                         For Each ch1 As Xml.XmlElement In ch
 
 
-                                            Select Case ch1.Name
+                                            Select Case ch1.LocalName.ToUpper
 
                                                 ''' LpZapisu ''' 
                                                 Case "LpZapisu".ToUpper

@@ -37,11 +37,10 @@ Partial Public Class JK_Struktury
                         wszystkich_krokow = ROOT_element.Elements.Count
                         For Each MAH_element In ROOT_element.Elements
 
-                            ' The string literals become names with no namespace, and the match is
-                            ' case-sensitive. Elements in a namespace or spelled in another case
-                            ' match no Case and are silently skipped, though they still count
-                            ' toward progress.
-                            Select Case MAH_element.Name
+                            ' The local name is upper-cased to match the labels, so namespace
+                            ' prefixes and letter case do not matter. Elements matching no Case
+                            ' are silently skipped, though they still count toward progress.
+                            Select Case MAH_element.Name.LocalName.ToUpper
                                 Case "NAGLOWEK"
                                     ' Header and company fields are assigned only when the
                                     ' matching element is present. A missing element leaves
@@ -49,7 +48,7 @@ Partial Public Class JK_Struktury
                                     ' element overwrites the earlier one.
                                     For Each NAGLOWEK_element In MAH_element.Elements
 
-                                        Select Case NAGLOWEK_element.Name
+                                        Select Case NAGLOWEK_element.Name.LocalName.ToUpper
                                             Case "KODFORMULARZA"
                                                 '    < KODFORMULARZA kodSystemowy = "JPK_SIM (1)" wersjaSchemy = "1-0E" > JPK_SIM </KODFORMULARZA>
                                                 Naglowek.KodFormularza = NAGLOWEK_element.Attribute("kodSystemowy").Value
@@ -81,11 +80,11 @@ Partial Public Class JK_Struktury
                                 Case "PODMIOT1"
                                     For Each PODMIOT1_element In MAH_element.Elements
 
-                                        Select Case PODMIOT1_element.Name
+                                        Select Case PODMIOT1_element.Name.LocalName.ToUpper
                                             Case "IDENTYFIKATORPODMIOTU"
                                                 For Each IDENTYFIKATORPODMIOTU_element In PODMIOT1_element.Elements
 
-                                                    Select Case IDENTYFIKATORPODMIOTU_element.Name
+                                                    Select Case IDENTYFIKATORPODMIOTU_element.Name.LocalName.ToUpper
                                                         Case "NIP"
                                                             Podmiot1.NIP = IDENTYFIKATORPODMIOTU_element.Value
                                                         Case "PELNANAZWA"
@@ -99,7 +98,7 @@ Partial Public Class JK_Struktury
                                             Case "ADRESPODMIOTU"
                                                 For Each ADRESPODMIOTU_element In PODMIOT1_element.Elements
 
-                                                    Select Case ADRESPODMIOTU_element.Name
+                                                    Select Case ADRESPODMIOTU_element.Name.LocalName.ToUpper
                                                         Case "KODKRAJU"
                                                             Podmiot1.KodKraju = ADRESPODMIOTU_element.Value
                                                         Case "WOJEWODZTWO"
@@ -135,7 +134,7 @@ Partial Public Class JK_Struktury
 
                                     For Each ZOIS_element In MAH_element.Elements
 
-                                        Select Case ZOIS_element.Name
+                                        Select Case ZOIS_element.Name.LocalName.ToUpper
                                             Case "KODKONTA"
                                                 NowyZapisDoZOiS.KodKonta = ZOIS_element.Value
                                             Case "OPISKONTA"
@@ -195,7 +194,7 @@ Partial Public Class JK_Struktury
 
                                     For Each DZIENNIK_element In MAH_element.Elements
 
-                                        Select Case DZIENNIK_element.Name
+                                        Select Case DZIENNIK_element.Name.LocalName.ToUpper
                                             Case "LPZAPISUDZIENNIKA"
                                                 NowyZapisDoDziennika.LpZapisuDziennika = DZIENNIK_element.Value
                                                 NowyZapisDoKontoZapisNag.LpZapisuDziennika = DZIENNIK_element.Value
@@ -252,7 +251,7 @@ Partial Public Class JK_Struktury
 
                                     For Each KONTOZAPIS_POZ_element In MAH_element.Elements
 
-                                        Select Case KONTOZAPIS_POZ_element.Name
+                                        Select Case KONTOZAPIS_POZ_element.Name.LocalName.ToUpper
                                             Case "LPZAPISU"
                                                 NowyZapisDoKontoZapisPoz.LpZapisu = KONTOZAPIS_POZ_element.Value
                                             Case "NRZAPISU"

@@ -87,14 +87,14 @@ Partial Public Class JK_Struktury
                                                                 ' The date is stored as text in yyyy-MM-dd form, not
                                                                 ' as a Date.
                                                                 Me.Naglowek.DataWytworzeniaJPK = Format(Module_JK_Funkcje.JK_Data_Parse(xTag_Nag.InnerText.Trim, ""), "yyyy-MM-dd")
-                                                            Case (przedrostek_tns & "DataOd").ToUpper
-                                                                Me.Naglowek.KodFormularza = xTag_Nag.InnerText.Trim
-                                                            Case (przedrostek_tns & "DataDo").ToUpper
-                                                                Me.Naglowek.KodFormularza = xTag_Nag.InnerText.Trim
+                                                            Case (przedrostek_tns & "RokDataOd").ToUpper
+                                                                Me.Naglowek.RokDataOd = CDate(xTag_Nag.InnerText.Trim)
+                                                            Case (przedrostek_tns & "RokDataDo").ToUpper
+                                                                Me.Naglowek.RokDataDo = CDate(xTag_Nag.InnerText.Trim)
                                                             Case (przedrostek_tns & "DomyslnyKodWaluty").ToUpper
-                                                                Me.Naglowek.KodFormularza = xTag_Nag.InnerText.Trim
+                                                                Me.Naglowek.DomyslnyKodWaluty = xTag_Nag.InnerText.Trim
                                                             Case (przedrostek_tns & "KodUrzedu").ToUpper
-                                                                Me.Naglowek.KodFormularza = xTag_Nag.InnerText.Trim
+                                                                Me.Naglowek.KodUrzedu = xTag_Nag.InnerText.Trim
 
                                                         End Select
 

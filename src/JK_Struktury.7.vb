@@ -139,13 +139,13 @@ Partial Public Class JK_Struktury
                                                     Case (przedrostek_tns & "DataWytworzeniaJPK").ToUpper
                                                         Naglowek.DataWytworzeniaJPK = xn.InnerText.Trim
                                                     Case (przedrostek_tns & "DataOd").ToUpper
-                                                        Naglowek.KodFormularza = xn.InnerText.Trim
+                                                        Naglowek.DataOd = xn.InnerText.Trim
                                                     Case (przedrostek_tns & "DataDo").ToUpper
-                                                        Naglowek.KodFormularza = xn.InnerText.Trim
+                                                        Naglowek.DataDo = xn.InnerText.Trim
                                                     Case (przedrostek_tns & "DomyslnyKodWaluty").ToUpper
-                                                        Naglowek.KodFormularza = xn.InnerText.Trim
+                                                        Naglowek.DomyslnyKodWaluty = xn.InnerText.Trim
                                                     Case (przedrostek_tns & "KodUrzedu").ToUpper
-                                                        Naglowek.KodFormularza = xn.InnerText.Trim
+                                                        Naglowek.KodUrzedu = xn.InnerText.Trim
                                                 End Select
                                                 czasomierz += 1
                                                 If czasomierz > 500 Then
