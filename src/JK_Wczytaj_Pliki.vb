@@ -478,9 +478,8 @@ Public Module JK_Wczytaj_Pliki
                 SW.WriteLine(pliki(0))
                 SW.Flush()
 
-                ' Runs from the first section to the second-to-last, so the last [NAGLOWEK]
-                ' section is never copied.
-                For i = 1 To pliki.Length - 2
+                ' Runs over every [NAGLOWEK] section, the last one included.
+                For i = 1 To pliki.Length - 1
 
                     Dim plik As String() = pliki(i).Split(New String() {"[ZAWARTOSC]"}, StringSplitOptions.None)
 
