@@ -13,7 +13,7 @@ Public Module Okna
         AddHandler tmr.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms
-                    If TypeOf f Is T AndAlso f.Visible Then
+                    If TypeOf f Is T AndAlso f.Visible AndAlso Na_Wierzchu(f) Then
                         tmr.Stop()
                         tmr.Dispose()
                         akcja(DirectCast(f, T))
@@ -24,6 +24,36 @@ Public Module Okna
             End Sub
         tmr.Start()
     End Sub
+
+    ''' <summary>True when no modal window was opened after f (a user acts on the window in front).</summary>
+    Private Function Na_Wierzchu(f As Form) As Boolean
+        Return Not Application.OpenForms.Cast(Of Form)().SkipWhile(Function(o) o IsNot f).Skip(1).Any(Function(o) o.Visible AndAlso o.Modal)
+    End Function
+
+    ''' <summary>Closes the demo window (JK_Form_Autor) as a user would, if the code under test shows it.</summary>
+    Public Sub Zamknij_Okno_Demo()
+        Gdy_Otwarte(Of FenmeRia.JK_Form_Autor)(Sub(o)
+                                                   Kliknij(o, "Button1")
+                                                   Zamknij_Okno_Demo()
+                                               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Bounds a test: when the time runs out, every window still open is closed, so a ShowDialog the
+    ''' test could not finish returns (and the test fails) instead of hanging. Dispose stops it.
+    ''' </summary>
+    Public Function Bezpiecznik(Optional limit_ms As Integer = 15000) As IDisposable
+        Dim tmr As New Timer With {.Interval = limit_ms}
+        AddHandler tmr.Tick,
+            Sub()
+                tmr.Stop()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+                    f.Close()
+                Next
+            End Sub
+        tmr.Start()
+        Return tmr
+    End Function
 
     ''' <summary>Clicks the button (or tool strip item) of that name on the form, as a user would.</summary>
     Public Sub Kliknij(f As Form, nazwa As String)
