@@ -150,13 +150,15 @@ Public Class DialogiTests
             f.Item_Add("ALFA")
             f.Item_Add("BETA")
             f.Item_Add("GAMMA")
+            Dim ok_bez_wyboru As Boolean = True
             Okna.Gdy_Otwarte(Of JK_Form_ListBox)(
                 Sub(o)
-                    Assert.False(o.Button_OK.Enabled)
+                    ok_bez_wyboru = o.Button_OK.Enabled
                     o.ListBox.SelectedIndex = 1
                     Okna.Kliknij(o, "Button_OK")
                 End Sub)
             Assert.Equal(DialogResult.OK, f.ShowDialog())
+            Assert.False(ok_bez_wyboru)
             Assert.Equal("BETA", f.ListBox.SelectedItem)
             Assert.Equal("Wybierz kontrahenta", f.SS_Gorny.Items("TSS_Form_Text").Text)
         End Using
@@ -207,6 +209,284 @@ Public Class DialogiTests
             Assert.Equal(13, f.Wynik._ID)
             Assert.Equal("Pieczywo", f.Wynik._Tekst)
         End Using
+    End Sub
+
+#End Region
+
+#Region " Messages "
+
+    ''' <summary>
+    ''' Each of the three buttons gives its own answer: OK, Cancel (No) and the other button (Abort).
+    ''' </summary>
+    <Fact>
+    Public Sub Komunikat_returns_the_button_the_user_clicked()
+        Using b = Okna.Bezpiecznik()
+            Dim tekst As String = ""
+            Okna.Gdy_Otwarte(Of JK_Form_Komunikat)(
+                Sub(k)
+                    tekst = k.Label1.Text
+                    Okna.Kliknij(k, "Inne_Button")
+                End Sub)
+            Dim wynik = JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Szary, JK_Funkcje_Graficzne._Ikona.ICO_Pytanie, "", "||Zapisać zmiany?|Dokument jest otwarty",
+                                     "Zapisz", JK_Funkcje_Graficzne._Button_Ikona.ICO_Zapisz, "Nie zapisuj", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak,
+                                     True, -1, DialogResult.OK, -1, "Pokaż", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
+            Assert.Equal(Module_Komunikat.JK_Komunikat_DialogResult_Enum.Button_Inne, wynik)
+            Assert.Equal(vbNewLine & vbNewLine & "Zapisać zmiany?" & vbNewLine & "Dokument jest otwarty", tekst)
+
+            Okna.Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(k) Okna.Kliknij(k, "NO_Button"))
+            Assert.Equal(Module_Komunikat.JK_Komunikat_DialogResult_Enum.Button_Cancel,
+                         JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga, "", "Usunąć?", "Tak", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, "Nie"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A timed message does not wait for the user: the call returns at once and the window closes
+    ''' itself when its time is up.
+    ''' </summary>
+    <Fact>
+    Public Sub Komunikat_with_a_time_closes_itself()
+        Using b = Okna.Bezpiecznik()
+            Dim start As Date = Now
+            JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Szary, JK_Funkcje_Graficzne._Ikona.ICO_Informacja, "", "||Dodano nowe parametry!", "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK,
+                         "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, True, -1, DialogResult.OK, 1)
+            Dim okno As JK_Form_Komunikat = Application.OpenForms.OfType(Of JK_Form_Komunikat)().Single(Function(k) k.Visible)
+            Assert.Equal("Okno zamknie się za: 1", okno.FlowLayoutPanel1.Controls("Label_Odswiez").Text)
+            Do While Not okno.IsDisposed AndAlso (Now - start).TotalSeconds < 5
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            Assert.True(okno.IsDisposed)
+            Assert.InRange((Now - start).TotalSeconds, 0.9, 5)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' "Don't show again" on a message with an ID: later calls with that ID show nothing and give
+    ''' the caller's default answer.
+    ''' </summary>
+    <Fact>
+    Public Sub Komunikat_not_shown_again_gives_the_default_answer()
+        Dim zapisane As Object = JK_Rejestry.Rejestr_Odczytaj("Pomijaj komunikaty nr", False)
+        Try
+            Using b = Okna.Bezpiecznik()
+                Okna.Gdy_Otwarte(Of JK_Form_Komunikat)(
+                    Sub(k)
+                        k.CheckBox_NiePokazujWiecej.Checked = True
+                        Okna.Kliknij(k, "NO_Button")
+                    End Sub)
+                Assert.Equal(Module_Komunikat.JK_Komunikat_DialogResult_Enum.Button_Cancel,
+                             JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Szary, JK_Funkcje_Graficzne._Ikona.ICO_Informacja, "", "Nowa wersja jest dostępna", "Pobierz", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK,
+                                          "Później", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, True, 90417, DialogResult.OK))
+
+                ' A window here would stay open until the fuse closes it, and the answer would differ.
+                Assert.Equal(Module_Komunikat.JK_Komunikat_DialogResult_Enum.Button_Ok,
+                             JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Szary, JK_Funkcje_Graficzne._Ikona.ICO_Informacja, "", "Nowa wersja jest dostępna", "Pobierz", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK,
+                                          "Później", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, True, 90417, DialogResult.OK))
+            End Using
+        Finally
+            If IsNothing(zapisane) Then JK_Rejestry.Rejestr_Usun("Pomijaj komunikaty nr") Else JK_Rejestry.Rejestr_Zapisz("Pomijaj komunikaty nr", zapisane)
+        End Try
+    End Sub
+
+#End Region
+
+#Region " Registration "
+
+    ''' <summary>
+    ''' The registration window that Ustal_Connection shows: a NIP with a wrong check digit is
+    ''' refused with a message, the correct one is stored with the company name.
+    ''' </summary>
+    <Fact>
+    Public Sub Rejestracja_refuses_a_wrong_NIP_and_accepts_a_correct_one()
+        Dim nip As Object = JK_Rejestry.Rejestr_Odczytaj("NIP", False)
+        Dim nazwa As Object = JK_Rejestry.Rejestr_Odczytaj("Nazwa", False)
+        JK_Rejestry.Rejestr_Usun("NIP")
+        JK_Rejestry.Rejestr_Usun("Nazwa")
+        Try
+            Using b = Okna.Bezpiecznik(), f As New JK_Form_Rejestracja_Aplikacji
+                Assert.False(f.JK_Czy_Aplikacja_Zarejestrowane())
+                Dim komunikat As String = ""
+                Dim po_zlym_nipie As Boolean = True
+                Okna.Gdy_Otwarte(Of JK_Form_Rejestracja_Aplikacji)(
+                    Sub(o)
+                        o.TextBox_NIP.Text = "526-025-09-96"
+                        o.TextBox_Nazwa.Text = "Piekarnia Sp. z o.o."
+                        Okna.Gdy_Otwarte(Of JK_Form_Komunikat)(
+                            Sub(k)
+                                komunikat = k.Label1.Text
+                                Okna.Kliknij(k, "OK_Button")
+                            End Sub)
+                        Okna.Kliknij(o, "Button_Zarejestruj")
+                        po_zlym_nipie = o.JK_Czy_Aplikacja_Zarejestrowane() OrElse Not o.Visible
+                        o.TextBox_NIP.Text = "526-025-09-95"
+                        Okna.Kliknij(o, "Button_Zarejestruj")
+                    End Sub)
+                Assert.Equal(DialogResult.OK, f.ShowDialog())
+                Assert.Contains("NIP nie jest poprawny", komunikat)
+                Assert.False(po_zlym_nipie)
+                Assert.True(f.JK_Czy_Aplikacja_Zarejestrowane())
+                Assert.Equal("5260250995", JK_Rejestry.Rejestr_Odczytaj("NIP", False))
+                Assert.Equal("Piekarnia Sp. z o.o.", JK_Rejestry.Rejestr_Odczytaj("Nazwa", False))
+            End Using
+        Finally
+            If IsNothing(nip) Then JK_Rejestry.Rejestr_Usun("NIP") Else JK_Rejestry.Rejestr_Zapisz("NIP", nip)
+            If IsNothing(nazwa) Then JK_Rejestry.Rejestr_Usun("Nazwa") Else JK_Rejestry.Rejestr_Zapisz("Nazwa", nazwa)
+        End Try
+    End Sub
+
+#End Region
+
+#Region " Status windows "
+
+    ''' <summary>
+    ''' The codes of Form_Status_Dodaj_Opis: #C counts an error, #P a warning, both keep the last
+    ''' message; the summary under the list shows the counts. OK only hides the window, which keeps
+    ''' its messages for the next call.
+    ''' </summary>
+    <Fact>
+    Public Sub Status_counts_errors_and_warnings_from_the_message_codes()
+        Dim bledow As Integer = Module_Form_Status.Form_Status_Bledow
+        Dim ostrzezen As Integer = Module_Form_Status.Form_Status_Ostrzezen
+        Dim blad As Boolean = Module_Form_Status.Form_Status_Status_Blad
+        Using b = Okna.Bezpiecznik()
+            Okna.Zamknij_Okno_Demo()
+            Try
+                Form_Status_Dodaj_Opis("#SImport faktur")
+                Dim okno As JK_Form_Status = Module_Form_Status.Form_Status_Okno
+                Assert.True(okno.Visible)
+                Assert.Equal("", Module_Form_Status.Form_Status_Ostatni_Komunikat)
+
+                Form_Status_Dodaj_Opis("#PFV/2: brak NIP|pominięto kontrahenta")
+                Assert.Equal("FV/2: brak NIP|pominięto kontrahenta", Module_Form_Status.Form_Status_Ostatni_Komunikat)
+                Assert.Equal(ostrzezen + 1, Module_Form_Status.Form_Status_Ostrzezen)
+                Assert.Contains("Ostrzeżeń: 1 ;   Błędów: 0", okno.TSL_StatusBledow.Text)
+
+                Form_Status_Dodaj_Opis("#CNie zapisano dokumentu", False, "FV/3")
+                Assert.Equal(bledow + 1, Module_Form_Status.Form_Status_Bledow)
+                Assert.True(Module_Form_Status.Form_Status_Status_Blad)
+                Assert.Contains("Ostrzeżeń: 1 ;   Błędów: 1", okno.TSL_StatusBledow.Text)
+                Assert.Equal(Color.Red, okno.TSL_StatusBledow.ForeColor)
+                Dim linie = okno.LV_Opis.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToList()
+                Assert.Equal({"Import faktur", "FV/2: brak NIP", "pominięto kontrahenta", "FV/3", "Nie zapisano dokumentu"}, linie.Skip(linie.Count - 5))
+                Assert.Equal(Color.Red, okno.LV_Opis.Items(okno.LV_Opis.Items.Count - 1).ForeColor)
+
+                Okna.Kliknij(okno, "TSB_Ok")
+                Assert.False(okno.Visible)
+                Form_Status_Dodaj_Opis("#ZZapisano 2 dokumenty", True)
+                Assert.Same(okno, Module_Form_Status.Form_Status_Okno)
+                Assert.True(okno.Visible)
+                Assert.False(okno.LV_Opis.Visible)
+                Assert.Equal("Zapisano 2 dokumenty", okno.TSL_Status.Text)
+                Assert.Equal("", Module_Form_Status.Form_Status_Ostatni_Komunikat)
+            Finally
+                If Not IsNothing(Module_Form_Status.Form_Status_Okno) Then Module_Form_Status.Form_Status_Okno.Close()
+                Module_Form_Status.Form_Status_Bledow = bledow
+                Module_Form_Status.Form_Status_Ostrzezen = ostrzezen
+                Module_Form_Status.Form_Status_Status_Blad = blad
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Messages nest under the current one; an error colours its ancestors up to the root, and the
+    ''' radio buttons filter the tree to errors or warnings.
+    ''' </summary>
+    <Fact>
+    Public Sub StatusTree_nests_messages_and_filters_errors_and_warnings()
+        ' A program without a database: the messages are numbered and kept by this run.
+        Dim sql As Boolean = Module_JK_Tabele._Czy_Jest_SQL
+        Module_JK_Tabele._Czy_Jest_SQL = False
+        Using b = Okna.Bezpiecznik()
+            Okna.Zamknij_Okno_Demo()
+            Try
+                Dim import_ = Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Normalny, "Import faktur", JK_TreeView._TN_Poziom.Top_of_Top, 0, JK_Funkcje_Graficzne._TN_Image.Puste, False, JK_Funkcje_Graficzne._Tlo.Bialy)
+                Dim fv1 = Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Normalny, "FV/1", JK_TreeView._TN_Poziom.Current_Node, 0, JK_Funkcje_Graficzne._TN_Image.Puste, False, JK_Funkcje_Graficzne._Tlo.Bialy)
+                Dim blad = Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Blad, "Brak kontrahenta", JK_TreeView._TN_Poziom.Current_Node, 0, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Czerwony, JK_TreeView._TN_Poziom.Top_of_current)
+                Dim uwaga = Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Brak NIP", JK_TreeView._TN_Poziom.Parent_of_current, 0, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy)
+
+                Dim okno As JK_Form_StatusTree = Module_Form_StatusTree.Form_StatusTree_Okno
+                Assert.True(okno.Visible)
+                Dim wezel = Function(id As Integer) okno.TreeView1.Nodes.Find(id.ToString, True).FirstOrDefault()
+                Assert.Same(wezel(import_), wezel(fv1).Parent)
+                Assert.Same(wezel(fv1), wezel(blad).Parent)
+                Assert.Same(wezel(fv1), wezel(uwaga).Parent)
+                Assert.Equal(Color.OrangeRed, wezel(import_).BackColor)
+                Assert.Equal(Color.OrangeRed, wezel(fv1).BackColor)
+
+                okno.RB_Bledy.Checked = True
+                Assert.NotNull(wezel(blad))
+                Assert.NotNull(wezel(fv1))
+                Assert.Null(wezel(uwaga))
+
+                okno.RB_Ostrzezenia.Checked = True
+                Assert.Null(wezel(blad))
+                Assert.NotNull(wezel(uwaga))
+
+                okno.RB_Wszystko.Checked = True
+                Form_StatusTree_Opis_Zmien(JK_TreeView._TN_Status.Normalny, "NIP uzupełniony", JK_TreeView._TN_Poziom.Specific_Node, uwaga, JK_Funkcje_Graficzne._TN_Image.OK, False, JK_Funkcje_Graficzne._Tlo.Zielony)
+                Assert.EndsWith("] NIP uzupełniony", wezel(uwaga).Text)
+                Assert.Equal(Color.YellowGreen, wezel(uwaga).BackColor)
+                Assert.Same(wezel(fv1), wezel(uwaga).Parent)
+            Finally
+                If Not IsNothing(Module_Form_StatusTree.Form_StatusTree_Okno) Then Module_Form_StatusTree.Form_StatusTree_Okno.Close()
+                Module_JK_Tabele._Czy_Jest_SQL = sql
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' JK_Form_Status_Local writes each message to this run's log file; a message with a header
+    ''' goes under the message of that text, and the error filter rebuilds the tree from the file.
+    ''' </summary>
+    <Fact>
+    Public Sub Status_Local_logs_to_the_file_and_filters_errors_from_it()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "LOG_" & Guid.NewGuid.ToString("N"))
+        Dim sciezka As Object = JK_Rejestry.Rejestr_Odczytaj("Ścieżka do plików LOG", False)
+        Dim identyfikator As String = Module_Form_Status.STAT_Identyfikator
+        Dim bledow As Integer = Module_Form_Status.Form_Status_Bledow
+        Dim ostrzezen As Integer = Module_Form_Status.Form_Status_Ostrzezen
+        Dim blad As Boolean = Module_Form_Status.Form_Status_Status_Blad
+        JK_Rejestry.Rejestr_Zapisz("Ścieżka do plików LOG", folder)
+        Module_Form_Status.STAT_Identyfikator = "test_" & Guid.NewGuid.ToString("N")
+        Try
+            Using b = Okna.Bezpiecznik(), f As New JK_Form_Status_Local
+                Okna.Zamknij_Okno_Demo()
+                f.Show()
+                Dim import_ = f.ZapiszKomunikatDoPlikuTekstowego("#SImport faktur", "")
+                Dim brak = f.ZapiszKomunikatDoPlikuTekstowego("#CBrak kontrahenta FV/1", "Import faktur")
+                Dim nip = f.ZapiszKomunikatDoPlikuTekstowego("#PFV/2 bez NIP", "Import faktur")
+                Application.DoEvents()
+                Assert.Equal(import_ + 1, brak)
+                Assert.Equal(bledow + 1, Module_Form_Status.Form_Status_Bledow)
+                Assert.Equal("FV/2 bez NIP", Module_Form_Status.Form_Status_Ostatni_Komunikat)
+                Dim grupa As TreeNode = f.TreeView1.Nodes.Find(import_.ToString, False).Single()
+                Assert.Equal({brak.ToString, nip.ToString}, grupa.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Name))
+
+                Dim plik As String = JK_Form_Status_Local_Module.JK_Form_Status_Local_Module_SciezkaPlikuLogu
+                Dim start As Date = Now
+                Do Until IO.File.Exists(plik) AndAlso IO.File.ReadAllLines(plik).Length = 3 OrElse (Now - start).TotalSeconds > 5
+                    Threading.Thread.Sleep(50)
+                Loop
+                Assert.StartsWith(folder, plik)
+                Assert.Equal(3, IO.File.ReadAllLines(plik).Length)
+
+                f.CheckBox_PokazBledy.Checked = True
+                Dim pokazane = f.TreeView1.Nodes.Find(import_.ToString, False).Single()
+                Assert.Equal({brak.ToString}, pokazane.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Name))
+                Assert.EndsWith("] Brak kontrahenta FV/1", pokazane.Nodes(0).Text)
+                Assert.Equal(1, Module_Form_Status.Form_Status_Bledow)
+                Assert.Equal(1, Module_Form_Status.Form_Status_Ostrzezen)
+
+                f.Close()
+            End Using
+        Finally
+            Module_Form_Status.STAT_Identyfikator = identyfikator
+            Module_Form_Status.Form_Status_Bledow = bledow
+            Module_Form_Status.Form_Status_Ostrzezen = ostrzezen
+            Module_Form_Status.Form_Status_Status_Blad = blad
+            If IsNothing(sciezka) Then JK_Rejestry.Rejestr_Usun("Ścieżka do plików LOG") Else JK_Rejestry.Rejestr_Zapisz("Ścieżka do plików LOG", sciezka)
+            If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
+        End Try
     End Sub
 
 #End Region
