@@ -491,4 +491,219 @@ Public Class DialogiTests
 
 #End Region
 
+#Region " Photo compression "
+
+    Private Shared Sub Zapisz_Zdjecie(plik As String, szerokosc As Integer, wysokosc As Integer, format As Imaging.ImageFormat)
+        Dim los As New Random(7)
+        Using bmp As New Bitmap(szerokosc, wysokosc), g As Graphics = Graphics.FromImage(bmp)
+            For i As Integer = 1 To 60
+                Using pedzel As New SolidBrush(Color.FromArgb(los.Next(256), los.Next(256), los.Next(256)))
+                    g.FillEllipse(pedzel, los.Next(szerokosc), los.Next(wysokosc), los.Next(50, 300), los.Next(50, 300))
+                End Using
+            Next
+            For i As Integer = 1 To szerokosc * wysokosc \ 8
+                bmp.SetPixel(los.Next(szerokosc), los.Next(wysokosc), Color.FromArgb(los.Next(256), los.Next(256), los.Next(256)))
+            Next
+            bmp.Save(plik, format)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Every photo of a folder is shrunk until it fits the byte limit and saved to the target
+    ''' folder as "_name.EXT", PNG staying PNG and JPEG staying JPEG, with the proportions kept.
+    ''' </summary>
+    <Fact>
+    Public Sub KomprsjaZdjec_shrinks_the_photos_of_a_folder_below_the_byte_limit()
+        Dim zrodlo As String = IO.Path.Combine(IO.Path.GetTempPath(), "Zdjecia_" & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
+        Dim cel As String = IO.Path.Combine(IO.Path.GetTempPath(), "Zdjecia_mniejsze_" & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(zrodlo)
+        IO.Directory.CreateDirectory(cel)
+        Zapisz_Zdjecie(zrodlo & "dom.jpg", 1200, 900, Imaging.ImageFormat.Jpeg)
+        Zapisz_Zdjecie(zrodlo & "ogrod.jpg", 900, 1200, Imaging.ImageFormat.Jpeg)
+        Zapisz_Zdjecie(zrodlo & "plan.png", 800, 600, Imaging.ImageFormat.Png)
+        Const limit As Integer = 60000
+        JK_Form_KomprsjaZdjec_Module.GenerujZdjecia_BLAD = False
+        Try
+            Using b = Okna.Bezpiecznik(30000)
+                For Each plik As String In IO.Directory.GetFiles(zrodlo)
+                    Assert.True(New IO.FileInfo(plik).Length > limit)
+                    JK_Kompresuj_Zdjecie(zrodlo, IO.Path.GetFileName(plik), cel, CInt(New IO.FileInfo(plik).Length), limit, 10)
+                Next
+            End Using
+            Assert.False(JK_Form_KomprsjaZdjec_Module.GenerujZdjecia_BLAD)
+            Assert.Equal({"_dom.JPG", "_ogrod.JPG", "_plan.PNG"}, IO.Directory.GetFiles(cel).Select(Function(p) IO.Path.GetFileName(p)).OrderBy(Function(n) n))
+            For Each para In {({"dom.jpg", "_dom.JPG"}), ({"ogrod.jpg", "_ogrod.JPG"}), ({"plan.png", "_plan.PNG"})}
+                Using przed As Image = Image.FromFile(zrodlo & para(0)), po As Image = Image.FromFile(cel & para(1))
+                    Assert.True(New IO.FileInfo(cel & para(1)).Length <= limit, para(1))
+                    Assert.True(po.Width < przed.Width AndAlso po.Height < przed.Height, para(1))
+                    Assert.Equal(przed.Width / przed.Height, po.Width / po.Height, 0.02)
+                    Assert.Equal(If(para(0).EndsWith(".png"), Imaging.ImageFormat.Png, Imaging.ImageFormat.Jpeg), po.RawFormat)
+                End Using
+            Next
+        Finally
+            If Not IsNothing(Module_Form_Status.Form_Status_Okno) Then Module_Form_Status.Form_Status_Okno.Close()
+            IO.Directory.Delete(zrodlo, True)
+            IO.Directory.Delete(cel, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shrinking to dimensions stops when both sides fit the box, or when one does if only one has
+    ''' to.
+    ''' </summary>
+    <Fact>
+    Public Sub KomprsjaZdjec_shrinks_a_photo_to_fit_the_given_size()
+        Dim zrodlo As String = IO.Path.Combine(IO.Path.GetTempPath(), "Zdjecia_" & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(zrodlo)
+        Zapisz_Zdjecie(zrodlo & "dom.jpg", 1000, 800, Imaging.ImageFormat.Jpeg)
+        Try
+            Using b = Okna.Bezpiecznik(30000)
+                JK_Kompresuj_Zdjecie_Do_Wymiarow(zrodlo, "dom.jpg", zrodlo & "oba", 0, 800, 700, True, 10)
+                JK_Kompresuj_Zdjecie_Do_Wymiarow(zrodlo, "dom.jpg", zrodlo & "jeden", 0, 800, 700, False, 10)
+            End Using
+            Using oba As Image = Image.FromFile(zrodlo & "oba_dom.JPG"), jeden As Image = Image.FromFile(zrodlo & "jeden_dom.JPG")
+                Assert.True(oba.Width <= 800 AndAlso oba.Height <= 700, oba.Size.ToString)
+                Assert.True(oba.Width > 800 * 0.9 OrElse oba.Height > 700 * 0.9, oba.Size.ToString)
+                Assert.True(jeden.Width <= 800 OrElse jeden.Height <= 700, jeden.Size.ToString)
+                Assert.True(jeden.Width > oba.Width, jeden.Size.ToString)
+            End Using
+        Finally
+            If Not IsNothing(Module_Form_Status.Form_Status_Okno) Then Module_Form_Status.Form_Status_Okno.Close()
+            IO.Directory.Delete(zrodlo, True)
+        End Try
+    End Sub
+
+#End Region
+
+#Region " Help, author and small windows "
+
+    ''' <summary>
+    ''' Pokaz_Pomoc_flat opens the help window (not another form) and tells when the help file
+    ''' next to the program is missing.
+    ''' </summary>
+    <Fact>
+    Public Sub Pomoc_flat_shows_the_help_window()
+        Using b = Okna.Bezpiecznik()
+            Okna.Zamknij_Okno_Demo()
+            Dim przed = Application.OpenForms.OfType(Of JK_Form_Pomoc)().ToList()
+            Pokaz_Pomoc_flat("Pomoc.rtf")
+            Dim pomoc As JK_Form_Pomoc = Application.OpenForms.OfType(Of JK_Form_Pomoc)().Except(przed).Single()
+            Try
+                Assert.True(pomoc.Visible)
+                Assert.StartsWith("Brak pliku pomocy!", pomoc.RichTextBox1.Text)
+                Assert.EndsWith("_Pomoc.rtf", pomoc.RichTextBox1.Text)
+            Finally
+                pomoc.Close()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The author label in the title strip of every Form_Pusta window opens the small author
+    ''' window, which the user closes.
+    ''' </summary>
+    <Fact>
+    Public Sub AutorMini_opens_from_the_title_strip_and_closes()
+        Using b = Okna.Bezpiecznik(), f As New JK_Form_ListBox
+            Dim tytul As String = Nothing
+            Okna.Gdy_Otwarte(Of JK_Form_ListBox)(
+                Sub(o)
+                    Okna.Gdy_Otwarte(Of JK_Form_AutorMini)(
+                        Sub(a)
+                            tytul = a.Text
+                            Okna.Kliknij(a, "Button1")
+                        End Sub)
+                    Okna.Kliknij(o, "TSSL_Autor")
+                    Okna.Kliknij(o, "TSSL_Zamknij")
+                End Sub)
+            Assert.Equal(DialogResult.Cancel, f.ShowDialog())
+            Assert.Equal(JK_Form_Autor_Text, tytul)
+            Assert.Empty(Application.OpenForms.OfType(Of JK_Form_AutorMini)())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The table update window collects the steps, the newest selected; after it is closed the next
+    ''' step opens a new one.
+    ''' </summary>
+    <Fact>
+    Public Sub Aktualizacja_Tabel_lists_the_steps_and_reopens_after_closing()
+        Using b = Okna.Bezpiecznik()
+            Try
+                JK_Form_Aktualizacja_Tabel_AddInfo("Aktualizacja tabeli CFG...")
+                JK_Form_Aktualizacja_Tabel_AddInfo("Zakończono aktualizację tabeli CFG.")
+                Dim okno As JK_Form_Aktualizacja_Tabel = JK_Form_Aktualizacja_Tabel_Form
+                Assert.True(okno.Visible)
+                Assert.Equal("Aktualizacja tabel SQL", okno.TSSL_Label_Tytul.Text)
+                Assert.Equal("Zakończono aktualizację tabeli CFG.", okno.ListBox_Tabele.SelectedItem)
+
+                JK_Form_Aktualizacja_Tabel_Zamknij_Okno()
+                Assert.True(okno.IsDisposed)
+                JK_Form_Aktualizacja_Tabel_AddInfo("Aktualizacja tabeli STAT...", True)
+                Assert.NotSame(okno, JK_Form_Aktualizacja_Tabel_Form)
+                Assert.False(JK_Form_Aktualizacja_Tabel_Form.Visible)
+                Assert.Equal({"Aktualizacja tabeli STAT..."}, JK_Form_Aktualizacja_Tabel_Form.ListBox_Tabele.Items.Cast(Of String)())
+            Finally
+                JK_Form_Aktualizacja_Tabel_Zamknij_Okno()
+            End Try
+        End Using
+    End Sub
+
+#End Region
+
+#Region " Wait and progress "
+
+    ''' <summary>
+    ''' The wait window stands centred on its owner while the job runs, shows the new text and hides
+    ''' at the end; the same window serves the next job.
+    ''' </summary>
+    <Fact>
+    Public Sub Wait_shows_centred_on_the_owner_and_hides()
+        Using b = Okna.Bezpiecznik(), wlasciciel As New Form With {.StartPosition = FormStartPosition.Manual, .Bounds = New Rectangle(100, 80, 600, 400)}, czekaj As New JK_Wait
+            wlasciciel.Show()
+            czekaj.Pokaz("czekaj...", FormStartPosition.CenterParent, wlasciciel)
+            Assert.True(czekaj.Visible)
+            Assert.Same(wlasciciel, czekaj.Owner)
+            Assert.Equal(New Point(100 + (600 - czekaj.Width) \ 2, 80 + (400 - czekaj.Height) \ 2), czekaj.Location)
+            czekaj.Ustaw_Tekst("Pobieranie: 40 %")
+            Assert.Equal("Pobieranie: 40 %", czekaj.Label.Text)
+            czekaj.Ukryj()
+            Assert.False(czekaj.Visible)
+            czekaj.Pokaz("czekaj...", FormStartPosition.CenterParent, wlasciciel)
+            Assert.True(czekaj.Visible)
+            czekaj.Ukryj()
+            wlasciciel.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' JK_Progres_Pokaz_Center_Form centres the progress window on the calling form and keeps it
+    ''' repainting from its worker; JK_Progres_Ukryj stops the worker and closes it, and a second call
+    ''' on the error path does nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub Progress_shows_over_the_calling_form_and_hides()
+        Using b = Okna.Bezpiecznik(), forma As New Form With {.StartPosition = FormStartPosition.Manual, .Bounds = New Rectangle(50, 40, 800, 500)}
+            forma.Show()
+            Dim postep As New JK_Progress
+            JK_Progres_Pokaz_Center_Form(forma, postep)
+            Assert.True(postep.Visible)
+            Assert.Equal(New Point(50 + (800 - postep.Width) \ 2, 40 + (500 - postep.Height) \ 2), postep.Location)
+            Assert.True(postep.BackgroundWorker1.IsBusy)
+
+            JK_Progres_Ukryj(postep)
+            Assert.True(postep.IsDisposed)
+            Dim start As Date = Now
+            Do While postep.BackgroundWorker1.IsBusy AndAlso (Now - start).TotalSeconds < 3
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            Assert.False(postep.BackgroundWorker1.IsBusy)
+            JK_Progres_Ukryj(postep)
+            forma.Close()
+        End Using
+    End Sub
+
+#End Region
+
 End Class
