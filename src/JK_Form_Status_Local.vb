@@ -1046,7 +1046,12 @@ Public Class JK_Form_Status_Local
             UstawKolorWezla(noweWezel, nowyStatus)
             PropagujStatusWGorePnia(noweWezel)
 
-            historiaPoprzednika = nowyKomunikat
+            ' The header is the group the node stands in (its parent's text without the time
+            ' prefix), so a reload puts the updated entry back into that group.
+            If noweWezel.Parent IsNot Nothing Then
+                historiaPoprzednika = noweWezel.Parent.Text
+                If historiaPoprzednika.StartsWith("[") AndAlso historiaPoprzednika.Contains("]") Then historiaPoprzednika = historiaPoprzednika.Substring(historiaPoprzednika.IndexOf("]") + 2)
+            End If
         End If
 
         Dim komunikatSanitized As String = nowyKomunikat.Replace(Environment.NewLine, ZNACZNIK_NOWEJ_LINII).Replace(vbLf, ZNACZNIK_NOWEJ_LINII)

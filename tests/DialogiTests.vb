@@ -194,6 +194,34 @@ Public Class DialogiTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Ticks changed and the window closed without OK: the dialog asks whether to save; "Zapisz"
+    ''' keeps the ticks with OK, "Nie zapisuj" leaves Cancel.
+    ''' </summary>
+    <Fact>
+    Public Sub CheckedListBox_asks_to_save_changes_when_closed_without_OK()
+        For Each przycisk In {"OK_Button", "NO_Button"}
+            Using b = Okna.Bezpiecznik(), f As New JK_Form_CheckedListBox With {.WlasneZapisywanieDanych = True}
+                f.Item_Add("Numer", False)
+                f.Item_Add("Data", False)
+                Dim pytanie As String = ""
+                Okna.Gdy_Otwarte(Of JK_Form_CheckedListBox)(
+                    Sub(o)
+                        o.CheckedListBox.SetItemChecked(1, True)
+                        Okna.Gdy_Otwarte(Of JK_Form_Komunikat)(
+                            Sub(k)
+                                pytanie = k.Label1.Text
+                                Okna.Kliknij(k, przycisk)
+                            End Sub)
+                        Okna.Kliknij(o, "TSSL_Zamknij")
+                    End Sub)
+                Assert.Equal(If(przycisk = "OK_Button", DialogResult.OK, DialogResult.Cancel), f.ShowDialog())
+                Assert.Contains("Wprowadzono zmiany, czy zapisać je?", pytanie)
+                Assert.Equal({"Data"}, f.Item_GetChecked().Select(Function(i) CStr(i._Items)))
+            End Using
+        Next
+    End Sub
+
     <Fact>
     Public Sub TreeView_hands_back_the_id_and_text_of_the_chosen_node()
         Using b = Okna.Bezpiecznik(), f As New JK_Form_TreeView With {.Form_Text = "Grupy towarów", .Pokaz_Przycisk_OK = True}
@@ -484,6 +512,48 @@ Public Class DialogiTests
             Module_Form_Status.Form_Status_Bledow = bledow
             Module_Form_Status.Form_Status_Ostrzezen = ostrzezen
             Module_Form_Status.Form_Status_Status_Blad = blad
+            If IsNothing(sciezka) Then JK_Rejestry.Rejestr_Usun("Ścieżka do plików LOG") Else JK_Rejestry.Rejestr_Zapisz("Ścieżka do plików LOG", sciezka)
+            If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Aktualizuj_Status marks a message done; rebuilding the tree from the log (as the filters do)
+    ''' keeps the updated message in its group.
+    ''' </summary>
+    <Fact>
+    Public Sub Status_Local_keeps_an_updated_message_in_its_group_after_reloading()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "LOG_" & Guid.NewGuid.ToString("N"))
+        Dim sciezka As Object = JK_Rejestry.Rejestr_Odczytaj("Ścieżka do plików LOG", False)
+        Dim identyfikator As String = Module_Form_Status.STAT_Identyfikator
+        JK_Rejestry.Rejestr_Zapisz("Ścieżka do plików LOG", folder)
+        Module_Form_Status.STAT_Identyfikator = "test_" & Guid.NewGuid.ToString("N")
+        Try
+            Using b = Okna.Bezpiecznik(), f As New JK_Form_Status_Local
+                Okna.Zamknij_Okno_Demo()
+                f.Show()
+                Dim import_ = f.ZapiszKomunikatDoPlikuTekstowego("#SImport faktur", "")
+                Dim zapis = f.ZapiszKomunikatDoPlikuTekstowego("#SZapisuję FV/1", "Import faktur")
+                Application.DoEvents()
+                f.Aktualizuj_Status(zapis, "Zapisano FV/1")
+                Assert.Equal(3, CInt(f.TreeView1.Nodes.Find(zapis.ToString, True).Single().Tag))
+
+                Dim plik As String = JK_Form_Status_Local_Module.JK_Form_Status_Local_Module_SciezkaPlikuLogu
+                Dim start As Date = Now
+                Do Until IO.File.Exists(plik) AndAlso IO.File.ReadAllLines(plik).Length = 3 OrElse (Now - start).TotalSeconds > 5
+                    Threading.Thread.Sleep(50)
+                Loop
+                f.CheckBox_PokazBledy.Checked = True
+                f.CheckBox_PokazAll.Checked = True
+
+                Dim wezel As TreeNode = f.TreeView1.Nodes.Find(zapis.ToString, True).Single()
+                Assert.EndsWith("] Zapisano FV/1", wezel.Text)
+                Assert.NotNull(wezel.Parent)
+                Assert.Equal(import_.ToString, wezel.Parent.Name)
+                f.Close()
+            End Using
+        Finally
+            Module_Form_Status.STAT_Identyfikator = identyfikator
             If IsNothing(sciezka) Then JK_Rejestry.Rejestr_Usun("Ścieżka do plików LOG") Else JK_Rejestry.Rejestr_Zapisz("Ścieżka do plików LOG", sciezka)
             If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
         End Try
