@@ -22,8 +22,7 @@ Public Class DialogiTests
     ''' </summary>
     <Fact>
     Public Sub Wprowadz_hands_back_the_typed_text_on_OK()
-        Using b = Okna.Bezpiecznik(), f As New JK_Form_Wprowadz
-            Okna.Zamknij_Okno_Demo()
+        Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo(), f As New JK_Form_Wprowadz
             f.Label.Text = "Podaj ścieżkę do Optimy"
             f.TextBox.Text = "C:\Program Files (x86)\Comarch ERP Optima"
             Okna.Gdy_Otwarte(Of JK_Form_Wprowadz)(
@@ -38,8 +37,7 @@ Public Class DialogiTests
 
     <Fact>
     Public Sub WprowadzMemo_hands_back_the_typed_lines_on_OK()
-        Using b = Okna.Bezpiecznik(), f As New JK_Form_WprowadzMemo
-            Okna.Zamknij_Okno_Demo()
+        Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo(), f As New JK_Form_WprowadzMemo
             f.Label.Text = "Uwagi do dokumentu"
             Okna.Gdy_Otwarte(Of JK_Form_WprowadzMemo)(
                 Sub(o)
@@ -53,8 +51,7 @@ Public Class DialogiTests
 
     <Fact>
     Public Sub Wprowadz_Data_hands_back_the_chosen_date_and_Zamknij_cancels()
-        Using b = Okna.Bezpiecznik(), f As New JK_Form_Wprowadz_Data
-            Okna.Zamknij_Okno_Demo()
+        Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo(), f As New JK_Form_Wprowadz_Data
             f.Label_Grupy.Text = "Data dokumentu"
             Okna.Gdy_Otwarte(Of JK_Form_Wprowadz_Data)(
                 Sub(o)
@@ -71,8 +68,7 @@ Public Class DialogiTests
 
     <Fact>
     Public Sub Wprowadz_Liczba_hands_back_the_number()
-        Using b = Okna.Bezpiecznik(), f As New JK_Form_Wprowadz_Liczba
-            Okna.Zamknij_Okno_Demo()
+        Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo(), f As New JK_Form_Wprowadz_Liczba
             f.Label_Grupy.Text = "Ilość"
             Okna.Gdy_Otwarte(Of JK_Form_Wprowadz_Liczba)(
                 Sub(o)
@@ -86,8 +82,7 @@ Public Class DialogiTests
 
     <Fact>
     Public Sub Wprowadz_Lista_hands_back_the_chosen_item()
-        Using b = Okna.Bezpiecznik(), f As New JK_Form_Wprowadz_Lista
-            Okna.Zamknij_Okno_Demo()
+        Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo(), f As New JK_Form_Wprowadz_Lista
             f.Label.Text = "Magazyn"
             f.ComboBox1.Items.AddRange({"MAG", "HURT", "DETAL"})
             Okna.Gdy_Otwarte(Of JK_Form_Wprowadz_Lista)(
@@ -376,8 +371,7 @@ Public Class DialogiTests
         Dim bledow As Integer = Module_Form_Status.Form_Status_Bledow
         Dim ostrzezen As Integer = Module_Form_Status.Form_Status_Ostrzezen
         Dim blad As Boolean = Module_Form_Status.Form_Status_Status_Blad
-        Using b = Okna.Bezpiecznik()
-            Okna.Zamknij_Okno_Demo()
+        Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo()
             Try
                 Form_Status_Dodaj_Opis("#SImport faktur")
                 Dim okno As JK_Form_Status = Module_Form_Status.Form_Status_Okno
@@ -424,8 +418,7 @@ Public Class DialogiTests
         ' A program without a database: the messages are numbered and kept by this run.
         Dim sql As Boolean = Module_JK_Tabele._Czy_Jest_SQL
         Module_JK_Tabele._Czy_Jest_SQL = False
-        Using b = Okna.Bezpiecznik()
-            Okna.Zamknij_Okno_Demo()
+        Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo()
             Try
                 Dim import_ = Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Normalny, "Import faktur", JK_TreeView._TN_Poziom.Top_of_Top, 0, JK_Funkcje_Graficzne._TN_Image.Puste, False, JK_Funkcje_Graficzne._Tlo.Bialy)
                 Dim fv1 = Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Normalny, "FV/1", JK_TreeView._TN_Poziom.Current_Node, 0, JK_Funkcje_Graficzne._TN_Image.Puste, False, JK_Funkcje_Graficzne._Tlo.Bialy)
@@ -477,8 +470,7 @@ Public Class DialogiTests
         JK_Rejestry.Rejestr_Zapisz("Ścieżka do plików LOG", folder)
         Module_Form_Status.STAT_Identyfikator = "test_" & Guid.NewGuid.ToString("N")
         Try
-            Using b = Okna.Bezpiecznik(), f As New JK_Form_Status_Local
-                Okna.Zamknij_Okno_Demo()
+            Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo(), f As New JK_Form_Status_Local
                 f.Show()
                 Dim import_ = f.ZapiszKomunikatDoPlikuTekstowego("#SImport faktur", "")
                 Dim brak = f.ZapiszKomunikatDoPlikuTekstowego("#CBrak kontrahenta FV/1", "Import faktur")
@@ -529,8 +521,7 @@ Public Class DialogiTests
         JK_Rejestry.Rejestr_Zapisz("Ścieżka do plików LOG", folder)
         Module_Form_Status.STAT_Identyfikator = "test_" & Guid.NewGuid.ToString("N")
         Try
-            Using b = Okna.Bezpiecznik(), f As New JK_Form_Status_Local
-                Okna.Zamknij_Okno_Demo()
+            Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo(), f As New JK_Form_Status_Local
                 f.Show()
                 Dim import_ = f.ZapiszKomunikatDoPlikuTekstowego("#SImport faktur", "")
                 Dim zapis = f.ZapiszKomunikatDoPlikuTekstowego("#SZapisuję FV/1", "Import faktur")
@@ -653,8 +644,7 @@ Public Class DialogiTests
     ''' </summary>
     <Fact>
     Public Sub Pomoc_flat_shows_the_help_window()
-        Using b = Okna.Bezpiecznik()
-            Okna.Zamknij_Okno_Demo()
+        Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo()
             Dim przed = Application.OpenForms.OfType(Of JK_Form_Pomoc)().ToList()
             Pokaz_Pomoc_flat("Pomoc.rtf")
             Dim pomoc As JK_Form_Pomoc = Application.OpenForms.OfType(Of JK_Form_Pomoc)().Except(przed).Single()

@@ -30,13 +30,21 @@ Public Module Okna
         Return Not Application.OpenForms.Cast(Of Form)().SkipWhile(Function(o) o IsNot f).Skip(1).Any(Function(o) o.Visible AndAlso o.Modal)
     End Function
 
-    ''' <summary>Closes the demo window (JK_Form_Autor) as a user would, if the code under test shows it.</summary>
-    Public Sub Zamknij_Okno_Demo()
-        Gdy_Otwarte(Of FenmeRia.JK_Form_Autor)(Sub(o)
-                                                   Kliknij(o, "Button1")
-                                                   Zamknij_Okno_Demo()
-                                               End Sub)
-    End Sub
+    ''' <summary>
+    ''' Until the result is disposed, closes the demo window (JK_Form_Autor) as a user would whenever
+    ''' the code under test shows it.
+    ''' </summary>
+    Public Function Zamykaj_Okno_Demo() As IDisposable
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each f As FenmeRia.JK_Form_Autor In Application.OpenForms.OfType(Of FenmeRia.JK_Form_Autor)().ToList()
+                    If f.Visible AndAlso Na_Wierzchu(f) Then Kliknij(f, "Button1")
+                Next
+            End Sub
+        tmr.Start()
+        Return tmr
+    End Function
 
     ''' <summary>
     ''' Bounds a test: when the time runs out, every window still open is closed, so a ShowDialog the
