@@ -6,6 +6,13 @@ Imports FenmeRia
 ''' editing control on .NET: attached to the grid, given the cell's value, then read back.
 ''' </summary>
 Public Class GridColumnsTests
+    Implements IDisposable
+
+    Private ReadOnly _Okno_Demo As IDisposable = GridTests.Zamykaj_Okno_Demo()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _Okno_Demo.Dispose()
+    End Sub
 
     ''' <summary>A window with one grid holding the given column and one row.</summary>
     Private Shared Function Siatka(kolumna As DataGridViewColumn, wartosc As Object) As DataGridView

@@ -7,6 +7,29 @@ Imports Microsoft.Win32
 ''' filter text box and buttons handed to the grid.
 ''' </summary>
 Public Class GridTests
+    Implements IDisposable
+
+    Private ReadOnly _Okno_Demo As IDisposable = Zamykaj_Okno_Demo()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _Okno_Demo.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' While the returned object lives, closes the DEMO notice (JK_Form_Autor) as a user would each
+    ''' time a demo-checked function shows it (the first and then every 17th call).
+    ''' </summary>
+    Friend Shared Function Zamykaj_Okno_Demo() As IDisposable
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If TypeOf f Is JK_Form_Autor AndAlso f.Visible Then Okna.Kliknij(f, "Button1")
+                Next
+            End Sub
+        tmr.Start()
+        Return tmr
+    End Function
 
     Friend Class Okno
         Implements IDisposable
@@ -85,7 +108,7 @@ Public Class GridTests
             Using klucz As RegistryKey = Registry.CurrentUser.OpenSubKey(k, True)
                 If klucz Is Nothing Then Continue For
                 For Each v As String In klucz.GetValueNames()
-                    If v.StartsWith(nazwa & ".") OrElse v.StartsWith(nazwa & "#") Then klucz.DeleteValue(v)
+                    If v.StartsWith(nazwa & ".") OrElse v.StartsWith(nazwa & "#") OrElse v.StartsWith(nazwa & "_") Then klucz.DeleteValue(v)
                 Next
             End Using
         Next
