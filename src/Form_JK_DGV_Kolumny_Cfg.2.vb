@@ -134,6 +134,7 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
         o.SQL_DataColumn_Typ_Danych = CInt(ComboBox_SQL_DataColumn_Typ_Danych.SelectedValue)
         o.SQL_DataColumn_Select = JK_TextBox_ZawartoscKolumnySQL.Text
         o.SQL_DataColumn_Alias = JK_TextBox_SQL_DataColumn_Alias.Text
+        o.SQL_DataColumn_Name_for_Insert_Update = JK_TextBox_SQL_DataColumn_Name_for_Insert_Update.Text
         o.SQL_DataColumn_Not_allow_Null = CheckBox_SQL_DataColumn_Not_allow_Null.Checked
         o.SQL_DataColumn_Wielkosc_Pola = CInt(JK_NumericUpDown_SQL_DataColumn_Wielkosc_Pola.Value)
         o.DGV_Typ_Kolumny = CInt(ComboBox_DGV_Typ_Kolumny.SelectedValue)

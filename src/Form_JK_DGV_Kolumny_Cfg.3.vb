@@ -51,6 +51,8 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
 
             JK_TextBox_SQL_DataColumn_Alias.Text = o.SQL_DataColumn_Alias
 
+            JK_TextBox_SQL_DataColumn_Name_for_Insert_Update.Text = o.SQL_DataColumn_Name_for_Insert_Update
+
             CheckBox_SQL_DataColumn_Not_allow_Null.Checked = o.SQL_DataColumn_Not_allow_Null
 
             ' NumericUpDown.Value throws if the stored size is outside the control's

@@ -1,0 +1,98 @@
+Imports FenmeRia
+
+''' <summary>The grid's column configuration windows and what their save leaves behind.</summary>
+Public Class GridDialogiTests
+    Implements IDisposable
+
+    Private ReadOnly _Okno_Demo As IDisposable = GridTests.Zamykaj_Okno_Demo()
+    Private ReadOnly _Bezpiecznik As New Timer With {.Interval = 20000}
+
+    Public Sub New()
+        ' A test never hangs: whatever window is still open after 20 s is closed.
+        AddHandler _Bezpiecznik.Tick, Sub()
+                                          _Bezpiecznik.Stop()
+                                          For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+                                              f.Close()
+                                          Next
+                                      End Sub
+        _Bezpiecznik.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _Bezpiecznik.Dispose()
+        _Okno_Demo.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Column_definition_window_saves_the_edited_column_into_the_grids_list()
+        Dim k = GridTests.Kolumny()
+        Dim kw = k.Oddaj_Kolumne("Kwota")
+        kw.SQL_DataColumn_Name_for_Insert_Update = "kwota_netto"
+        k.Kolumny(1) = kw
+        Using f As New Form_JK_DGV_Kolumny_Cfg(k)
+            Okna.Gdy_Otwarte(Of Form_JK_DGV_Kolumny_Cfg)(
+                Sub(o)
+                    o.DGV_Kolumny.CurrentCell = o.DGV_Kolumny.Rows(1).Cells(0)
+                    Assert.Equal("Kwota", o.JK_TextBox_SQL_DataColumn_Alias.Text)
+                    Assert.Equal("kwota_netto", o.JK_TextBox_SQL_DataColumn_Name_for_Insert_Update.Text)
+                    o.JK_TextBox_DGV_ColumnHeaderText.Text = "Kwota netto"
+                    o.JK_TextBox_DGV_Display_Format.Text = "N0"
+                    o.CheckBox_DGV_TylkoDoOdczytu.Checked = True
+                    Okna.Kliknij(o, "Button_Zapisz")
+                    Assert.Equal("Kwota netto", o.DGV_Kolumny.Rows(1).Cells(0).Value)
+                    o.Close()
+                End Sub)
+            f.ShowDialog()
+        End Using
+        kw = k.Oddaj_Kolumne("Kwota")
+        Assert.Equal("Kwota netto", kw.DGV_ColumnHeaderText)
+        Assert.Equal("N0", kw.DGV_Display_Format)
+        Assert.True(kw.DGV_TylkoDoOdczytu)
+        Assert.Equal("kwota_netto", kw.SQL_DataColumn_Name_for_Insert_Update)
+        Assert.Equal(2, k.Kolumny.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Grid_settings_window_saves_column_captions_and_visibility_to_the_grid()
+        Const nazwa As String = "DGV_Test_Cfg"
+        Dim okno As New Form With {.Size = New Size(400, 200)}
+        Dim dgv As New DataGridView With {.Name = nazwa, .Dock = DockStyle.Fill}
+        dgv.Columns.Add("Nazwa", "Nazwa")
+        dgv.Columns.Add("Kwota", "Kwota")
+        okno.Controls.Add(dgv)
+        okno.Show()
+        Dim jezyki As New DataTable
+        jezyki.Columns.Add("H_Jezyk_KOD", GetType(String))
+        jezyki.Columns.Add("H_Jezyk_Opis", GetType(String))
+        jezyki.Rows.Add("PL", "polski")
+        Try
+            Using f As New Form_JK_DGV_Cfg With {.Tag = dgv}
+                f.DGV_Jezyk_Opcje.DataSource = jezyki
+                Okna.Gdy_Otwarte(Of Form_JK_DGV_Cfg)(
+                    Sub(o)
+                        ' The user types the Polish caption, names the column and leaves it hidden.
+                        o.DGV_Jezyk_Opcje.CurrentCell = o.DGV_Jezyk_Opcje.Rows(0).Cells("DGV_Jezyk_Opcje_Wartosc")
+                        o.DGV_Jezyk_Opcje.BeginEdit(False)
+                        o.DGV_Jezyk_Opcje.EditingControl.Text = "Kwota brutto"
+                        o.DGV_Jezyk_Opcje.EndEdit()
+                        o.TextBox_ZawartoscKolumnySQL.Text = "Kwota"
+                        o.CheckBox_Kolumna_Widoczna.Checked = False
+                        Okna.Kliknij(o, "Button_Dodaj")
+                        Okna.Kliknij(o, "Button_Zapisz")
+                    End Sub)
+                Assert.Equal(DialogResult.OK, f.ShowDialog())
+            End Using
+            Assert.Equal("Kwota brutto", dgv.Columns("Kwota").HeaderText)
+            Assert.False(dgv.Columns("Kwota").Visible)
+            Assert.True(dgv.Columns("Nazwa").Visible)
+            ' The saved visibility is what the grid reads when it opens again.
+            dgv.Columns("Kwota").Visible = True
+            JK_Funkcje_DGV.JK_Funkcje_DGV_ColumnsVisible_Read(dgv)
+            Assert.False(dgv.Columns("Kwota").Visible)
+        Finally
+            okno.Dispose()
+            GridTests.Wyczysc_Rejestr(nazwa)
+        End Try
+    End Sub
+
+End Class
