@@ -137,7 +137,7 @@ Public Class JK_CheckBoxList_OK_Zamknij
     Dim _Dane_Tekst_String_Builder As String = ""
 
     For Each _Item_temp As Object In CheckedListBox.Items
-      Dim _Item = DirectCast(_Item_temp, _Item_Class)
+      Dim _Item As New _Item_Class With {._Items = _Item_temp, ._Checked = CheckedListBox.CheckedItems.Contains(_Item_temp)}
 
       _Dane_Tekst_String_Builder = _Dane_Tekst_String_Builder & "~" & _Item._Items & _Item._Checked
     Next

@@ -116,16 +116,17 @@ Public Class JK_NumericUpDown
         RaiseEvent ValueChanged(e)
     End Sub
     ''' <summary>
-    ''' Steps by 1 whatever the inner control's Increment is.
+    ''' Steps by 1 whatever the inner control's Increment is, stopping at the limit (1999.5 goes to
+    ''' 2000, not past it).
     ''' </summary>
     Private Sub Button_Plus_Click(sender As Object, e As System.EventArgs) Handles Button_Plus.Click
         If Value < NumericUpDown1.Maximum Then
-            Value += 1
+            Value = Math.Min(Value + 1, NumericUpDown1.Maximum)
         End If
     End Sub
     Private Sub Button_Minus_Click(sender As Object, e As System.EventArgs) Handles Button_Minus.Click
         If Value > NumericUpDown1.Minimum Then
-            Value -= 1
+            Value = Math.Max(Value - 1, NumericUpDown1.Minimum)
         End If
     End Sub
     ''' <summary>
@@ -168,11 +169,11 @@ Public Class JK_NumericUpDown
     Private Sub Button_Plus_MouseWheel(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Button_Minus.MouseWheel, Button_Plus.MouseWheel
         If e.Delta < 0 Then
             If NumericUpDown1.Minimum < Value Then
-                NumericUpDown1.Value -= 1
+                NumericUpDown1.Value = Math.Max(NumericUpDown1.Value - 1, NumericUpDown1.Minimum)
             End If
         ElseIf e.Delta > 0 Then
             If NumericUpDown1.Maximum > Value Then
-                NumericUpDown1.Value += 1
+                NumericUpDown1.Value = Math.Min(NumericUpDown1.Value + 1, NumericUpDown1.Maximum)
             End If
         End If
     End Sub
