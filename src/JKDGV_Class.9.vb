@@ -72,6 +72,15 @@ Partial Public Class JKDGV_Class
             ' The menu is built last, after the parent grid and the tick-box setting are stored.
             JKDGV_Footer_ContextMenuStrip_WierszSum_InitializeComponent()
 
+            JKDGV_Footer_parentDGV_SizeChanged(Nothing, Nothing)
+        End Sub
+
+        ''' <summary>
+        ''' Mono's DataGridView does not lay out its docked child controls, so the footer is put at
+        ''' the bottom of the grid here as well; on .NET docking has already placed it there.
+        ''' </summary>
+        Private Sub JKDGV_Footer_parentDGV_SizeChanged(sender As Object, e As EventArgs) Handles JKDGV_Footer__parentDGV.SizeChanged
+            Me.Top = JKDGV_Footer__parentDGV.ClientSize.Height - Me.Height
         End Sub
 #End Region
 

@@ -206,6 +206,8 @@ Public Class GridTests
     Public Sub Footer_sums_counts_and_finds_min_max_of_all_or_checked_rows()
         Using o = Otworz("Form_Test_Grid_Suma")
             Try
+                ' The totals row sits at the bottom of the grid.
+                Assert.Equal(o.DGV.ClientSize.Height, o.S.Bottom)
                 Suma(o, "Kwota", o.S.JKDGV_Footer_TSMI_WierszSum_Suma)
                 Assert.Equal(64.5D, Stopka(o, "Kwota"))
                 Suma(o, "Kwota", o.S.JKDGV_Footer_TSMI_WierszSum_Maksimum)
