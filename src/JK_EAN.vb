@@ -32,7 +32,7 @@ Public Module JK_EAN
     ' Utrworzenie ciągu binarnego na podstawi przekazanego tekstu
     '
     Private Sub GenerateBINARY(ByVal Input As String)
-        BINARY = 0
+        BINARY = ""
         Dim i As Integer = 0
         Dim X = 0
         Dim Y = 0
@@ -151,7 +151,7 @@ Public Module JK_EAN
         '
         Temp += 104
         CheckSumVal = Temp Mod 103
-        BINVAL = 0
+        BINVAL = ""
         GenerateCheckSum(CheckSumVal)
 
         ' The start pattern goes in front of the data, and the checksum and stop patterns go after
@@ -291,15 +291,19 @@ Public Module JK_EAN
         '
         ' Generowanie grafiki
         '
+        ' The bars are drawn straight into the bitmap (lines drawn on the never-shown picture box
+        ' would not reach it).
+        Dim G As Graphics = Graphics.FromImage(BMPp)
+        G.Clear(Color.White)
         For Each A As String In Input
             X += EAN128_FontSize
             If A = 1 Then
-                picBarcode.CreateGraphics.DrawLine(Z, X, 1, X, Y)
+                G.DrawLine(Z, X, 1, X, Y)
             Else
-                picBarcode.CreateGraphics.DrawLine(C, X, 1, X, Y)
+                G.DrawLine(C, X, 1, X, Y)
             End If
         Next
-        picBarcode.DrawToBitmap(BMPp, Rctngl)
+        G.Dispose()
         bmpBarcode = BMPp
     End Sub
     ''' <summary>
