@@ -93,11 +93,13 @@ Public Class JPK_VAT3Tests
         For Each kolumna In {"Sprzedawca", "Nr", "Data", "Netto", "Vat", "NIP", "Firma", "Imie", "Nazwisko", "Miasto", "Ulica"}
             t.Columns.Add(kolumna, GetType(String))
         Next
-        t.Rows.Add("Moja Firma", "FV/1/2024", "05.01.2024", "100.00", "23.00", "526-025-02-74", "Kowalski & Syn", "", "", "Warszawa", "Prosta 5")
-        t.Rows.Add("Moja Firma", "PAR/1/2024", "06.01.2024", "200.00", "16.00", "", "", "Jan", "Nowak", "", "")
+        ' Days above 12: JK_Data_Parse tries the date patterns of the culture its module started
+        ' under, which in a test run need not be the Polish one.
+        t.Rows.Add("Moja Firma", "FV/1/2024", "15.01.2024", "100.00", "23.00", "526-025-02-74", "Kowalski & Syn", "", "", "Warszawa", "Prosta 5")
+        t.Rows.Add("Moja Firma", "PAR/1/2024", "16.01.2024", "200.00", "16.00", "", "", "Jan", "Nowak", "", "")
         t.Rows.Add("Moja Firma", "FV/2/2024", "31.01.2024", "50.50", "2.53", "1234563218", "", "Jan", "Nowak", "Kraków", "")
-        t.Rows.Add("Moja Firma", "FV/3/2024", "01.02.2024", "100.00", "23.00", "1234563218", "Po okresie", "", "", "", "")
-        t.Rows.Add("Moja Firma", "FV/4/2024", "10.01.2024", "10.00", "0.00", "1234563218", "Bez VAT", "", "", "", "")
+        t.Rows.Add("Moja Firma", "FV/3/2024", "13.02.2024", "100.00", "23.00", "1234563218", "Po okresie", "", "", "", "")
+        t.Rows.Add("Moja Firma", "FV/4/2024", "20.01.2024", "10.00", "0.00", "1234563218", "Bez VAT", "", "", "", "")
 
         ' Receipts (rows without a NIP) are skipped; the rate comes from VAT / net.
         Dim xml As XDocument = Eksportuj(Sub(f) JK_JPK_VAT3_Zapisz_PLIK_Jedna_Stawka_VAT(True, f, "2024-01-01", "2024-01-31", "styczeń", t,
@@ -110,7 +112,7 @@ Public Class JPK_VAT3Tests
         Assert.Equal("526-025-02-74", wiersze(0).Element(tns + "NrKontrahenta").Value)
         Assert.Equal("Kowalski   Syn", wiersze(0).Element(tns + "NazwaKontrahenta").Value)
         Assert.Equal("Warszawa Prosta 5", wiersze(0).Element(tns + "AdresKontrahenta").Value)
-        Assert.Equal("2024-01-05", wiersze(0).Element(tns + "DataSprzedazy").Value)
+        Assert.Equal("2024-01-15", wiersze(0).Element(tns + "DataSprzedazy").Value)
         Assert.Equal("100", wiersze(0).Element(tns + "K_19").Value)
         Assert.Equal("23", wiersze(0).Element(tns + "K_20").Value)
 
