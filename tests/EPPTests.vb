@@ -101,6 +101,7 @@ Public Class EPPTests
             Sekcja(Zapis_KB("KP", "KP 1/2024", "20240105000000", "Kowalski, Jan", "PL 526-025-02-74", "123.45", "Wpłata za FS 1/2024"), "1,""FS 1/2024"",123.45"),
             Sekcja(Zapis_KB("KW", "KW 1/2024", "20240106000000", "Nowak", "", "50.00", "Zaliczka"), "1,""Zaliczka"",50.00"),
             Sekcja(Naglowek(0, "FZ", 6, "FZ 1/2024"), "1"),
+            Sekcja(Zapis_KB("BP", "BP 1/2024", "20240120000000", "Bank", "", "99.00", "Przelew"), "1,""Przelew"",99.00"),
             Sekcja(Zapis_KB("KP", "KP 2/2024", "20240131000000", "Hurt Sp. z o.o.", "1234563218", "10.10", "Ostatni"), "1,""Ostatni"",10.10"))
 
         Using okno As New Okno_Importu, przycisk As New Button
@@ -112,9 +113,9 @@ Public Class EPPTests
             Assert.Equal("Dokumenty", para(0))
             Dim zapisy As JK_Struktury.ZapisyKB_Class = para(1)
             ' The FZ section is not in the configured symbols; the last KP section is read too.
-            Assert.Equal(3, zapisy.Lenght())
+            Assert.Equal(4, zapisy.Lenght())
             Assert.True(przycisk.Enabled)
-            Assert.Equal("Rozpocznij import, liczba dokumentów: 3", przycisk.Text)
+            Assert.Equal("Rozpocznij import, liczba dokumentów: 4", przycisk.Text)
 
             Dim kp = zapisy.ZapisyKB(0)
             Assert.Equal("KP", kp.SymbolDokumentu.Trim)
@@ -131,8 +132,10 @@ Public Class EPPTests
             Assert.Equal("", kp.RachunekNr)
 
             Assert.Equal(JK_Struktury.ZapisyKB_Class.ZapisKB._Kierunek.Rozchod, zapisy.ZapisyKB(1).Kierunek)
-            Assert.Equal("Ostatni", zapisy.ZapisyKB(2).Opis)
-            Assert.Equal(10.1, zapisy.ZapisyKB(2).Kwota)
+            ' Only the cash symbols KP and KW go without a bank account.
+            Assert.Equal("11102000000000000000000000", zapisy.ZapisyKB(2).RachunekNr)
+            Assert.Equal("Ostatni", zapisy.ZapisyKB(3).Opis)
+            Assert.Equal(10.1, zapisy.ZapisyKB(3).Kwota)
         End Using
     End Sub
 
