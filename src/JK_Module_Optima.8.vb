@@ -30,7 +30,7 @@ Partial Public Module JK_Module_Optima
             ' NIP fields are copied only when country code plus number is not blank; name and
             ' address below are copied either way.
             If (_Podmiot.Nip_Kraj + _Podmiot.Nip).Trim <> "" Then
-                Select Case Mid(_Podmiot.Nip_Kraj, _Podmiot.Nip)
+                Select Case _DokumentVAT_CDN.KntNumerNIP.SprawdzNIP(_Podmiot.Nip_Kraj, _Podmiot.Nip)
                     Case 1
                         Typ = 1 'Kontraent z polski
                         _DokumentVAT_CDN.NipE = _Podmiot.Nip
