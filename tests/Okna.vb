@@ -45,6 +45,13 @@ Public Module Okna
         tmr.Start()
         Return tmr
     End Function
+    ''' <summary>Closes the demo window (JK_Form_Autor) as a user would, if the code under test shows it.</summary>
+    Public Sub Zamknij_Okno_Demo()
+        Gdy_Otwarte(Of FenmeRia.JK_Form_Autor)(Sub(o)
+                                                   Kliknij(o, "Button1")
+                                                   Zamknij_Okno_Demo()
+                                               End Sub)
+    End Sub
 
     ''' <summary>
     ''' Bounds a test: when the time runs out, every window still open is closed, so a ShowDialog the
