@@ -1380,7 +1380,6 @@ Public Module JK_FTP
                     _Return = "#C" & _Return_Wysylki
                 End Try
 
-                Exit For
             Next
 
         Else

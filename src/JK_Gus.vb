@@ -183,7 +183,10 @@ Public Module JK_Gus
         wsHttpBindingVar.MessageEncoding = WSMessageEncoding.Mtom
 
         Dim wsBIRPubl As EndpointAddress = New EndpointAddress(My.Settings.FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl)
-        Dim usluga As FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient = New FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient(wsHttpBindingVar, wsBIRPubl)
+        ' The reply for 20 numbers is longer than 8192 characters, the string quota Mono's MTOM encoder keeps (.NET lifts it for buffered replies).
+        Dim Wiazanie As New CustomBinding(wsHttpBindingVar)
+        Wiazanie.Elements.Find(Of MtomMessageEncodingBindingElement)().ReaderQuotas.MaxStringContentLength = Integer.MaxValue
+        Dim usluga As FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient = New FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient(Wiazanie, wsBIRPubl)
         usluga.Open()
         Dim key As String = usluga.Zaloguj("YOUR_BIR_USER_KEY")
 
