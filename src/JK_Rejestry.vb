@@ -800,8 +800,10 @@ Public Module JK_Rejestry
             If RegistryKey Is Nothing Then
                 RegistryKey = _ParentKey.CreateSubKey(_SubKeyName)
             End If
-            ' The exception from GetValueKind is the only signal used. True means the value
-            ' exists, even when it is empty.
+            ' On Windows GetValueKind throws for a missing value; Mono gives Unknown instead, so a
+            ' missing value is also checked by GetValue. True means the value exists, even when it
+            ' is empty.
+            If IsNothing(RegistryKey.GetValue(ValueName)) Then Return False
             Odp = RegistryKey.GetValueKind(ValueName)
             Return True
         Catch ex As Exception

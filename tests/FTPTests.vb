@@ -16,12 +16,13 @@ Public Class FTPTests
             R.Ustaw("FTP Timeout (ms)", "10000")
             R.Pilnuj("FTP active <Tak/Nie>")
             R.Ustaw("Ścieżka do plików LOG", IO.Path.GetTempPath())
-            Okna.Zamknij_Okno_Demo()
+            Okna_Demo.Zamknij_Okno_Demo()
             Dim Wynik As String = JK_FTP.JK_FTP_Wyslij_Wiele_Plikow("*.txt", Zrodlo)
             Assert.StartsWith("Eksport na FTP przebiegł pomyślnie.", Wynik)
             Assert.Equal("pierwszy", IO.File.ReadAllText(IO.Path.Combine(Serwer_Katalog, "a.txt")))
             Assert.Equal("drugi", IO.File.ReadAllText(IO.Path.Combine(Serwer_Katalog, "b.txt")))
         End Using
+        IO.Directory.Delete(Zrodlo, True) : IO.Directory.Delete(Serwer_Katalog, True)
     End Sub
 
 End Class

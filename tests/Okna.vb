@@ -25,14 +25,6 @@ Public Module Okna
         tmr.Start()
     End Sub
 
-    ''' <summary>
-    ''' Closes the demo-mode author window (JK_Form_Autor) if the code under test shows it: JK_Czy_Demo_DLL
-    ''' shows it on its first call and every 17th call while the program runs as DEMO.
-    ''' </summary>
-    Public Sub Zamknij_Okno_Demo()
-        Gdy_Otwarte(Of FenmeRia.JK_Form_Autor)(Sub(f) Kliknij(f, "Button1"))
-    End Sub
-
     ''' <summary>Clicks the button (or tool strip item) of that name on the form, as a user would.</summary>
     Public Sub Kliknij(f As Form, nazwa As String)
         Dim c As Control() = f.Controls.Find(nazwa, True)

@@ -1,0 +1,74 @@
+Imports FenmeRia
+
+Public Class PocztaTests
+
+    Private Shared ReadOnly Klucze As String() = {"SMTP_Wylaczone", "SMTP_eMail", "SMTP_Login", "SMTP_Pass", "SMTP_Host",
+        "Service Provider Name (SPN)", "SMTP_uwierzytelnienia_klienta", "SMTP_SSL", "SMTP_port"}
+
+    ''' <summary>Sets the SMTP account in the settings window as a user would and presses OK.</summary>
+    Private Shared Sub Ustaw_Konto(Host As String, Port As Integer)
+        Okna_Demo.Gdy_Otwarte_Za_Demo(Of JK_Form_Poczta_SMTP_Ustawienia)(
+            Sub(f)
+                f.CheckBox_ProstaWysylka.Checked = False
+                Pole(f, "TextBox_eMail").Text = "biuro@firma.example"
+                Pole(f, "TextBox_Login").Text = "biuro"
+                Pole(f, "TextBox_Haslo").Text = "Hasło#1"
+                Pole(f, "TextBox_Host").Text = Host
+                f.NumericUpDown1.Value = Port
+                f.CheckBox_SSL.Checked = False
+                Okna.Kliknij(f, "Button_OK")
+            End Sub)
+        Using f As New JK_Form_Poczta_SMTP_Ustawienia
+            Assert.Equal(DialogResult.OK, f.ShowDialog())
+        End Using
+    End Sub
+
+    Private Shared Function Pole(f As Form, Nazwa As String) As Control
+        Return f.Controls.Find(Nazwa, True)(0)
+    End Function
+
+    <Fact>
+    Public Sub Settings_window_keeps_the_SMTP_account()
+        Using R As New Rejestr_Testu
+            For Each K In Klucze : R.Pilnuj(K) : Next
+            Ustaw_Konto("127.0.0.1", 2525)
+            Assert.Equal("False", JK_Rejestry.Rejestr_Odczytaj("SMTP_Wylaczone"))
+            Assert.Equal("NIE", JK_Rejestry.Rejestr_Odczytaj("SMTP_SSL"))
+            Using f As New JK_Form_Poczta_SMTP_Ustawienia
+                Okna_Demo.Gdy_Otwarte_Za_Demo(Of JK_Form_Poczta_SMTP_Ustawienia)(Sub(o) o.Close())
+                f.ShowDialog()
+                Assert.False(f.CheckBox_ProstaWysylka.Checked)
+                Assert.Equal("Hasło#1", Pole(f, "TextBox_Haslo").Text)
+                Assert.Equal("127.0.0.1", Pole(f, "TextBox_Host").Text)
+                Assert.Equal(2525D, f.NumericUpDown1.Value)
+                Assert.Equal("biuro", Pole(f, "TextBox_Login").Text)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Sends_mail_with_attachments_by_SMTP()
+        Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "smtp_" & Guid.NewGuid().ToString("N"))
+        Dim Pdf As String = Katalog & "_faktura.pdf", Txt As String = Katalog & "_opis.txt"
+        IO.File.WriteAllText(Pdf, "%PDF-1.4 zmyślona")
+        IO.File.WriteAllText(Txt, "opis")
+        Using S As Serwer = Serwer.SMTP(Katalog), R As New Rejestr_Testu
+            For Each K In Klucze : R.Pilnuj(K) : Next
+            R.Ustaw("Ścieżka do plików LOG", IO.Path.GetTempPath())
+            Ustaw_Konto(S.Adres, S.Port)
+            Okna_Demo.Zamknij_Okno_Demo()
+            Dim Rtf As String = "{\rtf1\ansi\ansicpg1250\deff0{\fonttbl{\f0 Arial;}}\f0 Dzie\'f1 dobry, w za\'b3\'b9czniku \b faktura\b0 .\par}"
+            Assert.True(Module_JK_Poczta.JK_Wyslij_PoczteSMTP("", "klient@firma.example", "", "Faktura FV/1/2024", Rtf, True, False, New ArrayList From {Pdf, Txt}))
+            Dim Poczta As String = IO.File.ReadAllText(IO.Directory.GetFiles(IO.Path.Combine(Katalog, "new")).Single())
+            Assert.Contains("Subject: Faktura FV/1/2024", Poczta)
+            Assert.Contains("content-type: application/pdf; name=" & IO.Path.GetFileName(Pdf), Poczta)
+            Assert.Contains("content-disposition: attachment; filename=" & IO.Path.GetFileName(Txt), Poczta)
+            ' The RTF body goes as HTML (base64), converted by RtfPipe.
+            Dim Czesc_Html As String = Poczta.Split({"content-type: text/html; charset=utf-8"}, StringSplitOptions.None)(1).Split({"--"}, StringSplitOptions.None)(0)
+            Dim Html As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(Czesc_Html.Replace("content-transfer-encoding: base64", "").Trim))
+            Assert.Contains("Dzień dobry, w załączniku <strong>faktura</strong>.", Html)
+        End Using
+        IO.Directory.Delete(Katalog, True) : IO.File.Delete(Pdf) : IO.File.Delete(Txt)
+    End Sub
+
+End Class
