@@ -13,7 +13,7 @@ Public Module Okna
         AddHandler tmr.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms
-                    If TypeOf f Is T AndAlso f.Visible Then
+                    If TypeOf f Is T AndAlso f.Visible AndAlso Na_Wierzchu(f) Then
                         tmr.Stop()
                         tmr.Dispose()
                         akcja(DirectCast(f, T))
@@ -24,6 +24,44 @@ Public Module Okna
             End Sub
         tmr.Start()
     End Sub
+
+    ''' <summary>True when no modal window was opened after f (a user acts on the window in front).</summary>
+    Private Function Na_Wierzchu(f As Form) As Boolean
+        Return Not Application.OpenForms.Cast(Of Form)().SkipWhile(Function(o) o IsNot f).Skip(1).Any(Function(o) o.Visible AndAlso o.Modal)
+    End Function
+
+    ''' <summary>
+    ''' Until the result is disposed, closes the demo window (JK_Form_Autor) as a user would whenever
+    ''' the code under test shows it.
+    ''' </summary>
+    Public Function Zamykaj_Okno_Demo() As IDisposable
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each f As FenmeRia.JK_Form_Autor In Application.OpenForms.OfType(Of FenmeRia.JK_Form_Autor)().ToList()
+                    If f.Visible AndAlso Na_Wierzchu(f) Then Kliknij(f, "Button1")
+                Next
+            End Sub
+        tmr.Start()
+        Return tmr
+    End Function
+
+    ''' <summary>
+    ''' Bounds a test: when the time runs out, every window still open is closed, so a ShowDialog the
+    ''' test could not finish returns (and the test fails) instead of hanging. Dispose stops it.
+    ''' </summary>
+    Public Function Bezpiecznik(Optional limit_ms As Integer = 15000) As IDisposable
+        Dim tmr As New Timer With {.Interval = limit_ms}
+        AddHandler tmr.Tick,
+            Sub()
+                tmr.Stop()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+                    f.Close()
+                Next
+            End Sub
+        tmr.Start()
+        Return tmr
+    End Function
 
     ''' <summary>Clicks the button (or tool strip item) of that name on the form, as a user would.</summary>
     Public Sub Kliknij(f As Form, nazwa As String)
@@ -39,5 +77,51 @@ Public Module Okna
         Next
         Throw New ArgumentException("No control " & nazwa & " on " & f.Name)
     End Sub
+
+    ''' <summary>
+    ''' In the folder or file dialog that the code under test opens (under Mono a CommonDialog form),
+    ''' chooses the path and presses OK / Open, as a user would. Call it before the code that opens it.
+    ''' </summary>
+    Public Sub Wybierz_Sciezke(sciezka As String, Optional limit_ms As Integer = 20000)
+        Dim start As Date = Now
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If f.Visible AndAlso f.GetType().Name = "DialogForm" Then
+                        tmr.Stop()
+                        tmr.Dispose()
+                        Dim dialog As Object = f.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+                        If TypeOf dialog Is FolderBrowserDialog Then CType(dialog, FolderBrowserDialog).SelectedPath = sciezka
+                        For Each c As Control In f.Controls
+                            If c.GetType() Is GetType(ComboBox) AndAlso CType(c, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList Then c.Text = sciezka
+                        Next
+                        For Each c As Control In f.Controls
+                            If TypeOf c Is Button AndAlso (c.Text = "OK" OrElse c.Text = "Open" OrElse c.Text = "Save") Then CType(c, Button).PerformClick() : Return
+                        Next
+                    End If
+                Next
+                If (Now - start).TotalMilliseconds > limit_ms Then tmr.Stop() : tmr.Dispose()
+            End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>
+    ''' While the returned object lives, clicks the named button on every window of type T that opens:
+    ''' for windows that may or may not appear during the code under test (the DEMO notice
+    ''' JK_Form_Autor, shown on the first and then every 17th call of a demo-checked function).
+    ''' Dispose it at the end of the test.
+    ''' </summary>
+    Public Function Zamykaj_Zawsze(Of T As Form)(przycisk As String) As IDisposable
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If TypeOf f Is T AndAlso f.Visible Then Kliknij(f, przycisk)
+                Next
+            End Sub
+        tmr.Start()
+        Return tmr
+    End Function
 
 End Module

@@ -5,21 +5,33 @@ Public Class PocztaTests
     Private Shared ReadOnly Klucze As String() = {"SMTP_Wylaczone", "SMTP_eMail", "SMTP_Login", "SMTP_Pass", "SMTP_Host",
         "Service Provider Name (SPN)", "SMTP_uwierzytelnienia_klienta", "SMTP_SSL", "SMTP_port"}
 
+    ''' <summary>
+    ''' Opens the settings window and, once it is shown (after its Load, which may show the demo window),
+    ''' does what the user does in it.
+    ''' </summary>
+    Private Shared Function Otworz_Ustawienia(akcja As Action(Of JK_Form_Poczta_SMTP_Ustawienia)) As JK_Form_Poczta_SMTP_Ustawienia
+        Dim f As New JK_Form_Poczta_SMTP_Ustawienia
+        AddHandler f.Shown, Sub() f.BeginInvoke(Sub() akcja(f))
+        Using Demo = Okna.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
+            f.ShowDialog()
+        End Using
+        Return f
+    End Function
+
     ''' <summary>Sets the SMTP account in the settings window as a user would and presses OK.</summary>
     Private Shared Sub Ustaw_Konto(Host As String, Port As Integer)
-        Okna_Demo.Gdy_Otwarte_Za_Demo(Of JK_Form_Poczta_SMTP_Ustawienia)(
-            Sub(f)
-                f.CheckBox_ProstaWysylka.Checked = False
-                Pole(f, "TextBox_eMail").Text = "biuro@firma.example"
-                Pole(f, "TextBox_Login").Text = "biuro"
-                Pole(f, "TextBox_Haslo").Text = "Hasło#1"
-                Pole(f, "TextBox_Host").Text = Host
-                f.NumericUpDown1.Value = Port
-                f.CheckBox_SSL.Checked = False
-                Okna.Kliknij(f, "Button_OK")
+        Using f = Otworz_Ustawienia(
+            Sub(o)
+                o.CheckBox_ProstaWysylka.Checked = False
+                Pole(o, "TextBox_eMail").Text = "biuro@firma.example"
+                Pole(o, "TextBox_Login").Text = "biuro"
+                Pole(o, "TextBox_Haslo").Text = "Hasło#1"
+                Pole(o, "TextBox_Host").Text = Host
+                o.NumericUpDown1.Value = Port
+                o.CheckBox_SSL.Checked = False
+                Okna.Kliknij(o, "Button_OK")
             End Sub)
-        Using f As New JK_Form_Poczta_SMTP_Ustawienia
-            Assert.Equal(DialogResult.OK, f.ShowDialog())
+            Assert.Equal(DialogResult.OK, f.DialogResult)
         End Using
     End Sub
 
@@ -34,9 +46,7 @@ Public Class PocztaTests
             Ustaw_Konto("127.0.0.1", 2525)
             Assert.Equal("False", JK_Rejestry.Rejestr_Odczytaj("SMTP_Wylaczone"))
             Assert.Equal("NIE", JK_Rejestry.Rejestr_Odczytaj("SMTP_SSL"))
-            Using f As New JK_Form_Poczta_SMTP_Ustawienia
-                Okna_Demo.Gdy_Otwarte_Za_Demo(Of JK_Form_Poczta_SMTP_Ustawienia)(Sub(o) o.Close())
-                f.ShowDialog()
+            Using f = Otworz_Ustawienia(Sub(o) o.Close())
                 Assert.False(f.CheckBox_ProstaWysylka.Checked)
                 Assert.Equal("Hasło#1", Pole(f, "TextBox_Haslo").Text)
                 Assert.Equal("127.0.0.1", Pole(f, "TextBox_Host").Text)
@@ -52,11 +62,10 @@ Public Class PocztaTests
         Dim Pdf As String = Katalog & "_faktura.pdf", Txt As String = Katalog & "_opis.txt"
         IO.File.WriteAllText(Pdf, "%PDF-1.4 zmyślona")
         IO.File.WriteAllText(Txt, "opis")
-        Using S As Serwer = Serwer.SMTP(Katalog), R As New Rejestr_Testu
+        Using S As Serwer = Serwer.SMTP(Katalog), R As New Rejestr_Testu, Demo = Okna.Zamykaj_Okno_Demo()
             For Each K In Klucze : R.Pilnuj(K) : Next
             R.Ustaw("Ścieżka do plików LOG", IO.Path.GetTempPath())
             Ustaw_Konto(S.Adres, S.Port)
-            Okna_Demo.Zamknij_Okno_Demo()
             Dim Rtf As String = "{\rtf1\ansi\ansicpg1250\deff0{\fonttbl{\f0 Arial;}}\f0 Dzie\'f1 dobry, w za\'b3\'b9czniku \b faktura\b0 .\par}"
             Assert.True(Module_JK_Poczta.JK_Wyslij_PoczteSMTP("", "klient@firma.example", "", "Faktura FV/1/2024", Rtf, True, False, New ArrayList From {Pdf, Txt}))
             Dim Poczta As String = IO.File.ReadAllText(IO.Directory.GetFiles(IO.Path.Combine(Katalog, "new")).Single())

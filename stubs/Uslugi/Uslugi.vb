@@ -5,7 +5,8 @@
 '   /jk/             serwis producenta (JK_Komunikacja); licencje zawsze odmawia                    Producent.vb
 '   /paynow/         bramka PayNow v1; płatność zawsze nieopłacona, póki test nie wywoła
 '                    POST /test/oplac/{paymentId}                                                   PayNow.vb
-'   /ip/             publiczny adres IP: odsyła adres wołającego
+'   /ip/             publiczny adres IP: odsyła adres wołającego między znacznikami "ip", jak go czyta
+'                    program (JK_FTP.BackgroundWorker_Publiczny_IP_DoWork): "ip 127.0.0.1 ip"
 ' Użycie: mono Uslugi.exe PORT [KATALOG_DANYCH]   (domyślnie dane/ obok programu). Po starcie wypisuje
 ' "Uslugi: http://127.0.0.1:PORT/" i działa do zabicia procesu.
 Imports System.IO
@@ -48,7 +49,7 @@ Module Uslugi
                 ElseIf Sciezka.StartsWith("/paynow/") OrElse Sciezka.StartsWith("/test/oplac/") Then
                     PayNow.Obsluz(Kontekst, Sciezka, Tresc)
                 ElseIf Sciezka.StartsWith("/ip/") Then
-                    Odpowiedz(Kontekst, 200, "text/plain", Kontekst.Request.RemoteEndPoint.Address.ToString)
+                    Odpowiedz(Kontekst, 200, "text/plain", "ip " & Kontekst.Request.RemoteEndPoint.Address.ToString & " ip")
                 Else
                     Odpowiedz(Kontekst, 404, "text/plain", "Nie ma: " & Sciezka)
                 End If
