@@ -248,7 +248,7 @@ Partial Public Module JK_Module_Optima
                     ' The busy icon is set before each attempt so that the form shows the work in
                     ' progress.
                     If IsNothing(Forma_Wolajaca) = False Then Forma_Wolajaca.TSL_Status_Ustaw_Ikone(My.Resources.STOPY_16x16, False, False)
-                    If JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Obiekt_HA, JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_DokumentuHA, Czy_Dzielic_Na_Wiele_Atr, pAtrybut.Kod, pAtrybut.Wartosc, Czy_Aktualizowac_Valrelio_Jest) = False Then
+                    If JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Obiekt_HA, Typ_Obiektu, Czy_Dzielic_Na_Wiele_Atr, pAtrybut.Kod, pAtrybut.Wartosc, Czy_Aktualizowac_Valrelio_Jest) = False Then
                         If IsNothing(Forma_Wolajaca) = False Then
                             Forma_Wolajaca.TSL_Status.Text = "Błąd dodawania atrybutu: " & vbNewLine & pAtrybut.Kod
                             Forma_Wolajaca.TSL_Status_Ustaw_Ikone(My.Resources.Uwaga_24x24, True, False)

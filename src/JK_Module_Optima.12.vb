@@ -73,7 +73,7 @@ Partial Public Module JK_Module_Optima
                         End Try
 
                         EW_D.PodmiotTyp = Podmiot.PodmiotTyp
-                        EW_D.PodmiotTyp = Podmiot.ID
+                        EW_D.PodID = Podmiot.ID
                         EW_D.Podmiot = Podmiot
                         EW_D.NipE = Podmiot.NipE
                         EW_D.NumerObcy = Dok.NrDokumentu

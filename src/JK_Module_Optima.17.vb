@@ -86,7 +86,7 @@ Partial Public Module JK_Module_Optima
                                 If Not IsNothing(Forma_Wolajaca) Then Forma_Wolajaca.TSL_Status.Text = "dodaję pozycję dokumentu: " & vbNewLine & pozycja.KodTowaru
                                 Pozycja_Dokumentu.TowarKod = pozycja.KodTowaru
                             End If
-                            If Not IsNothing(pozycja.JM) AndAlso pozycja.JM.Trim <> "" Then Pozycja_Dokumentu.IloscJM = pozycja.JM
+                            If Not IsNothing(pozycja.JM) AndAlso pozycja.JM.Trim <> "" Then Pozycja_Dokumentu.JM = pozycja.JM
                             'CENA NETTO (domyślne narzuty i rabaty z ustawień magazynowanych w optima są stosowane)
                             If Not IsNothing(pozycja.CenaT) Then Pozycja_Dokumentu.Cena0 = pozycja.CenaT
                             'CENA BRUTTO
@@ -140,7 +140,7 @@ Partial Public Module JK_Module_Optima
                 ' above.
                 Wynik.za = "#CBłąd (dodaj_pozycje_dokumentuHA) " & ex.Message
                 Wynik.new_ID = -1
-                _Bledy_Obsluga_Komunikatow_Catch("Błąd (dodaj_pozycje_dokumentuHA)", ex.Message, _Tlo.Czerwony, _Ikona.ICO_Uwaga)
+                _Bledy_Obsluga_Komunikatow_Catch("Błąd (dodaj_pozycje_dokumentuHA)", ex, _Tlo.Czerwony, _Ikona.ICO_Uwaga)
                 If Not IsNothing(Forma_Wolajaca) Then Forma_Wolajaca.TSL_Status.Image = My.Resources.Uwaga_24x24 : Forma_Wolajaca.TSL_Status.Text = "Błąd (dodaj_pozycje_dokumentuHA)" & vbNewLine & ex.Message : Application.DoEvents() : Thread.Sleep(500)
             End Try
 

@@ -98,7 +98,7 @@ Partial Public Module JK_Module_Optima
             Catch ex As Exception
                 ' Assigning to the function name sets the value returned after the Catch.
                 przeksztalc_dokumentHA = New Wynik With {.za = "#CBłąd (przeksztalc_dokumentHA) " & ex.Message, .new_ID = -1}
-                _Bledy_Obsluga_Komunikatow_Catch("Błąd (przeksztalc_dokumentHA)", ex.Message, JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga)
+                _Bledy_Obsluga_Komunikatow_Catch("Błąd (przeksztalc_dokumentHA)", ex, JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga)
             End Try
         End Function
 
@@ -201,7 +201,7 @@ Partial Public Module JK_Module_Optima
                 Return New Wynik With {.za = "Przekształcono dokument poprawnie.", .new_ID = ZLA_CDN_DokumentHaMag.ID}
             Catch ex As Exception
                 przeksztalc_dokumentHA_FPF_do_Zaliczki_DleteInsert = New Wynik With {.za = "#CBłąd (przeksztalc_dokumentHA_FPF_do_Zaliczki_DleteInsert_XXX) " & ex.Message, .new_ID = -1}
-                _Bledy_Obsluga_Komunikatow_Catch("Błąd (przeksztalc_dokumentHA_FPF_do_Zaliczki_DleteInsert_XXX)", ex.Message, JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga)
+                _Bledy_Obsluga_Komunikatow_Catch("Błąd (przeksztalc_dokumentHA_FPF_do_Zaliczki_DleteInsert_XXX)", ex, JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga)
             End Try
         End Function
 

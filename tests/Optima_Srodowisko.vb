@@ -27,6 +27,7 @@ Public MustInherit Class Optima_Srodowisko
     Private ReadOnly Zapisane As String() = {"Nakladka_Operator", "Nakladka_Haslo", "Serwer_Baza_Akronim", "Serwer_HASP", Wymagane_Moduly,
         "Ścieżka do Optimy x64", "Aktualizuj Operatora dla Aplikacji valrelio zalogowany do Opimy jest inny <Tak/Nie>"}
     Private ReadOnly Okno_Demo As IDisposable = Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1")
+    Private ReadOnly Limit As IDisposable = Okna.Bezpiecznik(20000)
 
     Protected Sub New()
         IO.Directory.CreateDirectory(Sciezka_Optimy)
@@ -54,6 +55,9 @@ Public MustInherit Class Optima_Srodowisko
         ' A program working with Optima without its own SQL database (the status tree is kept in
         ' its window only).
         Module_JK_Tabele._Czy_Jest_SQL = False
+        ' Errors are shown, not logged (the log file's folder would be asked for in a dialog).
+        JK_Module1._Bledy_Do_Logu = False
+        If Module_Form_Status.Form_Status_Okno IsNot Nothing Then Module_Form_Status.Form_Status_Okno.LV_Opis.Items.Clear()
         JK_Module_Optima.JK_CDN_Logowanie_OPT_Czy_Zalogowano = False
         JK_Module_Optima.JK_OPT_Czy_Wymagany_Klucz_Partnerski = False
     End Sub
@@ -65,11 +69,18 @@ Public MustInherit Class Optima_Srodowisko
         Return Wynik
     End Function
 
+    ''' <summary>True when a line of the status window (as the user reads it) contains the text.</summary>
+    Protected Shared Function W_Statusie(Tekst As String) As Boolean
+        Dim Okno = Module_Form_Status.Form_Status_Okno
+        Return Okno IsNot Nothing AndAlso Okno.LV_Opis.Items.Cast(Of ListViewItem)().Any(Function(w) w.SubItems(1).Text.Contains(Tekst))
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         JK_Module_Optima.Wylogowanie(Nothing, True)
         JK_Module_Optima.JK_OPT_Sesja = Nothing
         JK_Module_Optima.JK_OPT_Czy_Wymagany_Klucz_Partnerski = False
         Module_JK_Tabele._Czy_Jest_SQL = True
+        JK_Module1._Bledy_Do_Logu = True
         Environment.CurrentDirectory = Katalog_Roboczy
         Environment.SetEnvironmentVariable("windir", Windir)
         For Each Nazwa In Zapisane
@@ -79,6 +90,7 @@ Public MustInherit Class Optima_Srodowisko
         CDNBase.Application.Operatorzy.Clear()
         CDNBase.Application.Firmy.Clear()
         Okno_Demo.Dispose()
+        Limit.Dispose()
         Try
             IO.Directory.Delete(Folder, True)
         Catch

@@ -13,6 +13,7 @@ Namespace CDN
         Inherits Obiekt_Optimy
 
         Public Property PodmiotTyp As Integer
+        Public Property PodID As Integer
         Public Property Podmiot As Object
         Public Property NipE As String = ""
         Public Property NumerObcy As String = ""

@@ -1,0 +1,228 @@
+Imports FenmeRia
+
+''' <summary>
+''' Trade/warehouse (HA) documents in Optima (the stand-in): positions, attributes, the numerator
+''' and the foreign number.
+''' </summary>
+Public Class OptimaDokumentyHATests
+    Inherits Optima_Srodowisko
+
+    Private ReadOnly Odbiorca As CDN.Kontrahent
+
+    Public Sub New()
+        Firma.Dodaj(New CDN.Towar With {.Kod = "T1", .Nazwa = "Towar 1", .JM = "szt"})
+        Dim T2 = Firma.Dodaj(New CDN.Towar With {.Kod = "T2", .Nazwa = "Towar 2", .JM = "kg"})
+        T2.StawkiVAT.AddNew()
+        T2.StawkiVAT.Lista(0).KodKraju = "DE"
+        T2.StawkiVAT.Lista(0).Stawka = 19
+        Firma.Dodaj(New CDN.DefinicjaDokumentu With {.Symbol = "FA", .Klasa = 302, .Numeracja = "@symbol/@numer/@rok"})
+        Firma.Dodaj(New CDN.DefAtrybut With {.Kod = "UWAGI", .Format = 1})
+        Firma.Dodaj(New CDN.DefAtrybut With {.Kod = "OPIS_POZ", .Format = 1})
+        Firma.Dodaj(New CDN.DefAtrybut With {.Kod = "DOSTAWA", .Format = 4})
+        Firma.Dodaj(New CDN.DefAtrybut With {.Kod = "WAGA", .Format = 2})
+        Firma.Dodaj(New CDN.DefAtrybut With {.Kod = "ZDJECIE", .Format = 5})
+        Odbiorca = Firma.Dodaj(New CDN.Kontrahent With {.Akronim = "ALFA", .NipE = "1234563218"})
+        Assert.True(Zaloguj())
+    End Sub
+
+    ''' <summary>A new sales invoice (type 302) of ALFA in the session, as the importing apps make it.</summary>
+    Private Function Nowa_Faktura() As Object
+        Dim Dokument As Object = JK_Module_Optima.JK_OPT_Sesja.CreateObject("CDN.DokumentyHaMag").AddNew
+        Dokument.TypDokumentu = 302
+        Dokument.Rodzaj = 302000
+        Dokument.Platnik = JK_Module_Optima.JK_OPT_Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_Kod = 'ALFA'")
+        Return Dokument
+    End Function
+
+    Private Shared Function Pozycja(Kod As String, Ilosc As Double, Cena As Double) As JK_Struktury.Dokument_HA_Class.Pozycja_HA
+        Dim P As New JK_Struktury.Dokument_HA_Class.Pozycja_HA
+        P.Inicjuj_Wartosci()
+        P.KodTowaru = Kod
+        P.Ilosc = Ilosc
+        P.CenaT = Cena
+        Return P
+    End Function
+
+    Private Function Zapisane() As List(Of CDN.DokumentHaMag)
+        Return Firma.Lista(Of CDN.DokumentHaMag)()
+    End Function
+
+    <Fact>
+    Public Sub Invoice_is_added_with_positions_and_attributes_and_numbered()
+        Dim Dokument As Object = Nowa_Faktura()
+        Dim Z_Rabatem = Pozycja("T2", 1.5, 40)
+        Z_Rabatem.Rabat = 10
+        Z_Rabatem.Nazwa = "Towar 2 na wagę"
+
+        Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Pozycje_HA(JK_Module_Optima.JK_OPT_Sesja, Dokument, {Pozycja("T1", 2, 10), Z_Rabatem}))
+        Assert.Equal("Dodano atrybut: UWAGI = pilne", JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Dokumentu(Dokument, "UWAGI", "pilne"))
+        JK_Module_Optima.JK_OPT_Sesja.Save()
+
+        Dim Faktura As CDN.DokumentHaMag = Assert.Single(Zapisane())
+        Assert.Equal("FA/1/" & Today.Year, Faktura.NumerPelny)
+        Assert.Same(Odbiorca, Faktura.Platnik)
+        Dim Elementy = Faktura.Elementy.Lista
+        Assert.Equal({1, 2}, Elementy.Select(Function(e) e.Lp))
+        Assert.Equal({"T1", "T2"}, Elementy.Select(Function(e) e.TowarKod))
+        Assert.Equal(2, Elementy(0).IloscJM)
+        Assert.Equal(10, Elementy(0).CenaT)
+        Assert.Equal("kg", Elementy(1).JM)
+        Assert.Equal(40, Elementy(1).Cena0)
+        Assert.Equal(36, Elementy(1).CenaT)
+        Assert.Equal("Towar 2 na wagę", Elementy(1).TowarNazwa)
+        Dim Uwagi As CDN.Atrybut = Assert.Single(Faktura.Atrybuty.Lista)
+        Assert.Equal("UWAGI", Uwagi.Kod)
+        Assert.Equal("pilne", Uwagi.Wartosc)
+    End Sub
+
+    <Fact>
+    Public Sub Import_stops_at_a_product_Optima_does_not_know()
+        Dim Dokument As Object = Nowa_Faktura()
+
+        Dim Nieznany = Pozycja("XX", 1, 10)
+        Nieznany.EAN = "5900000000017"
+
+        Assert.False(JK_Module_Optima.JK_OPT_Dodaj_Pozycje_HA(JK_Module_Optima.JK_OPT_Sesja, Dokument, {Pozycja("T1", 1, 10), Nieznany, Pozycja("T2", 1, 10)}))
+
+        ' The positions before the unknown product stay; none after it is added.
+        Assert.Equal({"T1"}, CType(Dokument, CDN.DokumentHaMag).Elementy.Lista.Select(Function(e) e.TowarKod))
+    End Sub
+
+    <Fact>
+    Public Sub Positions_are_not_added_to_a_document_out_of_the_buffer()
+        Dim Dokument As Object = Nowa_Faktura()
+        Dokument.Bufor = 0
+
+        Assert.False(JK_Module_Optima.JK_OPT_Dodaj_Pozycje_HA2(JK_Module_Optima.JK_OPT_Sesja, Dokument, New List(Of JK_Struktury.Dokument_HA_Class.Pozycja_HA) From {Pozycja("T1", 1, 10)}))
+        Assert.Empty(CType(Dokument, CDN.DokumentHaMag).Elementy.Lista)
+    End Sub
+
+    <Fact>
+    Public Sub VAT_rate_follows_the_payer_country_or_reverse_charge()
+        Odbiorca.Adres.Kraj = "Niemcy"
+        Dim Dokument As Object = Nowa_Faktura()
+        Dim Pozycje As New List(Of JK_Struktury.Dokument_HA_Class.Pozycja_HA) From {Pozycja("T2", 1, 100)}
+
+        Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Pozycje_HA2(JK_Module_Optima.JK_OPT_Sesja, Dokument, Pozycje, Czy_Ustawiac_Satwki_VAT:=True))
+        Dokument.Export = JK_Struktury.RodzajTransakcji_Enum.wewnątrzunijny_podatnikiem_jest_nabywca
+        Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Pozycje_HA2(JK_Module_Optima.JK_OPT_Sesja, Dokument, Pozycje, Czy_Ustawiac_Satwki_VAT:=True))
+
+        Dim Elementy = CType(Dokument, CDN.DokumentHaMag).Elementy.Lista
+        Assert.Equal(19, Elementy(0).Stawka)
+        Assert.Equal(0, Elementy(1).Stawka)
+        Assert.Equal(CInt(JK_Struktury.StawkaVAT_Flaga_Enum.Nie_podlega), Elementy(1).Flaga)
+    End Sub
+
+    <Fact>
+    Public Sub Rent_positions_are_added_with_their_discount()
+        Dim Dokument As Object = Nowa_Faktura()
+        Dim Czynsz As New JK_Struktury.Dokumenty_HA_Czynsze_Class.Dokument_HA_Czynsze_Class.Pozycja_HA_Czynsze
+        Czynsz.Inicjuj_Wartosci()
+        Czynsz.KodTowaru = "T1"
+        Czynsz.Ilosc = 1
+        Czynsz.CenaT = 1000
+        Czynsz.Rabat = 5
+        Czynsz.Opis = "Czynsz za styczeń"
+
+        Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Pozycje_HA2(JK_Module_Optima.JK_OPT_Sesja, Dokument, New List(Of JK_Struktury.Dokumenty_HA_Czynsze_Class.Dokument_HA_Czynsze_Class.Pozycja_HA_Czynsze) From {Czynsz}))
+
+        Dim Element As CDN.ElementHaMag = Assert.Single(CType(Dokument, CDN.DokumentHaMag).Elementy.Lista)
+        Assert.Equal(1000, Element.Cena0)
+        Assert.Equal(950, Element.CenaT)
+        Assert.Equal("Czynsz za styczeń", Element.TowarOpis)
+    End Sub
+
+    <Fact>
+    Public Sub Position_added_for_a_conversion_takes_its_unit_and_quantity()
+        Dim Dokument As Object = Nowa_Faktura()
+        ' This function takes 0 for a value not given (no Inicjuj_Wartosci).
+        Dim P As New JK_Struktury.Dokument_HA_Class.Pozycja_HA With {.KodTowaru = "T2", .Ilosc = 2.5, .CenaT = 12, .JM = "t"}
+
+        Dim Wynik = New JK_Module_Optima.JK_OPT_przeksztalczenia_dokumentow().dodaj_pozycje_dokumentuHA(JK_Module_Optima.JK_OPT_Sesja, Dokument, {P})
+
+        Dim Element As CDN.ElementHaMag = Assert.Single(CType(Dokument, CDN.DokumentHaMag).Elementy.Lista)
+        Assert.Equal(Element.ID, Wynik.new_ID)
+        Assert.Equal("t", Element.JM)
+        Assert.Equal(2.5, Element.IloscJM)
+    End Sub
+
+    <Fact>
+    Public Sub Position_for_a_conversion_with_an_unknown_product_reports_the_error()
+        Dim Dokument As Object = Nowa_Faktura()
+        Dim Komunikat As String = Nothing
+        Okna.Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
+                                                   Komunikat = f.Label1.Text
+                                                   Okna.Kliknij(f, "OK_Button")
+                                               End Sub)
+
+        Dim Wynik = New JK_Module_Optima.JK_OPT_przeksztalczenia_dokumentow().dodaj_pozycje_dokumentuHA(JK_Module_Optima.JK_OPT_Sesja, Dokument, {New JK_Struktury.Dokument_HA_Class.Pozycja_HA With {.KodTowaru = "XX", .Ilosc = 1}})
+
+        Assert.Equal(-1, Wynik.new_ID)
+        Assert.StartsWith("#CBłąd (dodaj_pozycje_dokumentuHA)", Wynik.za)
+        Assert.Contains("dodaj_pozycje_dokumentuHA", Komunikat)
+    End Sub
+
+    <Fact>
+    Public Sub Position_attributes_are_split_at_100_characters()
+        Dim Dokument As Object = Nowa_Faktura()
+        Dim P = Pozycja("T1", 1, 10)
+        P.Atrybuty.DodajAtrybut(New JK_Struktury.Atrybuty_Class.Atrybut With {.Kod = "OPIS_POZ", .Wartosc = New String("a"c, 100) & New String("b"c, 50)})
+
+        Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Pozycje_HA(JK_Module_Optima.JK_OPT_Sesja, Dokument, {P}))
+
+        Dim Atrybuty = CType(Dokument, CDN.DokumentHaMag).Elementy.Lista(0).Atrybuty.Lista
+        Assert.Equal({New String("a"c, 100), New String("b"c, 50)}, Atrybuty.Select(Function(a) a.Wartosc))
+    End Sub
+
+    <Fact>
+    Public Sub Attributes_take_the_form_of_their_definition()
+        Dim Dokument As Object = Nowa_Faktura()
+
+        Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Dokument, JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_DokumentuHA, False, "DOSTAWA", "2024-03-01"))
+        Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Dokument, JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_DokumentuHA, False, "WAGA", "12,5"))
+        Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Dokument, JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_DokumentuHA, False, "UWAGI", "pierwsza"))
+        ' An existing attribute is updated when asked, not added twice; binary ones are skipped.
+        Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Dokument, JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_DokumentuHA, False, "uwagi", "druga", True))
+        Assert.False(JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Dokument, JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_DokumentuHA, False, "ZDJECIE", "x"))
+        Assert.False(JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Dokument, JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_DokumentuHA, False, "BRAK", "x"))
+
+        Dim Atrybuty = CType(Dokument, CDN.DokumentHaMag).Atrybuty.Lista
+        Assert.Equal({"DOSTAWA", "WAGA", "UWAGI"}, Atrybuty.Select(Function(a) a.Kod))
+        Assert.Equal(CStr(Module_JK_Funkcje.JK_Data_to_Data_Clarion(New Date(2024, 3, 1))), Atrybuty(0).Wartosc)
+        Assert.Equal("12.5", Atrybuty(1).Wartosc)
+        Assert.Equal("druga", Atrybuty(2).Wartosc)
+    End Sub
+
+    <Fact>
+    Public Sub Foreign_number_sets_the_number_and_register_of_the_numerator()
+        Firma.Dodaj(New CDN.DefinicjaDokumentu With {.Symbol = "FS", .Klasa = 302, .Numeracja = "@symbol/@rejestr/@numer/@rok"})
+        Dim Dokument As Object = Nowa_Faktura()
+        Dokument.Numerator.DefinicjaDokumentu = JK_Module_Optima.JK_OPT_Sesja.CreateObject("CDN.DefinicjeDokumentow").Item("DDf_Symbol = 'FS'")
+
+        JK_Module_Optima.Ustaw_Obcy_NumerPelny(Dokument.Numerator, "FS/SKLEP/15/2024")
+        JK_Module_Optima.JK_OPT_Sesja.Save()
+
+        Assert.Equal("FS/SKLEP/15/" & Today.Year, Assert.Single(Zapisane()).NumerPelny)
+    End Sub
+
+    <Fact>
+    Public Sub Foreign_number_of_another_form_leaves_Optima_numbering()
+        Dim Dokument As Object = Nowa_Faktura()
+
+        JK_Module_Optima.Ustaw_Obcy_NumerPelny(Dokument.Numerator, "15-2024")
+        JK_Module_Optima.JK_OPT_Sesja.Save()
+
+        Assert.Contains("Złe dopasowanie formatów", Module_Form_Status.Form_Status_Ostatni_Komunikat)
+        Assert.Equal("FA/1/" & Today.Year, Assert.Single(Zapisane()).NumerPelny)
+    End Sub
+
+    <Fact>
+    Public Sub KSeF_description_of_a_position_is_added_to_its_KSeF_values()
+        Dim Wartosci As String = "{""Contracts"": null, ""AdditionalDescriptions"": [{""Key"": ""Partia"", ""Value"": ""A1""}], ""SelfDrivenExport"": null}"
+
+        Dim Wynik As String = JK_KSeF_Module.Jeszcze_NIE_GOTOWE_JK_KSeF_Dodaj_Atrybuty_Pozycji_Do_KSeFWartosci("Kolor", "zielony ""jasny""", Wartosci)
+
+        Assert.Equal("{""Contracts"": null, ""AdditionalDescriptions"": [{""Key"": ""Partia"", ""Value"": ""A1""},{""Key"": ""Kolor"", ""Value"": ""zielony \""jasny\""""}], ""SelfDrivenExport"": null}", Wynik)
+    End Sub
+
+End Class
