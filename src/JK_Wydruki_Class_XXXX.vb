@@ -208,7 +208,7 @@ Public Class JK_Wydruki_Class_XXXX
 
             If _Domyslny_Wydruk_Standardowy = -1 Then
                 If _Parametry_W_CFG = False Then
-                    _Domyslny_Wydruk_Standardowy = CInt(Rejestr_Odczytaj("Domyślny wydruk: czy standardowy", False).ToString.Trim)
+                    _Domyslny_Wydruk_Standardowy = IIf(Rejestr_Odczytaj("Domyślny wydruk: czy standardowy", False).ToString.Trim.ToUpper() = "TAK", 0, 1)
                 Else
                     _CFG_Parametr = "Domyślny wydruk: czy standardowy"
                     _Tabela_CFG = Tabela_Select("CFG_Wartosc", "dbo.JK_CFG", _CFG_warunki & "  and CFG_Parametr = '" & _CFG_Parametr & "' ", "", False, 0)

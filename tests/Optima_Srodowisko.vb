@@ -24,7 +24,7 @@ Public MustInherit Class Optima_Srodowisko
 
     Private ReadOnly Katalog_Roboczy As String = Environment.CurrentDirectory
     Private ReadOnly Windir As String = Environment.GetEnvironmentVariable("windir")
-    Private ReadOnly Zapisane As String() = {"Nakladka_Operator", "Nakladka_Haslo", "Serwer_Baza_Akronim", "Serwer_HASP", Wymagane_Moduly,
+    Private ReadOnly Zapisane As New List(Of String) From {"Nakladka_Operator", "Nakladka_Haslo", "Serwer_Baza_Akronim", "Serwer_HASP", Wymagane_Moduly,
         "Ścieżka do Optimy x64", "Aktualizuj Operatora dla Aplikacji valrelio zalogowany do Opimy jest inny <Tak/Nie>"}
     Private ReadOnly Okno_Demo As IDisposable = Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1")
     Private ReadOnly Limit As IDisposable = Okna.Bezpiecznik(20000)
@@ -68,6 +68,12 @@ Public MustInherit Class Optima_Srodowisko
         If Wynik Then JK_Module_Optima.JK_OPT_Sesja = JK_Module_Optima.JK_OPT_Login.CreateSession
         Return Wynik
     End Function
+
+    ''' <summary>Sets a value of the program's registry key for this test (removed after it).</summary>
+    Protected Sub Ustaw_Rejestr(Nazwa As String, Wartosc As String)
+        If Not Zapisane.Contains(Nazwa) Then Zapisane.Add(Nazwa)
+        JK_Rejestry.Rejestr_Zapisz(Nazwa, Wartosc)
+    End Sub
 
     ''' <summary>True when a line of the status window (as the user reads it) contains the text.</summary>
     Protected Shared Function W_Statusie(Tekst As String) As Boolean
