@@ -217,6 +217,18 @@ Public Class OptimaDokumentyHATests
     End Sub
 
     <Fact>
+    Public Sub Orders_with_a_status_to_skip_are_left_out_of_the_import()
+        Dim Zamowienia As New JK_Struktury.Dokumenty_HA_Class
+        For Each Para In {({"Z/1", "Anulowane"}), ({"Z/2", Nothing}), ({"Z/3", " zrealizowane "}), ({"Z/4", "Nowe"})}
+            Zamowienia.AddNew(New JK_Struktury.Dokument_HA_Class With {.NumerObcyDokumentu = Para(0), .StatusDokumentu = Para(1)})
+        Next
+
+        JK_Module_Optima.Kontrola_Dopuszczenia_Dokumentu_Do_Importu(Zamowienia, "Anulowane;Zrealizowane")
+
+        Assert.Equal({"Z/2", "Z/4"}, Zamowienia.Dokumenty_HA.Select(Function(d) d.NumerObcyDokumentu))
+    End Sub
+
+    <Fact>
     Public Sub KSeF_description_of_a_position_is_added_to_its_KSeF_values()
         Dim Wartosci As String = "{""Contracts"": null, ""AdditionalDescriptions"": [{""Key"": ""Partia"", ""Value"": ""A1""}], ""SelfDrivenExport"": null}"
 

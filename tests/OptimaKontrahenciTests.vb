@@ -84,6 +84,19 @@ Public Class OptimaKontrahenciTests
     End Sub
 
     <Fact>
+    Public Sub EU_contractor_is_added_for_intra_community_supply()
+        Assert.True(Zaloguj())
+        Dim Nowy As JK_Struktury.Podmiot = Podmiot("", "DE", "123456789", "Berlin GmbH")
+
+        Dim Dodany As Object = JK_Module_Optima.JK_OPT_Dodaj_KNT(JK_Module_Optima.JK_OPT_Login, JK_Module_Optima.JK_OPT_Sesja, Nowy, False)
+
+        Assert.Equal("DE123456789", Dodany.Akronim)
+        Dim Zapisany As CDN.Kontrahent = Kontrahent("DE123456789")
+        Assert.Equal("DE", Zapisany.NumerNIP.NIPKraj)
+        Assert.Equal(CInt(JK_Struktury.RodzajTransakcji_Enum.Dostawa_NabycieWewnatrzwspolnotowa), Zapisany.Export)
+    End Sub
+
+    <Fact>
     Public Sub NIP_is_checked_by_checksum_and_EU_VAT_numbers_by_their_country_format()
         Assert.True(JK_Module_Optima.SprawdzNIP("", "123-456-32-18"))
         Assert.False(JK_Module_Optima.SprawdzNIP("", "123-456-78-90"))
