@@ -30,6 +30,21 @@ Public Module Okna
         Return Not Application.OpenForms.Cast(Of Form)().SkipWhile(Function(o) o IsNot f).Skip(1).Any(Function(o) o.Visible AndAlso o.Modal)
     End Function
 
+    ''' <summary>
+    ''' Until the result is disposed, closes the demo window (JK_Form_Autor) as a user would whenever
+    ''' the code under test shows it.
+    ''' </summary>
+    Public Function Zamykaj_Okno_Demo() As IDisposable
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each f As FenmeRia.JK_Form_Autor In Application.OpenForms.OfType(Of FenmeRia.JK_Form_Autor)().ToList()
+                    If f.Visible AndAlso Na_Wierzchu(f) Then Kliknij(f, "Button1")
+                Next
+            End Sub
+        tmr.Start()
+        Return tmr
+    End Function
     ''' <summary>Closes the demo window (JK_Form_Autor) as a user would, if the code under test shows it.</summary>
     Public Sub Zamknij_Okno_Demo()
         Gdy_Otwarte(Of FenmeRia.JK_Form_Autor)(Sub(o)
@@ -79,21 +94,35 @@ Public Module Okna
         Dim tmr As New Timer With {.Interval = 100}
         AddHandler tmr.Tick,
             Sub()
-                For Each f As Form In Application.OpenForms
-                    If f.Visible AndAlso f.GetType().Name = "DialogForm" Then
-                        tmr.Stop()
-                        tmr.Dispose()
-                        Dim dialog As Object = f.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
-                        If TypeOf dialog Is FolderBrowserDialog Then CType(dialog, FolderBrowserDialog).SelectedPath = sciezka
-                        For Each c As Control In f.Controls
-                            If c.GetType() Is GetType(ComboBox) AndAlso CType(c, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList Then c.Text = sciezka
-                        Next
-                        For Each c As Control In f.Controls
-                            If TypeOf c Is Button AndAlso (c.Text = "OK" OrElse c.Text = "Open" OrElse c.Text = "Save") Then CType(c, Button).PerformClick() : Return
-                        Next
+                Dim okna As List(Of Form) = Application.OpenForms.Cast(Of Form).Where(Function(o) o.Visible).ToList()
+                Dim dialog_okno As Form = okna.FirstOrDefault(Function(o) o.GetType().Name = "DialogForm")
+                If dialog_okno Is Nothing Then
+                    If (Now - start).TotalMilliseconds > limit_ms Then tmr.Stop() : tmr.Dispose()
+                    Return
+                End If
+                ' Mono's file dialog warns (in its own message box) when the folder it remembers,
+                ' such as ~/Desktop, does not exist: OK on the warning, then pick the path again.
+                Dim ostrzezenie As Form = okna.FirstOrDefault(Function(o) o.GetType().Name = "MessageBoxForm")
+                If ostrzezenie IsNot Nothing Then ostrzezenie.Close() : Return
+                Dim dialog As Object = dialog_okno.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog_okno)
+                If TypeOf dialog Is FolderBrowserDialog Then CType(dialog, FolderBrowserDialog).SelectedPath = sciezka
+                ' In a file dialog, go to the file's folder first, as a user would.
+                Dim widok As Control = dialog_okno.Controls.Cast(Of Control).FirstOrDefault(Function(c) c.GetType().Name = "MWFFileView")
+                If widok IsNot Nothing Then
+                    widok.GetType().GetMethod("ChangeDirectory", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance,
+                                              Nothing, {GetType(Object), GetType(String)}, Nothing).Invoke(widok, {Nothing, IO.Path.GetDirectoryName(sciezka)})
+                End If
+                For Each c As Control In dialog_okno.Controls
+                    If c.GetType() Is GetType(ComboBox) AndAlso CType(c, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList Then c.Text = sciezka
+                Next
+                For Each c As Control In dialog_okno.Controls
+                    If TypeOf c Is Button AndAlso (c.Text = "OK" OrElse c.Text = "Open" OrElse c.Text = "Save") Then
+                        CType(c, Button).PerformClick()
+                        ' Accepted: stop now, so this wait cannot act on a later dialog.
+                        If dialog_okno.DialogResult <> DialogResult.None Then tmr.Stop() : tmr.Dispose()
+                        Return
                     End If
                 Next
-                If (Now - start).TotalMilliseconds > limit_ms Then tmr.Stop() : tmr.Dispose()
             End Sub
         tmr.Start()
     End Sub
