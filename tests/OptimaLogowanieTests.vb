@@ -11,7 +11,7 @@ Public Class OptimaLogowanieTests
         Dim Login As Object = JK_Module_Optima.JK_OPT_Login
         Assert.NotNull(Login.CreateSession())
         ' The login works in Optima's folder, as Optima's objects expect.
-        Assert.Equal(IO.Path.GetFullPath(Sciezka_Optimy), IO.Path.GetFullPath(Environment.CurrentDirectory))
+        Assert.Equal(IO.Path.GetFullPath(Sciezka_Optimy).TrimEnd("/"c, "\"c), IO.Path.GetFullPath(Environment.CurrentDirectory).TrimEnd("/"c, "\"c))
 
         JK_Module_Optima.Wylogowanie(Nothing, True)
 
