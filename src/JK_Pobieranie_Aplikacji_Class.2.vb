@@ -23,7 +23,7 @@ Public Class JK_Pobieranie_Aplikacji_Class
 
             Try
                 _WebClient_Pobieranie_Nowej_Wersji_Aplikacji = New WebClient
-                _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri("https://serwis.example/Aplikacje_GarlaTo/Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(Download_Folder, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z").ToString)
+                _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri(JK_LastChar(("" & JK_Rejestry.Rejestr_Odczytaj("Serwer_WWW1", False)).Trim, "/") & "Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(Download_Folder, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z").ToString)
                 While _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.IsBusy
                     System.Threading.Thread.Sleep(10)
                     Application.DoEvents()

@@ -19,6 +19,12 @@ Public NotInheritable Class Rejestr_Testu
         If Not Poprzednie.ContainsKey(Nazwa) Then Poprzednie(Nazwa) = JK_Rejestry.Rejestr_Odczytaj(Nazwa, False)
     End Sub
 
+    ''' <summary>Removes the value for the test (a machine without it), to put it back on Dispose.</summary>
+    Public Sub Usun(Nazwa As String)
+        Pilnuj(Nazwa)
+        JK_Rejestry.Rejestr_Usun(Nazwa)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each P In Poprzednie
             If IsNothing(P.Value) Then JK_Rejestry.Rejestr_Usun(P.Key) Else JK_Rejestry.Rejestr_Zapisz(P.Key, P.Value, False)

@@ -1,0 +1,108 @@
+Imports FenmeRia
+
+Public Class UpdateTests
+
+    ''' <summary>Lets the program's windows and downloads run until the condition holds (at most 20 s).</summary>
+    Private Shared Function Czekaj(Of T)(Warunek As Func(Of T)) As T
+        Dim Koniec As Date = Now.AddSeconds(20)
+        Dim Wynik As T = Warunek()
+        Do While (IsNothing(Wynik) OrElse Wynik.Equals(False)) AndAlso Now < Koniec
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+            Wynik = Warunek()
+        Loop
+        Return Wynik
+    End Function
+
+    Private Shared Function Opisy(Status As JK_Form_Status) As String
+        Return String.Join(vbLf, Status.LV_Opis.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+    End Function
+
+    ''' <summary>An update server by FTP as the program expects it: applications, older versions, shared files.</summary>
+    Private Shared Function Serwer_Aktualizacji(Katalog As String, Wersja As String) As Serwer
+        IO.Directory.CreateDirectory(IO.Path.Combine(Katalog, "Aplikacje", "Starsze_wersje_Aplikacji"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(Katalog, "Wspolny"))
+        IO.File.WriteAllText(IO.Path.Combine(Katalog, "Aplikacje", My_Nazwa() & ".txt"), Wersja)
+        IO.File.WriteAllText(IO.Path.Combine(Katalog, "Aplikacje", "Starsze_wersje_Aplikacji", My_Nazwa() & "_v" & Wersja.Replace(".", "_") & ".7z"), "7z nowej wersji")
+        IO.File.WriteAllText(IO.Path.Combine(Katalog, "Wspolny", "Instalka_7z.exe"), "program do rozpakowania")
+        Return Serwer.FTP(Katalog)
+    End Function
+
+    Private Shared Function My_Nazwa() As String
+        Return GetType(JK_Form_Status).Assembly.GetName().Name
+    End Function
+
+    ''' <summary>A version newer than the program's own.</summary>
+    Private Shared Function Nowsza_Wersja() As String
+        Return (GetType(JK_Form_Status).Assembly.GetName().Version.Major + 1) & ".0.0.0"
+    End Function
+
+    <Fact>
+    Public Sub Finds_a_newer_version_and_downloads_it_with_the_unpacker()
+        Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
+        Dim Cel_7z As String = Katalog & "_nowa.7z", Cel_Exe As String = Katalog & "_Instalka_7z.exe"
+        Using S As Serwer = Serwer_Aktualizacji(Katalog, Nowsza_Wersja()), R As New Rejestr_Testu, Demo = Okna.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik(60000)
+            R.Ustaw("Serwer_WWW1", S.Adres & "Aplikacje/")
+            R.Ustaw("Serwer_WWW2", S.Adres & "Wspolny/")
+            ' The downloads report back on the window thread, as in the program (xunit's own context would
+            ' run them on the thread pool).
+            Dim Kontekst As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+            Module_JK_Update.JK_Update_Start(False, Nothing)
+            Dim Status As JK_Form_Status = Czekaj(Function() Application.OpenForms.OfType(Of JK_Form_Status).FirstOrDefault(Function(f) f.TSB_Piorun.Available))
+            Assert.NotNull(Status)
+            Assert.Contains("Nowa wersja (" & Nowsza_Wersja() & ") gotowa do pobrania!", Opisy(Status))
+
+            Okna.Wybierz_Sciezke(Cel_7z)
+            Okna.Kliknij(Status, "TSB_Piorun")
+            Assert.True(Czekaj(Function() Opisy(Status).Contains("Czy pobrać program do rozpakowania aktualizacji?")), Opisy(Status))
+            Assert.Equal("7z nowej wersji", IO.File.ReadAllText(Cel_7z))
+
+            Okna.Wybierz_Sciezke(Cel_Exe)
+            Okna.Kliknij(Status, "TSB_Piorun")
+            Assert.True(Czekaj(Function() IO.File.Exists(Cel_Exe) AndAlso Opisy(Status).Contains(Cel_Exe)), Opisy(Status))
+            Assert.Equal("program do rozpakowania", IO.File.ReadAllText(Cel_Exe))
+            Status.Close()
+            Threading.SynchronizationContext.SetSynchronizationContext(Kontekst)
+        End Using
+        IO.Directory.Delete(Katalog, True) : IO.File.Delete(Cel_7z) : IO.File.Delete(Cel_Exe)
+    End Sub
+
+    <Fact>
+    Public Sub Downloads_a_chosen_version_from_the_update_server()
+        Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
+        Using S As Serwer = Serwer_Aktualizacji(Katalog, "2024.6.0.0"), R As New Rejestr_Testu, Limit = Okna.Bezpiecznik()
+            R.Ustaw("Serwer_WWW1", S.Adres & "Aplikacje/")
+            Dim Plik As String = New JK_Pobieranie_Aplikacji_Class()._Pobieranie_Nowej_Wersji_Aplikacji(My_Nazwa(), "2024_6_0_0")
+            Assert.Equal("7z nowej wersji", IO.File.ReadAllText(Plik))
+            IO.File.Delete(Plik)
+        End Using
+        IO.Directory.Delete(Katalog, True)
+    End Sub
+
+    <Fact>
+    Public Sub Shows_the_better_versions_from_the_vendors_price_list()
+        Dim Byla_Wersja As String = Module_JK_Licencja._Licencja_Wersja
+        Using S As Serwer = Serwer.Uslugi(), R As New Rejestr_Testu, Limit = Okna.Bezpiecznik()
+            R.Pilnuj("Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>")
+            R.Pilnuj("Pomijaj komunikaty nr")
+            Module_JK_Licencja._Licencja_Wersja = "STANDARD"
+            Dim Tekst As String = ""
+            Okna.Gdy_Otwarte(Of JK_Form_Komunikat)(
+                Sub(f)
+                    Tekst = f.Label1.Text
+                    Okna.Kliknij(f, "NO_Button")
+                End Sub)
+            Try
+                Module_JK_Update.Sprawdz_Liste_Lepszych_Nowszych_Wersji()
+            Finally
+                Module_JK_Licencja._Licencja_Wersja = Byla_Wersja
+            End Try
+            Assert.Contains("PRO => 1", Tekst)
+            Assert.Contains("BIURO => 2", Tekst)
+            Assert.DoesNotContain("STANDARD =>", Tekst)
+            Assert.Equal("Nie", JK_Rejestry.Rejestr_Odczytaj("Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>"))
+        End Using
+    End Sub
+
+End Class
