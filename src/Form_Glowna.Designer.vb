@@ -68,7 +68,7 @@ Partial Class Form_Glowna
     End Sub
 
     Friend WithEvents MenuStrip_Glowne As System.Windows.Forms.MenuStrip
-    Friend WithEvents TSMI_Operatorzy As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_ZmianaHasla As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_Konfiguracja As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents TSMI_Operatorzy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents TSMI_ZmianaHasla As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents TSMI_Konfiguracja As System.Windows.Forms.ToolStripMenuItem
 End Class

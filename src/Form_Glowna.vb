@@ -1,12 +1,16 @@
 ''' <summary>
-''' The main window: connects to SQL (Ustal_Connection, with the registration gate) and logs the
-''' operator in (JK_Logowanie_Do_App); when either refuses, the program ends. Then it logs in to
+''' The main window: connects to SQL (Ustal_Connection, with the registration gate), which also logs
+''' the operator in (JK_Logowanie_Do_App); when it refuses, the program ends. Then it logs in to
 ''' Optima, which reports its own result in the status window.
 ''' </summary>
 Public Class Form_Glowna
 
     Private Sub Form_Glowna_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        If Not Module_JK_Tabele.Ustal_Connection(Me, True) OrElse Not JK_Logowanie_Do_App_Module.JK_Logowanie_Do_App(Me) Then
+        ' Ustal_Connection answers through Me.Tag (True once connected with the terms accepted and,
+        ' as "Czy pokazać okno logowania do aplikacji" asks, the operator logged in by its own call
+        ' of JK_Logowanie_Do_App); its return value is never set to True.
+        Module_JK_Tabele.Ustal_Connection(Me, True)
+        If Not True.Equals(Me.Tag) Then
             Me.Close()
             Return
         End If

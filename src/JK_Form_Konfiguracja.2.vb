@@ -453,8 +453,8 @@ Public Class JK_Form_Konfiguracja
         MyApp_Par_Dodatkowe.AddNew("Wyłącz AutoCompleteMode oraz Kolorowanie ComboBox", "Nie", "Inne", JK_Struktury.MyApp_Par_Dodatkowe_Class.Par_Dodatkowy.MyApp_Par_Dodatkowe_Enum_Typ_Elementow.ListBox, New String() {"Tak", "Nie"})
 
         ' The 64-bit registry view is read first and Wow6432Node second. The result may stay empty
-        ' if neither key exists.
-        Dim In_Ścieżka64 As String = JK_Rejestry.Rejestr_Odczytaj_FullPath(Microsoft.Win32.RegistryHive.LocalMachine, "SOFTWARE\CDN\TargetDir\", "path")
+        ' if neither key exists (a missing value reads as Nothing, hence the & "").
+        Dim In_Ścieżka64 As String = JK_Rejestry.Rejestr_Odczytaj_FullPath(Microsoft.Win32.RegistryHive.LocalMachine, "SOFTWARE\CDN\TargetDir\", "path") & ""
         If In_Ścieżka64.Trim = "" Then
             In_Ścieżka64 = JK_Rejestry.Rejestr_Odczytaj_FullPath(Microsoft.Win32.RegistryHive.LocalMachine, "SOFTWARE\Wow6432Node\CDN\TargetDir\", "path")
         End If

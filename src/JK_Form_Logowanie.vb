@@ -20,7 +20,7 @@ Public Class JK_Form_Logowanie
 
         ComboBox_Operator.Text = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Operator", "ADMIN").ToString.Trim.ToUpper
 
-        Dim Jezyk As String = JK_Rejestry.Rejestr_Odczytaj("Jezyk_Interfejsu").ToString.Trim
+        Dim Jezyk As String = (JK_Rejestry.Rejestr_Odczytaj("Jezyk_Interfejsu") & "").ToString.Trim
         Select Case Jezyk
             Case "PL", ""
 

@@ -66,7 +66,7 @@ Public Class JK_Form_Logowanie_Kafelki
 
         Next
         ''Ustawptienie języka aplikacji
-        Dim jezyk As String = Rejestr_Odczytaj("Jezyk_Interfejsu", False).ToString.Trim
+        Dim jezyk As String = (Rejestr_Odczytaj("Jezyk_Interfejsu", False) & "").ToString.Trim
         ' An empty, PL or unlisted code keeps the Polish texts.
         If jezyk <> "" And jezyk <> "PL" Then
             Select Case jezyk

@@ -16,7 +16,7 @@ Public Class JK_Form_Zmiana_Hasla
         Me.TextBox_Haslo_Nowe2.Text = ""
         Me.TextBox_Haslo_Stare.Text = ""
         ' *** Obsługa Języków ***********
-        Dim Jezyk_System As String = JK_Rejestry.Rejestr_Odczytaj("Jezyk_Interfejsu", False).ToString.Trim
+        Dim Jezyk_System As String = (JK_Rejestry.Rejestr_Odczytaj("Jezyk_Interfejsu", False) & "").ToString.Trim
         Select Case Jezyk_System
             Case "", "PL"
             Case "DE"

@@ -1074,6 +1074,10 @@ Public Module Module_JK_Licencja
 
 
     Public Function JK_Czy_Demo_DLL(_cos) As Boolean
+        ' It is called on background threads as well (licence look-up, uploads through
+        ' JK_LastChar); the demo window then opens on the thread of the program's windows.
+        Dim Okna_Programu As FormCollection = Application.OpenForms
+        If Okna_Programu.Count > 0 AndAlso Okna_Programu(0).InvokeRequired Then Return Okna_Programu(0).Invoke(New Func(Of Object, Boolean)(AddressOf JK_Czy_Demo_DLL), _cos)
 
         ' In demo mode every 17th call shows JK_Form_Autor: the counter climbs from 0 to 16 and
         ' resets once it passes 15.

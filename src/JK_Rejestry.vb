@@ -233,12 +233,13 @@ Public Module JK_Rejestry
             If RegistryKey Is Nothing Then
                 RegistryKey = _ParentKey.CreateSubKey(_SubKeyName)
             End If
-            ' GetValueKind throws when the value is missing, so True only means an entry with this
-            ' name exists; its path is not compared. Because the key is opened for writing, a
-            ' caller without write access to HKLM also gets False.
+            ' True only means an entry with this name exists; its path is not compared. Because the
+            ' key is opened for writing, a caller without write access to HKLM also gets False.
+            ' GetValueKind throws for a missing value on Windows only (Mono answers Unknown), so
+            ' the value itself is checked too.
             Dim w As Object = RegistryKey.GetValueKind(My.Application.Info.AssemblyName)
 
-            Return True
+            Return RegistryKey.GetValue(My.Application.Info.AssemblyName) IsNot Nothing
         Catch ex As Exception
             Return False
         End Try
@@ -800,10 +801,10 @@ Public Module JK_Rejestry
             If RegistryKey Is Nothing Then
                 RegistryKey = _ParentKey.CreateSubKey(_SubKeyName)
             End If
-            ' The exception from GetValueKind is the only signal used. True means the value
-            ' exists, even when it is empty.
+            ' True means the value exists, even when it is empty. GetValueKind throws for a
+            ' missing value on Windows only (Mono answers Unknown), so the value is checked too.
             Odp = RegistryKey.GetValueKind(ValueName)
-            Return True
+            Return RegistryKey.GetValue(ValueName) IsNot Nothing
         Catch ex As Exception
             Return False
         End Try
@@ -838,7 +839,7 @@ Public Module JK_Rejestry
                 RegistryKey = _ParentKey.CreateSubKey(_SubKeyName)
             End If
             Odp = RegistryKey.GetValueKind(ValueName)
-            Return True
+            Return RegistryKey.GetValue(ValueName) IsNot Nothing
         Catch ex As Exception
             Return False
         End Try

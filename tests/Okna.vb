@@ -25,6 +25,29 @@ Public Module Okna
         tmr.Start()
     End Sub
 
+    ''' <summary>
+    ''' Until the result is disposed, runs the user's action once on every window of type T that
+    ''' opens (for windows that may come any number of times, such as the demo reminder).
+    ''' </summary>
+    Public Function Zawsze_Gdy_Otwarte(Of T As Form)(akcja As Action(Of T)) As IDisposable
+        Dim zrobione As New HashSet(Of Form)
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick,
+            Sub()
+                Dim otwarte As List(Of T)
+                Try
+                    otwarte = Application.OpenForms.OfType(Of T)().ToList()
+                Catch ex As InvalidOperationException
+                    Return ' a window opened meanwhile: next tick
+                End Try
+                For Each f As T In otwarte
+                    If f.Visible AndAlso zrobione.Add(f) Then akcja(f)
+                Next
+            End Sub
+        tmr.Start()
+        Return tmr
+    End Function
+
     ''' <summary>Clicks the button (or tool strip item) of that name on the form, as a user would.</summary>
     Public Sub Kliknij(f As Form, nazwa As String)
         Dim c As Control() = f.Controls.Find(nazwa, True)

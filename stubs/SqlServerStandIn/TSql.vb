@@ -755,9 +755,16 @@ Partial Friend Class Session
 
     ''' <summary>Function calls and system names: GETDATE, ISNULL, CAST, CONVERT, OBJECT_ID, @@IDENTITY ...</summary>
     Private Function Functions(t As List(Of Tok)) As List(Of Tok)
-        Dim r As New List(Of Tok), i = 0
+        Dim r As New List(Of Tok), i = 0, escapes = 0
         While i < t.Count
             Dim x = t(i)
+            ' ODBC escape { fn F(...) }: the function call alone.
+            If x.P("{") AndAlso i + 1 < t.Count AndAlso t(i + 1).W("fn") Then
+                escapes += 1 : i += 2 : Continue While
+            End If
+            If x.P("}") AndAlso escapes > 0 Then
+                escapes -= 1 : i += 1 : Continue While
+            End If
             Dim isCall = x.K = "w"c AndAlso i + 1 < t.Count AndAlso t(i + 1).P("(")
             Dim close = If(isCall, MatchParen(t, i + 1), -1)
             Dim rep As String = Nothing
@@ -781,6 +788,8 @@ Partial Friend Class Session
                     Case "NEWID" : If isCall Then rep = "upper(hex(randomblob(4))||'-'||hex(randomblob(2))||'-'||hex(randomblob(2))||'-'||hex(randomblob(2))||'-'||hex(randomblob(6)))"
                     Case "ISNULL" : If isCall Then rep = "IFNULL" : close = -1
                     Case "LEN" : If isCall Then rep = "LENGTH" : close = -1
+                    Case "UCASE" : If isCall Then rep = "UPPER" : close = -1
+                    Case "LCASE" : If isCall Then rep = "LOWER" : close = -1
                     Case "SUBSTRING" : If isCall Then rep = "SUBSTR" : close = -1
                     Case "OBJECT_ID"
                         If isCall AndAlso t(i + 2).K = "s"c Then

@@ -1,0 +1,93 @@
+Imports FenmeRia
+Imports Microsoft.Win32
+
+''' <summary>
+''' The program's start (issue 4): the main window Form_Glowna with Ustal_Connection, the
+''' registration gate, the SQL settings of JK_Form_Konfiguracja and the operator's login.
+''' </summary>
+<Collection("SQL")>
+Public Class StartTests
+    Private ReadOnly S As SqlSerwer
+
+    Public Sub New(_S As SqlSerwer)
+        S = _S
+    End Sub
+
+    <Fact>
+    Public Sub Pierwszy_start_prowadzi_przez_rejestracje_i_konfiguracje_do_okna_glownego()
+        Using Glowna As New Form_Glowna
+            Dim Okna_Startu = S.Pierwsze_Uruchomienie(Glowna)
+
+            ' The gate comes first, then the message of the missing SQL settings and the window
+            ' that sets them; the operator logs in last.
+            Assert.StartsWith("JK_Form_Rejestracja_Aplikacji", Okna_Startu(0))
+            Assert.Contains("Połączenie z serwerem SQL NIE powiodło się", Okna_Startu(1))
+            Assert.StartsWith("JK_Form_Konfiguracja", Okna_Startu(2))
+            Assert.Contains(Okna_Startu, Function(o) o.StartsWith("JK_Form_Logowanie_Kafelki"))
+            Assert.DoesNotContain(Okna_Startu, Function(o) o.StartsWith("Wyjątek"))
+            Assert.True(True.Equals(Glowna.Tag))
+            Assert.True(Glowna.Visible)
+            ' Admin (ParamT_1 "Tak") sees all three items.
+            Assert.True(Glowna.TSMI_Operatorzy.Visible AndAlso Glowna.TSMI_ZmianaHasla.Visible AndAlso Glowna.TSMI_Konfiguracja.Visible)
+            Assert.Equal("5261040828", JK_Rejestry.Rejestr_Odczytaj("NIP"))
+            Assert.Equal(S.Adres, JK_Rejestry.Rejestr_Odczytaj("Serwer_Komputer"))
+            ' The program's tables: settings in the configuration database, the others in the company's.
+            Assert.True(Module_JK_Tabele.Tabele_Czy_Jest_Obiekt("dbo.JK_CFG", True))
+            For Each Tabela In {"dbo.JK_STAT", "dbo.JK_Komunikaty", "dbo.JK_Operatorzy", "dbo.JK_Nakladki"}
+                Assert.True(Module_JK_Tabele.Tabele_Czy_Jest_Obiekt(Tabela), Tabela)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Bez_ustawien_SQL_program_konczy_sie_gdy_uzytkownik_zamknie_konfiguracje()
+        Dim Komunikaty As New List(Of String)
+        Dim Konfiguracja_Otwarta As Boolean = False
+        Using Rejestr = Klucz_Rejestru.Zachowaj(),
+              Glowna As New Form_Glowna,
+              K = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
+                                                                   Komunikaty.Add(f.Label1.Text)
+                                                                   SqlSerwer.Zamknij_Komunikat(f, "")
+                                                               End Sub),
+              A = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(Sub(f) Okna.Kliknij(f, "Button1")),
+              L = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Logowanie_Kafelki)(Sub(f) Okna.Kliknij(f, "Button_Zamknij"))
+            ' Registered (the values JK_Form_Rejestracja_Aplikacji stores), no SQL settings, and
+            ' no connection of an earlier start.
+            Registry.CurrentUser.DeleteSubKeyTree(SqlSerwer.Sciezka_Rejestru, False)
+            JK_Rejestry.Rejestr_Zapisz("NIP", "5261040828")
+            JK_Rejestry.Rejestr_Zapisz("Nazwa", "Firma Testowa")
+            Module_JK_Tabele.Connection_Baza = Nothing
+            Module_JK_Tabele.Connection_Konfiguracja = Nothing
+            Okna.Gdy_Otwarte(Of JK_Form_Konfiguracja)(Sub(f)
+                                                         Konfiguracja_Otwarta = True
+                                                         f.Close()
+                                                     End Sub)
+            Glowna.Show()
+
+            Assert.True(Konfiguracja_Otwarta)
+            Assert.Contains("Połączenie z serwerem SQL NIE powiodło się", Komunikaty(0))
+            Assert.Contains("Bez poprawnego ustalenia połączenia z SQL dalsza praca nie jest mozliwa!", Komunikaty(1))
+            Assert.False(Glowna.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Bez_rejestracji_program_konczy_sie_przed_polaczeniem()
+        Dim Konfiguracja_Otwarta As Boolean = False
+        Using Rejestr = Klucz_Rejestru.Zachowaj(),
+              Glowna As New Form_Glowna,
+              K = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Konfiguracja)(Sub(f)
+                                                                      Konfiguracja_Otwarta = True
+                                                                      f.Close()
+                                                                  End Sub)
+            Registry.CurrentUser.DeleteSubKeyTree(SqlSerwer.Sciezka_Rejestru, False)
+            Okna.Gdy_Otwarte(Of JK_Form_Rejestracja_Aplikacji)(Sub(f) Okna.Kliknij(f, "Button_Anuluj"))
+            Glowna.Show()
+
+            Assert.True(Glowna.IsDisposed)
+            Assert.False(Konfiguracja_Otwarta)
+            Assert.False(JK_Rejestry.Rejestr_Czy_jest("NIP"))
+        End Using
+    End Sub
+
+End Class
