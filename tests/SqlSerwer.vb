@@ -125,8 +125,8 @@ Public Class SqlSerwer
     ''' <summary>
     ''' Starts the program as a user does: the main window loads and the user answers each window
     ''' that comes: registers the program (NIP and name), fills JK_Form_Konfiguracja with this
-    ''' server and saves it, closes messages, the demo reminder and the list of the vendor's
-    ''' notices, and logs in as Admin on the tiles. Gives the windows in the order they opened
+    ''' server and saves it, accepts the licence and warranty terms, closes messages, the demo
+    ''' reminder and the list of the vendor's notices, and logs in as Admin on the tiles. Gives the windows in the order they opened
     ''' ("type: text"), and the exceptions that reached the message loop.
     ''' </summary>
     Public Function Uruchom(Glowna As Form_Glowna) As List(Of String)
@@ -150,6 +150,11 @@ Public Class SqlSerwer
                     Zapisz(f, f.Text)
                     Wypelnij_Konfiguracje(f)
                     Okna.Kliknij(f, "Button_Zapisz")
+                End Sub),
+            Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Licencja)(
+                Sub(f)
+                    Zapisz(f, f.Text)
+                    Okna.Kliknij(f, "Button_Akceptuje")
                 End Sub),
             Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(
                 Sub(f)
@@ -184,8 +189,11 @@ Public Class SqlSerwer
         Okna.Kliknij(f, If(f.OK_Button.Visible, "OK_Button", "NO_Button"))
         If f.Label1.Text.Contains("Domyślne hasło dla Admina") Then
             For Each Logowanie In Application.OpenForms.OfType(Of JK_Form_Logowanie_Kafelki)().Where(Function(l) l.Visible).ToList()
-                Logowanie.TextBox_Haslo.Text = Haslo
-                Okna.Kliknij(Logowanie, "Button_OK")
+                ' After the hint has closed (a message this brings comes through the same handler).
+                Logowanie.BeginInvoke(New Action(Sub()
+                                                     Logowanie.TextBox_Haslo.Text = Haslo
+                                                     Okna.Kliknij(Logowanie, "Button_OK")
+                                                 End Sub))
             Next
         End If
     End Sub

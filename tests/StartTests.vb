@@ -90,4 +90,23 @@ Public Class StartTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Akceptacja_warunkow_licencji_bez_serwerow_producenta_konczy_program()
+        S.Polacz()
+        Using Rejestr = Klucz_Rejestru.Zachowaj(), Glowna As New Form_Glowna
+            ' Configured, but the terms not accepted yet.
+            For Each Wartosc In {"Parametry L", "Parametry L data", "Parametry G", "Parametry G data"}
+                JK_Rejestry.Rejestr_Usun(Wartosc)
+            Next
+
+            Dim Okna_Startu = S.Uruchom(Glowna)
+
+            ' The acceptance goes to the vendor's FTP servers, which can't be reached: refused (the
+            ' login window still comes, then the program ends).
+            Assert.Contains(Okna_Startu, Function(o) o.StartsWith("JK_Form_Licencja"))
+            Assert.Equal("Nie", JK_Rejestry.Rejestr_Odczytaj("Parametry L"))
+            Assert.False(Glowna.Visible)
+        End Using
+    End Sub
+
 End Class
