@@ -17,7 +17,12 @@ Public Class JK_RichTextBox5
             ' The handle is shared, so the engine is loaded once per process and must be loaded
             ' before the RichEdit50W class below can be used.
             If moduleHandle = IntPtr.Zero Then
-                moduleHandle = LoadLibrary("msftedit.dll")
+                Try
+                    moduleHandle = LoadLibrary("msftedit.dll")
+                Catch ex As Exception When TypeOf ex Is EntryPointNotFoundException OrElse TypeOf ex Is DllNotFoundException
+                    ' No Windows loader (Mono): the platform's own RichTextBox is used as it is.
+                    Return MyBase.CreateParams
+                End Try
                 If moduleHandle.ToInt64() < 32 Then
                     Throw New Win32Exception(Marshal.GetLastWin32Error,
                                     "Could not load Msftedit.dll")

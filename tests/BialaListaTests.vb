@@ -4,7 +4,7 @@ Public Class BialaListaTests
 
     <Fact>
     Public Sub Checks_NIPs_on_the_white_list()
-        Using S As Serwer = Serwer.Uslugi()
+        Using S As Serwer = Serwer.Uslugi(), Demo = Okna_Wczytane.Zamykaj_Okno_Demo()
             Dim Odp = JK_Biala_Lista_Module.Obsluga_Biala_Lista_Wiele({"5261000036", "5261001403"})
             Assert.Equal("35102010260000000004400000,11114020040000000009900000", Odp.RachunkiBankowe("5261000036"))
             Assert.Equal("03102010260000000004400091", Odp.RachunkiBankowe("5261001403"))
@@ -16,7 +16,7 @@ Public Class BialaListaTests
 
     <Fact>
     Public Sub Checks_bank_accounts_on_the_white_list()
-        Using S As Serwer = Serwer.Uslugi()
+        Using S As Serwer = Serwer.Uslugi(), Demo = Okna_Wczytane.Zamykaj_Okno_Demo()
             Dim Odp = JK_Biala_Lista_Module.Obsluga_Biala_Lista_Wiele_RachunkowBankowych({"68102010260000000004400182", "83114020040000000009900159"})
             Assert.Equal(2, Odp.RachunkiBankowe.Count)
             Assert.Equal("68102010260000000004400182", Odp.RachunkiBankowe("5261002779"))

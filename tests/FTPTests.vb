@@ -9,7 +9,7 @@ Public Class FTPTests
         IO.Directory.CreateDirectory(Zrodlo)
         IO.File.WriteAllText(IO.Path.Combine(Zrodlo, "a.txt"), "pierwszy")
         IO.File.WriteAllText(IO.Path.Combine(Zrodlo, "b.txt"), "drugi")
-        Using S As Serwer = Serwer.FTP(Serwer_Katalog, "jan", "tajne"), R As New Rejestr_Testu, Demo = Okna.Zamykaj_Okno_Demo()
+        Using S As Serwer = Serwer.FTP(Serwer_Katalog, "jan", "tajne"), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo()
             R.Ustaw("Adres FTP", S.Adres)
             R.Ustaw("Użytkownik FTP", "jan")
             R.Ustaw("Hasło FTP", "tajne")

@@ -4,7 +4,7 @@ Public Class IPTests
 
     <Fact>
     Public Sub Looks_up_the_public_IP_address()
-        Using S As Serwer = Serwer.Uslugi(), R As New Rejestr_Testu
+        Using S As Serwer = Serwer.Uslugi(), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo()
             R.Pilnuj("Ostatni IP")
             JK_FTP.Pobranie_Publicznego_Adresu_IP()
             Dim Koniec As Date = Now.AddSeconds(10)

@@ -5,7 +5,7 @@ Public Class LicencjaTests
     <Fact>
     Public Sub Licence_servers_refuse_and_the_program_stays_in_demo_mode()
         Dim Bylo_SQL As Boolean = Module_JK_Tabele._Czy_Jest_SQL
-        Using S As Serwer = Serwer.Uslugi(), R As New Rejestr_Testu, Demo = Okna.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik(30000)
+        Using S As Serwer = Serwer.Uslugi(), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik(30000)
             R.Ustaw("NIP", "526-100-14-03")
             For Each K In {"Parametry", "Parametry1", "Parametry2", "Parametry3"} : R.Usun(K) : Next
             For Each K In {"Ścieżka do programu", "Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>", "Ostatni IP"} : R.Pilnuj(K) : Next

@@ -12,7 +12,7 @@ Public Class PocztaTests
     Private Shared Function Otworz_Ustawienia(akcja As Action(Of JK_Form_Poczta_SMTP_Ustawienia)) As JK_Form_Poczta_SMTP_Ustawienia
         Dim f As New JK_Form_Poczta_SMTP_Ustawienia
         AddHandler f.Shown, Sub() f.BeginInvoke(Sub() akcja(f))
-        Using Demo = Okna.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
+        Using Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
             f.ShowDialog()
         End Using
         Return f
@@ -62,7 +62,7 @@ Public Class PocztaTests
         Dim Pdf As String = Katalog & "_faktura.pdf", Txt As String = Katalog & "_opis.txt"
         IO.File.WriteAllText(Pdf, "%PDF-1.4 zmyślona")
         IO.File.WriteAllText(Txt, "opis")
-        Using S As Serwer = Serwer.SMTP(Katalog), R As New Rejestr_Testu, Demo = Okna.Zamykaj_Okno_Demo()
+        Using S As Serwer = Serwer.SMTP(Katalog), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo()
             For Each K In Klucze : R.Pilnuj(K) : Next
             R.Ustaw("Ścieżka do plików LOG", IO.Path.GetTempPath())
             Ustaw_Konto(S.Adres, S.Port)

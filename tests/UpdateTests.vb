@@ -41,7 +41,7 @@ Public Class UpdateTests
     Public Sub Finds_a_newer_version_and_downloads_it_with_the_unpacker()
         Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
         Dim Cel_7z As String = Katalog & "_nowa.7z", Cel_Exe As String = Katalog & "_Instalka_7z.exe"
-        Using S As Serwer = Serwer_Aktualizacji(Katalog, Nowsza_Wersja()), R As New Rejestr_Testu, Demo = Okna.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik(60000)
+        Using S As Serwer = Serwer_Aktualizacji(Katalog, Nowsza_Wersja()), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik(60000)
             R.Ustaw("Serwer_WWW1", S.Adres & "Aplikacje/")
             R.Ustaw("Serwer_WWW2", S.Adres & "Wspolny/")
             ' The downloads report back on the window thread, as in the program (xunit's own context would
@@ -53,12 +53,12 @@ Public Class UpdateTests
             Assert.NotNull(Status)
             Assert.Contains("Nowa wersja (" & Nowsza_Wersja() & ") gotowa do pobrania!", Opisy(Status))
 
-            Okna.Wybierz_Sciezke(Cel_7z)
+            Okna_Wczytane.Wybierz_Sciezke(Cel_7z)
             Okna.Kliknij(Status, "TSB_Piorun")
             Assert.True(Czekaj(Function() Opisy(Status).Contains("Czy pobrać program do rozpakowania aktualizacji?")), Opisy(Status))
             Assert.Equal("7z nowej wersji", IO.File.ReadAllText(Cel_7z))
 
-            Okna.Wybierz_Sciezke(Cel_Exe)
+            Okna_Wczytane.Wybierz_Sciezke(Cel_Exe)
             Okna.Kliknij(Status, "TSB_Piorun")
             Assert.True(Czekaj(Function() IO.File.Exists(Cel_Exe) AndAlso Opisy(Status).Contains(Cel_Exe)), Opisy(Status))
             Assert.Equal("program do rozpakowania", IO.File.ReadAllText(Cel_Exe))
@@ -71,7 +71,7 @@ Public Class UpdateTests
     <Fact>
     Public Sub Downloads_a_chosen_version_from_the_update_server()
         Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
-        Using S As Serwer = Serwer_Aktualizacji(Katalog, "2024.6.0.0"), R As New Rejestr_Testu, Limit = Okna.Bezpiecznik()
+        Using S As Serwer = Serwer_Aktualizacji(Katalog, "2024.6.0.0"), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
             R.Ustaw("Serwer_WWW1", S.Adres & "Aplikacje/")
             Dim Plik As String = New JK_Pobieranie_Aplikacji_Class()._Pobieranie_Nowej_Wersji_Aplikacji(My_Nazwa(), "2024_6_0_0")
             Assert.Equal("7z nowej wersji", IO.File.ReadAllText(Plik))
@@ -83,7 +83,7 @@ Public Class UpdateTests
     <Fact>
     Public Sub Shows_the_better_versions_from_the_vendors_price_list()
         Dim Byla_Wersja As String = Module_JK_Licencja._Licencja_Wersja
-        Using S As Serwer = Serwer.Uslugi(), R As New Rejestr_Testu, Limit = Okna.Bezpiecznik()
+        Using S As Serwer = Serwer.Uslugi(), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
             R.Pilnuj("Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>")
             R.Pilnuj("Pomijaj komunikaty nr")
             Module_JK_Licencja._Licencja_Wersja = "STANDARD"
