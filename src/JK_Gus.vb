@@ -24,13 +24,27 @@ Public Module JK_Gus
             Call Wait.Pokaz("GUS" & vbNewLine & "...", FormStartPosition.CenterParent, _Form_Wolajacy)
             ' DoEvents lets the wait window paint before the blocking service call.
             Application.DoEvents()
-            Dim temp As JK_Struktury.Podmiot = Obsluga_GUS_Jeden(_Szukany, _SzukanyTyp)
+            Dim temp As JK_Struktury.Podmiot = Bez_Kontekstu(Function() Obsluga_GUS_Jeden(_Szukany, _SzukanyTyp))
             Call Wait.Ukryj()
             Application.DoEvents()
             Return temp
         Else
-            Return Obsluga_GUS_Jeden(_Szukany, _SzukanyTyp)
+            Return Bez_Kontekstu(Function() Obsluga_GUS_Jeden(_Szukany, _SzukanyTyp))
         End If
+    End Function
+    ''' <summary>
+    ''' Runs the service calls without the window's synchronization context: Mono's WCF client posts work
+    ''' to it while the window thread waits for the reply, and a look-up made from a window then stalls
+    ''' until the call times out (a minute).
+    ''' </summary>
+    Private Function Bez_Kontekstu(Of T)(Wywolanie As Func(Of T)) As T
+        Dim Kontekst As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
+        Try
+            Return Wywolanie()
+        Finally
+            Threading.SynchronizationContext.SetSynchronizationContext(Kontekst)
+        End Try
     End Function
     ''' <summary>
     ''' Logs in, runs one search and reads the XML reply by plain string search. An empty reply
@@ -127,12 +141,12 @@ Public Module JK_Gus
             Dim Wait As New FenmeRia.JK_Wait
             Call Wait.Pokaz("GUS" & vbNewLine & "...", FormStartPosition.CenterParent, _Form_Wolajacy)
             Application.DoEvents()
-            Dim temp As List(Of JK_Struktury.Podmiot) = Obsluga_GUS_Wiele0(_Szukane, _SzukanyTyp)
+            Dim temp As List(Of JK_Struktury.Podmiot) = Bez_Kontekstu(Function() Obsluga_GUS_Wiele0(_Szukane, _SzukanyTyp))
             Call Wait.Ukryj()
             Application.DoEvents()
             Return temp
         Else
-            Return Obsluga_GUS_Wiele0(_Szukane, _SzukanyTyp)
+            Return Bez_Kontekstu(Function() Obsluga_GUS_Wiele0(_Szukane, _SzukanyTyp))
         End If
     End Function
     ''' <summary>

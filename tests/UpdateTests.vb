@@ -40,7 +40,13 @@ Public Class UpdateTests
     <Fact>
     Public Sub Finds_a_newer_version_and_downloads_it_with_the_unpacker()
         Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
-        Dim Cel_7z As String = Katalog & "_nowa.7z", Cel_Exe As String = Katalog & "_Instalka_7z.exe"
+        Dim Pobrane As String = Katalog & "_pobrane"
+        Dim Cel_7z As String = IO.Path.Combine(Pobrane, "nowa.7z"), Cel_Exe As String = IO.Path.Combine(Pobrane, "Instalka_7z.exe")
+        IO.Directory.CreateDirectory(Pobrane)
+        ' The save dialogs open in the program's download folder, Temp at first. On a test machine Temp holds
+        ' thousands of files, and Mono's file list then fails to paint (X11 BadAlloc) and the dialog returns
+        ' Cancel: the user's download folder here is an empty one.
+        GetType(Module_JK_Update).GetField("_Gdzie_Pobrac", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Pobrane)
         Using S As Serwer = Serwer_Aktualizacji(Katalog, Nowsza_Wersja()), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik(60000)
             R.Ustaw("Serwer_WWW1", S.Adres & "Aplikacje/")
             R.Ustaw("Serwer_WWW2", S.Adres & "Wspolny/")
@@ -65,7 +71,7 @@ Public Class UpdateTests
             Status.Close()
             Threading.SynchronizationContext.SetSynchronizationContext(Kontekst)
         End Using
-        IO.Directory.Delete(Katalog, True) : IO.File.Delete(Cel_7z) : IO.File.Delete(Cel_Exe)
+        IO.Directory.Delete(Katalog, True) : IO.Directory.Delete(Pobrane, True)
     End Sub
 
     <Fact>

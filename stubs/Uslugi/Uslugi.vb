@@ -68,9 +68,6 @@ Module Uslugi
         Kontekst.Response.StatusCode = Kod
         Kontekst.Response.ContentType = If(Typ.Contains("charset") OrElse Typ.StartsWith("multipart"), Typ, Typ & "; charset=utf-8")
         Kontekst.Response.ContentLength64 = Bajty.Length
-        ' Każda odpowiedź zamyka połączenie: HttpListener Mono czasem nie podejmuje kolejnego zapytania na
-        ' połączeniu utrzymanym (keep-alive), a klient czeka wtedy do upływu czasu.
-        Kontekst.Response.KeepAlive = False
         Kontekst.Response.OutputStream.Write(Bajty, 0, Bajty.Length)
         Kontekst.Response.Close()
     End Sub
