@@ -244,6 +244,7 @@ Public Module Module_JK_Update
         Dim Numer_Wersji As String = ""
 
         Numer_Wersji = TextReader.ReadToEnd
+        TextReader.Close()
         Numer_Wersji = Numer_Wersji.Replace(".", "_")
 
         SaveFileDialog1.FileName = My.Application.Info.AssemblyName & "_v" & Numer_Wersji & ".7z"

@@ -24,4 +24,22 @@ Public Class BialaListaTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub A_refused_query_is_reported_and_gives_no_accounts()
+        Dim Nipy As String() = Enumerable.Range(0, 31).Select(Function(i) (5261000036L + i).ToString).ToArray
+        Using S As Serwer = Serwer.Uslugi(), Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), R As New Rejestr_Testu, Limit = Okna.Bezpiecznik()
+            R.Ustaw("Ścieżka do plików LOG", IO.Path.GetTempPath())
+            Dim Komunikat As String = ""
+            Okna_Wczytane.Gdy_Wczytane(Of JK_Form_Komunikat)(
+                Sub(f)
+                    Komunikat = f.Label1.Text
+                    Okna.Kliknij(f, "OK_Button")
+                End Sub)
+            ' The register answers at most 30 numbers at once.
+            Dim Odp = JK_Biala_Lista_Module.Obsluga_Biala_Lista_Wiele(Nipy)
+            Assert.Empty(Odp.RachunkiBankowe)
+            Assert.Contains("Błąd pobierania danych z Białej listy", Komunikat)
+        End Using
+    End Sub
+
 End Class

@@ -168,4 +168,26 @@ Public Class PayNowTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Older_payment_window_starts_a_payment_that_stays_unpaid()
+        Using S As Serwer = Serwer.Uslugi(), Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik(60000), Okno As New Form_PayNow
+            ' Its opener offers the versions, as PayNow_Module does for the new window; the user picks one.
+            Okno.ComboBox_Wersja.Items.Add("STANDARD => 999,00 PLN netto")
+            Dim Status As String = ""
+            Okna_Wczytane.Gdy_Wczytane(Of Form_PayNow)(
+                Sub(f)
+                    f.ComboBox_Wersja.SelectedIndex = 0
+                    f.TextBox_NazwaKNT.Text = "TESTOWE BIURO RACHUNKOWE SPÓŁKA JAWNA"
+                    f.CheckBox1.Checked = True
+                    Okna.Kliknij(f, "Button_Zaplac")
+                    Status = f.Label_Status.Text
+                    f.Close()
+                End Sub)
+            Okno.ShowDialog()
+            Assert.Equal("999,00", Okno.Label_Cena.Text)
+            Assert.Equal("Bład uruchomienia płatności!", Status)
+            Assert.Equal("Rozpoczęta", JK_Komunikacja.JK_Komunikacja_Odbierz_JK(Pole(Of String)(Okno, "_ID_transakcji"), Pole(Of String)(Okno, "_Payment_GUID"), PayNow_Module.Signature_Key, PayNow_Module.Api_Key))
+        End Using
+    End Sub
+
 End Class

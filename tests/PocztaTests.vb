@@ -80,4 +80,26 @@ Public Class PocztaTests
         IO.Directory.Delete(Katalog, True) : IO.File.Delete(Pdf) : IO.File.Delete(Txt)
     End Sub
 
+    <Fact>
+    Public Sub Mail_to_an_unreachable_server_is_reported_and_not_sent()
+        Using R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
+            For Each K In Klucze : R.Pilnuj(K) : Next
+            R.Ustaw("Ścieżka do plików LOG", IO.Path.GetTempPath())
+            ' A port nothing listens on.
+            Dim Sluchacz As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            Sluchacz.Start()
+            Dim Port As Integer = CType(Sluchacz.LocalEndpoint, Net.IPEndPoint).Port
+            Sluchacz.Stop()
+            Ustaw_Konto("127.0.0.1", Port)
+            Dim Komunikat As String = ""
+            Okna_Wczytane.Gdy_Wczytane(Of JK_Form_Komunikat)(
+                Sub(f)
+                    Komunikat = f.Label1.Text
+                    Okna.Kliknij(f, "OK_Button")
+                End Sub)
+            Assert.False(Module_JK_Poczta.JK_Wyslij_PoczteSMTP("", "klient@firma.example", "", "Temat", "Treść", False, False))
+            Assert.Contains("JK_Wyslij_PoczteSMTP", Komunikat)
+        End Using
+    End Sub
+
 End Class

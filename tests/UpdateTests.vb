@@ -68,6 +68,9 @@ Public Class UpdateTests
             Okna.Kliknij(Status, "TSB_Piorun")
             Assert.True(Czekaj(Function() IO.File.Exists(Cel_Exe) AndAlso Opisy(Status).Contains(Cel_Exe)), Opisy(Status))
             Assert.Equal("program do rozpakowania", IO.File.ReadAllText(Cel_Exe))
+            ' Checking again in the same session works (the version file is free again).
+            Module_JK_Update.JK_Update_Start(False, Nothing)
+            Assert.True(Czekaj(Function() Opisy(Status).Split(CChar(vbLf)).Count(Function(l) l.StartsWith("Nowa wersja")) = 2), Opisy(Status))
             Status.Close()
             Threading.SynchronizationContext.SetSynchronizationContext(Kontekst)
         End Using
@@ -109,6 +112,25 @@ Public Class UpdateTests
             Assert.DoesNotContain("STANDARD =>", Tekst)
             Assert.Equal("Nie", JK_Rejestry.Rejestr_Odczytaj("Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Update_server_without_the_version_file_is_reported()
+        Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
+        Using S As Serwer = Serwer.FTP(Katalog), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
+            R.Ustaw("Serwer_WWW1", S.Adres & "Aplikacje/")
+            R.Ustaw("Serwer_WWW2", S.Adres & "Wspolny/")
+            Dim Kontekst As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+            Module_JK_Update.JK_Update_Start(False, Nothing)
+            Dim Status As JK_Form_Status = Czekaj(Function() Application.OpenForms.OfType(Of JK_Form_Status).FirstOrDefault(Function(f) Opisy(f).Contains("Błąd")))
+            Threading.SynchronizationContext.SetSynchronizationContext(Kontekst)
+            Assert.NotNull(Status)
+            Assert.Contains("Błąd: Proszę sprawdzić połączenie z internetem, spróbować później lub brak aktualizacji.", Opisy(Status))
+            Assert.False(Status.TSB_Piorun.Available)
+            Status.Close()
+        End Using
+        IO.Directory.Delete(Katalog, True)
     End Sub
 
 End Class
