@@ -12,7 +12,7 @@ Public Class PocztaTests
     Private Shared Function Otworz_Ustawienia(akcja As Action(Of JK_Form_Poczta_SMTP_Ustawienia)) As JK_Form_Poczta_SMTP_Ustawienia
         Dim f As New JK_Form_Poczta_SMTP_Ustawienia
         AddHandler f.Shown, Sub() f.BeginInvoke(Sub() akcja(f))
-        Using Demo = Okna.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
+        Using Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
             f.ShowDialog()
         End Using
         Return f
@@ -62,7 +62,7 @@ Public Class PocztaTests
         Dim Pdf As String = Katalog & "_faktura.pdf", Txt As String = Katalog & "_opis.txt"
         IO.File.WriteAllText(Pdf, "%PDF-1.4 zmyślona")
         IO.File.WriteAllText(Txt, "opis")
-        Using S As Serwer = Serwer.SMTP(Katalog), R As New Rejestr_Testu, Demo = Okna.Zamykaj_Okno_Demo()
+        Using S As Serwer = Serwer.SMTP(Katalog), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo()
             For Each K In Klucze : R.Pilnuj(K) : Next
             R.Ustaw("Ścieżka do plików LOG", IO.Path.GetTempPath())
             Ustaw_Konto(S.Adres, S.Port)
@@ -78,6 +78,28 @@ Public Class PocztaTests
             Assert.Contains("Dzień dobry, w załączniku <strong>faktura</strong>.", Html)
         End Using
         IO.Directory.Delete(Katalog, True) : IO.File.Delete(Pdf) : IO.File.Delete(Txt)
+    End Sub
+
+    <Fact>
+    Public Sub Mail_to_an_unreachable_server_is_reported_and_not_sent()
+        Using R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
+            For Each K In Klucze : R.Pilnuj(K) : Next
+            R.Ustaw("Ścieżka do plików LOG", IO.Path.GetTempPath())
+            ' A port nothing listens on.
+            Dim Sluchacz As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            Sluchacz.Start()
+            Dim Port As Integer = CType(Sluchacz.LocalEndpoint, Net.IPEndPoint).Port
+            Sluchacz.Stop()
+            Ustaw_Konto("127.0.0.1", Port)
+            Dim Komunikat As String = ""
+            Okna_Wczytane.Gdy_Wczytane(Of JK_Form_Komunikat)(
+                Sub(f)
+                    Komunikat = f.Label1.Text
+                    Okna.Kliknij(f, "OK_Button")
+                End Sub)
+            Assert.False(Module_JK_Poczta.JK_Wyslij_PoczteSMTP("", "klient@firma.example", "", "Temat", "Treść", False, False))
+            Assert.Contains("JK_Wyslij_PoczteSMTP", Komunikat)
+        End Using
     End Sub
 
 End Class

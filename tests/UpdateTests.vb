@@ -40,8 +40,14 @@ Public Class UpdateTests
     <Fact(Skip:="Flaky on this machine: the second download (the unpacker) is sometimes cancelled; open in the closing note")>
     Public Sub Finds_a_newer_version_and_downloads_it_with_the_unpacker()
         Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
-        Dim Cel_7z As String = Katalog & "_nowa.7z", Cel_Exe As String = Katalog & "_Instalka_7z.exe"
-        Using S As Serwer = Serwer_Aktualizacji(Katalog, Nowsza_Wersja()), R As New Rejestr_Testu, Demo = Okna.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik(60000)
+        Dim Pobrane As String = Katalog & "_pobrane"
+        Dim Cel_7z As String = IO.Path.Combine(Pobrane, "nowa.7z"), Cel_Exe As String = IO.Path.Combine(Pobrane, "Instalka_7z.exe")
+        IO.Directory.CreateDirectory(Pobrane)
+        ' The save dialogs open in the program's download folder, Temp at first. On a test machine Temp holds
+        ' thousands of files, and Mono's file list then fails to paint (X11 BadAlloc) and the dialog returns
+        ' Cancel: the user's download folder here is an empty one.
+        GetType(Module_JK_Update).GetField("_Gdzie_Pobrac", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Pobrane)
+        Using S As Serwer = Serwer_Aktualizacji(Katalog, Nowsza_Wersja()), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik(60000)
             R.Ustaw("Serwer_WWW1", S.Adres & "Aplikacje/")
             R.Ustaw("Serwer_WWW2", S.Adres & "Wspolny/")
             ' The downloads report back on the window thread, as in the program (xunit's own context would
@@ -53,25 +59,28 @@ Public Class UpdateTests
             Assert.NotNull(Status)
             Assert.Contains("Nowa wersja (" & Nowsza_Wersja() & ") gotowa do pobrania!", Opisy(Status))
 
-            Okna.Wybierz_Sciezke(Cel_7z)
+            Okna_Wczytane.Wybierz_Sciezke(Cel_7z)
             Okna.Kliknij(Status, "TSB_Piorun")
             Assert.True(Czekaj(Function() Opisy(Status).Contains("Czy pobrać program do rozpakowania aktualizacji?")), Opisy(Status))
             Assert.Equal("7z nowej wersji", IO.File.ReadAllText(Cel_7z))
 
-            Okna.Wybierz_Sciezke(Cel_Exe)
+            Okna_Wczytane.Wybierz_Sciezke(Cel_Exe)
             Okna.Kliknij(Status, "TSB_Piorun")
             Assert.True(Czekaj(Function() IO.File.Exists(Cel_Exe) AndAlso Opisy(Status).Contains(Cel_Exe)), Opisy(Status))
             Assert.Equal("program do rozpakowania", IO.File.ReadAllText(Cel_Exe))
+            ' Checking again in the same session works (the version file is free again).
+            Module_JK_Update.JK_Update_Start(False, Nothing)
+            Assert.True(Czekaj(Function() Opisy(Status).Split(CChar(vbLf)).Count(Function(l) l.StartsWith("Nowa wersja")) = 2), Opisy(Status))
             Status.Close()
             Threading.SynchronizationContext.SetSynchronizationContext(Kontekst)
         End Using
-        IO.Directory.Delete(Katalog, True) : IO.File.Delete(Cel_7z) : IO.File.Delete(Cel_Exe)
+        IO.Directory.Delete(Katalog, True) : IO.Directory.Delete(Pobrane, True)
     End Sub
 
     <Fact>
     Public Sub Downloads_a_chosen_version_from_the_update_server()
         Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
-        Using S As Serwer = Serwer_Aktualizacji(Katalog, "2024.6.0.0"), R As New Rejestr_Testu, Limit = Okna.Bezpiecznik()
+        Using S As Serwer = Serwer_Aktualizacji(Katalog, "2024.6.0.0"), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
             R.Ustaw("Serwer_WWW1", S.Adres & "Aplikacje/")
             Dim Plik As String = New JK_Pobieranie_Aplikacji_Class()._Pobieranie_Nowej_Wersji_Aplikacji(My_Nazwa(), "2024_6_0_0")
             Assert.Equal("7z nowej wersji", IO.File.ReadAllText(Plik))
@@ -83,7 +92,7 @@ Public Class UpdateTests
     <Fact>
     Public Sub Shows_the_better_versions_from_the_vendors_price_list()
         Dim Byla_Wersja As String = Module_JK_Licencja._Licencja_Wersja
-        Using S As Serwer = Serwer.Uslugi(), R As New Rejestr_Testu, Limit = Okna.Bezpiecznik()
+        Using S As Serwer = Serwer.Uslugi(), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
             R.Pilnuj("Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>")
             R.Pilnuj("Pomijaj komunikaty nr")
             Module_JK_Licencja._Licencja_Wersja = "STANDARD"
@@ -103,6 +112,25 @@ Public Class UpdateTests
             Assert.DoesNotContain("STANDARD =>", Tekst)
             Assert.Equal("Nie", JK_Rejestry.Rejestr_Odczytaj("Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Update_server_without_the_version_file_is_reported()
+        Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
+        Using S As Serwer = Serwer.FTP(Katalog), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
+            R.Ustaw("Serwer_WWW1", S.Adres & "Aplikacje/")
+            R.Ustaw("Serwer_WWW2", S.Adres & "Wspolny/")
+            Dim Kontekst As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+            Module_JK_Update.JK_Update_Start(False, Nothing)
+            Dim Status As JK_Form_Status = Czekaj(Function() Application.OpenForms.OfType(Of JK_Form_Status).FirstOrDefault(Function(f) Opisy(f).Contains("Błąd")))
+            Threading.SynchronizationContext.SetSynchronizationContext(Kontekst)
+            Assert.NotNull(Status)
+            Assert.Contains("Błąd: Proszę sprawdzić połączenie z internetem, spróbować później lub brak aktualizacji.", Opisy(Status))
+            Assert.False(Status.TSB_Piorun.Available)
+            Status.Close()
+        End Using
+        IO.Directory.Delete(Katalog, True)
     End Sub
 
 End Class
