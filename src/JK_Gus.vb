@@ -60,7 +60,11 @@ Public Module JK_Gus
         wsHttpBindingVar.MessageEncoding = WSMessageEncoding.Mtom
 
         Dim wsBIRPubl As EndpointAddress = New EndpointAddress(My.Settings.FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl)
-        Dim usluga As FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient = New FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient(wsHttpBindingVar, wsBIRPubl)
+        ' Mono's WSHttpBinding always brings a transaction flow element whose factory leaves an open
+        ' transaction on the calling thread (every later SQL connection would enlist in it): left out.
+        Dim Wiazanie As New CustomBinding(wsHttpBindingVar)
+        Wiazanie.Elements.Remove(Wiazanie.Elements.Find(Of TransactionFlowBindingElement)())
+        Dim usluga As FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient = New FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient(Wiazanie, wsBIRPubl)
         usluga.Open()
         ' The key returned by the login call is sent as the "sid" HTTP header on the later calls.
         Dim key As String = usluga.Zaloguj("YOUR_BIR_USER_KEY")
@@ -200,6 +204,8 @@ Public Module JK_Gus
         ' The reply for 20 numbers is longer than 8192 characters, the string quota Mono's MTOM encoder keeps (.NET lifts it for buffered replies).
         Dim Wiazanie As New CustomBinding(wsHttpBindingVar)
         Wiazanie.Elements.Find(Of MtomMessageEncodingBindingElement)().ReaderQuotas.MaxStringContentLength = Integer.MaxValue
+        ' Without Mono's transaction flow element (see Obsluga_GUS_Jeden).
+        Wiazanie.Elements.Remove(Wiazanie.Elements.Find(Of TransactionFlowBindingElement)())
         Dim usluga As FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient = New FenmeRia.UslugaBIRpubl.UslugaBIRzewnPublClient(Wiazanie, wsBIRPubl)
         usluga.Open()
         Dim key As String = usluga.Zaloguj("YOUR_BIR_USER_KEY")

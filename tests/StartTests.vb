@@ -24,7 +24,7 @@ Public Class StartTests
             Assert.Contains("Połączenie z serwerem SQL NIE powiodło się", Okna_Startu(1))
             Assert.StartsWith("JK_Form_Konfiguracja", Okna_Startu(2))
             Assert.Contains(Okna_Startu, Function(o) o.StartsWith("JK_Form_Logowanie_Kafelki"))
-            Assert.DoesNotContain(Okna_Startu, Function(o) o.StartsWith("Wyjątek"))
+            Assert.True(Not Okna_Startu.Any(Function(o) o.StartsWith("Wyjątek")), String.Join(vbLf, Okna_Startu))
             Assert.True(True.Equals(Glowna.Tag))
             Assert.True(Glowna.Visible)
             ' Admin (ParamT_1 "Tak") sees all three items.
