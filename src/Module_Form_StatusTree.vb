@@ -137,7 +137,7 @@ Public Module Module_Form_StatusTree
 
     ''' <summary>
     ''' Stores the message in JK_StatusTree and returns the ID the database gave it. Without an
-    ''' open database the next free number of this run is used.
+    ''' open database, or when this run holds that ID already, the next free number of this run is used.
     ''' </summary>
     Private Function Form_StatusTree_Zapisz_Do_Tabeli_SQL(_Parent_ID As Integer, _Tekst As String, _Ikona As _TN_Image, _Kolor As _Tlo) As Integer
         If _Czy_Jest_SQL AndAlso Not IsNothing(Connection_Baza) AndAlso Connection_Baza.State = ConnectionState.Open Then
@@ -155,7 +155,10 @@ Public Module Module_Form_StatusTree
                     _Polecenie.Parameters.AddWithValue("@Status", CInt(_Kolor))
                     _Polecenie.Parameters.AddWithValue("@Ikona", _Ikona.ToString)
                     _Polecenie.Parameters.AddWithValue("@Kolor", CInt(_Kolor))
-                    Return CInt(_Polecenie.ExecuteScalar())
+                    ' The messages from before the connection keep numbers of this run, which the
+                    ' database's numbering may repeat: then the next free number of this run.
+                    Dim _ID As Integer = CInt(_Polecenie.ExecuteScalar())
+                    If IsNothing(Form_StatusTree_Tabela.Rows.Find(_ID)) Then Return _ID
                 End Using
             Catch ex As Exception
                 ' Not reported through the error handling, which writes to this window again; the
