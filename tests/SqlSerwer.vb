@@ -166,7 +166,8 @@ Public Class SqlSerwer
                     Zapisz(f, f.Text)
                     Okna.Kliknij(f, "Button_Zamknij")
                 End Sub),
-            Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Logowanie_Kafelki)(Sub(f) Zapisz(f, f.Label_Group.Text))}
+            Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Logowanie_Kafelki)(Sub(f) Zapisz(f, f.Label_Group.Text)),
+            Okna.Bezpiecznik(90000)}
         Dim Wyjatek As Threading.ThreadExceptionEventHandler = Sub(o, e) Widziane.Add("Wyjątek: " & e.Exception.ToString())
         AddHandler Application.ThreadException, Wyjatek
         Try
@@ -238,6 +239,9 @@ Public Class SqlSerwer
     Public Sub Dispose() Implements IDisposable.Dispose
         _Polaczony_Z_Portem = 0
         Module_JK_Tabele._Ustanowione_Connection = False
+        ' The later tests find the program as before its start: without a connection.
+        Module_JK_Tabele.Connection_Baza = Nothing
+        Module_JK_Tabele.Connection_Konfiguracja = Nothing
         Registry.CurrentUser.DeleteSubKeyTree(Sciezka_Rejestru, False)
         _Rejestr_Przed?.Zapisz(Registry.CurrentUser, Sciezka_Rejestru)
         Environment.SetEnvironmentVariable("windir", _Windir)

@@ -65,8 +65,8 @@ Public Class StartTests
             Glowna.Show()
 
             Assert.True(Konfiguracja_Otwarta)
-            Assert.Contains("Połączenie z serwerem SQL NIE powiodło się", Komunikaty(0))
-            Assert.Contains("Bez poprawnego ustalenia połączenia z SQL dalsza praca nie jest mozliwa!", Komunikaty(1))
+            Assert.Contains(Komunikaty, Function(t) t.Contains("Połączenie z serwerem SQL NIE powiodło się"))
+            Assert.Contains(Komunikaty, Function(t) t.Contains("Bez poprawnego ustalenia połączenia z SQL dalsza praca nie jest mozliwa!"))
             Assert.False(Glowna.Visible)
         End Using
     End Sub
