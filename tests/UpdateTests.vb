@@ -37,7 +37,7 @@ Public Class UpdateTests
         Return (GetType(JK_Form_Status).Assembly.GetName().Version.Major + 1) & ".0.0.0"
     End Function
 
-    <Fact(Skip:="Flaky on this machine: the second download (the unpacker) is sometimes cancelled; open in the closing note")>
+    <Fact>
     Public Sub Finds_a_newer_version_and_downloads_it_with_the_unpacker()
         Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
         Dim Pobrane As String = Katalog & "_pobrane"
