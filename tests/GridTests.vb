@@ -85,8 +85,12 @@ Public Class GridTests
         Return k
     End Function
 
-    ''' <summary>Opens the window and places the grid on it, bound to a copy of the table.</summary>
-    Friend Shared Function Otworz(nazwa As String, Optional k As JKDGV_Class.Kolumny_Class = Nothing, Optional dt As DataTable = Nothing, Optional tylko_odczyt As Boolean = True) As Okno
+    ''' <summary>
+    ''' Opens the window and places the grid on it, bound to a copy of the table, or with
+    ''' zrodlo_SQL to the query on that FROM (and warunek_SQL as its WHERE) in the company database.
+    ''' </summary>
+    Friend Shared Function Otworz(nazwa As String, Optional k As JKDGV_Class.Kolumny_Class = Nothing, Optional dt As DataTable = Nothing, Optional tylko_odczyt As Boolean = True,
+                                  Optional zrodlo_SQL As String = Nothing, Optional warunek_SQL As String = Nothing) As Okno
         Dim o As New Okno
         o.F = New Form_Pusta With {.Name = nazwa, .Size = New Size(640, 360), .StartPosition = FormStartPosition.Manual, .Location = New Point(0, 0)}
         o.DGV = New DataGridView With {.Name = "DGV", .Location = New Point(4, 30), .Size = New Size(620, 260), .AllowUserToAddRows = False, .RowHeadersVisible = False, .MultiSelect = False, .ReadOnly = tylko_odczyt}
@@ -96,7 +100,8 @@ Public Class GridTests
         o.F.Controls.AddRange({o.DGV, o.TB, o.Filtruj, o.Kasuj})
         o.F.Show()
         o.G = New JKDGV_Class(o.DGV, If(k, Kolumny()), Nothing, o.Filtruj, o.Kasuj, o.TB, Nothing, Nothing, True, Nothing, Nothing, Nothing, Nothing, Nothing,
-                              JKDGV_Class.DataSource_Type_Enum.LocalDataTable, Nothing, Nothing, Nothing, Nothing, False, -1, If(dt, Tabela()), Nothing)
+                              If(zrodlo_SQL Is Nothing, JKDGV_Class.DataSource_Type_Enum.LocalDataTable, JKDGV_Class.DataSource_Type_Enum.SQLDataTable), Nothing, zrodlo_SQL, warunek_SQL, Nothing, False, -1,
+                              If(dt, Tabela()), Nothing)
         Application.DoEvents()
         Return o
     End Function

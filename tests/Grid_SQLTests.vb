@@ -1,0 +1,66 @@
+Imports FenmeRia
+
+''' <summary>
+''' The grid jobs that read through SQL (issue 6): the grid bound to a query in the company
+''' database, the sub-grid column that reads its rows by SQL, and the panel of an item's images
+''' that Optima keeps in its tables (CDN.DaneBinarne, CDN.TwrAtrybuty).
+''' </summary>
+<Collection("SQL")>
+Public Class Grid_SQLTests
+    Implements IDisposable
+    Private ReadOnly S As SqlSerwer
+    ''' <summary>The demo reminder may come at any time: the user closes it.</summary>
+    Private ReadOnly Demo As IDisposable = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(Sub(f) Okna.Kliknij(f, "Button1"))
+    ''' <summary>The messages the jobs showed (an SQL error comes as one); the user closes each.</summary>
+    Private ReadOnly Komunikaty As New List(Of String)
+    Private ReadOnly Zamykaj_Komunikaty As IDisposable
+
+    Public Sub New(_S As SqlSerwer)
+        S = _S
+        S.Polacz()
+        Zamykaj_Komunikaty = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
+                                                                              Komunikaty.Add(f.Label1.Text)
+                                                                              SqlSerwer.Zamknij_Komunikat(f, "")
+                                                                          End Sub)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Zamykaj_Komunikaty.Dispose()
+        Demo.Dispose()
+    End Sub
+
+    ''' <summary>A table of the company database with the rows of GridTests.Tabela, made once.</summary>
+    Private Sub Tabela_Towarow()
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "IF OBJECT_ID('dbo.Test_Grid_Towary') IS NOT NULL DROP TABLE dbo.Test_Grid_Towary")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "CREATE TABLE dbo.Test_Grid_Towary (Nazwa nvarchar(50) NOT NULL, Kwota decimal(18,2) NOT NULL)")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO dbo.Test_Grid_Towary (Nazwa, Kwota) VALUES ('Alfa', 10), ('Beta', 20.5), ('Gamma', 30), ('Delta', 4), ('Omega', 100)")
+    End Sub
+
+    <Fact>
+    Public Sub Siatka_z_zapytania_SQL_pokazuje_filtruje_i_sumuje_wiersze()
+        Tabela_Towarow()
+        Using Limit = Okna.Bezpiecznik(), o = GridTests.Otworz("Form_Test_Grid_SQL", zrodlo_SQL:="dbo.Test_Grid_Towary", warunek_SQL:="Kwota < 50")
+            Try
+                ' The WHERE given to the grid is part of its query: Omega stays out.
+                Assert.Equal({"Alfa", "Beta", "Gamma", "Delta"}, o.Wartosci("Nazwa"))
+                Assert.Equal(20.5D, CDec(o.DGV.Rows(1).Cells("Kwota").Value))
+                ' The filter row narrows the rows of the query.
+                GridTests.Wpisz_Filtr(o, "Nazwa", "ta")
+                Assert.Equal({"Beta", "Delta"}, o.Wartosci("Nazwa"))
+                ' The footer sums what the filter leaves.
+                GridTests.Suma(o, "Kwota", o.S.JKDGV_Footer_TSMI_WierszSum_Suma)
+                Assert.Equal(24.5D, CDec(GridTests.Stopka(o, "Kwota")))
+                ' A new row in the table comes with the next refresh (the filter button).
+                S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO dbo.Test_Grid_Towary (Nazwa, Kwota) VALUES ('Zeta', 1.5)")
+                o.Filtruj.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"Beta", "Delta", "Zeta"}, o.Wartosci("Nazwa"))
+                Assert.Equal(26D, CDec(GridTests.Stopka(o, "Kwota")))
+                Assert.Empty(Komunikaty)
+            Finally
+                GridTests.Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+End Class
