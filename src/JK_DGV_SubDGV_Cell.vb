@@ -106,16 +106,16 @@ Friend Class JK_DGV_SubDGV_Cell
     ''' Reloads the nested grid from the query settings this cell holds now.
     ''' </summary>
     Public Sub OdswiezDane(ByVal rowIndex As Integer, ByVal colIndex As Integer)
-        Call Ustaw__DataGridView()
+        Call Ustaw__DataGridView(rowIndex)
     End Sub
 
-    Private Sub Ustaw__DataGridView()
+    Private Sub Ustaw__DataGridView(ByVal rowIndex As Integer)
         Dim myWhere As String = ""
-        ' Example: SQL column IdFaktury with value O'Brien gives ( cast ( IdFaktury as
-        ' nvarchar(max) ) = 'O''Brien' ). Only the value has its quotes doubled. The column name
-        ' is inserted as given.
+        ' Example: SQL column IdFaktury and the parent row's value O'Brien in the grid column
+        ' named by KolumnaParametruDGV give ( cast ( IdFaktury as nvarchar(max) ) = 'O''Brien' ).
+        ' Only the value has its quotes doubled. The column name is inserted as given.
         If __DataSource_Where_KolumnaParametruSQL.Trim <> "" And __DataSource_Where_KolumnaParametruDGV.Trim <> "" Then
-            myWhere = " ( cast ( " & __DataSource_Where_KolumnaParametruSQL & " as nvarchar(max) ) = '" & __DataSource_Where_KolumnaParametruDGV.Replace("'", "''") & "' ) "
+            myWhere = " ( cast ( " & __DataSource_Where_KolumnaParametruSQL & " as nvarchar(max) ) = '" & (Me.DataGridView.Rows(rowIndex).Cells(__DataSource_Where_KolumnaParametruDGV).Value & "").ToString.Replace("'", "''") & "' ) "
         End If
 
         ' An extra filter is joined with "and" after the column filter, or stands alone. With

@@ -104,8 +104,8 @@ Public Class JK_DGV_SubDGV_Column
     End Property
 
     ''' <summary>
-    ''' The value that the column named in DataSource_Where_KolumnaParametruSQL must equal, compared
-    ''' as text.
+    ''' Names the grid column whose value in the cell's row the column named in
+    ''' DataSource_Where_KolumnaParametruSQL must equal, compared as text.
     ''' </summary>
     Dim __DataSource_Where_KolumnaParametruDGV As String = ""
     Public Property DataSource_Where_KolumnaParametruDGV() As String

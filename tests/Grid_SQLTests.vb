@@ -63,4 +63,44 @@ Public Class Grid_SQLTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Kolumna_podsiatki_czyta_pozycje_swojego_wiersza_z_SQL()
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "IF OBJECT_ID('dbo.Test_Grid_Dokumenty') IS NOT NULL DROP TABLE dbo.Test_Grid_Dokumenty")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "IF OBJECT_ID('dbo.Test_Grid_Pozycje') IS NOT NULL DROP TABLE dbo.Test_Grid_Pozycje")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "CREATE TABLE dbo.Test_Grid_Dokumenty (Numer nvarchar(20) NOT NULL, Pozycje int NOT NULL)")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO dbo.Test_Grid_Dokumenty (Numer, Pozycje) VALUES ('FA/1', 2), ('FA/2', 1)")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "CREATE TABLE dbo.Test_Grid_Pozycje (Numer nvarchar(20) NOT NULL, Towar nvarchar(50) NOT NULL)")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO dbo.Test_Grid_Pozycje (Numer, Towar) VALUES ('FA/1', 'śruba'), ('FA/1', 'nakrętka'), ('FA/2', 'O''Ring')")
+        ' The column "Pozycje" shows in each row a sub-grid of the document's items: the rows of
+        ' Test_Grid_Pozycje whose Numer is the row's Numer.
+        Dim k As New JKDGV_Class.Kolumny_Class
+        k.AddNew(GridTests.Kolumna("Numer"))
+        Dim p = GridTests.Kolumna("Pozycje", JKDGV_Class.DGV_Typ_Kolumny_Enum._SubDGV)
+        p._SubDGV_Select = "Towar"
+        p._SubDGV_From = "dbo.Test_Grid_Pozycje"
+        p._SubDGV_OrderBy = "Towar"
+        p._SubDGV_Where = ""
+        p._SubDGV_Where_KolumnaParametruSQL = "Numer"
+        p._SubDGV_Where_KolumnaParametruDGV = "Numer"
+        k.AddNew(p)
+        Using Limit = Okna.Bezpiecznik(), o = GridTests.Otworz("Form_Test_Grid_SubDGV", k, zrodlo_SQL:="dbo.Test_Grid_Dokumenty")
+            Try
+                o.DGV.Rows(0).Height = 80
+                o.DGV.Rows(1).Height = 80
+                o.DGV.Refresh()
+                Application.DoEvents()
+                Dim kol As Integer = o.DGV.Columns("Pozycje").Index
+                Dim towary = Function(w As Integer)
+                                 Dim sub_dgv = CType(o.DGV.Controls.Find("SubDGV_" & w & "_" & kol, False).Single(), DataGridView)
+                                 Return CType(sub_dgv.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Towar"))).ToArray
+                             End Function
+                Assert.Equal({"nakrętka", "śruba"}, towary(0))
+                Assert.Equal({"O'Ring"}, towary(1))
+                Assert.Empty(Komunikaty)
+            Finally
+                GridTests.Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
 End Class
