@@ -103,4 +103,44 @@ Public Class Grid_SQLTests
         End Using
     End Sub
 
+    ''' <summary>A small PNG (w x h) as a T-SQL binary literal.</summary>
+    Private Shared Function Obraz_SQL(w As Integer, h As Integer) As String
+        Using b As New Bitmap(w, h), m As New IO.MemoryStream
+            b.Save(m, Imaging.ImageFormat.Png)
+            Return "0x" & BitConverter.ToString(m.ToArray()).Replace("-", "")
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Panel_zdjec_pokazuje_zdjecia_towaru_z_tabel_Optimy()
+        ' Optima keeps an item's images as binary data (CDN.DaneBinarne) tied to the item by its
+        ' attributes (CDN.TwrAtrybuty: attribute definition TwA_DeAId, item TwA_TwrId).
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "IF OBJECT_ID('CDN.TwrAtrybuty') IS NOT NULL DROP TABLE CDN.TwrAtrybuty")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "IF OBJECT_ID('CDN.DaneBinarne') IS NOT NULL DROP TABLE CDN.DaneBinarne")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "CREATE TABLE CDN.DaneBinarne (DAB_DABID int NOT NULL, DAB_Wartosc varbinary(max) NULL, DAB_NazwaPliku nvarchar(255) NULL)")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "CREATE TABLE CDN.TwrAtrybuty (TwA_TwAId int IDENTITY(1,1) NOT NULL, TwA_TwrId int NOT NULL, TwA_DeAId int NOT NULL, TwA_DABID int NULL)")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO CDN.DaneBinarne (DAB_DABID, DAB_Wartosc, DAB_NazwaPliku) VALUES (1, " & Obraz_SQL(4, 3) & ", 'przod.png'), " &
+                  "(2, " & Obraz_SQL(2, 2) & ", 'tyl.png'), (3, " & Obraz_SQL(1, 1) & ", 'inny.png'), (4, " & Obraz_SQL(1, 1) & ", 'karta.png')")
+        ' Item 7 has two images under attribute 3; item 8 has one; attribute 9 of item 7 is not asked for.
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO CDN.TwrAtrybuty (TwA_TwrId, TwA_DeAId, TwA_DABID) VALUES (7, 3, 1), (7, 3, 2), (8, 3, 3), (7, 9, 4)")
+        Using Limit = Okna.Bezpiecznik(), Rejestr = Klucz_Rejestru.Zachowaj(),
+              F As New Form_Pusta With {.Size = New Size(640, 400)}
+            Dim Panel As New JK_OPT_Image_Panel With {.Dock = DockStyle.Fill}
+            F.Controls.Add(Panel)
+            F.Show()
+            Panel.WypelnijPanel(False, {3, 5}, 7)
+            Application.DoEvents()
+
+            Dim Zdjecia = Panel.FlowLayoutPanel_Zdjecia.Controls.OfType(Of JK_PictureBox)().ToList()
+            Assert.Equal({"przod.png", "tyl.png"}, Zdjecia.Select(Function(z) z.Label_Text).OrderBy(Function(t) t))
+            Assert.Equal(New Size(4, 3), Zdjecia.Single(Function(z) z.Label_Text = "przod.png").PictureBox_Image.Size)
+            ' The zoom bar sizes the pictures (value x 5) and is kept for the next time.
+            Assert.Equal(100, Zdjecia(0).Width)
+            Panel.HScrollBar_Zdjecia.Value = 40
+            Assert.True(Zdjecia.All(Function(z) z.Width = 200 AndAlso z.Height = 200))
+            Assert.Equal("40", JK_Rejestry.Rejestr_Odczytaj("Ustawienie powiększenia podglądu zdjęć"))
+            Assert.Empty(Komunikaty)
+        End Using
+    End Sub
+
 End Class
