@@ -620,7 +620,7 @@ Partial Friend Class Session
     Function Translate(t As List(Of Tok), a As Integer, b As Integer, Optional hints As List(Of String) = Nothing) As String
         Used.Clear()
         TextColsCache = Nothing
-        Dim x = Names(t.GetRange(a, b - a))
+        Dim x = ExistsParens(SelectAliases(Names(t.GetRange(a, b - a))))
         If hints IsNot Nothing Then SelectHints(x, hints)
         x = Functions(x)
         x = Tops(x)
@@ -710,6 +710,67 @@ Partial Friend Class Session
             Attached.Add(name)
         End If
         Return Q(name) & "."
+    End Function
+
+    ' ---- select items "alias = expression" and EXISTS((SELECT ...)) (for Optima's jobs)
+
+    Private ReadOnly SelectListEnd As String() = {"FROM", "WHERE", "GROUP", "ORDER", "UNION", "INTO", "HAVING", "EXCEPT", "INTERSECT"}
+
+    ''' <summary>
+    ''' T-SQL's select item "alias = expression" becomes "expression AS alias", in every SELECT
+    ''' (a variable's "@v = expression" stays).
+    ''' </summary>
+    Private Function SelectAliases(t As List(Of Tok)) As List(Of Tok)
+        Dim r As New List(Of Tok), i = 0
+        While i < t.Count
+            r.Add(t(i))
+            i += 1
+            If Not t(i - 1).W("SELECT") Then Continue While
+            If i < t.Count AndAlso t(i).W("DISTINCT", "ALL") Then r.Add(t(i)) : i += 1
+            If i < t.Count AndAlso t(i).W("TOP") Then
+                Dim e_Top = If(i + 1 < t.Count AndAlso t(i + 1).P("("), MatchParen(t, i + 1), i + 1)
+                If e_Top + 1 < t.Count AndAlso t(e_Top + 1).W("PERCENT") Then e_Top += 1
+                r.AddRange(t.GetRange(i, e_Top - i + 1)) : i = e_Top + 1
+            End If
+            Dim e = i, d = 0
+            While e < t.Count
+                If t(e).P("(") Then d += 1
+                If t(e).P(")") Then
+                    If d = 0 Then Exit While
+                    d -= 1
+                End If
+                If d = 0 AndAlso (t(e).P(";") OrElse t(e).W(SelectListEnd)) Then Exit While
+                e += 1
+            End While
+            Dim Items = SplitTop(t, i, e)
+            For k = 0 To Items.Count - 1
+                Dim item = Items(k)
+                If k > 0 Then r.Add(New Tok("p"c, ",", False))
+                If item.Count > 2 AndAlso item(0).IsName AndAlso item(1).P("=") Then
+                    Dim Wyrazenie = SelectAliases(item.GetRange(2, item.Count - 2))
+                    r.Add(New Tok(Wyrazenie(0).K, Wyrazenie(0).T, item(0).Sp) With {.Col = Wyrazenie(0).Col})
+                    r.AddRange(Wyrazenie.Skip(1))
+                    r.Add(New Tok("w"c, "AS"))
+                    r.Add(New Tok(item(0).K, item(0).T))
+                Else
+                    r.AddRange(SelectAliases(item))
+                End If
+            Next
+            i = e
+        End While
+        Return r
+    End Function
+
+    ''' <summary>EXISTS((SELECT ...)): SQLite takes the subquery in one pair of parentheses only.</summary>
+    Private Function ExistsParens(t As List(Of Tok)) As List(Of Tok)
+        For k = 0 To t.Count - 3
+            If Not (t(k).W("EXISTS") AndAlso t(k + 1).P("(")) Then Continue For
+            While t(k + 2).P("(") AndAlso MatchParen(t, k + 2) + 1 = MatchParen(t, k + 1)
+                t.RemoveAt(MatchParen(t, k + 2))
+                t.RemoveAt(k + 2)
+            End While
+        Next
+        Return t
     End Function
 
     ''' <summary>The declared types of the select items written as CAST(... AS type) or CONVERT(type, ...).</summary>
