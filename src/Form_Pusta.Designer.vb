@@ -187,20 +187,22 @@ Partial Class Form_Pusta
 
     End Sub
 
-    Friend WithEvents SS_Gorny As System.Windows.Forms.StatusStrip
-    Friend WithEvents TSSL_Autor As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents TSSLabel_NazwaOkna As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents TSSL_Label_Tytul As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents TSSL_ZaplacZaAplikacje As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents TSB_Konfig As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TSSL_Minimize As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents TSSL_Maximize As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents TSSL_Zamknij As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents SS_Dolny As System.Windows.Forms.StatusStrip
-    Friend WithEvents TSL_Status As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents TS_ProgressBar As System.Windows.Forms.ToolStripProgressBar
-    Friend WithEvents TSSL_Wersja As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents _Form_Opcje As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents TSMI_ZaplacZaAplikacje As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents progressBar1 As System.Windows.Forms.ProgressBar
+    ' Public: the modules reach these strips through a window typed Object, and late binding sees
+    ' only Public members.
+    Public WithEvents SS_Gorny As System.Windows.Forms.StatusStrip
+    Public WithEvents TSSL_Autor As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents TSSLabel_NazwaOkna As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents TSSL_Label_Tytul As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents TSSL_ZaplacZaAplikacje As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents TSB_Konfig As System.Windows.Forms.ToolStripButton
+    Public WithEvents TSSL_Minimize As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents TSSL_Maximize As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents TSSL_Zamknij As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents SS_Dolny As System.Windows.Forms.StatusStrip
+    Public WithEvents TSL_Status As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents TS_ProgressBar As System.Windows.Forms.ToolStripProgressBar
+    Public WithEvents TSSL_Wersja As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents _Form_Opcje As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents TSMI_ZaplacZaAplikacje As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents progressBar1 As System.Windows.Forms.ProgressBar
 End Class
