@@ -22,7 +22,8 @@ Public Module JK_CFG
     Public Sub JK_CFG_Zapisz(_Parametr As String, _Wartosc As String, Optional _Baza As String = "", Optional _Aplikacja As String = Nothing, Optional _Stanowisko As String = Nothing, Optional _Uzytkownik As String = Nothing, Optional _SessionID As String = Nothing, Optional _Profil As String = Nothing, Optional _Uwagi As String = Nothing, Optional _Typ As MyApp_CFG_Parametry_Enum_Typ = MyApp_CFG_Parametry_Enum_Typ.Tekst, Optional _ListaWartosci As String = Nothing, Optional _GrupaPar As String = Nothing)
 
         ' A blank or whitespace-only _Baza is taken from the selected item of the multi-company
-        ' combo box. JK_OPT_Wielofirmowosc_Czy_Nowa decides which combo box is used.
+        ' combo box. JK_OPT_Wielofirmowosc_Czy_Nowa decides which combo box is used. Without such
+        ' a list (no window has set it up) it is the connected company database.
         If _Baza.Trim = "" Then
 
             If JK_OPT_Wielofirmowosc_Czy_Nowa = True Then
@@ -31,7 +32,7 @@ Public Module JK_CFG
 
             Else
 
-                _Baza = Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value
+                _Baza = If(IsNothing(Control_ComboBox_Bazy_Wielofirmowosc), _Serwer_Baza, Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value)
 
             End If
 
@@ -171,7 +172,7 @@ Public Module JK_CFG
 
             Else
 
-                _Baza = Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value
+                _Baza = If(IsNothing(Control_ComboBox_Bazy_Wielofirmowosc), _Serwer_Baza, Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value)
 
             End If
 
@@ -289,7 +290,7 @@ Public Module JK_CFG
 
             Else
 
-                _Baza = Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value
+                _Baza = If(IsNothing(Control_ComboBox_Bazy_Wielofirmowosc), _Serwer_Baza, Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value)
 
             End If
 

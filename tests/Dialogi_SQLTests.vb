@@ -73,4 +73,62 @@ Public Class Dialogi_SQLTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The photo compression settings window: its first opening stores the defaults in JK_CFG
+    ''' (one parameter per control, for the current company), every change the user makes is stored
+    ''' at once, and the next opening shows what was stored.
+    ''' </summary>
+    <Fact>
+    Public Sub KomprsjaZdjec_zapisuje_ustawienia_w_JK_CFG_i_pokazuje_je_przy_nastepnym_otwarciu()
+        S.Wykonaj(SqlSerwer.Baza_KNF, "DELETE FROM dbo.JK_CFG WHERE CFG_Parametr LIKE 'JK_Form_KomprsjaZdjec_%'")
+        Dim Zapisane = Function() Odczytaj(SqlSerwer.Baza_KNF, "SELECT CFG_Parametr, CFG_Wartosc, CFG_Baza FROM dbo.JK_CFG WHERE CFG_Parametr LIKE 'JK_Form_KomprsjaZdjec_%'").
+                           Rows.Cast(Of DataRow)().ToDictionary(Function(r) CStr(r(0)), Function(r) CStr(r(1)) & "|" & CStr(r(2)))
+        Using Limit = Okna.Bezpiecznik()
+            Using f As New JK_Form_KomprsjaZdjec
+                ' The defaults of the window, for the connected company's database.
+                Dim Domyslne = Zapisane()
+                Assert.Equal(12, Domyslne.Count)
+                Assert.Equal("0|" & SqlSerwer.Baza_Firmy, Domyslne("JK_Form_KomprsjaZdjec_"))
+                Assert.Equal("1|" & SqlSerwer.Baza_Firmy, Domyslne("JK_Form_KomprsjaZdjec_Wymiary"))
+                Assert.Equal("190000|" & SqlSerwer.Baza_Firmy, Domyslne("JK_Form_KomprsjaZdjec_WielkoscwBajtach"))
+
+                Okna.Gdy_Otwarte(Of JK_Form_KomprsjaZdjec)(
+                    Sub(o)
+                        o.JK_Form_KomprsjaZdjec_.Checked = True
+                        o.JK_Form_KomprsjaZdjec_Waga.Checked = True
+                        o.JK_Form_KomprsjaZdjec_WielkoscwBajtach.Value = 250000
+                        o.JK_Form_KomprsjaZdjec_JedenWymiarDocelowe.Checked = True
+                        o.JK_Form_KomprsjaZdjec_Postep_Kompresji.Value = 10
+                        o.JK_Form_KomprsjaZdjec_Przedrostek_Nazy_Pliku.Focus()
+                        o.JK_Form_KomprsjaZdjec_Przedrostek_Nazy_Pliku.Text = "m_"
+                        o.JK_Form_KomprsjaZdjec_Postep_Kompresji.Focus()
+                        Okna.Kliknij(o, "TSSL_Zamknij")
+                    End Sub)
+                f.ShowDialog()
+            End Using
+            Dim Po_Zmianach = Zapisane()
+            Assert.Equal("1", Po_Zmianach("JK_Form_KomprsjaZdjec_").Split("|"c)(0))
+            Assert.Equal("1", Po_Zmianach("JK_Form_KomprsjaZdjec_Waga").Split("|"c)(0))
+            Assert.Equal("0", Po_Zmianach("JK_Form_KomprsjaZdjec_Wymiary").Split("|"c)(0))
+            Assert.Equal("250000", Po_Zmianach("JK_Form_KomprsjaZdjec_WielkoscwBajtach").Split("|"c)(0))
+            Assert.Equal("m_", Po_Zmianach("JK_Form_KomprsjaZdjec_Przedrostek_Nazy_Pliku").Split("|"c)(0))
+
+            ' Opened again: the window shows the stored settings and stores nothing anew.
+            Using f As New JK_Form_KomprsjaZdjec
+                Okna.Gdy_Otwarte(Of JK_Form_KomprsjaZdjec)(Sub(o) Okna.Kliknij(o, "TSSL_Zamknij"))
+                f.ShowDialog()
+                Assert.True(f.JK_Form_KomprsjaZdjec_.Checked)
+                Assert.True(f.JK_Form_KomprsjaZdjec_Waga.Checked)
+                Assert.False(f.JK_Form_KomprsjaZdjec_Wymiary.Checked)
+                Assert.True(f.JK_Form_KomprsjaZdjec_ObaWymiary.Checked)
+                Assert.True(f.JK_Form_KomprsjaZdjec_JedenWymiarDocelowe.Checked)
+                Assert.False(f.JK_Form_KomprsjaZdjec_ObaWymiaryDocelowe.Checked)
+                Assert.Equal(250000D, f.JK_Form_KomprsjaZdjec_WielkoscwBajtach.Value)
+                Assert.Equal(10D, f.JK_Form_KomprsjaZdjec_Postep_Kompresji.Value)
+                Assert.Equal("m_", f.JK_Form_KomprsjaZdjec_Przedrostek_Nazy_Pliku.Text)
+            End Using
+            Assert.Equal(Po_Zmianach, Zapisane())
+        End Using
+    End Sub
+
 End Class
