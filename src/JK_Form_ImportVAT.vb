@@ -17,7 +17,7 @@ Public Class JK_Form_ImportVAT
         DGV_Kolumny.AddNew(New JKDGV_Class.Kolumny_Class.Kolumna_Class With {.DGV_DomyslnieWidoczna = True, .SQL_DataColumn_Alias = "Netto", .DGV_ColumnHeaderText = "Netto", .DGV_Typ_Kolumny = JKDGV_Class.DGV_Typ_Kolumny_Enum._Text, .DGV_WrapMode = False, .DGV_Display_Format = "N2"})
         DGV_Kolumny.AddNew(New JKDGV_Class.Kolumny_Class.Kolumna_Class With {.DGV_DomyslnieWidoczna = True, .SQL_DataColumn_Alias = "VAT", .DGV_ColumnHeaderText = "VAT", .DGV_Typ_Kolumny = JKDGV_Class.DGV_Typ_Kolumny_Enum._Text, .DGV_WrapMode = False, .DGV_Display_Format = "N2"})
         DGV_Kolumny.AddNew(New JKDGV_Class.Kolumny_Class.Kolumna_Class With {.DGV_DomyslnieWidoczna = True, .SQL_DataColumn_Alias = "Brutto", .DGV_ColumnHeaderText = "Brutto", .DGV_Typ_Kolumny = JKDGV_Class.DGV_Typ_Kolumny_Enum._Text, .DGV_WrapMode = False, .DGV_Display_Format = "N2"})
-        x = New JKDGV_Class(DGV, DGV_Kolumny, Nothing, Button_Towary_Filtruj, Button_Towary_FiltrujKasuj, TextBox_Filtruj, Nothing, Button_Odswiez, True, Nothing, Nothing, Nothing, Nothing, Nothing, JKDGV_Class.DataSource_Type_Enum.SQLDataTable, Nothing, Nothing, Nothing, Nothing, False, -1, Nothing, Nothing)
+        x = New JKDGV_Class(DGV, DGV_Kolumny, Nothing, Button_Towary_Filtruj, Button_Towary_FiltrujKasuj, TextBox_Filtruj, Nothing, Button_Odswiez, True, Nothing, Nothing, Nothing, Nothing, Nothing, JKDGV_Class.DataSource_Type_Enum.LocalDataTable, Nothing, Nothing, Nothing, Nothing, False, -1, Nothing, Nothing)
 
     End Sub
 

@@ -131,4 +131,75 @@ Public Class Dialogi_SQLTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The VAT import window lists the company of Optima's CDN.Bazy it works on and the import
+    ''' formats installed beside the program (the vendor's JK_ImportVAT* programs with their path in
+    ''' the registry and their .exe there): one for another version of Optima is marked red and
+    ''' can't be chosen, the other enables reading a file.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportVAT_pokazuje_firme_i_zainstalowane_formaty_importu()
+        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "ImportVAT_" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(Folder)
+        Dim Wersja_Optimy As String = GetType(JK_Module_Optima).Assembly.GetName.Version.ToString
+        ' What the installers of the formats leave: the program's path and the Optima version it is for.
+        ' Mono's registry gives key names in lower case and its file names are case-sensitive, so the
+        ' programs' names here are in lower case (on Windows the case doesn't matter).
+        Dim Formaty = {({"jk_importvat_epp", Wersja_Optimy, "tak"}), ({"jk_importvat_csv", "2023.0.1.0", "tak"}), ({"jk_importvat_xml", Wersja_Optimy, "nie"})}
+        For Each Wpis In Formaty
+            Using k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("GarlaTo\" & Wpis(0))
+                k.SetValue("Sciezka do programu", Folder & "\")
+                k.SetValue("Wersja", Wpis(1))
+            End Using
+            If Wpis(2) = "tak" Then IO.File.WriteAllBytes(IO.Path.Combine(Folder, Wpis(0) & ".exe"), {})
+        Next
+        ' Optima keeps the NIP of each company in its list of companies too.
+        If Odczytaj(SqlSerwer.Baza_KNF, "SELECT * FROM CDN.Bazy").Columns.Contains("Baz_NIP") = False Then
+            S.Wykonaj(SqlSerwer.Baza_KNF, "ALTER TABLE CDN.Bazy ADD Baz_NIP nvarchar(13) NULL")
+        End If
+        S.Wykonaj(SqlSerwer.Baza_KNF, "UPDATE CDN.Bazy SET Baz_NIP = '" & SqlSerwer.NIP_Firmy & "' WHERE Baz_Nazwa = '" & SqlSerwer.Akronim & "'")
+        Dim Komunikaty As New List(Of String)
+        Dim Lista As List(Of JK_RB) = Nothing
+        Dim Firmy As String() = Nothing
+        Dim Wczytaj_Po_Wyborze As New List(Of Boolean)
+        Try
+            Using Limit = Okna.Bezpiecznik(30000),
+                  K = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
+                                                                       Komunikaty.Add(f.Label1.Text)
+                                                                       SqlSerwer.Zamknij_Komunikat(f, "")
+                                                                   End Sub),
+                  M = Okna.Zawsze_Gdy_Otwarte(Of Form)(Sub(f) If f.GetType().Name = "MessageBoxForm" Then f.Close())
+                Using f As New JK_Form_ImportVAT
+                    ' Once the window has loaded, the user looks at it, chooses each format, and closes it.
+                    AddHandler f.Shown, Sub()
+                                            Firmy = f.ComboBox_Bazy_Wielofirmowosc.Items.Cast(Of DictionaryEntry)().Select(Function(d) Convert.ToString(d.Key) & "=" & Convert.ToString(d.Value)).ToArray()
+                                            Lista = f.FlowLayoutPanel_Co_Importowac.Controls.OfType(Of JK_RB)().ToList()
+                                            For Each Wpis In Lista
+                                                Wpis.RadioButton1.Checked = True
+                                                Wczytaj_Po_Wyborze.Add(f.Button_Wczytaj.Enabled AndAlso Wpis.RadioButton1.Checked)
+                                            Next
+                                            f.BeginInvoke(New Action(Sub() Okna.Kliknij(f, "TSSL_Zamknij")))
+                                        End Sub
+                    f.ShowDialog()
+                End Using
+            End Using
+        Finally
+            For Each Wpis In Formaty
+                Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("GarlaTo\" & Wpis(0), False)
+            Next
+            IO.Directory.Delete(Folder, True)
+        End Try
+
+        Assert.True(Komunikaty.Count = 0, String.Join(vbLf & "----" & vbLf, Komunikaty))
+        Assert.Equal({SqlSerwer.Akronim & "=" & SqlSerwer.Baza_Firmy}, Firmy)
+        Assert.Equal(2, Lista.Count)
+        Dim EPP = Lista.Single(Function(r) r.RB_Text.StartsWith("jk_importvat_epp"))
+        Dim CSV = Lista.Single(Function(r) r.RB_Text.StartsWith("jk_importvat_csv"))
+        Assert.Equal(Color.Green, EPP.RB_ForeColor)
+        Assert.Equal(Color.Red, CSV.RB_ForeColor)
+        Assert.EndsWith("DEMO", EPP.RB_Text)
+        Assert.Contains("zła wersja: 2023.0.1.0", CSV.RB_Text)
+        Assert.Equal({True, False}, If(Lista(0) Is EPP, Wczytaj_Po_Wyborze, Wczytaj_Po_Wyborze.AsEnumerable().Reverse()))
+    End Sub
+
 End Class
