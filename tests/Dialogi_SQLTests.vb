@@ -202,4 +202,38 @@ Public Class Dialogi_SQLTests
         Assert.Equal({True, False}, If(Lista(0) Is EPP, Wczytaj_Po_Wyborze, Wczytaj_Po_Wyborze.AsEnumerable().Reverse()))
     End Sub
 
+    ''' <summary>
+    ''' With the program connected, the status window keeps every message of the run in the
+    ''' company's JK_STAT (its code and the run's identifier), and the status tree keeps its nodes in
+    ''' JK_StatusTree under the IDs the database gave them, changes included.
+    ''' </summary>
+    <Fact>
+    Public Sub Status_i_drzewo_statusu_zapisuja_komunikaty_w_bazie_firmy()
+        Dim Identyfikator As String = Module_Form_Status.STAT_Identyfikator
+        Dim Bledow As Integer = Module_Form_Status.Form_Status_Bledow
+        Dim Blad As Boolean = Module_Form_Status.Form_Status_Status_Blad
+        Module_Form_Status.STAT_Identyfikator = "test_" & Guid.NewGuid.ToString("N")
+        Try
+            Using Limit = Okna.Bezpiecznik()
+                Form_Status_Dodaj_Opis("#SImport faktur")
+                Form_Status_Dodaj_Opis("#CNie zapisano dokumentu", False, "FV/3")
+                Dim STAT = Odczytaj(SqlSerwer.Baza_Firmy, "SELECT STAT_Komunikat, STAT_Status FROM dbo.JK_STAT WHERE STAT_Identyfikator = '" & Module_Form_Status.STAT_Identyfikator & "' ORDER BY STAT_ID")
+                Assert.Equal({"Import faktur|6", "FV/3" & vbCrLf & "Nie zapisano dokumentu|1"}, STAT.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)))
+
+                Dim Import_ = Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Normalny, "Import faktur", JK_TreeView._TN_Poziom.Top_of_Top, 0, JK_Funkcje_Graficzne._TN_Image.Puste, False, JK_Funkcje_Graficzne._Tlo.Bialy)
+                Dim FV = Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Blad, "FV/3 bez kontrahenta", JK_TreeView._TN_Poziom.Current_Node, 0, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Czerwony)
+                Form_StatusTree_Opis_Zmien(JK_TreeView._TN_Status.Normalny, "FV/3 zapisana", JK_TreeView._TN_Poziom.Specific_Node, FV, JK_Funkcje_Graficzne._TN_Image.OK, False, JK_Funkcje_Graficzne._Tlo.Zielony)
+                Dim Drzewo = Odczytaj(SqlSerwer.Baza_Firmy, "SELECT StatusTree_ID, StatusTree_ParentID, StatusTree_Komunikat, StatusTree_Status FROM dbo.JK_StatusTree WHERE StatusTree_ID IN (" & Import_ & ", " & FV & ") ORDER BY StatusTree_ID")
+                Assert.Equal({Import_ & "|-1|Import faktur|" & CInt(JK_Funkcje_Graficzne._Tlo.Bialy), FV & "|" & Import_ & "|FV/3 zapisana|" & CInt(JK_Funkcje_Graficzne._Tlo.Zielony)},
+                             Drzewo.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1) & "|" & r(2) & "|" & r(3)))
+            End Using
+        Finally
+            If Not IsNothing(Module_Form_Status.Form_Status_Okno) Then Module_Form_Status.Form_Status_Okno.Close()
+            If Not IsNothing(Module_Form_StatusTree.Form_StatusTree_Okno) Then Module_Form_StatusTree.Form_StatusTree_Okno.Close()
+            Module_Form_Status.STAT_Identyfikator = Identyfikator
+            Module_Form_Status.Form_Status_Bledow = Bledow
+            Module_Form_Status.Form_Status_Status_Blad = Blad
+        End Try
+    End Sub
+
 End Class
