@@ -220,6 +220,10 @@ Public Class Dialogi_SQLTests
                 Dim STAT = Odczytaj(SqlSerwer.Baza_Firmy, "SELECT STAT_Komunikat, STAT_Status FROM dbo.JK_STAT WHERE STAT_Identyfikator = '" & Module_Form_Status.STAT_Identyfikator & "' ORDER BY STAT_ID")
                 Assert.Equal({"Import faktur|6", "FV/3" & vbCrLf & "Nie zapisano dokumentu|1"}, STAT.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)))
 
+                ' A run whose tree messages all come after the connection (the numbers that messages from
+                ' before it keep may be given by the database again, and then the two part ways).
+                If Not IsNothing(Module_Form_StatusTree.Form_StatusTree_Okno) Then Module_Form_StatusTree.Form_StatusTree_Okno.Close()
+                Module_Form_StatusTree.Form_StatusTree_Tabela.Clear()
                 Dim Import_ = Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Normalny, "Import faktur", JK_TreeView._TN_Poziom.Top_of_Top, 0, JK_Funkcje_Graficzne._TN_Image.Puste, False, JK_Funkcje_Graficzne._Tlo.Bialy)
                 Dim FV = Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Blad, "FV/3 bez kontrahenta", JK_TreeView._TN_Poziom.Current_Node, 0, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Czerwony)
                 Form_StatusTree_Opis_Zmien(JK_TreeView._TN_Status.Normalny, "FV/3 zapisana", JK_TreeView._TN_Poziom.Specific_Node, FV, JK_Funkcje_Graficzne._TN_Image.OK, False, JK_Funkcje_Graficzne._Tlo.Zielony)
