@@ -137,7 +137,7 @@ Public Module Module_Form_StatusTree
 
     ''' <summary>
     ''' Stores the message in JK_StatusTree and returns the ID the database gave it. Without an
-    ''' open database, or when this run holds that ID already, the next free number of this run is used.
+    ''' open database the next free (negative) number of this run is used.
     ''' </summary>
     Private Function Form_StatusTree_Zapisz_Do_Tabeli_SQL(_Parent_ID As Integer, _Tekst As String, _Ikona As _TN_Image, _Kolor As _Tlo) As Integer
         If _Czy_Jest_SQL AndAlso Not IsNothing(Connection_Baza) AndAlso Connection_Baza.State = ConnectionState.Open Then
@@ -155,18 +155,16 @@ Public Module Module_Form_StatusTree
                     _Polecenie.Parameters.AddWithValue("@Status", CInt(_Kolor))
                     _Polecenie.Parameters.AddWithValue("@Ikona", _Ikona.ToString)
                     _Polecenie.Parameters.AddWithValue("@Kolor", CInt(_Kolor))
-                    ' The messages from before the connection keep numbers of this run, which the
-                    ' database's numbering may repeat: then the next free number of this run.
-                    Dim _ID As Integer = CInt(_Polecenie.ExecuteScalar())
-                    If IsNothing(Form_StatusTree_Tabela.Rows.Find(_ID)) Then Return _ID
+                    Return CInt(_Polecenie.ExecuteScalar())
                 End Using
             Catch ex As Exception
                 ' Not reported through the error handling, which writes to this window again; the
                 ' message keeps a number of this run instead.
             End Try
         End If
-        If Form_StatusTree_Tabela.Rows.Count = 0 Then Return 1
-        Return CInt(Form_StatusTree_Tabela.Compute("MAX(StatusTree_ID)", "")) + 1
+        ' Below zero, so the database's numbers never repeat it (-1 means no node).
+        If Form_StatusTree_Tabela.Rows.Count = 0 Then Return -2
+        Return Math.Min(CInt(Form_StatusTree_Tabela.Compute("MIN(StatusTree_ID)", "")), -1) - 1
     End Function
 
     ''' <summary>

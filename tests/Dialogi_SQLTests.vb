@@ -154,9 +154,6 @@ Public Class Dialogi_SQLTests
             If Wpis(2) = "tak" Then IO.File.WriteAllBytes(IO.Path.Combine(Folder, Wpis(0) & ".exe"), {})
         Next
         ' Optima keeps the NIP of each company in its list of companies too.
-        If Odczytaj(SqlSerwer.Baza_KNF, "SELECT * FROM CDN.Bazy").Columns.Contains("Baz_NIP") = False Then
-            S.Wykonaj(SqlSerwer.Baza_KNF, "ALTER TABLE CDN.Bazy ADD Baz_NIP nvarchar(13) NULL")
-        End If
         S.Wykonaj(SqlSerwer.Baza_KNF, "UPDATE CDN.Bazy SET Baz_NIP = '" & SqlSerwer.NIP_Firmy & "' WHERE Baz_Nazwa = '" & SqlSerwer.Akronim & "'")
         Dim Komunikaty As New List(Of String)
         Dim Lista As List(Of JK_RB) = Nothing
@@ -188,6 +185,7 @@ Public Class Dialogi_SQLTests
                 Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("GarlaTo\" & Wpis(0), False)
             Next
             IO.Directory.Delete(Folder, True)
+            S.Wykonaj(SqlSerwer.Baza_KNF, "UPDATE CDN.Bazy SET Baz_NIP = NULL")
         End Try
 
         Assert.True(Komunikaty.Count = 0, String.Join(vbLf & "----" & vbLf, Komunikaty))

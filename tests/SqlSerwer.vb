@@ -51,8 +51,8 @@ Public Class SqlSerwer
         Wykonaj("master", "CREATE DATABASE [" & Baza_KNF & "]")
         Wykonaj("master", "CREATE DATABASE [" & Baza_Firmy & "]")
         Wykonaj(Baza_KNF, "CREATE TABLE CDN.Bazy (Baz_BazId int IDENTITY(1,1) NOT NULL, Baz_Nazwa nvarchar(40) NOT NULL, Baz_NazwaBazy nvarchar(128) NULL, " &
-                "Baz_SerwerBazy nvarchar(128) NULL, Baz_Nieaktywna tinyint NOT NULL DEFAULT 0)")
-        Wykonaj(Baza_KNF, "INSERT INTO CDN.Bazy (Baz_Nazwa, Baz_NazwaBazy, Baz_SerwerBazy) VALUES ('" & Akronim & "', '" & Baza_Firmy & "', '" & Adres & "')")
+                "Baz_SerwerBazy nvarchar(128) NULL, Baz_NazwaSerwera nvarchar(128) NULL, Baz_NIP nvarchar(20) NULL, Baz_Nieaktywna tinyint NOT NULL DEFAULT 0)")
+        Wykonaj(Baza_KNF, "INSERT INTO CDN.Bazy (Baz_Nazwa, Baz_NazwaBazy, Baz_SerwerBazy, Baz_NazwaSerwera) VALUES ('" & Akronim & "', '" & Baza_Firmy & "', '" & Adres & "', '" & Adres & "')")
         Wykonaj(Baza_Firmy, "CREATE TABLE CDN.Firma (Fir_FirId int IDENTITY(1,1) NOT NULL, Fir_Numer int NOT NULL, Fir_Wartosc nvarchar(1024) NULL)")
         Wykonaj(Baza_Firmy, "INSERT INTO CDN.Firma (Fir_Numer, Fir_Wartosc) VALUES (1101, '" & NIP_Firmy & "'), (1156, 'Firma Testowa'), (1157, 'Sp. z o.o.')")
         Dim GAC As String = IO.Path.Combine(_Windir_Testu, "Microsoft.NET", "assembly", "GAC_64", "ICDNBase", "v4.0_2024.5.1.0__0000000000000000")

@@ -17,12 +17,6 @@ Public Class TabeleTests
     Public Sub New(_S As SqlSerwer)
         S = _S
         S.Polacz()
-        ' The columns of CDN.Bazy that the company list reads besides those of the fixture: the
-        ' company's NIP and the name of its server.
-        If Module_JK_Tabele.Tabela_Select("COLUMN_NAME", "INFORMATION_SCHEMA.COLUMNS", "TABLE_NAME = N'Bazy' AND COLUMN_NAME = N'Baz_NIP'", "", True).Rows.Count = 0 Then
-            S.Wykonaj(SqlSerwer.Baza_KNF, "ALTER TABLE CDN.Bazy ADD Baz_NIP nvarchar(20) NULL, Baz_NazwaSerwera nvarchar(128) NULL")
-            S.Wykonaj(SqlSerwer.Baza_KNF, "UPDATE CDN.Bazy SET Baz_NazwaSerwera = Baz_SerwerBazy")
-        End If
         Uzytkownik.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(Sub(f) Okna.Kliknij(f, "Button1")))
         Uzytkownik.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
                                                                         Komunikaty.Add(f.Label1.Text)
