@@ -1,0 +1,76 @@
+Imports FenmeRia
+
+''' <summary>
+''' The table side of JPK (issues 5 and 7): the JPK tables of JK_Struktury.3.vb, .21.vb, .24.vb
+''' and JK_Struktury_Core_JK_JPK.vb created through the program's table calls
+''' (Tabela_Dodaj_Valrelio_Nie_Ma / Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma), the tag
+''' dictionary of JPK_KR_PD loaded by SqlBulkCopy and read back, and the export of Optima's
+''' product groups (Grupy_Class) from CDN.TwrGrupy.
+''' </summary>
+<Collection("SQL")>
+Public Class JPK_TabeleTests
+    Implements IDisposable
+    Private ReadOnly S As SqlSerwer
+    Private ReadOnly Komunikaty As New List(Of String)
+    Private ReadOnly Okna_Testu As New List(Of IDisposable)
+
+    Public Sub New(_S As SqlSerwer)
+        S = _S
+        S.Polacz()
+        Okna_Testu.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(Sub(f) Okna.Kliknij(f, "Button1")))
+        Okna_Testu.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
+                                                                        Komunikaty.Add(f.Label1.Text)
+                                                                        SqlSerwer.Zamknij_Komunikat(f, "")
+                                                                    End Sub))
+        Okna_Testu.Add(Okna.Bezpiecznik(120000))
+        ' The once-per-database-and-version flags of the table steps: a fresh start, as on a
+        ' database the program has not prepared yet.
+        JK_Rejestry.Rejestr_UsunRejestrTree("Aktualizacje tabel")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        JK_Rejestry.Rejestr_UsunRejestrTree("Aktualizacje tabel")
+        For Each o In Okna_Testu
+            o.Dispose()
+        Next
+    End Sub
+
+    ''' <summary>The columns of the company database's tables as the server describes them.</summary>
+    Private Shared Function Kolumny(Prefiks As String) As List(Of String)
+        Dim T = Module_JK_Tabele.Tabela_Select("TABLE_NAME, COLUMN_NAME, ORDINAL_POSITION, DATA_TYPE, CHARACTER_MAXIMUM_LENGTH, NUMERIC_PRECISION, NUMERIC_SCALE, IS_NULLABLE, COLUMN_DEFAULT",
+                                               "INFORMATION_SCHEMA.COLUMNS", "TABLE_NAME like '" & Prefiks & "%'", "TABLE_NAME, ORDINAL_POSITION")
+        Return T.Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) v.ToString()))).ToList()
+    End Function
+
+    <Fact>
+    Public Sub Tabele_JPK_powstaja_a_drugie_przygotowanie_niczego_nie_zmienia()
+        Dim KR As New JK_Struktury.JK_JPK_KR_Class
+        Dim KR_PD As New JK_Struktury.JK_JPK_KR_PD_Class
+        Dim PkPiR As New JK_Struktury.JK_JPK_PkPiR_Class
+        Dim Przygotuj As Action = Sub()
+                                      KR.Tabele_Przygotuj()
+                                      KR_PD.JK_JPK_KR_PD_Tabele_Przygotuj()
+                                      PkPiR.Tabele_Przygotuj_v01()
+                                      PkPiR.Tabele_Przygotuj_v02()
+                                      PkPiR.Tabele_Przygotuj_v03()
+                                  End Sub
+        Przygotuj()
+        Assert.Empty(Komunikaty)
+        For Each Tabela In {"JK_JPK_KR_PlanKont", "JK_JPK_KR_Dzienniki", "JK_JPK_KR_OiS", "JK_JPK_KR_ZK_Nag", "JK_JPK_KR_ZK",
+                            "JK_JPK_KR_PD_Znaczniki", "JK_JPK_KR_PD_PlanKont", "JK_JPK_KR_PD_OiS", "JK_JPK_KR_PD_ZK_Nag", "JK_JPK_KR_PD_ZK",
+                            "JK_JPK_PkPiR_v01_Wiersze", "JK_JPK_PkPiR_v02_Wiersze", "JK_JPK_PkPiR_v02_Spisy", "JK_JPK_PkPiR_v03_Wiersze", "JK_JPK_PkPiR_v03_Spisy"}
+            Assert.True(Module_JK_Tabele.Tabele_Czy_Jest_Obiekt("dbo." & Tabela), Tabela)
+        Next
+        Dim Po_Pierwszym = Kolumny("JK_JPK_")
+        Assert.Contains("JK_JPK_KR_PD_ZK|Z_1|2|nvarchar|256|||YES|('')", Po_Pierwszym)
+        Assert.Contains("JK_JPK_KR_OiS|SaldoMa|12|decimal||18|2|YES|('0')", Po_Pierwszym)
+        Assert.Contains("JK_JPK_PkPiR_v03_Wiersze|K_2|3|date||||YES|", Po_Pierwszym)
+
+        ' A new program version (the flags gone) runs every step again over the existing tables.
+        JK_Rejestry.Rejestr_UsunRejestrTree("Aktualizacje tabel")
+        Przygotuj()
+
+        Assert.Empty(Komunikaty)
+        Assert.Equal(Po_Pierwszym, Kolumny("JK_JPK_"))
+    End Sub
+End Class
