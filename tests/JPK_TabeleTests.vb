@@ -73,4 +73,24 @@ Public Class JPK_TabeleTests
         Assert.Empty(Komunikaty)
         Assert.Equal(Po_Pierwszym, Kolumny("JK_JPK_"))
     End Sub
+
+    <Fact>
+    Public Sub Slownik_znacznikow_JPK_KR_PD_laduje_sie_bulk_copy_i_czyta_z_tabeli()
+        Dim KR_PD As New JK_Struktury.JK_JPK_KR_PD_Class
+        KR_PD.JK_JPK_KR_PD_Tabele_Przygotuj()
+        ' Another version of the program prepares the tables again: the dictionary is loaded anew,
+        ' not added a second time.
+        JK_Rejestry.Rejestr_UsunRejestrTree("Aktualizacje tabel")
+        KR_PD.JK_JPK_KR_PD_Tabele_Przygotuj()
+
+        Dim Slownik = Module_JK_Tabele.Tabela_Select("ZOiS, Znacznik, Opis", "dbo.JK_JPK_KR_PD_Znaczniki", "", "ID")
+        Assert.Empty(Komunikaty)
+        Assert.Equal(1050, Slownik.Rows.Count)
+        Assert.Equal({131, 205, 209, 39, 109, 85, 244, 28},
+                     Slownik.Rows.Cast(Of DataRow)().GroupBy(Function(r) CInt(r("ZOiS"))).OrderBy(Function(g) g.Key).Select(Function(g) g.Count()).ToArray())
+        Dim Pierwszy = Slownik.Rows(0)
+        Assert.Equal({"1", "B2AI1", "AKTYWA | Kasa, operacje z Bankiem Centralnym | W rachunku bieżącym"}, Pierwszy.ItemArray.Select(Function(v) v.ToString()).ToArray())
+        Dim Ostatni = Module_JK_Tabele.Tabela_Select("Opis", "dbo.JK_JPK_KR_PD_Znaczniki", "ZOiS = 8 and Znacznik = 'PD8_PB_2'")
+        Assert.Equal("POZABILANSOWE | Kwalifikowane prawa własności intelektualnej (IP Box) – koszty stanowiące koszty uzyskania przychodu", Ostatni.Rows.Cast(Of DataRow)().Single()("Opis"))
+    End Sub
 End Class
