@@ -75,6 +75,21 @@ Public Class JPK_TabeleTests
     End Sub
 
     <Fact>
+    Public Sub Kolumna_o_innym_typie_zostaje_zmieniona_przy_przygotowaniu_tabel()
+        Dim KR As New JK_Struktury.JK_JPK_KR_Class
+        KR.Tabele_Przygotuj()
+        ' A database prepared by an older version, where the currency column was narrower.
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "ALTER TABLE dbo.JK_JPK_KR_PlanKont ALTER COLUMN Waluta nvarchar(50) NULL")
+        JK_Rejestry.Rejestr_UsunRejestrTree("Aktualizacje tabel")
+
+        KR.Tabele_Przygotuj()
+
+        Assert.Empty(Komunikaty)
+        Assert.Contains("JK_JPK_KR_PlanKont|Waluta|9|nvarchar|150|||YES|('')", Kolumny("JK_JPK_KR_PlanKont"))
+        Assert.DoesNotContain(Kolumny("JK_JPK_KR_PlanKont"), Function(k) k.Contains("TMP_TMP_"))
+    End Sub
+
+    <Fact>
     Public Sub Slownik_znacznikow_JPK_KR_PD_laduje_sie_bulk_copy_i_czyta_z_tabeli()
         Dim KR_PD As New JK_Struktury.JK_JPK_KR_PD_Class
         KR_PD.JK_JPK_KR_PD_Tabele_Przygotuj()
@@ -92,5 +107,55 @@ Public Class JPK_TabeleTests
         Assert.Equal({"1", "B2AI1", "AKTYWA | Kasa, operacje z Bankiem Centralnym | W rachunku bieżącym"}, Pierwszy.ItemArray.Select(Function(v) v.ToString()).ToArray())
         Dim Ostatni = Module_JK_Tabele.Tabela_Select("Opis", "dbo.JK_JPK_KR_PD_Znaczniki", "ZOiS = 8 and Znacznik = 'PD8_PB_2'")
         Assert.Equal("POZABILANSOWE | Kwalifikowane prawa własności intelektualnej (IP Box) – koszty stanowiące koszty uzyskania przychodu", Ostatni.Rows.Cast(Of DataRow)().Single()("Opis"))
+    End Sub
+
+    ''' <summary>
+    ''' Optima's product groups in CDN.TwrGrupy: group rows (TwG_GIDTyp -16) under the main group
+    ''' (number 0), and the rows that put products (TwG_GIDTyp 16) in groups.
+    ''' </summary>
+    Private Sub Grupy_Towarow_Optimy()
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "IF OBJECT_ID('CDN.TwrGrupy') IS NOT NULL DROP TABLE CDN.TwrGrupy")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "CREATE TABLE CDN.TwrGrupy (TwG_TwGID int IDENTITY(1,1) NOT NULL, TwG_GIDTyp smallint NOT NULL, TwG_GIDNumer int NOT NULL, " &
+                  "TwG_GrOTyp smallint NOT NULL, TwG_GrONumer int NOT NULL, TwG_Kod nvarchar(50) NULL, TwG_Nazwa nvarchar(255) NULL)")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO CDN.TwrGrupy (TwG_GIDTyp, TwG_GIDNumer, TwG_GrOTyp, TwG_GrONumer, TwG_Kod, TwG_Nazwa) VALUES " &
+                  "(-16, 0, -16, 0, N'GRUPA GŁÓWNA', N'Grupa główna'), (-16, 10, -16, 0, N'Rośliny', N'Rośliny ozdobne'), " &
+                  "(-16, 11, -16, 10, N'Kwiaty', N'Kwiaty cięte'), (-16, 12, -16, 0, N'Narzędzia', N'Narzędzia ogrodowe'), " &
+                  "(16, 100, -16, 11, N'Kwiaty', N'Kwiaty cięte'), (16, 101, -16, 11, N'Kwiaty', N'Kwiaty cięte'), " &
+                  "(16, 100, -16, 12, N'Narzędzia', N'Narzędzia ogrodowe'), (16, 102, -16, 12, N'Narzędzia', N'Narzędzia ogrodowe')")
+    End Sub
+
+    <Fact>
+    Public Sub Eksport_grup_towarow_oddaje_galaz_od_sciezki_startowej_w_CSV_i_XML()
+        Grupy_Towarow_Optimy()
+        Dim Grupy As New JK_Struktury.Grupy_Class
+
+        Dim CSV = Grupy.Oddaj_Wsad_Pliku_Grup_OPT_CSV("GRUPA GŁÓWNA\Rośliny", "\", True, False, JK_Struktury.Grupy_Class.Co_Zawiera_Sciezka_Grup_Enum.Kod,
+                                                      JK_Struktury.Grupy_Class._Separator_Kolumn_Enum.Srednik, JK_Struktury.Grupy_Class._Kodowanie_Znakow_Enum.UTF8)
+        Dim XML = XDocument.Parse(Grupy.Oddaj_Wsad_Pliku_Grup_OPT_XML("\Grupa główna", "\", False, True, JK_Struktury.Grupy_Class.Co_Zawiera_Sciezka_Grup_Enum.Nazwa))
+
+        Assert.Empty(Komunikaty)
+        ' The start group and the groups under it, in path order; a sibling branch stays out.
+        Assert.Equal("ID;ParentID;Sciezka;Kod;Nazwa" & vbNewLine &
+                     "10;0;GRUPA GŁÓWNA\Rośliny\;Rośliny;Rośliny ozdobne" & vbNewLine &
+                     "11;10;GRUPA GŁÓWNA\Rośliny\Kwiaty\;Kwiaty;Kwiaty cięte" & vbNewLine, CSV)
+        ' Paths of names with the separator in front; the start group itself left out.
+        Assert.Equal({"\Grupa główna\Narzędzia ogrodowe\", "\Grupa główna\Rośliny ozdobne\", "\Grupa główna\Rośliny ozdobne\Kwiaty cięte\"},
+                     XML.Root.Elements("Grupa").Select(Function(g) g.Element("Sciezka").Value).ToArray())
+        Assert.Equal({"12", "10", "11"}, XML.Root.Elements("Grupa").Select(Function(g) g.Element("ID").Value).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub Towary_w_grupach_i_grupy_towaru_z_CDN_TwrGrupy()
+        Grupy_Towarow_Optimy()
+        Dim Grupy As New JK_Struktury.Grupy_Class
+
+        Dim Towary_W_Grupach = Grupy.Oddaj_Liste_ID_Towarow_W_Grupach_OPT("GRUPA GŁÓWNA\Rośliny", JK_Struktury.Grupy_Class.Co_Zawiera_Sciezka_Grup_Enum.Kod, True, True,
+                                                                          JK_Struktury.Grupy_Class._Separator_Kolumn_Enum.Przecinek)
+        Dim Grupy_Towaru = Grupy.Oddaj_Liste_Grup_W_Towarze_OPT(100, JK_Struktury.Grupy_Class.Co_Zawiera_Sciezka_Grup_Enum.Kod, JK_Struktury.Grupy_Class._Separator_Kolumn_Enum.Srednik)
+
+        Assert.Empty(Komunikaty)
+        ' Group 10 holds no products itself; group 12 lies outside the branch.
+        Assert.Equal({"11=100,101"}, Towary_W_Grupach.Select(Function(p) p.Key & "=" & p.Value).ToArray())
+        Assert.Equal("Kwiaty;Narzędzia", Grupy_Towaru)
     End Sub
 End Class
