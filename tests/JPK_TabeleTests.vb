@@ -11,7 +11,8 @@ Imports FenmeRia
 Public Class JPK_TabeleTests
     Implements IDisposable
     Private ReadOnly S As SqlSerwer
-    Private ReadOnly Komunikaty As New List(Of String)
+    ''' <summary>The program's error messages (a message of another window may come as well: it is only closed).</summary>
+    Private ReadOnly Bledy As New List(Of String)
     Private ReadOnly Okna_Testu As New List(Of IDisposable)
 
     Public Sub New(_S As SqlSerwer)
@@ -19,7 +20,7 @@ Public Class JPK_TabeleTests
         S.Polacz()
         Okna_Testu.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(Sub(f) Okna.Kliknij(f, "Button1")))
         Okna_Testu.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
-                                                                        Komunikaty.Add(f.Label1.Text)
+                                                                        If f.Label1.Text.IndexOf("błą", StringComparison.OrdinalIgnoreCase) >= 0 OrElse f.Label1.Text.IndexOf("błę", StringComparison.OrdinalIgnoreCase) >= 0 Then Bledy.Add(f.Label1.Text)
                                                                         SqlSerwer.Zamknij_Komunikat(f, "")
                                                                     End Sub))
         Okna_Testu.Add(Okna.Bezpiecznik(120000))
@@ -55,7 +56,7 @@ Public Class JPK_TabeleTests
                                       PkPiR.Tabele_Przygotuj_v03()
                                   End Sub
         Przygotuj()
-        Assert.Empty(Komunikaty)
+        Assert.Empty(Bledy)
         For Each Tabela In {"JK_JPK_KR_PlanKont", "JK_JPK_KR_Dzienniki", "JK_JPK_KR_OiS", "JK_JPK_KR_ZK_Nag", "JK_JPK_KR_ZK",
                             "JK_JPK_KR_PD_Znaczniki", "JK_JPK_KR_PD_PlanKont", "JK_JPK_KR_PD_OiS", "JK_JPK_KR_PD_ZK_Nag", "JK_JPK_KR_PD_ZK",
                             "JK_JPK_PkPiR_v01_Wiersze", "JK_JPK_PkPiR_v02_Wiersze", "JK_JPK_PkPiR_v02_Spisy", "JK_JPK_PkPiR_v03_Wiersze", "JK_JPK_PkPiR_v03_Spisy"}
@@ -70,7 +71,7 @@ Public Class JPK_TabeleTests
         JK_Rejestry.Rejestr_UsunRejestrTree("Aktualizacje tabel")
         Przygotuj()
 
-        Assert.Empty(Komunikaty)
+        Assert.Empty(Bledy)
         Assert.Equal(Po_Pierwszym, Kolumny("JK_JPK_"))
     End Sub
 
@@ -84,7 +85,7 @@ Public Class JPK_TabeleTests
 
         KR.Tabele_Przygotuj()
 
-        Assert.Empty(Komunikaty)
+        Assert.Empty(Bledy)
         Assert.Contains("JK_JPK_KR_PlanKont|Waluta|9|nvarchar|150|||YES|('')", Kolumny("JK_JPK_KR_PlanKont"))
         Assert.DoesNotContain(Kolumny("JK_JPK_KR_PlanKont"), Function(k) k.Contains("TMP_TMP_"))
     End Sub
@@ -99,7 +100,7 @@ Public Class JPK_TabeleTests
         KR_PD.JK_JPK_KR_PD_Tabele_Przygotuj()
 
         Dim Slownik = Module_JK_Tabele.Tabela_Select("ZOiS, Znacznik, Opis", "dbo.JK_JPK_KR_PD_Znaczniki", "", "ID")
-        Assert.Empty(Komunikaty)
+        Assert.Empty(Bledy)
         Assert.Equal(1050, Slownik.Rows.Count)
         Assert.Equal({131, 205, 209, 39, 109, 85, 244, 28},
                      Slownik.Rows.Cast(Of DataRow)().GroupBy(Function(r) CInt(r("ZOiS"))).OrderBy(Function(g) g.Key).Select(Function(g) g.Count()).ToArray())
@@ -133,7 +134,7 @@ Public Class JPK_TabeleTests
                                                       JK_Struktury.Grupy_Class._Separator_Kolumn_Enum.Srednik, JK_Struktury.Grupy_Class._Kodowanie_Znakow_Enum.UTF8)
         Dim XML = XDocument.Parse(Grupy.Oddaj_Wsad_Pliku_Grup_OPT_XML("\Grupa główna", "\", False, True, JK_Struktury.Grupy_Class.Co_Zawiera_Sciezka_Grup_Enum.Nazwa))
 
-        Assert.Empty(Komunikaty)
+        Assert.Empty(Bledy)
         ' The start group and the groups under it, in path order; a sibling branch stays out.
         Assert.Equal("ID;ParentID;Sciezka;Kod;Nazwa" & vbNewLine &
                      "10;0;GRUPA GŁÓWNA\Rośliny\;Rośliny;Rośliny ozdobne" & vbNewLine &
@@ -153,7 +154,7 @@ Public Class JPK_TabeleTests
                                                                           JK_Struktury.Grupy_Class._Separator_Kolumn_Enum.Przecinek)
         Dim Grupy_Towaru = Grupy.Oddaj_Liste_Grup_W_Towarze_OPT(100, JK_Struktury.Grupy_Class.Co_Zawiera_Sciezka_Grup_Enum.Kod, JK_Struktury.Grupy_Class._Separator_Kolumn_Enum.Srednik)
 
-        Assert.Empty(Komunikaty)
+        Assert.Empty(Bledy)
         ' Group 10 holds no products itself; group 12 lies outside the branch.
         Assert.Equal({"11=100,101"}, Towary_W_Grupach.Select(Function(p) p.Key & "=" & p.Value).ToArray())
         Assert.Equal("Kwiaty;Narzędzia", Grupy_Towaru)
