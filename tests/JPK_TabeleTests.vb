@@ -26,14 +26,19 @@ Public Class JPK_TabeleTests
         Okna_Testu.Add(Okna.Bezpiecznik(120000))
         ' The once-per-database-and-version flags of the table steps: a fresh start, as on a
         ' database the program has not prepared yet.
-        JK_Rejestry.Rejestr_UsunRejestrTree("Aktualizacje tabel")
+        Usun_Znaczniki_Aktualizacji()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        JK_Rejestry.Rejestr_UsunRejestrTree("Aktualizacje tabel")
+        Usun_Znaczniki_Aktualizacji()
         For Each o In Okna_Testu
             o.Dispose()
         Next
+    End Sub
+
+    ''' <summary>The program's flags of the JPK table steps (once per database and version).</summary>
+    Private Shared Sub Usun_Znaczniki_Aktualizacji()
+        JK_Rejestry.Rejestr_UsunRejestr_Like("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_")
     End Sub
 
     ''' <summary>The columns of the company database's tables as the server describes them.</summary>
@@ -68,7 +73,7 @@ Public Class JPK_TabeleTests
         Assert.Contains("JK_JPK_PkPiR_v03_Wiersze|K_2|3|date||||YES|", Po_Pierwszym)
 
         ' A new program version (the flags gone) runs every step again over the existing tables.
-        JK_Rejestry.Rejestr_UsunRejestrTree("Aktualizacje tabel")
+        Usun_Znaczniki_Aktualizacji()
         Przygotuj()
 
         Assert.Empty(Bledy)
@@ -81,7 +86,7 @@ Public Class JPK_TabeleTests
         KR.Tabele_Przygotuj()
         ' A database prepared by an older version, where the currency column was narrower.
         S.Wykonaj(SqlSerwer.Baza_Firmy, "ALTER TABLE dbo.JK_JPK_KR_PlanKont ALTER COLUMN Waluta nvarchar(50) NULL")
-        JK_Rejestry.Rejestr_UsunRejestrTree("Aktualizacje tabel")
+        Usun_Znaczniki_Aktualizacji()
 
         KR.Tabele_Przygotuj()
 
@@ -96,7 +101,7 @@ Public Class JPK_TabeleTests
         KR_PD.JK_JPK_KR_PD_Tabele_Przygotuj()
         ' Another version of the program prepares the tables again: the dictionary is loaded anew,
         ' not added a second time.
-        JK_Rejestry.Rejestr_UsunRejestrTree("Aktualizacje tabel")
+        Usun_Znaczniki_Aktualizacji()
         KR_PD.JK_JPK_KR_PD_Tabele_Przygotuj()
 
         Dim Slownik = Module_JK_Tabele.Tabela_Select("ZOiS, Znacznik, Opis", "dbo.JK_JPK_KR_PD_Znaczniki", "", "ID")
