@@ -11,7 +11,7 @@ Public Class Dialogi_SQLTests
     Implements IDisposable
     Private ReadOnly S As SqlSerwer
     ''' <summary>The demo reminder may come at any time: the user closes it.</summary>
-    Private ReadOnly Demo As IDisposable = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(Sub(f) Okna.Kliknij(f, "Button1"))
+    Private ReadOnly Demo As IDisposable = Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1")
 
     Public Sub New(_S As SqlSerwer)
         S = _S

@@ -8,7 +8,7 @@ Imports FenmeRia
 Public Class GridColumnsTests
     Implements IDisposable
 
-    Private ReadOnly _Okno_Demo As IDisposable = GridTests.Zamykaj_Okno_Demo()
+    Private ReadOnly _Okno_Demo As IDisposable = Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1")
 
     Public Sub Dispose() Implements IDisposable.Dispose
         _Okno_Demo.Dispose()

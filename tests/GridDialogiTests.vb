@@ -4,7 +4,7 @@ Imports FenmeRia
 Public Class GridDialogiTests
     Implements IDisposable
 
-    Private ReadOnly _Okno_Demo As IDisposable = GridTests.Zamykaj_Okno_Demo()
+    Private ReadOnly _Okno_Demo As IDisposable = Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1")
     Private ReadOnly _Bezpiecznik As New Timer With {.Interval = 20000}
 
     Public Sub New()

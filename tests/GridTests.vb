@@ -9,27 +9,11 @@ Imports Microsoft.Win32
 Public Class GridTests
     Implements IDisposable
 
-    Private ReadOnly _Okno_Demo As IDisposable = Zamykaj_Okno_Demo()
+    Private ReadOnly _Okno_Demo As IDisposable = Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1")
 
     Public Sub Dispose() Implements IDisposable.Dispose
         _Okno_Demo.Dispose()
     End Sub
-
-    ''' <summary>
-    ''' While the returned object lives, closes the DEMO notice (JK_Form_Autor) as a user would each
-    ''' time a demo-checked function shows it (the first and then every 17th call).
-    ''' </summary>
-    Friend Shared Function Zamykaj_Okno_Demo() As IDisposable
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If TypeOf f Is JK_Form_Autor AndAlso f.Visible Then Okna.Kliknij(f, "Button1")
-                Next
-            End Sub
-        tmr.Start()
-        Return tmr
-    End Function
 
     Friend Class Okno
         Implements IDisposable

@@ -10,7 +10,7 @@ Public Class Grid_SQLTests
     Implements IDisposable
     Private ReadOnly S As SqlSerwer
     ''' <summary>The demo reminder may come at any time: the user closes it.</summary>
-    Private ReadOnly Demo As IDisposable = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(Sub(f) Okna.Kliknij(f, "Button1"))
+    Private ReadOnly Demo As IDisposable = Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1")
     ''' <summary>The messages the jobs showed (an SQL error comes as one); the user closes each.</summary>
     Private ReadOnly Komunikaty As New List(Of String)
     Private ReadOnly Zamykaj_Komunikaty As IDisposable

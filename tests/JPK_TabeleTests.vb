@@ -18,7 +18,7 @@ Public Class JPK_TabeleTests
     Public Sub New(_S As SqlSerwer)
         S = _S
         S.Polacz()
-        Okna_Testu.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(Sub(f) Okna.Kliknij(f, "Button1")))
+        Okna_Testu.Add(Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1"))
         Okna_Testu.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
                                                                         If f.Label1.Text.IndexOf("błą", StringComparison.OrdinalIgnoreCase) >= 0 OrElse f.Label1.Text.IndexOf("błę", StringComparison.OrdinalIgnoreCase) >= 0 Then Bledy.Add(f.Label1.Text)
                                                                         SqlSerwer.Zamknij_Komunikat(f, "")

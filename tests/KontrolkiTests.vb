@@ -6,7 +6,7 @@ Imports FenmeRia
 Public Class KontrolkiTests
     Implements IDisposable
 
-    Private ReadOnly _Okno_Demo As IDisposable = GridTests.Zamykaj_Okno_Demo()
+    Private ReadOnly _Okno_Demo As IDisposable = Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1")
     Private ReadOnly _Okno As New Form With {.Name = "Form_Test_Kontrolki", .Size = New Size(500, 400), .StartPosition = FormStartPosition.Manual, .Location = New Point(0, 0)}
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -23,7 +23,7 @@ Public Class Optima_SQLTests
         S = _S
         S.Polacz()
         Firma = CDNBase.Application.Firmy(SqlSerwer.Akronim)
-        Okna_Testu.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(Sub(f) Okna.Kliknij(f, "Button1")))
+        Okna_Testu.Add(Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1"))
         Okna_Testu.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f) SqlSerwer.Zamknij_Komunikat(f, "")))
         Okna_Testu.Add(Okna.Bezpiecznik(30000))
     End Sub

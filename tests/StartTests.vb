@@ -49,7 +49,7 @@ Public Class StartTests
                                                                    Komunikaty.Add(f.Label1.Text)
                                                                    SqlSerwer.Zamknij_Komunikat(f, "")
                                                                End Sub),
-              A = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(Sub(f) Okna.Kliknij(f, "Button1")),
+              A = Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1"),
               L = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Logowanie_Kafelki)(Sub(f) Okna.Kliknij(f, "Button_Zamknij"))
             ' Registered (the values JK_Form_Rejestracja_Aplikacji stores), no SQL settings, and
             ' no connection of an earlier start.

@@ -17,7 +17,7 @@ Public Class TabeleTests
     Public Sub New(_S As SqlSerwer)
         S = _S
         S.Polacz()
-        Uzytkownik.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Autor)(Sub(f) Okna.Kliknij(f, "Button1")))
+        Uzytkownik.Add(Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1"))
         Uzytkownik.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
                                                                         Komunikaty.Add(f.Label1.Text)
                                                                         SqlSerwer.Zamknij_Komunikat(f, "")
