@@ -610,6 +610,16 @@ Partial Friend Class Session
             Case "sp_rename" : Rename(arg0(0, "@objname"), arg0(1, "@newname"), arg0(2, "@objtype"))
             Case "sp_msforeachtable" : ForEachTable(arg0(0, "@command1"))
             Case "sp_tablecollations_100" : TableCollations(arg0(0, "@object"))
+            Case "pobierzfakzaliczkowe"
+                ' Optima's cdn.PobierzFakZaliczkowe (the stand-in runs no CREATE PROCEDURE): the advance
+                ' invoices (type 302) made from the given document, one row per VAT line.
+                Dim saved = Vars
+                Vars = New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {{"@TrNID", pos(0)}}
+                Try
+                    ExecBatch("SELECT TrN_TrNID, TrV_NettoWal, TrV_VatWal FROM CDN.TraNag INNER JOIN CDN.TraVaT ON TrV_TrNID = TrN_TrNID WHERE TrN_TypDokumentu = 302 AND TrN_OryginalID = @TrNID ORDER BY TrN_TrNID")
+                Finally
+                    Vars = saved
+                End Try
             Case Else : Throw New SqlError(2812, "Could not find stored procedure '" & proc & "'.")
         End Select
     End Sub
