@@ -4,7 +4,8 @@ Imports FenmeRia
 ''' <summary>
 ''' The dialogs of issue 3 whose jobs go through SQL Server: the checklist and the photo
 ''' compression settings kept in JK_CFG, the VAT import window with its list of companies from
-''' Optima's CDN.Bazy, and the status windows writing to JK_STAT and JK_StatusTree.
+''' Optima's CDN.Bazy, the status windows writing to JK_STAT and JK_StatusTree, and the mapping
+''' window's saving (issue 13).
 ''' </summary>
 <Collection("SQL")>
 Public Class Dialogi_SQLTests
@@ -236,6 +237,42 @@ Public Class Dialogi_SQLTests
             Module_Form_Status.Form_Status_Bledow = Bledow
             Module_Form_Status.Form_Status_Status_Blad = Blad
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The mapping window: the user maps two pairs and saves, then removes one and saves again
+    ''' (the save first deletes the set's stored pairs through a join); the removed pair stays removed.
+    ''' </summary>
+    <Fact>
+    Public Sub Mapowanie_slim_usunieta_para_nie_wraca_po_zapisie()
+        Dim Symbol As String = "Test_" & Guid.NewGuid.ToString("N")
+        Dim Komunikaty As New List(Of String)
+        Dim Wybierz = Sub(g As DataGridView, i As Integer) g.CurrentCell = g.Rows(i).Cells.Cast(Of DataGridViewCell)().First(Function(c) c.Visible)
+        Using Limit = Okna.Bezpiecznik(),
+              K = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
+                                                                   Komunikaty.Add(f.Label1.Text)
+                                                                   SqlSerwer.Zamknij_Komunikat(f, "")
+                                                               End Sub)
+            Using f As New JK_Form_Mapowanie_slim With {.Mapowania_Symbol = Symbol, .Mapowania_Format = "CSV",
+                .Wartosci_Gora = New List(Of String) From {"NIP", "Nazwa"}, .Wartosci_Dol = New List(Of String) From {"Knt_NIP", "Knt_Nazwa"}}
+                Okna.Gdy_Otwarte(Of JK_Form_Mapowanie_slim)(
+                    Sub(o)
+                        For i = 0 To 1
+                            Wybierz(o.DGV_Kolumny, i) : Wybierz(o.DGV_Lewe_Dol, i)
+                            Okna.Kliknij(o, "Button_Mapuj")
+                        Next
+                        Okna.Kliknij(o, "Button_Zapisz")
+                        Wybierz(o.DGV_Prawe, o.DGV_Prawe.Rows.Cast(Of DataGridViewRow)().First(Function(r) "NIP".Equals(r.Cells("DGV_Prawe_WLewa").Value)).Index)
+                        Okna.Kliknij(o, "Button_Mapuj_Usun")
+                        Okna.Kliknij(o, "Button_Zapisz")
+                        o.Close()
+                    End Sub)
+                f.ShowDialog()
+            End Using
+        End Using
+        Assert.Empty(Komunikaty)
+        Dim Pary = Odczytaj(SqlSerwer.Baza_KNF, "SELECT e.JK_Mapowania_WartoscLewa, e.JK_Mapowania_WartoscPrawa FROM dbo.JK_Mapowania_Elem e INNER JOIN dbo.JK_Mapowania m ON m.JK_Mapowania_ID = e.JK_MapowaniaID WHERE m.JK_Mapowania_Symbol = '" & Symbol & "'")
+        Assert.Equal({"Nazwa=Knt_Nazwa"}, Pary.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "=" & r(1)))
     End Sub
 
 End Class

@@ -385,7 +385,7 @@ Partial Friend Class Session
             Case "INSERT"
                 If t.Count > 1 AndAlso t(1).W("BULK") Then InsertBulk(t) Else Dml(t, &HC3)
             Case "UPDATE" : Dml(t, &HC5)
-            Case "DELETE" : Dml(t, &HC4)
+            Case "DELETE" : Dml(DeleteJoin(t), &HC4)
             Case "TRUNCATE"
                 Dim d As New List(Of Tok) From {New Tok("w"c, "DELETE"), New Tok("w"c, "FROM")}
                 d.AddRange(t.Skip(2))
@@ -638,6 +638,35 @@ Partial Friend Class Session
             If x(k).P("+") AndAlso IsOperandEnd(x(k - 1)) AndAlso (LeftText(x, k - 1) OrElse RightText(x, k + 1)) Then x(k) = New Tok("p"c, "||", x(k).Sp)
         Next
         Return Emit(x)
+    End Function
+
+    ''' <summary>
+    ''' DELETE [FROM] x FROM T [AS] x JOIN ... [WHERE ...] (x a table or its alias) becomes
+    ''' DELETE FROM T WHERE rowid IN (SELECT x.rowid FROM T x JOIN ... [WHERE ...]).
+    ''' </summary>
+    Private Function DeleteJoin(t As List(Of Tok)) As List(Of Tok)
+        Dim j = If(t.Count > 1 AndAlso t(1).W("FROM"), 2, 1), k = j
+        While k < t.Count AndAlso (t(k).IsName OrElse t(k).P(".")) AndAlso Not t(k).W("FROM", "WHERE")
+            k += 1
+        End While
+        If k = j OrElse k >= t.Count OrElse Not t(k).W("FROM") Then Return t
+        Dim target = t.GetRange(j, k - j), tbl = target
+        ' An alias: the name written just after a table of the FROM list (T x or T AS x).
+        For m = k + 2 To t.Count - 1
+            If target.Count > 1 OrElse Not t(m).IsName OrElse Not String.Equals(t(m).T, target(0).T, StringComparison.OrdinalIgnoreCase) Then Continue For
+            If t(m - 1).P(".") OrElse (m + 1 < t.Count AndAlso t(m + 1).P(".")) Then Continue For
+            Dim e = If(t(m - 1).W("AS"), m - 2, m - 1), s = e
+            While s - 2 > k AndAlso t(s - 1).P(".") : s -= 2 : End While
+            If t(e).IsName AndAlso (t(s - 1).W("FROM", "JOIN") OrElse t(s - 1).P(",")) Then tbl = t.GetRange(s, e - s + 1) : Exit For
+        Next
+        Dim r As New List(Of Tok) From {New Tok("w"c, "DELETE", False), New Tok("w"c, "FROM")}
+        r.AddRange(tbl)
+        r.AddRange({New Tok("w"c, "WHERE"), New Tok("w"c, "rowid"), New Tok("w"c, "IN"), New Tok("p"c, "("), New Tok("w"c, "SELECT", False)})
+        r.AddRange(target)
+        r.AddRange({New Tok("p"c, ".", False), New Tok("w"c, "rowid", False)})
+        r.AddRange(t.Skip(k))
+        r.Add(New Tok("p"c, ")", False))
+        Return r
     End Function
 
     ''' <summary>Rewrites multi-part names: [Baza].dbo.T, CDN.T, sys.objects, srv.db.schema.T.</summary>
