@@ -112,7 +112,7 @@ Partial Public Module JK_Module_Optima
                                        IIf(Version.Split(CChar("."))(3).Trim = "0", "", Version.Split(CChar("."))(3))
                 If Wersja <> _Application_Version.Split(CChar("."))(0) & _Application_Version.Split(CChar("."))(1) & _Application_Version.Split(CChar("."))(2) Then
                     Dim _Optima_Version As String = cTable(1).Split("=")(1)
-                    _Optima_Version = CInt(_Optima_Version.Split(CChar("."))(0)) & "." & CInt(_Optima_Version.Split(CChar("."))(1)) & CInt(_Optima_Version.Split(CChar("."))(2)) & "." & CInt(_Optima_Version.Split(CChar("."))(3))
+                    _Optima_Version = CInt(_Optima_Version.Split(CChar("."))(0)) & "." & CInt(_Optima_Version.Split(CChar("."))(1)) & "." & CInt(_Optima_Version.Split(CChar("."))(2)) & "." & CInt(_Optima_Version.Split(CChar("."))(3))
                     If _Czy_Pokazac_Komunikat Then
                         JK_Komunikat(_Tlo.Czerwony, _Ikona.ICO_Informacja, "", "|Aplikacja " & My.Application.Info.AssemblyName & " (v. " & _Application_Version.ToString & ") ||przeznaczona jest do współpracy z Optimą w wersji " & _Application_Version.Split(CChar("."))(0) & "." & _Application_Version.Split(CChar("."))(1) & "." & _Application_Version.Split(CChar("."))(2) & " !||Ty posiadasz Optimę w wersji " & _Optima_Version & "|||Zaktualizuj aplikację do właściwej wersji !||Inne wersje znajdziesz na stronie " & JK_strona_WWW, "Zamknij program !", _Button_Ikona.ICO_Zamknij, "", _Button_Ikona.ICO_Brak, True, -1, DialogResult.OK, -1, "", _Button_Ikona.ICO_Brak, Nothing)
                     End If
@@ -151,7 +151,7 @@ Partial Public Module JK_Module_Optima
                     Dim _Optima_Version As String = cTable(1).Split("=")(1)
                     ' This is the same display layout as the other overload, but without CInt, so
                     ' leading zeros are kept.
-                    _Optima_Version = _Optima_Version.Split(CChar("."))(0) & "." & _Optima_Version.Split(CChar("."))(1) & _Optima_Version.Split(CChar("."))(2) & "." & _Optima_Version.Split(CChar("."))(3)
+                    _Optima_Version = _Optima_Version.Split(CChar("."))(0) & "." & _Optima_Version.Split(CChar("."))(1) & "." & _Optima_Version.Split(CChar("."))(2) & "." & _Optima_Version.Split(CChar("."))(3)
                     JK_Komunikat(_Tlo.Czerwony, _Ikona.ICO_Informacja, "", "|Aplikacja " & My.Application.Info.AssemblyName & " (v. " & My.Application.Info.Version.ToString & ") ||przeznaczona jest do współpracy z Optimą w wersji " & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Build & " !||Ty posiadasz Optimę w wersji " & _Optima_Version & "|||Zaktualizuj aplikację do właściwej wersji !||Inne wersje znajdziesz na stronie " & JK_strona_WWW, "Zamknij program !", _Button_Ikona.ICO_Zamknij, "", _Button_Ikona.ICO_Brak, True, -1, DialogResult.OK, -1, "", _Button_Ikona.ICO_Brak, Nothing)
                     Application.Exit()
                     Return False

@@ -61,4 +61,25 @@ Public Class OptimaLogowanieTests
         Assert.False(JK_Module_Optima.Sprawdz_Wersje_Optimy("2023.0.1.0"))
     End Sub
 
+    <Fact>
+    Public Sub Message_of_another_Optima_release_shows_its_version_with_dots()
+        Dim Windows As String = IO.Path.Combine(Folder, "Windows")
+        Dim Gac As String = IO.Path.Combine(Windows, "Microsoft.NET", "assembly", "GAC_64", "ICDNBase")
+        IO.Directory.CreateDirectory(Gac)
+        ' ICDNBase.dll of Optima 2023.70.0.0.
+        Dim Nazwa As New Reflection.AssemblyName("ICDNBase") With {.Version = New Version(2023, 70, 0, 0)}
+        Dim Dll = AppDomain.CurrentDomain.DefineDynamicAssembly(Nazwa, Reflection.Emit.AssemblyBuilderAccess.Save, Gac)
+        Dll.DefineDynamicModule("ICDNBase", "ICDNBase.dll")
+        Dll.Save("ICDNBase.dll")
+        Environment.SetEnvironmentVariable("windir", Windows)
+        Dim Komunikat As String = Nothing
+        Okna.Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
+                                                   Komunikat = f.Label1.Text
+                                                   Okna.Kliknij(f, "OK_Button")
+                                               End Sub)
+
+        Assert.False(JK_Module_Optima.Sprawdz_Wersje_Optimy())
+        Assert.Contains("Ty posiadasz Optimę w wersji 2023.70.0.0", Komunikat)
+    End Sub
+
 End Class
