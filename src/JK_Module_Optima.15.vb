@@ -47,6 +47,7 @@ Partial Public Module JK_Module_Optima
                         'PO EAN
                         Try
                             _Znalazlem_Towar = _Towar_Towar.Item("Twr_EAN = '" & Replace(towar.EAN, "'", "''") & "'")
+                            towar.TwrID = _Znalazlem_Towar.ID
                         Catch ex4 As Exception
                             Module_Form_Status.Form_Status_Dodaj_Opis("#C     nie znalazłem towaru: " & towar.KodTowaru &
                                                                     "" & IIf(Not IsNothing(towar.EAN) AndAlso towar.EAN.Trim <> "", " (" & towar.EAN & ")", "") & " ; Przerywam import dokumentu!")

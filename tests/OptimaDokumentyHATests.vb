@@ -89,6 +89,17 @@ Public Class OptimaDokumentyHATests
     End Sub
 
     <Fact>
+    Public Sub Position_given_by_EAN_only_takes_the_product_of_that_EAN()
+        Dim Towar = Firma.Dodaj(New CDN.Towar With {.Kod = "T3", .EAN = "5900000000024"})
+        Dim Dokument As Object = Nowa_Faktura()
+        Dim Po_EAN = Pozycja(Nothing, 1, 10)
+        Po_EAN.EAN = "5900000000024"
+
+        Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Pozycje_HA(JK_Module_Optima.JK_OPT_Sesja, Dokument, {Po_EAN}))
+        Assert.Same(Towar, Assert.Single(CType(Dokument, CDN.DokumentHaMag).Elementy.Lista).Towar)
+    End Sub
+
+    <Fact>
     Public Sub Positions_are_not_added_to_a_document_out_of_the_buffer()
         Dim Dokument As Object = Nowa_Faktura()
         Dokument.Bufor = 0
