@@ -214,8 +214,8 @@ Partial Public Module JK_Module_Optima
             'Atrybuty dokumentu
             nAtrybut = Dokument.Atrybuty.AddNew()
             ' Kod is not set here, so the message reads it back from the attribute object after
-            ' the ID was assigned.
-            nAtrybut.ID = AtrID
+            ' the definition's ID was assigned.
+            nAtrybut.DeAID = AtrID
 
             If Czy_Typ_DataTime = True Then
                 nAtrybut.Wartosc = JK_Data_to_Data_Clarion(CDate(WartoscATR.Trim))

@@ -186,6 +186,15 @@ Public Class OptimaDokumentyHATests
     End Sub
 
     <Fact>
+    Public Sub Document_attribute_added_by_its_definition_ID()
+        Dim Dokument As Object = Nowa_Faktura()
+        Dim Uwagi = Firma.Lista(Of CDN.DefAtrybut)().Find(Function(d) d.Kod = "UWAGI")
+
+        Assert.Equal("Dodano atrybut: UWAGI = ZAM/78", JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Dokumentu(Dokument, Uwagi.ID, "ZAM/78"))
+        Assert.Equal("UWAGI", Assert.Single(CType(Dokument, CDN.DokumentHaMag).Atrybuty.Lista).Kod)
+    End Sub
+
+    <Fact>
     Public Sub Attributes_take_the_form_of_their_definition()
         Dim Dokument As Object = Nowa_Faktura()
 
