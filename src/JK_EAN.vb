@@ -267,6 +267,14 @@ Public Module JK_EAN
             Case "92" : BINVAL = "10101111000"
             Case "93" : BINVAL = "10100011110"
             Case "94" : BINVAL = "10001011110"
+            Case "95" : BINVAL = "10111101000"
+            Case "96" : BINVAL = "10111100010"
+            Case "97" : BINVAL = "11110101000"
+            Case "98" : BINVAL = "11110100010"
+            Case "99" : BINVAL = "10111011110"
+            Case "100" : BINVAL = "10111101110"
+            Case "101" : BINVAL = "11101011110"
+            Case "102" : BINVAL = "11110101110"
         End Select
     End Sub
     '

@@ -31,4 +31,17 @@ Public Class EANTests
         Assert.Equal(oczekiwane, odczytane.ToString)
     End Sub
 
+    <Fact>
+    Public Sub Code128_bitmap_draws_a_check_value_above_94()
+        ' Check value of "FV 15/2024": (104 + 38*1 + 54*2 + 0*3 + 17*4 + 21*5 + 15*6 + 18*7 + 16*8 + 18*9 + 20*10) Mod 103 = 99.
+        Dim b As Bitmap = JK_EAN.EAN128_Generuj("FV 15/2024", 2, 10)
+        ' Quiet zone, start and 10 characters, then the check symbol 99 ("10111011110"), stop and quiet zone.
+        Assert.Equal((3 + 11 * 12 + 13 + 3) * 2, b.Width)
+        Dim odczytane As New Text.StringBuilder
+        For k = 3 + 11 * 11 To 3 + 11 * 12 - 1
+            odczytane.Append(If(b.GetPixel(2 * k + 1, 5).GetBrightness() < 0.5, "1", "0"))
+        Next
+        Assert.Equal("10111011110", odczytane.ToString)
+    End Sub
+
 End Class
