@@ -84,9 +84,9 @@ Partial Public Class JK_Struktury
                 Else
                     ReDim Preserve Dokumenty_v01(Dokumenty_v01.Length())
                 End If
-                ' Every added document gets a fresh GUID, overwriting any GUID already set on the
-                ' argument. Positions link to it through Parent_GUID.
-                _Dokument_v01.GUID = Guid.NewGuid()
+                ' A document without a GUID gets a fresh one. A GUID already set is kept, because
+                ' its positions link to it through Parent_GUID.
+                If _Dokument_v01.GUID = Guid.Empty Then _Dokument_v01.GUID = Guid.NewGuid()
                 Dokumenty_v01(Dokumenty_v01.Length() - 1) = _Dokument_v01
             Catch ex As Exception
                 JK_Module1._Bledy_Obsluga_Komunikatow_Catch("Błąd dodawania Dokument_v01: ", ex, JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga)

@@ -297,6 +297,8 @@ Public Class JPKTests
 
         Dim dok = Assert.Single(st.Dokumenty_v01)
         Assert.Equal(2, dok.Pozycje.Length)
+        ' The positions are found by their document's GUID.
+        Assert.Equal(2, st.Pozycje_v01(dok.GUID).Length)
         Dim p = dok.Pozycje(0)
         Assert.Equal("ST/1", p.E_1)
         Assert.Equal(New Date(2020, 5, 1), p.E_2.Value)
