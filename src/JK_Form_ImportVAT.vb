@@ -162,7 +162,7 @@ Public Class JK_Form_ImportVAT
             If InStr(P_Aplikacja.ToUpper, "JK_ImportVAT".ToUpper) > 0 Then
 
                 'sprawdzam czy aplikacja jest już rejestrach
-                Dim Sciezka As String = Rejestr_Odczytaj_Aplikacja("Sciezka do programu", P_Aplikacja)
+                Dim Sciezka As String = Rejestr_Odczytaj_Aplikacja("Ścieżka do programu", P_Aplikacja)
                 ' A format is listed only if it has a registered path and its executable, named
                 ' after the entry, exists there.
                 If Sciezka = "" Or File.Exists(JK_LastChar(Sciezka, "\") & P_Aplikacja & ".exe") = False Then

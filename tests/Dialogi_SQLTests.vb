@@ -148,7 +148,7 @@ Public Class Dialogi_SQLTests
         Dim Formaty = {({"jk_importvat_epp", Wersja_Optimy, "tak"}), ({"jk_importvat_csv", "2023.0.1.0", "tak"}), ({"jk_importvat_xml", Wersja_Optimy, "nie"})}
         For Each Wpis In Formaty
             Using k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("GarlaTo\" & Wpis(0))
-                k.SetValue("Sciezka do programu", Folder & "\")
+                k.SetValue("Ścieżka do programu", Folder & "\")
                 k.SetValue("Wersja", Wpis(1))
             End Using
             If Wpis(2) = "tak" Then IO.File.WriteAllBytes(IO.Path.Combine(Folder, Wpis(0) & ".exe"), {})
