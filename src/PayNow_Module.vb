@@ -118,8 +118,9 @@ Public Module PayNow_Module
                             Dim _Wartosc As String = _JK_PayNow_New.ComboBox_Wersja.Items(_Wsp)
                             _Wartosc = Mid(_Wartosc, InStr(_Wartosc, "=>") + 2)
                             _Wartosc = Mid(_Wartosc, 1, InStr(_Wartosc, "PLN") - 1).Trim
-                            ' The match needs both formats to yield identical digits.
-                            If _JK_PayNow_New.Label_Cena.Text.Trim = _Wartosc Then
+                            ' The label's spaces (its thousands grouping) are dropped, so both
+                            ' formats give the same digits.
+                            If _JK_PayNow_New.Label_Cena.Text.Replace(" ", "") = _Wartosc Then
                                 _JK_PayNow_New.ComboBox_Wersja.SelectedIndex = _Wsp
                             End If
                         Next

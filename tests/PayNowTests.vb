@@ -70,6 +70,29 @@ Public Class PayNowTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub New_payment_window_selects_the_version_of_a_price_from_1_000_PLN()
+        ' The vendor's price list with STANDARD at 1250.00, listed after the other versions.
+        Dim Dane As String = IO.Path.Combine(IO.Path.GetTempPath(), "Uslugi_" & Guid.NewGuid.ToString("N"))
+        My.Computer.FileSystem.CopyDirectory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Uslugi", "dane"), Dane)
+        Dim Standard As String = "{""wersja"": ""STANDARD"", ""opis"": ""podstawowe funkcje"", ""cena"": ""999.00""},"
+        Dim Cennik As String = IO.File.ReadAllText(IO.Path.Combine(Dane, "producent.json"))
+        IO.File.WriteAllText(IO.Path.Combine(Dane, "producent.json"), Cennik.Replace(Standard, "").Replace("""2499.00""}", """2499.00""}," & Standard.TrimEnd(","c).Replace("999.00", "1250.00")))
+        Using S As Serwer = Serwer.Uslugi(Dane), Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik(60000)
+            Dim Cena As String = "", Wersja As String = ""
+            Okna_Wczytane.Gdy_Wczytane(Of Form_PayNow_New)(
+                Sub(f)
+                    Cena = f.Label_Cena.Text
+                    Wersja = f.ComboBox_Wersja.Text
+                    f.Close()
+                End Sub)
+            PayNow_Module.JK_PayNow_New()
+            Assert.Equal("1250,00", Cena.Trim)
+            Assert.StartsWith("STANDARD", Wersja)
+        End Using
+        IO.Directory.Delete(Dane, True)
+    End Sub
+
     ''' <summary>The user fills in the new payment window and starts the payment; returns the payment's id and GUID.</summary>
     Private Shared Function Zaplac_W_Oknie() As String()
         Dim Platnosc As String() = Nothing

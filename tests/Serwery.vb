@@ -55,11 +55,12 @@ Public NotInheritable Class Serwer
     End Sub
 
     ''' <summary>
-    ''' Starts stubs/Uslugi (built next to the tests, in Uslugi/) and sets the program's service addresses to it.
+    ''' Starts stubs/Uslugi (built next to the tests, in Uslugi/; with its data from Dane when given) and sets
+    ''' the program's service addresses to it.
     ''' </summary>
-    Public Shared Function Uslugi() As Serwer
+    Public Shared Function Uslugi(Optional Dane As String = "") As Serwer
         Dim P As Integer = Wolny_Port()
-        Dim S As New Serwer("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Uslugi", "Uslugi.exe") & """ " & P, P, "http://127.0.0.1:" & P & "/", "")
+        Dim S As New Serwer("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Uslugi", "Uslugi.exe") & """ " & P & If(Dane = "", "", " """ & Dane & """"), P, "http://127.0.0.1:" & P & "/", "")
         Dim Ustawienia As FenmeRia.My.MySettings = FenmeRia.My.MySettings.Default
         Ustawienia("FenmeRia_pl_gov_stat_wyszukiwarkaregon_UslugaBIRzewnPubl") = S.Adres & "bir/UslugaBIRzewnPubl.svc"
         Ustawienia("JK_Biala_Lista_Adres") = S.Adres & "wl/api/search/"
