@@ -89,6 +89,17 @@ Public Class OptimaDokumentyHATests
     End Sub
 
     <Fact>
+    Public Sub Position_given_by_EAN_only_takes_the_product_of_that_EAN()
+        Dim Towar = Firma.Dodaj(New CDN.Towar With {.Kod = "T3", .EAN = "5900000000024"})
+        Dim Dokument As Object = Nowa_Faktura()
+        Dim Po_EAN = Pozycja(Nothing, 1, 10)
+        Po_EAN.EAN = "5900000000024"
+
+        Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Pozycje_HA(JK_Module_Optima.JK_OPT_Sesja, Dokument, {Po_EAN}))
+        Assert.Same(Towar, Assert.Single(CType(Dokument, CDN.DokumentHaMag).Elementy.Lista).Towar)
+    End Sub
+
+    <Fact>
     Public Sub Positions_are_not_added_to_a_document_out_of_the_buffer()
         Dim Dokument As Object = Nowa_Faktura()
         Dokument.Bufor = 0
@@ -172,6 +183,15 @@ Public Class OptimaDokumentyHATests
 
         Dim Atrybuty = CType(Dokument, CDN.DokumentHaMag).Elementy.Lista(0).Atrybuty.Lista
         Assert.Equal({New String("a"c, 100), New String("b"c, 50)}, Atrybuty.Select(Function(a) a.Wartosc))
+    End Sub
+
+    <Fact>
+    Public Sub Document_attribute_added_by_its_definition_ID()
+        Dim Dokument As Object = Nowa_Faktura()
+        Dim Uwagi = Firma.Lista(Of CDN.DefAtrybut)().Find(Function(d) d.Kod = "UWAGI")
+
+        Assert.Equal("Dodano atrybut: UWAGI = ZAM/78", JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Dokumentu(Dokument, Uwagi.ID, "ZAM/78"))
+        Assert.Equal("UWAGI", Assert.Single(CType(Dokument, CDN.DokumentHaMag).Atrybuty.Lista).Kod)
     End Sub
 
     <Fact>
