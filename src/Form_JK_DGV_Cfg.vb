@@ -21,7 +21,10 @@ Public Class Form_JK_DGV_Cfg
 
     Private Sub Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        Module_JK_Funkcje.oo()
+        ' One row per interface language (code, name, empty caption), so a caption can be typed.
+        For Each pJezyk As JK_Jezyk_Interfejsu_Enum In [Enum].GetValues(GetType(JK_Jezyk_Interfejsu_Enum))
+            DGV_Jezyk_Opcje.Rows.Add(CInt(pJezyk), pJezyk.ToString, "", "")
+        Next
         ' Cleared only after the load-time call, so from here on every user change is pushed to
         ' Me.Tag.
         _Load = False
@@ -217,11 +220,11 @@ Public Class Form_JK_DGV_Cfg
     End Sub
 
     Private Sub Button_Dzialanie_Dodaj_Click(sender As Object, e As EventArgs) Handles Button_Dzialanie_Dodaj.Click
-        Module_JK_Funkcje.oo()
+        Wprowadz_Dzialanie(Label_Dzialanie_Dodaj, "Działanie przy dodaniu wiersza")
     End Sub
 
     Private Sub Button_Dzialanie_Edytuj_Click(sender As Object, e As EventArgs) Handles Button_Dzialanie_Edytuj.Click
-        Module_JK_Funkcje.oo()
+        Wprowadz_Dzialanie(Label_Dzialanie_Edytuj, "Działanie przy edycji wiersza")
     End Sub
 
     ''' <summary>
@@ -412,7 +415,7 @@ Public Class Form_JK_DGV_Cfg
     End Sub
 
     Private Sub Button_nadrzednyObiekt_Click(sender As Object, e As EventArgs) Handles Button_nadrzednyObiekt.Click
-        Module_JK_Funkcje.oo()
+        Wybierz_Pole_Obiektu(Label_nadrzednyObiekt)
     End Sub
 
     Private Sub RB_ZawartoscSQL_CheckedChanged(sender As Object, e As EventArgs) Handles RB_ZawartoscSQL.CheckedChanged
@@ -438,7 +441,7 @@ Public Class Form_JK_DGV_Cfg
     End Sub
 
     Private Sub Button_ZawartoscObiekt_Click(sender As Object, e As EventArgs) Handles Button_ZawartoscObiekt.Click
-        Module_JK_Funkcje.oo()
+        Wybierz_Pole_Obiektu(Label_ZawartoscObiekt)
     End Sub
 
     Private Sub RB_ZawartoscKolumnyPoleObiektu_CheckedChanged(sender As Object, e As EventArgs) Handles RB_ZawartoscKolumnyPoleObiektu.CheckedChanged
@@ -451,7 +454,7 @@ Public Class Form_JK_DGV_Cfg
     End Sub
 
     Private Sub Button_ZawartoscKolumnyPoleObiektu_Click(sender As Object, e As EventArgs) Handles Button_ZawartoscKolumnyPoleObiektu.Click
-        Module_JK_Funkcje.oo()
+        Wybierz_Pole_Obiektu(Label_ZawartoscKolumnyPoleObiektu)
     End Sub
 
     Private Sub RB_ZawartoscKolumnySQL_CheckedChanged(sender As Object, e As EventArgs) Handles RB_ZawartoscKolumnySQL.CheckedChanged
@@ -462,7 +465,7 @@ Public Class Form_JK_DGV_Cfg
     End Sub
 
     Private Sub Button_nadrzednyPole_Click(sender As Object, e As EventArgs) Handles Button_nadrzednyPole.Click
-        Module_JK_Funkcje.oo()
+        Wybierz_Pole_Obiektu(Label_nadrzednyPole)
     End Sub
 
     Private Sub DGV_Jezyk_Opcje_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGV_Jezyk_Opcje.CellContentClick
@@ -531,6 +534,8 @@ Public Class Form_JK_DGV_Cfg
                 If pPodpis <> "" Then pJKDGV.Ustaw_HeaderText_Kolumny(pNazwa, pPodpis)
             ElseIf TypeOf Me.Tag Is DataGridView Then
                 Dim pDGV As DataGridView = Me.Tag
+                ' A column of an object field that the grid lacks is added, bound to that field.
+                If pItem.Tag(4) = "1" AndAlso Not pDGV.Columns.Contains(pNazwa) Then pDGV.Columns.Add(New DataGridViewTextBoxColumn With {.Name = pNazwa, .DataPropertyName = pNazwa})
                 If pDGV.Columns.Contains(pNazwa) Then
                     pDGV.Columns(pNazwa).Visible = pWidoczna
                     If pPodpis <> "" Then pDGV.Columns(pNazwa).HeaderText = pPodpis
@@ -538,5 +543,34 @@ Public Class Form_JK_DGV_Cfg
             End If
         Next
         If TypeOf Me.Tag Is DataGridView Then JK_Funkcje_DGV.JK_Funkcje_DGV_ColumnVisibleChanged_Save(Me.Tag, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' Wybór pola (właściwości albo pola) obiektu przekazanego oknu (_Nadrzedny_Obiekt) w
+    ''' JK_Form_Wprowadz_Lista; wybrana nazwa trafia do etykiety obok przycisku. Bez obiektu albo bez
+    ''' wyboru etykieta zostaje jak była.
+    ''' </summary>
+    Private Sub Wybierz_Pole_Obiektu(ByVal _Etykieta As Label)
+        If IsNothing(_Nadrzedny_Obiekt) Then Exit Sub
+        Using pForm As New JK_Form_Wprowadz_Lista
+            pForm.Label.Text = "Pole obiektu " & _Nadrzedny_Obiekt.GetType.Name
+            For Each pPole In _Nadrzedny_Obiekt.GetType.GetMembers(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+                If TypeOf pPole Is Reflection.PropertyInfo OrElse TypeOf pPole Is Reflection.FieldInfo Then pForm.ComboBox1.Items.Add(pPole.Name)
+            Next
+            pForm.ComboBox1.SelectedItem = _Etykieta.Text
+            If pForm.ShowDialog(Me) = DialogResult.OK AndAlso pForm.ComboBox1.SelectedIndex > -1 Then _Etykieta.Text = pForm.ComboBox1.SelectedItem
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Działanie (przy dodaniu albo edycji wiersza) wpisane w JK_Form_Wprowadz trafia do etykiety obok
+    ''' przycisku; pusty tekst przywraca "_Brak działania".
+    ''' </summary>
+    Private Sub Wprowadz_Dzialanie(ByVal _Etykieta As Label, ByVal _Opis As String)
+        Using pForm As New JK_Form_Wprowadz
+            pForm.Label.Text = _Opis
+            pForm.TextBox.Text = IIf(_Etykieta.Text = "_Brak działania", "", _Etykieta.Text)
+            If pForm.ShowDialog(Me) = DialogResult.OK Then _Etykieta.Text = IIf(pForm.TextBox.Text.Trim = "", "_Brak działania", pForm.TextBox.Text)
+        End Using
     End Sub
 End Class

@@ -59,6 +59,11 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
 
         Next
 
+        ' One row per interface language (code, name, empty caption), so a caption can be typed.
+        For Each pJezyk As JK_Jezyk_Interfejsu_Enum In [Enum].GetValues(GetType(JK_Jezyk_Interfejsu_Enum))
+            DGV_Jezyk_Opcje.Rows.Add(CInt(pJezyk), pJezyk.ToString, "", "")
+        Next
+
         _Load = False
     End Sub
 
@@ -95,8 +100,16 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
     End Sub
 
     Private Sub Button_Dodaj_Click(sender As Object, e As EventArgs) Handles Button_Dodaj.Click
-
-        oo()
+        ' A new user column with the first typed caption goes to the end of the caller's list (AddNew
+        ' numbers it) and to the list here; selecting its row loads it into the editor like the others.
+        Dim o As New JKDGV_Class.Kolumny_Class.Kolumna_Class With {.SQL_DataColumn_Alias = "", .DGV_DomyslnieWidoczna = True, .DGV_KolumnaUzytkownika = True}
+        o.DGV_ColumnHeaderText = DGV_Jezyk_Opcje.Rows.Cast(Of DataGridViewRow).Select(Function(w) CStr(w.Cells("DGV_Jezyk_Opcje_Wartosc").Value & "")).First(Function(t) t.Trim <> "")
+        _Lista_Kolumn.AddNew(o)
+        o = _Lista_Kolumn.Kolumny(_Lista_Kolumn.Kolumny.Count - 1)
+        Dim pWiersz As Integer = DGV_Kolumny.Rows.Add(1)
+        DGV_Kolumny.Rows(pWiersz).Cells("DGV_Kolumna").Value = o.DGV_ColumnHeaderText
+        DGV_Kolumny.Rows(pWiersz).Tag = o
+        DGV_Kolumny.CurrentCell = DGV_Kolumny.Rows(pWiersz).Cells("DGV_Kolumna")
     End Sub
 
     Private Sub Button_Usun_Click(sender As Object, e As EventArgs) Handles Button_Usun.Click

@@ -31,6 +31,7 @@ Public Class JK_DGV_Column_CheckBoxList
         End Get
         Set(ByVal value As String)
             _DisplayMember = value
+            JK_DGV_Column_ComboBox.Ustaw_Liste_W_Komorkach(Me, _DataSource, _DisplayMember, _ValueMember)
         End Set
     End Property
 
@@ -41,6 +42,7 @@ Public Class JK_DGV_Column_CheckBoxList
         End Get
         Set(ByVal value As String)
             _ValueMember = value
+            JK_DGV_Column_ComboBox.Ustaw_Liste_W_Komorkach(Me, _DataSource, _DisplayMember, _ValueMember)
         End Set
     End Property
 
@@ -51,6 +53,7 @@ Public Class JK_DGV_Column_CheckBoxList
         End Get
         Set(ByVal value As Object)
             _DataSource = value
+            JK_DGV_Column_ComboBox.Ustaw_Liste_W_Komorkach(Me, _DataSource, _DisplayMember, _ValueMember)
         End Set
     End Property
 

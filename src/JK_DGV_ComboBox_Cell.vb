@@ -420,6 +420,24 @@ Public Class JK_DGV_ComboBox_Cell
 
     End Sub
 
+    ''' <summary>
+    ''' A value equal to the ValueMember of an item of DataSource is shown as that item's
+    ''' DisplayMember text; any other value (e.g. a text the editor wrote back) is shown as it is.
+    ''' </summary>
+    Protected Overrides Function GetFormattedValue(ByVal value As Object, ByVal rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, ByVal valueTypeConverter As System.ComponentModel.TypeConverter, ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, ByVal context As DataGridViewDataErrorContexts) As Object
+        Dim pLista As IList = If(TypeOf DataSource Is System.ComponentModel.IListSource, CType(DataSource, System.ComponentModel.IListSource).GetList, TryCast(DataSource, IList))
+        If pLista IsNot Nothing AndAlso Not String.IsNullOrEmpty(ValueMember) AndAlso Not String.IsNullOrEmpty(DisplayMember) Then
+            For Each pPozycja In pLista
+                Dim pPola = System.ComponentModel.TypeDescriptor.GetProperties(pPozycja)
+                If pPola(ValueMember) IsNot Nothing AndAlso pPola(DisplayMember) IsNot Nothing AndAlso Object.Equals(pPola(ValueMember).GetValue(pPozycja), value) Then
+                    value = pPola(DisplayMember).GetValue(pPozycja)
+                    Exit For
+                End If
+            Next
+        End If
+        Return MyBase.GetFormattedValue(value, rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context)
+    End Function
+
     Public Overrides ReadOnly Property EditType() As Type
         Get
             ' Return the type of the editing contol that JK_DGV_ComboBox_Cell uses.

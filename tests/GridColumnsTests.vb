@@ -71,6 +71,22 @@ Public Class GridColumnsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Combo_column_shows_the_texts_of_its_list_for_the_stored_values()
+        Dim kol As New JK_DGV_Column_ComboBox
+        Dim dgv = Siatka(kol, "P")
+        Try
+            kol.DataSource = New List(Of JK_ComboBox_Item_From_Array_Class) From {New JK_ComboBox_Item_From_Array_Class("Gotówka", "G"), New JK_ComboBox_Item_From_Array_Class("Przelew", "P")}
+            kol.DisplayMember = "Description"
+            kol.ValueMember = "Value"
+            ' A row made before the list was given and one made after it, from the template.
+            dgv.Rows.Add("G")
+            Assert.Equal({"Przelew", "Gotówka"}, dgv.Rows.Cast(Of DataGridViewRow).Select(Function(w) w.Cells(0).FormattedValue))
+        Finally
+            dgv.FindForm.Dispose()
+        End Try
+    End Sub
+
     <Fact(Skip:="Under Mono the editor cannot be created: its constructor shrinks the list to the 1-pixel default width and Mono's ListBox throws (README).")>
     Public Sub Check_box_list_cell_editor_reads_and_writes_A_semicolon_B()
         Dim dgv = Siatka(New JK_DGV_Column_CheckBoxList, "A;B")

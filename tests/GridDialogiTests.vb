@@ -61,20 +61,12 @@ Public Class GridDialogiTests
         dgv.Columns.Add("Kwota", "Kwota")
         okno.Controls.Add(dgv)
         okno.Show()
-        Dim jezyki As New DataTable
-        jezyki.Columns.Add("H_Jezyk_KOD", GetType(String))
-        jezyki.Columns.Add("H_Jezyk_Opis", GetType(String))
-        jezyki.Rows.Add("PL", "polski")
         Try
             Using f As New Form_JK_DGV_Cfg With {.Tag = dgv}
-                f.DGV_Jezyk_Opcje.DataSource = jezyki
                 Okna.Gdy_Otwarte(Of Form_JK_DGV_Cfg)(
                     Sub(o)
                         ' The user types the Polish caption, names the column and leaves it hidden.
-                        o.DGV_Jezyk_Opcje.CurrentCell = o.DGV_Jezyk_Opcje.Rows(0).Cells("DGV_Jezyk_Opcje_Wartosc")
-                        o.DGV_Jezyk_Opcje.BeginEdit(False)
-                        o.DGV_Jezyk_Opcje.EditingControl.Text = "Kwota brutto"
-                        o.DGV_Jezyk_Opcje.EndEdit()
+                        Wpisz_Podpis(o.DGV_Jezyk_Opcje, "Kwota brutto")
                         o.TextBox_ZawartoscKolumnySQL.Text = "Kwota"
                         o.CheckBox_Kolumna_Widoczna.Checked = False
                         Okna.Kliknij(o, "Button_Dodaj")
@@ -93,6 +85,76 @@ Public Class GridDialogiTests
             okno.Dispose()
             GridTests.Wyczysc_Rejestr(nazwa)
         End Try
+    End Sub
+
+    ''' <summary>The user types a caption for the first language listed (PL) in a column window's language grid.</summary>
+    Private Shared Sub Wpisz_Podpis(jezyki As DataGridView, podpis As String)
+        Assert.Equal("PL", jezyki.Rows(0).Cells("DGV_Jezyk_Opcje_Opis").Value)
+        jezyki.CurrentCell = jezyki.Rows(0).Cells("DGV_Jezyk_Opcje_Wartosc")
+        jezyki.BeginEdit(False)
+        jezyki.EditingControl.Text = podpis
+        jezyki.EndEdit()
+    End Sub
+
+    <Fact>
+    Public Sub Grid_settings_window_adds_a_column_of_a_field_picked_from_the_given_object()
+        Const nazwa As String = "DGV_Test_Cfg_Pole"
+        Dim okno As New Form With {.Size = New Size(400, 200)}
+        Dim dgv As New DataGridView With {.Name = nazwa, .Dock = DockStyle.Fill, .AutoGenerateColumns = False}
+        dgv.Columns.Add(New DataGridViewTextBoxColumn With {.Name = "Value", .DataPropertyName = "Value"})
+        okno.Controls.Add(dgv)
+        okno.Show()
+        dgv.DataSource = New List(Of JK_ComboBox_Item_From_Array_Class) From {New JK_ComboBox_Item_From_Array_Class("Gotówka", "G")}
+        Try
+            Using f As New Form_JK_DGV_Cfg With {.Tag = dgv, ._Nadrzedny_Obiekt = New JK_ComboBox_Item_From_Array_Class("", Nothing)}
+                Okna.Gdy_Otwarte(Of Form_JK_DGV_Cfg)(
+                    Sub(o)
+                        Wpisz_Podpis(o.DGV_Jezyk_Opcje, "Forma płatności")
+                        Okna.Kliknij(o, "Button_Dodaj")
+                        ' The added column is edited as the others: its content becomes a field of the object.
+                        o.RB_ZawartoscKolumnyPoleObiektu.Checked = True
+                        Okna.Gdy_Otwarte(Of JK_Form_Wprowadz_Lista)(
+                            Sub(l)
+                                l.ComboBox1.SelectedItem = "Description"
+                                Okna.Kliknij(l, "Button_OK")
+                            End Sub)
+                        Okna.Kliknij(o, "Button_ZawartoscKolumnyPoleObiektu")
+                        Assert.Equal("Description", o.Label_ZawartoscKolumnyPoleObiektu.Text)
+                        o.CheckBox_Kolumna_Widoczna.Checked = True
+                        Okna.Kliknij(o, "Button_Opcje_Zapisz")
+                        Okna.Kliknij(o, "Button_Zapisz")
+                    End Sub)
+                Assert.Equal(DialogResult.OK, f.ShowDialog())
+            End Using
+            Application.DoEvents()
+            Assert.Equal("Forma płatności", dgv.Columns("Description").HeaderText)
+            Assert.True(dgv.Columns("Description").Visible)
+            Assert.Equal("Gotówka", dgv.Rows(0).Cells("Description").FormattedValue)
+        Finally
+            okno.Dispose()
+            GridTests.Wyczysc_Rejestr(nazwa)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Column_definition_window_adds_a_column_with_the_typed_caption_to_the_callers_list()
+        Dim k = GridTests.Kolumny()
+        Using f As New Form_JK_DGV_Kolumny_Cfg(k)
+            Okna.Gdy_Otwarte(Of Form_JK_DGV_Kolumny_Cfg)(
+                Sub(o)
+                    o.DGV_Kolumny.CurrentCell = o.DGV_Kolumny.Rows(0).Cells(0)
+                    Wpisz_Podpis(o.DGV_Jezyk_Opcje, "Uwagi")
+                    Okna.Kliknij(o, "Button_Dodaj")
+                    ' The new column is the one the editor now shows.
+                    Assert.Equal(2, o.DGV_Kolumny.CurrentCell.RowIndex)
+                    Assert.Equal("Uwagi", o.JK_TextBox_DGV_ColumnHeaderText.Text)
+                    o.Close()
+                End Sub)
+            f.ShowDialog()
+        End Using
+        Assert.Equal(3, k.Kolumny.Count)
+        Assert.Equal("Uwagi", k.Kolumny(2).DGV_ColumnHeaderText)
+        Assert.True(k.Kolumny(2).DGV_KolumnaUzytkownika)
     End Sub
 
 End Class
