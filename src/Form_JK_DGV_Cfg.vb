@@ -25,8 +25,8 @@ Public Class Form_JK_DGV_Cfg
         For Each pJezyk As JK_Jezyk_Interfejsu_Enum In [Enum].GetValues(GetType(JK_Jezyk_Interfejsu_Enum))
             DGV_Jezyk_Opcje.Rows.Add(CInt(pJezyk), pJezyk.ToString, "", "")
         Next
-        ' Cleared only after the load-time call, so from here on every user change is pushed to
-        ' Me.Tag.
+        ' Cleared only after the language grid is filled, so from here on every user change is
+        ' pushed to Me.Tag.
         _Load = False
 
     End Sub
