@@ -1,26 +1,17 @@
 ' Stand-in for Comarch Optima's COM objects CDNBase.Application (the application object handed to
 ' JK_CDN_Logowanie_OPT and Klucz_HASP_Class), its login object and the session (AdoSession) whose
 ' CreateObject the program calls; there is no COM here.
-' The "installation" is kept in memory: operators (name -> password) and companies (Firma), which
-' a test sets up as Optima's own data would be. The HASP key grants nothing: no partner key, no
-' modules; a login that asks for modules gets a HASP error, as with a key that lacks them.
+' The installation is where Optima keeps it: operators with their passwords (CDN.Operatorzy) and
+' companies (CDN.Bazy) in the configuration database the program is configured with (its SQL
+' server, login and Serwer_Konfiguracja), each company's data in its own database (Baz_NazwaBazy
+' on Baz_SerwerBazy); see Konfiguracja.sql and Firma.sql. The HASP key grants nothing: no partner
+' key, no modules; a login that asks for modules gets a HASP error, as with a key that lacks them.
 Imports System.Runtime.InteropServices
 
 Namespace CDNBase
 
     <ProgId("CDNBase.Application")>
     Public Class Application
-
-        ''' <summary>Operators of the installation: name -> password (names compare without case).</summary>
-        Public Shared ReadOnly Operatorzy As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
-        ''' <summary>Companies of the installation by name (the company acronym the program logs in to).</summary>
-        Public Shared ReadOnly Firmy As New Dictionary(Of String, Firma)(StringComparer.OrdinalIgnoreCase)
-
-        Public Shared Function Dodaj_Firme(Nazwa As String, Optional Polaczenie As String = "") As Firma
-            Dim Nowa As New Firma With {.Nazwa = Nazwa, .Polaczenie = Polaczenie}
-            Firmy(Nazwa) = Nowa
-            Return Nowa
-        End Function
 
         Private _Login As Login_Operatora
 
@@ -48,16 +39,17 @@ Namespace CDNBase
         ''' </summary>
         Public Function Login(_Operator As String, Haslo As String, _Firma As String, ParamArray Moduly() As Object) As Object
             _HASPErrorDesc = ""
-            Dim Haslo_Operatora As String = Nothing
-            If Not Operatorzy.TryGetValue(If(_Operator, ""), Haslo_Operatora) OrElse If(Haslo_Operatora, "") <> If(Haslo, "") Then
+            Dim Konfiguracja As New Firma(Firma.Polaczenie(Module_JK_Tabele._Serwer, Module_JK_Tabele._Serwer_Konfiguracja))
+            Dim Operator_Optimy = Konfiguracja.Czytaj("SELECT Ope_Haslo FROM CDN.Operatorzy WHERE Ope_Kod = @p0 AND Ope_Nieaktywny = 0", If(_Operator, ""))
+            If Operator_Optimy.Rows.Count = 0 OrElse If(TryCast(Operator_Optimy.Rows(0)(0), String), "") <> If(Haslo, "") Then
                 Throw New COMException("Nieprawidłowy operator lub hasło: " & _Operator)
             End If
-            Dim Dane_Firmy As Firma = Nothing
-            If Not Firmy.TryGetValue(If(_Firma, ""), Dane_Firmy) Then Throw New COMException("Nie znaleziono firmy: " & _Firma)
+            Dim Baza = Konfiguracja.Czytaj("SELECT Baz_NazwaBazy, Baz_SerwerBazy FROM CDN.Bazy WHERE Baz_Nazwa = @p0 AND Baz_Nieaktywna = 0", If(_Firma, ""))
+            If Baza.Rows.Count = 0 Then Throw New COMException("Nie znaleziono firmy: " & _Firma)
             If Moduly.Any(Function(m) m IsNot Nothing AndAlso CBool(m)) Then
                 _HASPErrorDesc = "Brak wolnych licencji na wybrane moduły."
             End If
-            _Login = New Login_Operatora(Dane_Firmy)
+            _Login = New Login_Operatora(New Firma(Firma.Polaczenie(CStr(Baza.Rows(0)("Baz_SerwerBazy")), CStr(Baza.Rows(0)("Baz_NazwaBazy")))))
             Return _Login
         End Function
 
@@ -95,11 +87,13 @@ Namespace CDNBase
 
     ''' <summary>
     ''' A session: CreateObject makes the class of this program whose ProgId attribute or full name
-    ''' fits, bound to the session; objects added through it are seen by other sessions after Save.
+    ''' fits, bound to the session. The objects it reads are its own copies (one per row); Save
+    ''' writes them and the ones it added to the company's tables.
     ''' </summary>
     Public Class Sesja
         Friend ReadOnly Firma As Firma
         Friend ReadOnly Nowe As New List(Of CDN.Obiekt_Optimy)
+        Private ReadOnly Wczytane As New Dictionary(Of String, CDN.Obiekt_Optimy)
 
         Friend Sub New(_Firma As Firma)
             Firma = _Firma
@@ -111,62 +105,99 @@ Namespace CDNBase
             Return Obiekt
         End Function
 
-        ''' <summary>Stores what the session added; nothing is stored when an object is refused.</summary>
+        ''' <summary>The session's copies of the rows of T's table that the WHERE text (or "") picks.</summary>
+        Friend Function Wczytaj(Of T As {CDN.Obiekt_Optimy, New})(Warunek As String, ParamArray Parametry() As Object) As List(Of T)
+            Dim Tabela = CDN.TabelaAttribute.Klasy(GetType(T))
+            Dim Wynik As New List(Of T)
+            For Each Wiersz As DataRow In Firma.Czytaj("SELECT * FROM " & Tabela.Nazwa & Warunek & " ORDER BY " & Tabela.Kolumna_ID, Parametry).Rows
+                Dim Klucz As String = GetType(T).Name & ":" & CStr(Wiersz(Tabela.Kolumna_ID))
+                If Not Wczytane.ContainsKey(Klucz) Then
+                    Dim Obiekt As New T With {.Sesja = Me}
+                    Obiekt.Czytaj(Wiersz)
+                    Wczytane(Klucz) = Obiekt
+                End If
+                Wynik.Add(CType(Wczytane(Klucz), T))
+            Next
+            Return Wynik
+        End Function
+
+        ''' <summary>The session's copy of the row with that ID (Nothing for none).</summary>
+        Friend Function Po_ID(Of T As {CDN.Obiekt_Optimy, New})(ID As Integer) As T
+            Return Wczytaj(Of T)(" WHERE " & CDN.TabelaAttribute.Klasy(GetType(T)).Kolumna_ID & " = @p0", ID).FirstOrDefault
+        End Function
+
+        ''' <summary>Writes what the session read and added; nothing is written when an object is refused.</summary>
         Public Sub Save()
-            For Each Obiekt In Nowe
+            Dim Obiekty = Wczytane.Values.Concat(Nowe).ToList
+            For Each Obiekt In Obiekty
                 Obiekt.Przy_Zapisie()
             Next
-            For Each Obiekt In Nowe
-                Firma.Lista(Obiekt.GetType).Add(Obiekt)
+            For Each Obiekt In Obiekty
+                Zapisz(Obiekt)
             Next
-            Nowe.Clear()
+        End Sub
+
+        ''' <summary>Writes one object; from then on it is a saved row of this session.</summary>
+        Friend Sub Zapisz(Obiekt As CDN.Obiekt_Optimy)
+            Obiekt.Zapisz()
+            Nowe.Remove(Obiekt)
+            Wczytane(Obiekt.GetType.Name & ":" & Obiekt.ID) = Obiekt
         End Sub
 
         ''' <summary>ADO connection to the company's database.</summary>
         Public ReadOnly Property Connection As Object
             Get
                 Dim Polaczenie As Object = CreateObject("ADODB.Connection")
-                Polaczenie.ConnectionString = Firma.Polaczenie
+                Polaczenie.ConnectionString = Firma.Polaczenie_Bazy
                 Return Polaczenie
             End Get
         End Property
     End Class
 
-    ''' <summary>Data of one company, kept in memory.</summary>
+    ''' <summary>A database of the installation (the configuration's or a company's) on its SQL server.</summary>
     Public Class Firma
-        Public Nazwa As String = ""
-        ''' <summary>Connection string of the company's database (for Sesja.Connection).</summary>
-        Public Polaczenie As String = ""
+        ''' <summary>Connection string of the database.</summary>
+        Public ReadOnly Polaczenie_Bazy As String
 
-        Private ReadOnly Dane As New Dictionary(Of Type, IList)
-        Private ReadOnly Liczniki As New Dictionary(Of Type, Integer)
-
-        Public Sub New()
-            Dodaj(New CDN.Kontrahent With {.ID = 1, .Akronim = "!NIEOKREŚLONY!", .Nazwa1 = "Nieokreślony"})
+        Friend Sub New(_Polaczenie As String)
+            Polaczenie_Bazy = _Polaczenie
         End Sub
 
-        Friend Function Lista(Typ As Type) As IList
-            If Not Dane.ContainsKey(Typ) Then Dane(Typ) = CType(Activator.CreateInstance(GetType(List(Of )).MakeGenericType(Typ)), IList)
-            Return Dane(Typ)
+        ''' <summary>A database on a server, with the program's SQL login.</summary>
+        Friend Shared Function Polaczenie(Serwer As String, Baza As String) As String
+            Return "Data Source=" & Serwer & ";Initial Catalog=" & Baza & ";" & If(Module_JK_Tabele._Serwer_Integrated_Security, "Integrated Security=True",
+                "user id=" & Module_JK_Tabele._Serwer_User & ";password=" & Module_JK_Tabele._Serwer_Haslo)
         End Function
 
-        ''' <summary>The saved objects of one kind, e.g. Lista(Of CDN.DokumentHaMag)().</summary>
-        Public Function Lista(Of T)() As List(Of T)
-            Return CType(Lista(GetType(T)), List(Of T))
+        Private Function Polecenie(Polaczenie As SqlClient.SqlConnection, Sql As String, Parametry() As Object) As SqlClient.SqlCommand
+            Dim Cmd As New SqlClient.SqlCommand(Sql, Polaczenie)
+            For i = 0 To Parametry.Length - 1
+                Cmd.Parameters.AddWithValue("@p" & i, If(Parametry(i), DBNull.Value))
+            Next
+            Return Cmd
         End Function
 
-        ''' <summary>Stores an object as saved (the way a test sets up data Optima already holds).</summary>
-        Public Function Dodaj(Of T As CDN.Obiekt_Optimy)(Obiekt As T) As T
-            Obiekt.Firma = Me
-            If Obiekt.ID = 0 Then Obiekt.ID = Nastepne_ID(Obiekt.GetType) Else Liczniki(Obiekt.GetType) = Math.Max(Obiekt.ID, If(Liczniki.ContainsKey(Obiekt.GetType), Liczniki(Obiekt.GetType), 0))
-            Lista(Obiekt.GetType).Add(Obiekt)
-            Return Obiekt
+        Friend Function Czytaj(Sql As String, ParamArray Parametry() As Object) As DataTable
+            Dim Tabela As New DataTable
+            Using Polaczenie As New SqlClient.SqlConnection(Polaczenie_Bazy), Adapter As New SqlClient.SqlDataAdapter(Polecenie(Polaczenie, Sql, Parametry))
+                Adapter.Fill(Tabela)
+            End Using
+            Return Tabela
         End Function
 
-        Friend Function Nastepne_ID(Typ As Type) As Integer
-            Liczniki(Typ) = If(Liczniki.ContainsKey(Typ), Liczniki(Typ), 0) + 1
-            Return Liczniki(Typ)
+        Friend Function Wartosc(Sql As String, ParamArray Parametry() As Object) As Object
+            Using Polaczenie As New SqlClient.SqlConnection(Polaczenie_Bazy)
+                Polaczenie.Open()
+                Return Polecenie(Polaczenie, Sql, Parametry).ExecuteScalar
+            End Using
         End Function
+
+        Friend Sub Wykonaj(Sql As String, ParamArray Parametry() As Object)
+            Using Polaczenie As New SqlClient.SqlConnection(Polaczenie_Bazy)
+                Polaczenie.Open()
+                Polecenie(Polaczenie, Sql, Parametry).ExecuteNonQuery()
+            End Using
+        End Sub
     End Class
 
 End Namespace

@@ -1,9 +1,9 @@
 ' Stand-in for Comarch Optima's COM object CDN.DokumentyHaMag (trade and warehouse documents) with
 ' its positions (Elementy), attributes, numerator and the SerwisHaMag service that converts
-' documents; there is no COM here.
+' documents; there is no COM here. Rows of CDN.TraNag, CDN.TraElem, CDN.DokAtrybuty and, written
+' with the document, its VAT rows by rate (CDN.TraVaT); see Firma.sql.
 ' A new document is in the buffer (Bufor = 1). When its session is saved it gets its number: the
 ' definition's Numeracja filled from the numerator (the next free number unless NumerNr is set).
-' Filter columns: TrN_TrNID, TrN_NumerPelny, TrN_TypDokumentu, TrN_Bufor; positions: TrE_TrEID.
 Imports System.Runtime.InteropServices
 
 Namespace CDN
@@ -13,6 +13,10 @@ Namespace CDN
         Inherits Kolekcja_Sesji(Of DokumentHaMag)
     End Class
 
+    <Tabela("CDN.TraNag", "TrN_TrNID", "", "TrN_TypDokumentu=TypDokumentu", "TrN_Rodzaj=Rodzaj", "TrN_Bufor=Bufor", "TrN_OryginalID=OryginalID",
+        "TrN_Export=Export", "TrN_PlatnikID=PlatnikID", "TrN_PodID=PodID", "TrN_Waluta=Waluta.Symbol", "TrN_NumerPelny=NumerPelny",
+        "TrN_NumerString=NumerString", "TrN_DDfId=Numerator.DDfID", "TrN_NumerNr=Numerator.NumerNr", "TrN_Rejestr=Numerator.Rejestr",
+        "TrN_Rok=Numerator.Rok", "TrN_RazemBruttoWal=RazemBruttoWal")>
     Public Class DokumentHaMag
         Inherits Obiekt_Optimy
 
@@ -26,13 +30,13 @@ Namespace CDN
         Public Property Waluta As Waluta = New Waluta With {.Symbol = "PLN"}
         Public Property NumerPelny As String = ""
         Public ReadOnly Property Elementy As Podkolekcja(Of ElementHaMag)
-        Public ReadOnly Property Atrybuty As Podkolekcja(Of Atrybut)
+        Public ReadOnly Property Atrybuty As Podkolekcja(Of AtrybutDokumentu)
         Public ReadOnly Property Numerator As Numerator
         Public ReadOnly Property SerwisHaMag As SerwisHaMag
 
         Public Sub New()
             _Elementy = New Podkolekcja(Of ElementHaMag)(Me)
-            _Atrybuty = New Podkolekcja(Of Atrybut)(Me)
+            _Atrybuty = New Podkolekcja(Of AtrybutDokumentu)(Me)
             _Numerator = New Numerator(Me)
             _SerwisHaMag = New SerwisHaMag(Me)
         End Sub
@@ -43,17 +47,38 @@ Namespace CDN
             End Get
         End Property
 
+        Private Property PlatnikID As Integer
+            Get
+                Return If(Platnik Is Nothing, 0, Platnik.ID)
+            End Get
+            Set(value As Integer)
+                Platnik = Sesja.Po_ID(Of Kontrahent)(value)
+            End Set
+        End Property
+
+        ''' <summary>The number's scheme with the definition's symbol (the column TrN_NumerString).</summary>
+        Private Property NumerString As String
+            Get
+                Dim Definicja = Numerator.DefinicjaDokumentu
+                Return If(Definicja Is Nothing, "", Definicja.Numeracja.Replace("@symbol", Definicja.Symbol))
+            End Get
+            Set(value As String)
+            End Set
+        End Property
+
         ''' <summary>Gross total in the document's currency.</summary>
-        Public ReadOnly Property RazemBruttoWal As Double
+        Public Property RazemBruttoWal As Double
             Get
                 Return Math.Round(Elementy.Lista.Sum(Function(e) e.WartoscBruttoWal), 2)
             End Get
+            Private Set(value As Double)
+            End Set
         End Property
 
         ''' <summary>Advance invoices (type 302) made from this document.</summary>
         Public ReadOnly Property Zaliczki As List(Of DokumentHaMag)
             Get
-                Return Firma.Lista(Of DokumentHaMag)().FindAll(Function(d) d.OryginalID = ID AndAlso d.TypDokumentu = 302 AndAlso d IsNot Me)
+                Return Sesja.Wczytaj(Of DokumentHaMag)(" WHERE TrN_TypDokumentu = 302 AND TrN_OryginalID = @p0 AND TrN_TrNID <> @p0", ID)
             End Get
         End Property
 
@@ -63,7 +88,7 @@ Namespace CDN
         ''' share in proportion to that position's gross value.
         ''' </summary>
         Public Sub RozdzielZaliczki(Kwota As Double)
-            Dim Oryginal = Firma.Lista(Of DokumentHaMag)().Find(Function(d) d.ID = OryginalID)
+            Dim Oryginal = Sesja.Po_ID(Of DokumentHaMag)(OryginalID)
             If Oryginal Is Nothing Then Throw New COMException("Nie znaleziono dokumentu źródłowego zaliczki (ID " & OryginalID & ").")
             Dim Razem As Double = Oryginal.RazemBruttoWal
             If Razem = 0 Then Throw New COMException("Dokument źródłowy zaliczki ma wartość 0.")
@@ -83,18 +108,20 @@ Namespace CDN
             Next
         End Sub
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "TRN_TRNID" : Return ID
-                Case "TRN_NUMERPELNY" : Return NumerPelny
-                Case "TRN_TYPDOKUMENTU" : Return TypDokumentu
-                Case "TRN_BUFOR" : Return Bufor
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
-
         Friend Overrides Sub Przy_Zapisie()
             If NumerPelny = "" Then Numerator.Nadaj_Numer()
+            MyBase.Przy_Zapisie()
+        End Sub
+
+        ''' <summary>Writes the document with its positions and attributes, and its VAT rows by rate.</summary>
+        Friend Overrides Sub Zapisz()
+            MyBase.Zapisz()
+            Sesja.Firma.Wykonaj("DELETE FROM CDN.TraVaT WHERE TrV_TrNID = @p0", ID)
+            For Each Stawka In Elementy.Lista.GroupBy(Function(e) New With {Key e.Stawka, Key e.Flaga})
+                Dim Netto As Double = Stawka.Sum(Function(e) e.WartoscNettoWal)
+                Sesja.Firma.Wykonaj("INSERT INTO CDN.TraVaT (TrV_TrNID, TrV_Stawka, TrV_Flaga, TrV_NettoWal, TrV_VatWal) VALUES (@p0, @p1, @p2, @p3, @p4)",
+                                    ID, Stawka.Key.Stawka, Stawka.Key.Flaga, Netto, Math.Round(Netto * Stawka.Key.Stawka / 100, 2))
+            Next
         End Sub
 
         Friend Overrides Function Opis() As String
@@ -111,6 +138,9 @@ Namespace CDN
     ''' and takes its name, unit and VAT rate. Prices: Cena0 / Cena0WD before the discount Rabat (%),
     ''' CenaT / CenaWWD after it; setting CenaT or CenaWWD sets the price with no discount.
     ''' </summary>
+    <Tabela("CDN.TraElem", "TrE_TrEID", "TrE_TrNId", "TrE_TwrId=TowarID", "TrE_Lp=Lp", "TrE_TwrNazwa=TowarNazwa", "TrE_TwrOpis=TowarOpis",
+        "TrE_JM=JM", "TrE_Ilosc=IloscJM", "TrE_Stawka=Stawka", "TrE_Flaga=Flaga", "TrE_Cena0=Cena0", "TrE_Cena0WD=Cena0WD", "TrE_Rabat=Rabat",
+        "TrE_KatID=KategoriaID", "TrE_KatOpis=KategoriaOpis")>
     Public Class ElementHaMag
         Inherits Obiekt_Optimy
 
@@ -127,18 +157,27 @@ Namespace CDN
         Public Property Kategoria As Object
         Public Property KategoriaOpis As String = ""
         Public ReadOnly Property Towar As Towar
-        Public ReadOnly Property Atrybuty As Podkolekcja(Of Atrybut)
+        Public ReadOnly Property Atrybuty As Podkolekcja(Of AtrybutPozycji)
 
         Public Sub New()
-            _Atrybuty = New Podkolekcja(Of Atrybut)(Me)
+            _Atrybuty = New Podkolekcja(Of AtrybutPozycji)(Me)
         End Sub
+
+        Private Property KategoriaID As Integer
+            Get
+                Return If(Kategoria Is Nothing, 0, CInt(Kategoria.ID))
+            End Get
+            Set(value As Integer)
+                If value <> 0 Then Kategoria = Sesja.Po_ID(Of Kategoria)(value)
+            End Set
+        End Property
 
         Public Property TowarID As Integer
             Get
                 Return If(Towar Is Nothing, 0, Towar.ID)
             End Get
             Set(value As Integer)
-                Ustaw_Towar(Firma.Lista(Of Towar)().Find(Function(t) t.ID = value), "ID " & value)
+                Ustaw_Towar(Sesja.Po_ID(Of Towar)(value), "ID " & value)
             End Set
         End Property
 
@@ -147,7 +186,7 @@ Namespace CDN
                 Return If(Towar Is Nothing, "", Towar.Kod)
             End Get
             Set(value As String)
-                Ustaw_Towar(Firma.Lista(Of Towar)().Find(Function(t) String.Equals(t.Kod, value, StringComparison.CurrentCultureIgnoreCase)), "kodzie " & value)
+                Ustaw_Towar(Sesja.Wczytaj(Of Towar)(" WHERE Twr_Kod = @p0", If(value, "")).FirstOrDefault, "kodzie " & value)
             End Set
         End Property
 
@@ -184,19 +223,25 @@ Namespace CDN
             End Set
         End Property
 
-        Friend Function WartoscBruttoWal() As Double
+        Friend Function WartoscNettoWal() As Double
             Dim Dokument = TryCast(Wlasciciel, DokumentHaMag)
             Dim Cena As Double = If(Dokument IsNot Nothing AndAlso Dokument.Czy_Waluta_Obca, CenaWWD, CenaT)
-            Return Math.Round(IloscJM * Cena, 2) * (1 + Stawka / 100)
+            Return Math.Round(IloscJM * Cena, 2)
         End Function
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "TRE_TREID" : Return ID
-                Case "TRE_LP" : Return Lp
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
+        Friend Function WartoscBruttoWal() As Double
+            Return WartoscNettoWal() * (1 + Stawka / 100)
         End Function
+    End Class
+
+    <Tabela("CDN.DokAtrybuty", "DAt_DAtID", "DAt_TrNId", "DAt_DeAId=DeAID", "DAt_Kod=Kod", "DAt_WartoscTxt=Wartosc")>
+    Public Class AtrybutDokumentu
+        Inherits Atrybut
+    End Class
+
+    <Tabela("CDN.DokAtrybuty", "DAt_DAtID", "DAt_TrEId", "DAt_DeAId=DeAID", "DAt_Kod=Kod", "DAt_WartoscTxt=Wartosc")>
+    Public Class AtrybutPozycji
+        Inherits Atrybut
     End Class
 
     ''' <summary>
@@ -209,6 +254,16 @@ Namespace CDN
         Public Property NumerNr As Integer
         Public Property Rejestr As String = ""
         Public Property Magazyn As String = ""
+        Friend Property Rok As Integer
+
+        Friend Property DDfID As Integer
+            Get
+                Return If(DefinicjaDokumentu Is Nothing, 0, DefinicjaDokumentu.ID)
+            End Get
+            Set(value As Integer)
+                _DefinicjaDokumentu = Dokument.Sesja.Po_ID(Of DefinicjaDokumentu)(value)
+            End Set
+        End Property
 
         Friend Sub New(_Dokument As DokumentHaMag)
             Dokument = _Dokument
@@ -216,7 +271,7 @@ Namespace CDN
 
         Public Property DefinicjaDokumentu As DefinicjaDokumentu
             Get
-                If _DefinicjaDokumentu Is Nothing Then _DefinicjaDokumentu = Dokument.Firma.Lista(Of DefinicjaDokumentu)().Find(Function(d) d.Klasa = Dokument.TypDokumentu)
+                If _DefinicjaDokumentu Is Nothing Then _DefinicjaDokumentu = Dokument.Sesja.Wczytaj(Of DefinicjaDokumentu)(" WHERE DDf_Klasa = @p0", Dokument.TypDokumentu).FirstOrDefault
                 Return _DefinicjaDokumentu
             End Get
             Set(value As DefinicjaDokumentu)
@@ -230,9 +285,9 @@ Namespace CDN
             If Definicja Is Nothing Then Throw New COMException("Brak definicji dokumentu dla typu " & Dokument.TypDokumentu & ".")
             Dim Rok As Integer = Today.Year
             If NumerNr = 0 Then
-                NumerNr = 1 + Dokument.Firma.Lista(Of DokumentHaMag)().
-                    Where(Function(d) d IsNot Dokument AndAlso d.Numerator.DefinicjaDokumentu Is Definicja AndAlso d.Numerator.Rejestr = Rejestr AndAlso d.Numerator.Rok = Rok).
-                    Select(Function(d) d.Numerator.NumerNr).DefaultIfEmpty(0).Max
+                Dim Ostatni = Dokument.Sesja.Firma.Wartosc("SELECT MAX(TrN_NumerNr) FROM CDN.TraNag WHERE TrN_DDfId = @p0 AND TrN_Rejestr = @p1 AND TrN_Rok = @p2 AND TrN_TrNID <> @p3",
+                                                            Definicja.ID, Rejestr, Rok, Dokument.ID)
+                NumerNr = 1 + If(IsDBNull(Ostatni) OrElse Ostatni Is Nothing, 0, CInt(Ostatni))
             End If
             Me.Rok = Rok
             Dim Czesci As New List(Of String)
@@ -251,7 +306,6 @@ Namespace CDN
             Dokument.NumerPelny = String.Join("/", Czesci)
         End Sub
 
-        Friend Rok As Integer
     End Class
 
     ''' <summary>The trade/warehouse service of a document.</summary>
@@ -268,19 +322,18 @@ Namespace CDN
         ''' its OryginalID. The new document is stored and numbered at once; Kod 0 means success.
         ''' </summary>
         Public Sub AgregujDokumenty2(Typ_Zrodla As Integer, Sugestie As Object, Opcje As Integer, Nowy_Typ As Integer, ByRef Kod As Integer, ByRef NumerNr As Integer, ByRef ID As Integer)
-            Dim Firma = Dokument.Firma
+            Dim Sesja = Dokument.Sesja
             Dim Zrodla As New List(Of DokumentHaMag)
             Do While Not CBool(Sugestie.EOF)
                 Dim Zrodlo_ID As Integer = CInt(Sugestie.Fields("ID").Value)
-                Dim Zrodlo = Firma.Lista(Of DokumentHaMag)().Find(Function(d) d.ID = Zrodlo_ID AndAlso d.TypDokumentu = Typ_Zrodla)
+                Dim Zrodlo = Sesja.Wczytaj(Of DokumentHaMag)(" WHERE TrN_TrNID = @p0 AND TrN_TypDokumentu = @p1", Zrodlo_ID, Typ_Zrodla).FirstOrDefault
                 If Zrodlo Is Nothing Then Throw New COMException("Nie znaleziono dokumentu ID " & Zrodlo_ID & " typu " & Typ_Zrodla & ".")
                 Zrodla.Add(Zrodlo)
                 Sugestie.MoveNext()
             Loop
             If Zrodla.Count = 0 Then Throw New COMException("Brak dokumentów do przekształcenia.")
-            Dim Nowy As New DokumentHaMag With {.Firma = Firma, .TypDokumentu = Nowy_Typ, .OryginalID = Zrodla(0).ID,
+            Dim Nowy As New DokumentHaMag With {.Sesja = Sesja, .TypDokumentu = Nowy_Typ, .OryginalID = Zrodla(0).ID,
                 .Platnik = Zrodla(0).Platnik, .PodID = Zrodla(0).PodID, .Waluta = Zrodla(0).Waluta, .Export = Zrodla(0).Export}
-            Nowy.ID = Firma.Nastepne_ID(GetType(DokumentHaMag))
             For Each Zrodlo In Zrodla
                 For Each Pozycja In Zrodlo.Elementy.Lista
                     Dim Kopia As ElementHaMag = CType(Nowy.Elementy.AddNew(), ElementHaMag)
@@ -297,7 +350,7 @@ Namespace CDN
                 Next
             Next
             Nowy.Przy_Zapisie()
-            Firma.Dodaj(Nowy)
+            Sesja.Zapisz(Nowy)
             Kod = 0
             NumerNr = Nowy.Numerator.NumerNr
             ID = Nowy.ID

@@ -1,7 +1,7 @@
 ' Stand-in for Comarch Optima's COM objects CDN.DokumentyKK, CDN.Pracownicy,
 ' CDNDeklaracje.Deklaracje and CDNWyplaty.Wyplaty, which the program only finds by a filter to
 ' print them (JK_Wydruki_Class_XXXX); there is no COM here.
-' Filter columns: BZd_BZdID / BZd_PodmiotID, Pra_PraId / Pra_Kod, Dkl_DklId, Wpl_WplId.
+' Rows of CDN.BnkZdarzenia, CDN.Pracidx, CDN.Deklaracje and CDN.Wyplaty (Firma.sql).
 Imports System.Runtime.InteropServices
 
 Namespace CDN
@@ -12,17 +12,10 @@ Namespace CDN
     End Class
 
     ''' <summary>A cash/bank (settlement) document, e.g. the one a balance confirmation prints.</summary>
+    <Tabela("CDN.BnkZdarzenia", "BZd_BZdID", "", "BZd_PodmiotID=PodmiotID")>
     Public Class DokumentKK
         Inherits Obiekt_Optimy
         Public Property PodmiotID As Integer
-
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "BZD_BZDID" : Return ID
-                Case "BZD_PODMIOTID" : Return PodmiotID
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
     End Class
 
     <ProgId("CDN.Pracownicy")>
@@ -30,17 +23,11 @@ Namespace CDN
         Inherits Kolekcja_Sesji(Of Pracownik)
     End Class
 
+    <Tabela("CDN.Pracidx", "Pra_PraId", "", "Pra_Kod=Kod")>
     Public Class Pracownik
         Inherits Obiekt_Optimy
         Public Property Kod As String = ""
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "PRA_PRAID" : Return ID
-                Case "PRA_KOD" : Return Kod
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
 
         Friend Overrides Function Opis() As String
             Return "Pracownik " & Kod & " ID=" & ID
@@ -57,14 +44,20 @@ Namespace CDNDeklaracje
     End Class
 
     ''' <summary>A tax declaration (e.g. PIT-11) of an employee.</summary>
+    <CDN.Tabela("CDN.Deklaracje", "Dkl_DklId", "", "Dkl_PraId=PraID")>
     Public Class Deklaracja
         Inherits CDN.Obiekt_Optimy
         Public Property Pracownik As CDN.Pracownik
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            If Nazwa = "DKL_DKLID" Then Return ID
-            Return MyBase.Pole(Nazwa)
-        End Function
+        Private Property PraID As Integer
+            Get
+                Return If(Pracownik Is Nothing, 0, Pracownik.ID)
+            End Get
+            Set(value As Integer)
+                Pracownik = Sesja.Po_ID(Of CDN.Pracownik)(value)
+            End Set
+        End Property
+
     End Class
 
 End Namespace
@@ -77,13 +70,11 @@ Namespace CDNWyplaty
     End Class
 
     ''' <summary>A payroll payment.</summary>
+    <CDN.Tabela("CDN.Wyplaty", "Wpl_WplId", "", "Wpl_PraId=PraID")>
     Public Class Wyplata
         Inherits CDN.Obiekt_Optimy
+        Friend Property PraID As Integer
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            If Nazwa = "WPL_WPLID" Then Return ID
-            Return MyBase.Pole(Nazwa)
-        End Function
     End Class
 
 End Namespace

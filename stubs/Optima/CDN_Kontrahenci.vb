@@ -1,6 +1,6 @@
 ' Stand-in for Comarch Optima's COM object CDN.Kontrahenci (contractors) with its Kontrahent,
-' address, NIP number, payment schemes and attributes; there is no COM here.
-' Filter columns: Knt_KntID, Knt_Kod, Knt_Nip, Knt_NipE, Knt_NipKraj, Knt_NipPelny.
+' address, NIP number, payment schemes and attributes; there is no COM here. Rows of
+' CDN.Kontrahenci, CDN.SchematyPlatnosci and CDN.KntAtrybuty (Firma.sql).
 Imports System.Runtime.InteropServices
 Imports System.Text.RegularExpressions
 
@@ -11,6 +11,11 @@ Namespace CDN
         Inherits Kolekcja_Sesji(Of Kontrahent)
     End Class
 
+    <Tabela("CDN.Kontrahenci", "Knt_KntID", "", "Knt_Kod=Akronim", "Knt_Nazwa1=Nazwa1", "Knt_Nazwa2=Nazwa2", "Knt_Nazwa3=Nazwa3",
+        "Knt_Ulica=Adres.Ulica", "Knt_NrDomu=Adres.NrDomu", "Knt_NrLokalu=Adres.NrLokalu", "Knt_KodPocztowy=Adres.KodPocztowyZKreska",
+        "Knt_Miasto=Adres.Miasto", "Knt_Kraj=Adres.Kraj", "Knt_Adres2=Adres.Dodatkowe", "Knt_Nip=NumerNIP.Nip", "Knt_NipE=NumerNIP.NipE",
+        "Knt_NipKraj=NumerNIP.NIPKraj", "Knt_NipPelny=NumerNIP.NipPelny", "Knt_Finalny=Finalny", "Knt_Telefon1=Telefon", "Knt_Email=Email",
+        "Knt_Export=Export", "Knt_KrajISO=KrajISO")>
     Public Class Kontrahent
         Inherits Obiekt_Optimy
 
@@ -28,11 +33,11 @@ Namespace CDN
         ''' <summary>1: a contractor (Optima's subject type).</summary>
         Public ReadOnly Property PodmiotTyp As Integer = 1
         Public ReadOnly Property SchematyPlatnosci As Podkolekcja(Of SchematPlatnosci)
-        Public ReadOnly Property Atrybuty As Podkolekcja(Of Atrybut)
+        Public ReadOnly Property Atrybuty As Podkolekcja(Of AtrybutKontrahenta)
 
         Public Sub New()
             _SchematyPlatnosci = New Podkolekcja(Of SchematPlatnosci)(Me)
-            _Atrybuty = New Podkolekcja(Of Atrybut)(Me)
+            _Atrybuty = New Podkolekcja(Of AtrybutKontrahenta)(Me)
         End Sub
 
         Public Property NipE As String
@@ -44,24 +49,13 @@ Namespace CDN
             End Set
         End Property
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "KNT_KNTID" : Return ID
-                Case "KNT_KOD" : Return Akronim
-                Case "KNT_NIP" : Return NumerNIP.Nip
-                Case "KNT_NIPE" : Return NipE
-                Case "KNT_NIPKRAJ" : Return NumerNIP.NIPKraj
-                Case "KNT_NIPPELNY" : Return NumerNIP.NIPKraj & NumerNIP.Nip
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
-
         ''' <summary>Optima refuses a contractor without an acronym or with one already in use.</summary>
         Friend Overrides Sub Przy_Zapisie()
             If Akronim.Trim = "" Then Throw New COMException("Akronim kontrahenta nie może być pusty.")
-            If Firma.Lista(Of Kontrahent)().Any(Function(k) k IsNot Me AndAlso String.Equals(k.Akronim.Trim, Akronim.Trim, StringComparison.CurrentCultureIgnoreCase)) Then
+            If CInt(Sesja.Firma.Wartosc("SELECT COUNT(*) FROM CDN.Kontrahenci WHERE Knt_Kod = @p0 AND Knt_KntID <> @p1", Akronim.Trim, ID)) > 0 Then
                 Throw New COMException("Kontrahent o akronimie " & Akronim & " już istnieje.")
             End If
+            MyBase.Przy_Zapisie()
         End Sub
 
         Friend Overrides Function Opis() As String
@@ -83,11 +77,23 @@ Namespace CDN
         Public Property NipE As String = ""
         Public Property NIPKraj As String = ""
 
-        ''' <summary>The NIP as stored for searching: NipE without dashes and spaces.</summary>
-        Public ReadOnly Property Nip As String
+        ''' <summary>The NIP as stored for searching: NipE without dashes and spaces; setting it sets NipE.</summary>
+        Public Property Nip As String
             Get
                 Return If(NipE, "").Replace("-", "").Replace(" ", "")
             End Get
+            Set(value As String)
+                NipE = value
+            End Set
+        End Property
+
+        ''' <summary>Country code and NIP (the column Knt_NipPelny).</summary>
+        Friend Property NipPelny As String
+            Get
+                Return NIPKraj & Nip
+            End Get
+            Set(value As String)
+            End Set
         End Property
 
         ''' <summary>
@@ -110,19 +116,33 @@ Namespace CDN
         End Function
     End Class
 
+    ''' <summary>A bank account of a contractor; SPl_RachunekNr0 holds the number without spaces and dashes.</summary>
+    <Tabela("CDN.SchematyPlatnosci", "SPl_SPlID", "SPl_PodmiotID", "SPl_RachunekNr=RachunekNr", "SPl_RachunekNr0=RachunekNr0", "SPl_BNaID=BNaID")>
     Public Class SchematPlatnosci
         Inherits Obiekt_Optimy
         Public Property Bank As Object
         Public Property RachunekNr As String = ""
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            If Nazwa = "SPL_RACHUNEKNR0" Then Return RachunekNr.Replace(" ", "").Replace("-", "")
-            Return MyBase.Pole(Nazwa)
-        End Function
+        Friend Property RachunekNr0 As String
+            Get
+                Return RachunekNr.Replace(" ", "").Replace("-", "")
+            End Get
+            Set(value As String)
+            End Set
+        End Property
+
+        Friend Property BNaID As Integer
+            Get
+                Return If(Bank Is Nothing, 0, CInt(Bank.ID))
+            End Get
+            Set(value As Integer)
+                Bank = Sesja.Po_ID(Of Bank)(value)
+            End Set
+        End Property
     End Class
 
     ''' <summary>An attribute of a contractor, document or position; Kod or DeAID picks its definition.</summary>
-    Public Class Atrybut
+    Public MustInherit Class Atrybut
         Inherits Obiekt_Optimy
         Private _Definicja As DefAtrybut
         Public Property Wartosc As String = ""
@@ -146,10 +166,15 @@ Namespace CDN
         End Property
 
         Private Function Znajdz(Warunek As Func(Of DefAtrybut, Boolean), Opis As String) As DefAtrybut
-            Dim Definicja = Firma.Lista(Of DefAtrybut)().FirstOrDefault(Warunek)
+            Dim Definicja = Sesja.Wczytaj(Of DefAtrybut)("").FirstOrDefault(Warunek)
             If Definicja Is Nothing Then Throw New COMException("Brak definicji atrybutu o " & Opis)
             Return Definicja
         End Function
+    End Class
+
+    <Tabela("CDN.KntAtrybuty", "KnA_KnAID", "KnA_PodmiotId", "KnA_DeAId=DeAID", "KnA_WartoscTxt=Wartosc")>
+    Public Class AtrybutKontrahenta
+        Inherits Atrybut
     End Class
 
 End Namespace

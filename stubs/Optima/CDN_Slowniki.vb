@@ -1,6 +1,6 @@
 ' Stand-in for Comarch Optima's COM objects CDN.Towary, CDN.Kategorie, CDN.Konta, CDN.FormyPlatnosci,
 ' CDN.DefinicjeDokumentow, CDN.DefAtrybuty, CDN.Waluty and CDN.Banki (products and dictionaries the
-' program looks up by filter); there is no COM here. Each class names the filter columns it answers.
+' program looks up by filter); there is no COM here. Each class names its table (Firma.sql).
 Imports System.Runtime.InteropServices
 
 Namespace CDN
@@ -11,6 +11,7 @@ Namespace CDN
     End Class
 
     ''' <summary>A product. Columns: Twr_TwrID, Twr_Kod, Twr_EAN.</summary>
+    <Tabela("CDN.Towary", "Twr_TwrID", "", "Twr_Kod=Kod", "Twr_Nazwa=Nazwa", "Twr_EAN=EAN", "Twr_JM=JM", "Twr_Stawka=Stawka", "Twr_Flaga=Flaga")>
     Public Class Towar
         Inherits Obiekt_Optimy
         Public Property Kod As String = ""
@@ -26,27 +27,16 @@ Namespace CDN
             _StawkiVAT = New Podkolekcja(Of StawkaVATTowaru)(Me)
         End Sub
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "TWR_TWRID" : Return ID
-                Case "TWR_KOD" : Return Kod
-                Case "TWR_EAN" : Return EAN
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
     End Class
 
     ''' <summary>A product's VAT rate for a country. Column: TwV_KodKraju.</summary>
+    <Tabela("CDN.TwrStawki", "TwV_TwVID", "TwV_TwrID", "TwV_KodKraju=KodKraju", "TwV_Stawka=Stawka", "TwV_Flaga=Flaga")>
     Public Class StawkaVATTowaru
         Inherits Obiekt_Optimy
         Public Property KodKraju As String = ""
         Public Property Stawka As Double
         Public Property Flaga As Integer = 2
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            If Nazwa = "TWV_KODKRAJU" Then Return KodKraju
-            Return MyBase.Pole(Nazwa)
-        End Function
     End Class
 
     <ProgId("CDN.Kategorie")>
@@ -55,17 +45,11 @@ Namespace CDN
     End Class
 
     ''' <summary>Column: Kat_KatID, Kat_KodSzczegol.</summary>
+    <Tabela("CDN.Kategorie", "Kat_KatID", "", "Kat_KodSzczegol=Kod")>
     Public Class Kategoria
         Inherits Obiekt_Optimy
         Public Property Kod As String = ""
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "KAT_KATID" : Return ID
-                Case "KAT_KODSZCZEGOL" : Return Kod
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
     End Class
 
     <ProgId("CDN.Konta")>
@@ -74,17 +58,11 @@ Namespace CDN
     End Class
 
     ''' <summary>An account of the chart of accounts. Columns: Acc_AccID, Acc_Numer.</summary>
+    <Tabela("CDN.Konta", "Acc_AccID", "", "Acc_Numer=Numer")>
     Public Class Konto
         Inherits Obiekt_Optimy
         Public Property Numer As String = ""
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "ACC_ACCID" : Return ID
-                Case "ACC_NUMER" : Return Numer
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
     End Class
 
     <ProgId("CDN.FormyPlatnosci")>
@@ -93,17 +71,11 @@ Namespace CDN
     End Class
 
     ''' <summary>Columns: FPl_FPlId, FPl_Nazwa.</summary>
+    <Tabela("CDN.FormyPlatnosci", "FPl_FPlId", "", "FPl_Nazwa=Nazwa")>
     Public Class FormaPlatnosci
         Inherits Obiekt_Optimy
         Public Property Nazwa As String = ""
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "FPL_FPLID" : Return ID
-                Case "FPL_NAZWA" : Return Me.Nazwa
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
     End Class
 
     <ProgId("CDN.DefinicjeDokumentow")>
@@ -116,20 +88,13 @@ Namespace CDN
     ''' Numeracja its number scheme of @symbol, @numer / @numerS, @rejestr, @magazyn, @miesiac, @rok
     ''' and @brak, joined by "/". Columns: DDf_DDfID, DDf_Symbol, DDf_Klasa.
     ''' </summary>
+    <Tabela("CDN.DokDefinicje", "DDf_DDfID", "", "DDf_Symbol=Symbol", "DDf_Klasa=Klasa", "DDf_Numeracja=Numeracja")>
     Public Class DefinicjaDokumentu
         Inherits Obiekt_Optimy
         Public Property Symbol As String = ""
         Public Property Klasa As Integer
         Public Property Numeracja As String = "@symbol/@numer/@rok"
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "DDF_DDFID" : Return ID
-                Case "DDF_SYMBOL" : Return Symbol
-                Case "DDF_KLASA" : Return Klasa
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
     End Class
 
     <ProgId("CDN.DefAtrybuty")>
@@ -141,21 +106,13 @@ Namespace CDN
     ''' An attribute definition. Format: 1 text, 2 number, 3 list, 4 date, 5 binary.
     ''' Columns: DeA_DeAID, DeA_Kod, DeA_Typ, DeA_Format.
     ''' </summary>
+    <Tabela("CDN.DefAtrybuty", "DeA_DeAId", "", "DeA_Kod=Kod", "DeA_Typ=Typ", "DeA_Format=Format")>
     Public Class DefAtrybut
         Inherits Obiekt_Optimy
         Public Property Kod As String = ""
         Public Property Typ As Integer
         Public Property Format As Integer = 1
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "DEA_DEAID" : Return ID
-                Case "DEA_KOD" : Return Kod
-                Case "DEA_TYP" : Return Typ
-                Case "DEA_FORMAT" : Return Format
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
     End Class
 
     <ProgId("CDN.Waluty")>
@@ -164,17 +121,11 @@ Namespace CDN
     End Class
 
     ''' <summary>Columns: WNa_WNaID, WNa_Symbol.</summary>
+    <Tabela("CDN.WalNazwy", "WNa_WNaID", "", "WNa_Symbol=Symbol")>
     Public Class Waluta
         Inherits Obiekt_Optimy
         Public Property Symbol As String = ""
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "WNA_WNAID" : Return ID
-                Case "WNA_SYMBOL" : Return Symbol
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
     End Class
 
     <ProgId("CDN.Banki")>
@@ -183,17 +134,11 @@ Namespace CDN
     End Class
 
     ''' <summary>Columns: BNa_BNaID, BNa_Akronim (the bank's sort code).</summary>
+    <Tabela("CDN.BnkNazwy", "BNa_BNaID", "", "BNa_Akronim=Akronim")>
     Public Class Bank
         Inherits Obiekt_Optimy
         Public Property Akronim As String = ""
 
-        Friend Overrides Function Pole(Nazwa As String) As Object
-            Select Case Nazwa
-                Case "BNA_BNAID" : Return ID
-                Case "BNA_AKRONIM" : Return Akronim
-                Case Else : Return MyBase.Pole(Nazwa)
-            End Select
-        End Function
     End Class
 
 End Namespace
