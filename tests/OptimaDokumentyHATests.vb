@@ -4,24 +4,19 @@ Imports FenmeRia
 ''' Trade/warehouse (HA) documents in Optima (the stand-in): positions, attributes, the numerator
 ''' and the foreign number.
 ''' </summary>
+<Collection("SQL")>
 Public Class OptimaDokumentyHATests
     Inherits Optima_Srodowisko
 
-    Private ReadOnly Odbiorca As CDN.Kontrahent
+    Private ReadOnly Odbiorca As Integer
 
-    Public Sub New()
-        Firma.Dodaj(New CDN.Towar With {.Kod = "T1", .Nazwa = "Towar 1", .JM = "szt"})
-        Dim T2 = Firma.Dodaj(New CDN.Towar With {.Kod = "T2", .Nazwa = "Towar 2", .JM = "kg"})
-        T2.StawkiVAT.AddNew()
-        T2.StawkiVAT.Lista(0).KodKraju = "DE"
-        T2.StawkiVAT.Lista(0).Stawka = 19
-        Firma.Dodaj(New CDN.DefinicjaDokumentu With {.Symbol = "FA", .Klasa = 302, .Numeracja = "@symbol/@numer/@rok"})
-        Firma.Dodaj(New CDN.DefAtrybut With {.Kod = "UWAGI", .Format = 1})
-        Firma.Dodaj(New CDN.DefAtrybut With {.Kod = "OPIS_POZ", .Format = 1})
-        Firma.Dodaj(New CDN.DefAtrybut With {.Kod = "DOSTAWA", .Format = 4})
-        Firma.Dodaj(New CDN.DefAtrybut With {.Kod = "WAGA", .Format = 2})
-        Firma.Dodaj(New CDN.DefAtrybut With {.Kod = "ZDJECIE", .Format = 5})
-        Odbiorca = Firma.Dodaj(New CDN.Kontrahent With {.Akronim = "ALFA", .NipE = "1234563218"})
+    Public Sub New(_S As SqlSerwer)
+        MyBase.New(_S)
+        Sql("INSERT INTO CDN.Towary (Twr_Kod, Twr_Nazwa, Twr_JM) VALUES ('T1', 'Towar 1', 'szt'), ('T2', 'Towar 2', 'kg')")
+        Sql("INSERT INTO CDN.TwrStawki (TwV_TwrID, TwV_KodKraju, TwV_Stawka) SELECT Twr_TwrID, 'DE', 19 FROM CDN.Towary WHERE Twr_Kod = 'T2'")
+        Sql("INSERT INTO CDN.DokDefinicje (DDf_Symbol, DDf_Klasa, DDf_Numeracja) VALUES ('FA', 302, '@symbol/@numer/@rok')")
+        Sql("INSERT INTO CDN.DefAtrybuty (DeA_Kod, DeA_Format) VALUES ('UWAGI', 1), ('OPIS_POZ', 1), ('DOSTAWA', 4), ('WAGA', 2), ('ZDJECIE', 5)")
+        Odbiorca = Sql("INSERT INTO CDN.Kontrahenci (Knt_Kod, Knt_Nip, Knt_NipE) VALUES ('ALFA', '1234563218', '1234563218')")
         Assert.True(Zaloguj())
     End Sub
 
@@ -43,8 +38,9 @@ Public Class OptimaDokumentyHATests
         Return P
     End Function
 
-    Private Function Zapisane() As List(Of CDN.DokumentHaMag)
-        Return Firma.Lista(Of CDN.DokumentHaMag)()
+    ''' <summary>The saved documents (CDN.TraNag).</summary>
+    Private Function Zapisane() As IEnumerable(Of DataRow)
+        Return Wiersze("SELECT * FROM CDN.TraNag").Cast(Of DataRow)
     End Function
 
     <Fact>
@@ -58,21 +54,22 @@ Public Class OptimaDokumentyHATests
         Assert.Equal("Dodano atrybut: UWAGI = pilne", JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Dokumentu(Dokument, "UWAGI", "pilne"))
         JK_Module_Optima.JK_OPT_Sesja.Save()
 
-        Dim Faktura As CDN.DokumentHaMag = Assert.Single(Zapisane())
-        Assert.Equal("FA/1/" & Today.Year, Faktura.NumerPelny)
-        Assert.Same(Odbiorca, Faktura.Platnik)
-        Dim Elementy = Faktura.Elementy.Lista
-        Assert.Equal({1, 2}, Elementy.Select(Function(e) e.Lp))
-        Assert.Equal({"T1", "T2"}, Elementy.Select(Function(e) e.TowarKod))
-        Assert.Equal(2, Elementy(0).IloscJM)
-        Assert.Equal(10, Elementy(0).CenaT)
-        Assert.Equal("kg", Elementy(1).JM)
-        Assert.Equal(40, Elementy(1).Cena0)
-        Assert.Equal(36, Elementy(1).CenaT)
-        Assert.Equal("Towar 2 na wagę", Elementy(1).TowarNazwa)
-        Dim Uwagi As CDN.Atrybut = Assert.Single(Faktura.Atrybuty.Lista)
-        Assert.Equal("UWAGI", Uwagi.Kod)
-        Assert.Equal("pilne", Uwagi.Wartosc)
+        Dim Faktura As DataRow = Assert.Single(Zapisane())
+        Assert.Equal("FA/1/" & Today.Year, Faktura("TrN_NumerPelny"))
+        Assert.Equal(Odbiorca, CInt(Faktura("TrN_PlatnikID")))
+        Assert.Equal(91.02D, CDec(Faktura("TrN_RazemBruttoWal")))
+        Dim Elementy = Wiersze("SELECT * FROM CDN.TraElem INNER JOIN CDN.Towary ON Twr_TwrID = TrE_TwrId WHERE TrE_TrNId = " & CInt(Faktura("TrN_TrNID")) & " ORDER BY TrE_Lp").Cast(Of DataRow).ToList
+        Assert.Equal({1, 2}, Elementy.Select(Function(e) CInt(e("TrE_Lp"))))
+        Assert.Equal({"T1", "T2"}, Elementy.Select(Function(e) CStr(e("Twr_Kod"))))
+        Assert.Equal(2D, CDec(Elementy(0)("TrE_Ilosc")))
+        Assert.Equal(10D, CDec(Elementy(0)("TrE_Cena0")))
+        Assert.Equal("kg", Elementy(1)("TrE_JM"))
+        Assert.Equal(40D, CDec(Elementy(1)("TrE_Cena0")))
+        Assert.Equal(10D, CDec(Elementy(1)("TrE_Rabat")))
+        Assert.Equal("Towar 2 na wagę", Elementy(1)("TrE_TwrNazwa"))
+        Dim Uwagi As DataRow = Assert.Single(Wiersze("SELECT * FROM CDN.DokAtrybuty WHERE DAt_TrNId = " & CInt(Faktura("TrN_TrNID"))).Cast(Of DataRow))
+        Assert.Equal("UWAGI", Uwagi("DAt_Kod"))
+        Assert.Equal("pilne", Uwagi("DAt_WartoscTxt"))
     End Sub
 
     <Fact>
@@ -99,7 +96,7 @@ Public Class OptimaDokumentyHATests
 
     <Fact>
     Public Sub VAT_rate_follows_the_payer_country_or_reverse_charge()
-        Odbiorca.Adres.Kraj = "Niemcy"
+        Sql("UPDATE CDN.Kontrahenci SET Knt_Kraj = 'Niemcy' WHERE Knt_KntID = " & Odbiorca)
         Dim Dokument As Object = Nowa_Faktura()
         Dim Pozycje As New List(Of JK_Struktury.Dokument_HA_Class.Pozycja_HA) From {Pozycja("T2", 1, 100)}
 
@@ -195,14 +192,14 @@ Public Class OptimaDokumentyHATests
 
     <Fact>
     Public Sub Foreign_number_sets_the_number_and_register_of_the_numerator()
-        Firma.Dodaj(New CDN.DefinicjaDokumentu With {.Symbol = "FS", .Klasa = 302, .Numeracja = "@symbol/@rejestr/@numer/@rok"})
+        Sql("INSERT INTO CDN.DokDefinicje (DDf_Symbol, DDf_Klasa, DDf_Numeracja) VALUES ('FS', 302, '@symbol/@rejestr/@numer/@rok')")
         Dim Dokument As Object = Nowa_Faktura()
         Dokument.Numerator.DefinicjaDokumentu = JK_Module_Optima.JK_OPT_Sesja.CreateObject("CDN.DefinicjeDokumentow").Item("DDf_Symbol = 'FS'")
 
         JK_Module_Optima.Ustaw_Obcy_NumerPelny(Dokument.Numerator, "FS/SKLEP/15/2024")
         JK_Module_Optima.JK_OPT_Sesja.Save()
 
-        Assert.Equal("FS/SKLEP/15/" & Today.Year, Assert.Single(Zapisane()).NumerPelny)
+        Assert.Equal("FS/SKLEP/15/" & Today.Year, Assert.Single(Zapisane())("TrN_NumerPelny"))
     End Sub
 
     <Fact>
@@ -213,7 +210,7 @@ Public Class OptimaDokumentyHATests
         JK_Module_Optima.JK_OPT_Sesja.Save()
 
         Assert.Contains("Złe dopasowanie formatów", Module_Form_Status.Form_Status_Ostatni_Komunikat)
-        Assert.Equal("FA/1/" & Today.Year, Assert.Single(Zapisane()).NumerPelny)
+        Assert.Equal("FA/1/" & Today.Year, Assert.Single(Zapisane())("TrN_NumerPelny"))
     End Sub
 
     <Fact>

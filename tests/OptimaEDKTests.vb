@@ -1,18 +1,19 @@
 Imports FenmeRia
 
 ''' <summary>Documents of the extra registers of revenue and costs (EDK) added to Optima (the stand-in).</summary>
+<Collection("SQL")>
 Public Class OptimaEDKTests
     Inherits Optima_Srodowisko
 
-    Private ReadOnly Dostawca As CDN.Kontrahent
+    Private ReadOnly Dostawca As Integer
 
-    Public Sub New()
+    Public Sub New(_S As SqlSerwer)
+        MyBase.New(_S)
         ' A contractor with ID above 1, so that its type and ID can't be told apart by value.
-        Firma.Dodaj(New CDN.Kontrahent With {.Akronim = "INNY"})
-        Dostawca = Firma.Dodaj(New CDN.Kontrahent With {.Akronim = "DOSTAWCA", .NipE = "1234563218"})
-        Firma.Dodaj(New CDN.Konto With {.Numer = "401"})
-        Firma.Dodaj(New CDN.Konto With {.Numer = "202"})
-        Firma.Dodaj(New CDN.Waluta With {.Symbol = "PLN"})
+        Sql("INSERT INTO CDN.Kontrahenci (Knt_Kod) VALUES ('INNY')")
+        Dostawca = Sql("INSERT INTO CDN.Kontrahenci (Knt_Kod, Knt_Nip, Knt_NipE) VALUES ('DOSTAWCA', '1234563218', '1234563218')")
+        Sql("INSERT INTO CDN.Konta (Acc_Numer) VALUES ('401'), ('202')")
+        Sql("INSERT INTO CDN.WalNazwy (WNa_Symbol) VALUES ('PLN')")
         Assert.True(Zaloguj())
     End Sub
 
@@ -32,8 +33,15 @@ Public Class OptimaEDKTests
         Return D
     End Function
 
-    Private Function Zapisane() As List(Of CDN.EwidencjaDodatkowa)
-        Return Firma.Lista(Of CDN.EwidencjaDodatkowa)()
+    ''' <summary>The saved EDK documents (CDN.EwidDodatkowe) with their first extra amount and the contractor's code.</summary>
+    Private Function Zapisane() As List(Of DataRow)
+        Return Wiersze("SELECT E.*, Knt_Kod, KDD_Kwota, Wn.Acc_Numer AS KontoWn, Ma.Acc_Numer AS KontoMa FROM CDN.EwidDodatkowe E " &
+            "LEFT JOIN CDN.Kontrahenci ON Knt_KntID = EDN_PodID LEFT JOIN CDN.KwotyDodatkowe ON KDD_EdnID = EDN_EdnID " &
+            "LEFT JOIN CDN.Konta Wn ON Wn.Acc_AccID = KDD_KontoWnID LEFT JOIN CDN.Konta Ma ON Ma.Acc_AccID = KDD_KontoMaID ORDER BY EDN_EdnID").Cast(Of DataRow).ToList
+    End Function
+
+    Private Function Numery() As IEnumerable(Of String)
+        Return Zapisane().Select(Function(e) CStr(e("EDN_NumerObcy")))
     End Function
 
     <Fact>
@@ -44,24 +52,22 @@ Public Class OptimaEDKTests
 
         JK_Module_Optima.Dodaj_EDK(Dokumenty, False)
 
-        Assert.Equal({"K/1/2024", "P/7/2024"}, Zapisane().Select(Function(e) e.NumerObcy))
-        Dim Koszt As CDN.EwidencjaDodatkowa = Zapisane()(0)
-        Assert.Equal(102, Koszt.Typ)
-        Assert.Equal("KOSZTY", Koszt.Rejestr)
-        Assert.Same(Dostawca, Koszt.Podmiot)
-        Assert.Equal(1, Koszt.PodmiotTyp)
-        Assert.Equal(Dostawca.ID, Koszt.PodID)
-        Assert.Equal(New Date(2024, 3, 4), Koszt.DataOpe)
-        Assert.Equal(123.45D, Koszt.KwotaRazem)
-        Dim Kwota As CDN.KwotaDodatkowa = Assert.Single(Koszt.KwotyDodatkowe.Lista)
-        Assert.Equal("401", Kwota.KontoWn.Numer)
-        Assert.Equal("202", Kwota.KontoMa.Numer)
-        Assert.Equal(123.45D, Kwota.Kwota)
+        Assert.Equal({"K/1/2024", "P/7/2024"}, Numery())
+        Dim Koszt = Zapisane()(0)
+        Assert.Equal(102, CInt(Koszt("EDN_Typ")))
+        Assert.Equal("KOSZTY", Koszt("EDN_Rejestr"))
+        Assert.Equal(1, CInt(Koszt("EDN_PodmiotTyp")))
+        Assert.Equal(Dostawca, CInt(Koszt("EDN_PodID")))
+        Assert.Equal(New Date(2024, 3, 4), CDate(Koszt("EDN_DataOpe")))
+        Assert.Equal(123.45D, CDec(Koszt("EDN_KwotaRazem")))
+        Assert.Equal("401", Koszt("KontoWn"))
+        Assert.Equal("202", Koszt("KontoMa"))
+        Assert.Equal(123.45D, CDec(Koszt("KDD_Kwota")))
         ' The revenue document's contractor was not in Optima: it is added by its NIP.
-        Dim Przychod As CDN.EwidencjaDodatkowa = Zapisane()(1)
-        Assert.Equal(101, Przychod.Typ)
-        Assert.Equal("PRZYCHODY", Przychod.Rejestr)
-        Assert.Equal("5260250274", Przychod.Podmiot.Akronim)
+        Dim Przychod = Zapisane()(1)
+        Assert.Equal(101, CInt(Przychod("EDN_Typ")))
+        Assert.Equal("PRZYCHODY", Przychod("EDN_Rejestr"))
+        Assert.Equal("5260250274", Przychod("Knt_Kod"))
     End Sub
 
     <Fact>
@@ -75,7 +81,7 @@ Public Class OptimaEDKTests
         JK_Module_Optima.Dodaj_EDK(Dokumenty, False)
 
         Assert.Equal(10, Zapisane().Count)
-        Assert.DoesNotContain("K/11", Zapisane().Select(Function(e) e.NumerObcy))
+        Assert.DoesNotContain("K/11", Numery())
     End Sub
 
     <Fact>
@@ -89,7 +95,7 @@ Public Class OptimaEDKTests
         JK_Module_Optima.Dodaj_EDK(Dokumenty, False)
 
         ' The account 999 is not in Optima: that document is reported and not saved.
-        Assert.Equal({"K/2"}, Zapisane().Select(Function(e) e.NumerObcy))
+        Assert.Equal({"K/2"}, Numery())
         Assert.True(W_Statusie("Błąd generowania zapisu EDK!"))
     End Sub
 

@@ -1,8 +1,13 @@
 Imports FenmeRia
 
 ''' <summary>Finding and adding contractors in Optima (the stand-in), also on VAT documents.</summary>
+<Collection("SQL")>
 Public Class OptimaKontrahenciTests
     Inherits Optima_Srodowisko
+
+    Public Sub New(_S As SqlSerwer)
+        MyBase.New(_S)
+    End Sub
 
     Private Function Podmiot(Kod As String, Nip_Kraj As String, Nip As String, Nazwa As String) As JK_Struktury.Podmiot
         Dim P As New JK_Struktury.Podmiot(True)
@@ -16,13 +21,18 @@ Public Class OptimaKontrahenciTests
         Return P
     End Function
 
-    Private Function Kontrahent(Akronim As String) As CDN.Kontrahent
-        Return Firma.Lista(Of CDN.Kontrahent)().Find(Function(k) k.Akronim = Akronim)
+    ''' <summary>The contractor's row in Optima's table CDN.Kontrahenci.</summary>
+    Private Function Kontrahent(Akronim As String) As DataRow
+        Return Wiersze("SELECT * FROM CDN.Kontrahenci WHERE Knt_Kod = '" & Akronim & "'")(0)
+    End Function
+
+    Private Function Liczba_Kontrahentow() As Integer
+        Return Sql("SELECT COUNT(*) FROM CDN.Kontrahenci")
     End Function
 
     <Fact>
     Public Sub Contractor_is_found_by_NIP_when_the_code_is_unknown()
-        Firma.Dodaj(New CDN.Kontrahent With {.Akronim = "ALFA", .NipE = "123-456-32-18"})
+        Sql("INSERT INTO CDN.Kontrahenci (Knt_Kod, Knt_Nip, Knt_NipE) VALUES ('ALFA', '1234563218', '123-456-32-18')")
         Assert.True(Zaloguj())
 
         Dim Znaleziony As Object = JK_Module_Optima.JK_OPT_Odszukaj_Kontrahenta(JK_Module_Optima.JK_OPT_Login, JK_Module_Optima.JK_OPT_Sesja, "123 456 32 18",
@@ -34,7 +44,7 @@ Public Class OptimaKontrahenciTests
 
     <Fact>
     Public Sub Missing_contractor_is_added_with_its_address_and_attributes()
-        Firma.Dodaj(New CDN.DefAtrybut With {.Kod = "BRANZA", .Typ = 2})
+        Sql("INSERT INTO CDN.DefAtrybuty (DeA_Kod, DeA_Typ) VALUES ('BRANZA', 2)")
         Assert.True(Zaloguj())
         Dim Nowy As JK_Struktury.Podmiot = Podmiot("NOWY", "PL", "5260250274", "Nowa Firma")
         Nowy.Atrybuty_Class.DodajAtrybut(New JK_Struktury.Atrybuty_Class.Atrybut With {.Kod = "BRANZA", .Wartosc = "IT"})
@@ -44,17 +54,16 @@ Public Class OptimaKontrahenciTests
             JK_Module_Optima.JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod, Nowy, True)
 
         Assert.Equal("NOWY", Dodany.Akronim)
-        Dim Zapisany As CDN.Kontrahent = Kontrahent("NOWY")
-        Assert.NotNull(Zapisany)
-        Assert.Equal("5260250274", Zapisany.NumerNIP.Nip)
-        Assert.Equal("PL", Zapisany.NumerNIP.NIPKraj)
-        Assert.Equal("Nowa Firma", Zapisany.Nazwa1)
-        Assert.Equal("Warszawa", Zapisany.Adres.Miasto)
-        Assert.Equal("00-001", Zapisany.Adres.KodPocztowyZKreska)
-        Assert.Equal(CInt(JK_Struktury.RodzajTransakcji_Enum.Krajowa), Zapisany.Export)
-        Dim Atrybut As CDN.Atrybut = Assert.Single(Zapisany.Atrybuty.Lista)
-        Assert.Equal("BRANZA", Atrybut.Kod)
-        Assert.Equal("IT", Atrybut.Wartosc)
+        Dim Zapisany = Kontrahent("NOWY")
+        Assert.Equal("5260250274", Zapisany("Knt_Nip"))
+        Assert.Equal("PL", Zapisany("Knt_NipKraj"))
+        Assert.Equal("Nowa Firma", Zapisany("Knt_Nazwa1"))
+        Assert.Equal("Warszawa", Zapisany("Knt_Miasto"))
+        Assert.Equal("00-001", Zapisany("Knt_KodPocztowy"))
+        Assert.Equal(CInt(JK_Struktury.RodzajTransakcji_Enum.Krajowa), CInt(Zapisany("Knt_Export")))
+        Dim Atrybut As DataRow = Assert.Single(Wiersze("SELECT DeA_Kod, KnA_WartoscTxt FROM CDN.KntAtrybuty INNER JOIN CDN.DefAtrybuty ON DeA_DeAId = KnA_DeAId WHERE KnA_PodmiotId = " & CInt(Zapisany("Knt_KntID"))).Cast(Of DataRow))
+        Assert.Equal("BRANZA", Atrybut("DeA_Kod"))
+        Assert.Equal("IT", Atrybut("KnA_WartoscTxt"))
     End Sub
 
     <Fact>
@@ -67,7 +76,7 @@ Public Class OptimaKontrahenciTests
 
         ' The unspecified contractor (ID 1) stands in; nothing is added.
         Assert.Equal(1, Wynik.ID)
-        Assert.Single(Firma.Lista(Of CDN.Kontrahent)())
+        Assert.Equal(1, Liczba_Kontrahentow())
     End Sub
 
     <Fact>
@@ -78,9 +87,9 @@ Public Class OptimaKontrahenciTests
         Dim Dodany As Object = JK_Module_Optima.JK_OPT_Dodaj_KNT(JK_Module_Optima.JK_OPT_Login, JK_Module_Optima.JK_OPT_Sesja, Nowy, False)
 
         Assert.Equal("PL1234567890", Dodany.Akronim)
-        Dim Zapisany As CDN.Kontrahent = Kontrahent("PL1234567890")
-        Assert.Equal("", Zapisany.NumerNIP.Nip)
-        Assert.EndsWith(" NIP:PL1234567890", Zapisany.Nazwa3)
+        Dim Zapisany = Kontrahent("PL1234567890")
+        Assert.Equal("", Zapisany("Knt_Nip"))
+        Assert.EndsWith(" NIP:PL1234567890", CStr(Zapisany("Knt_Nazwa3")))
     End Sub
 
     <Fact>
@@ -91,9 +100,9 @@ Public Class OptimaKontrahenciTests
         Dim Dodany As Object = JK_Module_Optima.JK_OPT_Dodaj_KNT(JK_Module_Optima.JK_OPT_Login, JK_Module_Optima.JK_OPT_Sesja, Nowy, False)
 
         Assert.Equal("DE123456789", Dodany.Akronim)
-        Dim Zapisany As CDN.Kontrahent = Kontrahent("DE123456789")
-        Assert.Equal("DE", Zapisany.NumerNIP.NIPKraj)
-        Assert.Equal(CInt(JK_Struktury.RodzajTransakcji_Enum.Dostawa_NabycieWewnatrzwspolnotowa), Zapisany.Export)
+        Dim Zapisany = Kontrahent("DE123456789")
+        Assert.Equal("DE", Zapisany("Knt_NipKraj"))
+        Assert.Equal(CInt(JK_Struktury.RodzajTransakcji_Enum.Dostawa_NabycieWewnatrzwspolnotowa), CInt(Zapisany("Knt_Export")))
     End Sub
 
     <Fact>
@@ -118,11 +127,11 @@ Public Class OptimaKontrahenciTests
             "PL 526-025-02-74", "Firma Sp. z o.o.", "00-001", "Warszawa", "Prosta 1", "22 100 00 00", "biuro@firma.pl")
 
         Assert.Equal("5260250274", Knt.Akronim)
-        Dim Zapisany As CDN.Kontrahent = Kontrahent("5260250274")
-        Assert.Equal("5260250274", Zapisany.NipE)
-        Assert.Equal("Firma Sp. z o.o.", Zapisany.Nazwa1)
-        Assert.Equal("Warszawa", Zapisany.Adres.Miasto)
-        Assert.Equal("biuro@firma.pl", Zapisany.Email)
+        Dim Zapisany = Kontrahent("5260250274")
+        Assert.Equal("5260250274", Zapisany("Knt_NipE"))
+        Assert.Equal("Firma Sp. z o.o.", Zapisany("Knt_Nazwa1"))
+        Assert.Equal("Warszawa", Zapisany("Knt_Miasto"))
+        Assert.Equal("biuro@firma.pl", Zapisany("Knt_Email"))
     End Sub
 
     <Fact>
@@ -138,7 +147,7 @@ Public Class OptimaKontrahenciTests
         Assert.Equal("", Dokument.NipE)
         Assert.Equal("Jan Kowalski", Dokument.Nazwa1)
         Assert.Equal("Warszawa", Dokument.KntAdres.Miasto)
-        Assert.Single(Firma.Lista(Of CDN.Kontrahent)())
+        Assert.Equal(1, Liczba_Kontrahentow())
     End Sub
 
     <Fact>
@@ -154,6 +163,25 @@ Public Class OptimaKontrahenciTests
         Assert.Equal("PL", Dokument.KntNumerNIP.NIPKraj)
         Assert.Equal("Firma Sp. z o.o.", Dokument.Nazwa1)
         Assert.Equal("Prosta 1", Dokument.KntAdres.Ulica)
+    End Sub
+
+    <Fact>
+    Public Sub Party_and_payer_data_are_set_on_a_VAT_document()
+        Assert.True(Zaloguj())
+        Dim Dokument As Object = JK_Module_Optima.JK_OPT_Sesja.CreateObject("CDN.RejestryVAT").AddNew
+        Dim Platnik = Podmiot("", "PL", "1234563218", "Płatnik S.A.")
+        Platnik.Adres.Miasto = "Kraków"
+
+        JK_Module_Optima.JK_OPT_Podstaw_dane_Podmiotu_dla_VAT(Dokument, Podmiot("", "PL", "5260250274", "Nabywca Sp. z o.o."), False)
+        JK_Module_Optima.JK_OPT_Podstaw_dane_Podmiotu_dla_VAT(Dokument, Platnik, True)
+        JK_Module_Optima.JK_OPT_Sesja.Save()
+
+        Dim Zapisany As DataRow = Assert.Single(Wiersze("SELECT * FROM CDN.VatNag").Cast(Of DataRow))
+        Assert.Equal("1234563218", Zapisany("VaN_KntNipE"))
+        Assert.Equal("Nabywca Sp. z o.o.", Zapisany("VaN_KntNazwa1"))
+        Assert.Equal("Warszawa", Zapisany("VaN_PodMiasto"))
+        Assert.Equal("Płatnik S.A.", Zapisany("VaN_PlatnikNazwa1"))
+        Assert.Equal("Kraków", Zapisany("VaN_PlatnikMiasto"))
     End Sub
 
 End Class

@@ -1,8 +1,28 @@
 Imports FenmeRia
 
 ''' <summary>Logging in to and out of Optima (the stand-in) and the Optima version check.</summary>
+<Collection("SQL")>
 Public Class OptimaLogowanieTests
     Inherits Optima_Srodowisko
+
+    Public Sub New(_S As SqlSerwer)
+        MyBase.New(_S)
+    End Sub
+
+    <Fact>
+    Public Sub Program_start_logs_in_to_Optima_only_when_no_module_is_required()
+        ' The operator and the company are those of Optima's configuration database; the HASP key
+        ' grants no module, so the default list (KB;KP) is refused.
+        For Each Moduly In {"", "KB;KP"}
+            JK_Rejestry.Rejestr_Zapisz(Wymagane_Moduly, Moduly)
+            Using Glowna As New Form_Glowna
+                Dim Okna_Startu = S.Uruchom(Glowna)
+                Assert.True(True.Equals(Glowna.Tag), String.Join(vbLf, Okna_Startu))
+            End Using
+            Assert.Equal(Moduly = "", JK_Module_Optima.JK_CDN_Logowanie_OPT_Czy_Zalogowano)
+            JK_Module_Optima.Wylogowanie(Nothing, True)
+        Next
+    End Sub
 
     <Fact>
     Public Sub Login_with_the_operator_from_the_registry_and_logout()

@@ -1,6 +1,7 @@
 Imports FenmeRia
 
 ''' <summary>Printing Optima documents to PDF through CDN.WydrFormat (the stand-in).</summary>
+<Collection("SQL")>
 Public Class OptimaWydrukiTests
     Inherits Optima_Srodowisko
 
@@ -11,15 +12,16 @@ Public Class OptimaWydrukiTests
         {"Domyślny wydruk: ID wydruku", "1834"},
         {"IMIR - Zapytanie SQL zwracające MiesOd, RokOd, MiesDo, RokDo", "Select MiesOd=1, RokOd=2020, MiesDo=12, RokDo=2020"}}
 
-    Public Sub New()
+    Public Sub New(_S As SqlSerwer)
+        MyBase.New(_S)
         ' The print settings as the configuration window stores them (the print folder relative
         ' to Optima's folder, where the program works).
         For Each Para In Ustawienia
             Ustaw_Rejestr(Para.Key, Para.Value)
         Next
-        Firma.Dodaj(New CDN.Towar With {.Kod = "T1", .Nazwa = "Towar 1"})
-        Firma.Dodaj(New CDN.DefinicjaDokumentu With {.Symbol = "FA", .Klasa = 302})
-        Firma.Dodaj(New CDN.Kontrahent With {.Akronim = "ALFA", .Nazwa1 = "Alfa sp. z o.o."})
+        Sql("INSERT INTO CDN.Towary (Twr_Kod, Twr_Nazwa) VALUES ('T1', 'Towar 1')")
+        Sql("INSERT INTO CDN.DokDefinicje (DDf_Symbol, DDf_Klasa) VALUES ('FA', 302)")
+        Sql("INSERT INTO CDN.Kontrahenci (Knt_Kod, Knt_Nazwa1) VALUES ('ALFA', 'Alfa sp. z o.o.')")
         Assert.True(Zaloguj())
     End Sub
 

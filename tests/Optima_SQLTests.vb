@@ -1,51 +1,20 @@
 Imports FenmeRia
 
 ''' <summary>
-''' The Optima jobs that read Optima's own tables by SQL (the SQL Server stand-in) next to its COM
-''' objects (the Optima stand-in): converting a document, the status and duplicate checks of orders
-''' by foreign number, the contractor of a VAT document found by NIP. The program is started on the
-''' fixture's server; the tables each job reads are created for the test and dropped after it, the
-''' objects it adds to Optima's company are taken away.
+''' The Optima jobs that read Optima's own tables by SQL next to its COM objects (the Optima
+''' stand-in, whose objects are rows of the same tables): converting a document, the advance
+''' invoice of a pro-forma, the status and duplicate checks of orders by foreign number, the
+''' contractor of a VAT document found by NIP. Optima's data are set up through SQL.
 ''' </summary>
 <Collection("SQL")>
 Public Class Optima_SQLTests
-    Implements IDisposable
+    Inherits Optima_Srodowisko
 
-    Private ReadOnly S As SqlSerwer
-    Private ReadOnly Firma As CDNBase.Firma
-    Private ReadOnly Tabele As New List(Of String)
-    Private ReadOnly Okna_Testu As New List(Of IDisposable)
-    ''' <summary>Takes away what the test added to Optima's company (the Optima stand-in).</summary>
-    Private ReadOnly Sprzatanie As New List(Of Action)
-    Private Zalogowano As Boolean
+    Private ReadOnly Okno_Komunikatu As IDisposable = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f) SqlSerwer.Zamknij_Komunikat(f, ""))
 
     Public Sub New(_S As SqlSerwer)
-        S = _S
-        S.Polacz()
-        Firma = CDNBase.Application.Firmy(SqlSerwer.Akronim)
-        Okna_Testu.Add(Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1"))
-        Okna_Testu.Add(Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f) SqlSerwer.Zamknij_Komunikat(f, "")))
-        Okna_Testu.Add(Okna.Bezpiecznik(30000))
+        MyBase.New(_S)
     End Sub
-
-    ''' <summary>Creates one of Optima's tables in the company's database, as Optima holds it.</summary>
-    Private Sub Tabela(Nazwa As String, Kolumny As String)
-        S.Wykonaj(SqlSerwer.Baza_Firmy, "CREATE TABLE " & Nazwa & " (" & Kolumny & ")")
-        Tabele.Add(Nazwa)
-    End Sub
-
-    ''' <summary>
-    ''' Logs the program in to Optima as its main window does, and gives a session of that login, as
-    ''' the jobs open one. The HASP key of Optima's stand-in grants no modules, so the user has left
-    ''' the required modules empty among the extra parameters (login by the operator's settings).
-    ''' </summary>
-    Private Function Sesja() As Object
-        Okna_Testu.Insert(0, Klucz_Rejestru.Zachowaj())
-        JK_Rejestry.Rejestr_Zapisz("Wymagane moduły Optimy <KB;KB+;HA;HA+;KP;KH;KH+>", "")
-        Zalogowano = True
-        Assert.True(JK_Module_Optima.JK_CDN_Logowanie_OPT("", Nothing, COM_Aktywacja.CreateObject("CDNBase.Application"), JK_Module_Optima.JK_OPT_Login), Module_Form_Status.Form_Status_Ostatni_Komunikat)
-        Return JK_Module_Optima.JK_OPT_Login.CreateSession
-    End Function
 
     Private Shared Function Zamowienia(ParamArray Numery() As String) As JK_Struktury.Dokumenty_HA_Class
         Dim Lista As New JK_Struktury.Dokumenty_HA_Class
@@ -56,68 +25,73 @@ Public Class Optima_SQLTests
     End Function
 
     ''' <summary>
-    ''' Orders from customers (RO, type 308) Optima holds with their foreign numbers, each with the
-    ''' attribute of the application that imported it (APLIKACJA, DeA 1) and a status (STATUS, DeA 2).
+    ''' Orders from customers (RO, type 308) Optima holds with their foreign numbers (IDs 1-3), each
+    ''' with the attribute of the application that imported it (APLIKACJA, DeA 1) and a status (STATUS, DeA 2).
     ''' </summary>
     Private Sub Zamowienia_W_Optimie()
         Dim Aplikacja As String = GetType(Form_Glowna).Assembly.GetName().Name
-        Tabela("CDN.DefAtrybuty", "DeA_DeAId int NOT NULL, DeA_Kod nvarchar(20) NOT NULL")
-        Tabela("CDN.TraNag", "TrN_TrNID int NOT NULL, TrN_TypDokumentu int NOT NULL, TrN_Bufor smallint NOT NULL, TrN_NumerString nvarchar(256) NULL, TrN_NumerObcy nvarchar(256) NULL")
-        Tabela("CDN.DokAtrybuty", "DAt_DAtID int IDENTITY(1,1) NOT NULL, DAt_TrNId int NULL, DAt_DeAId int NOT NULL, DAt_Kod nvarchar(20) NULL, DAt_WartoscTxt nvarchar(1024) NULL")
-        S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO CDN.DefAtrybuty (DeA_DeAId, DeA_Kod) VALUES (1, 'APLIKACJA'), (2, 'STATUS')")
-        S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO CDN.TraNag VALUES (10, 308, 0, 'RO/@numer/@rok', 'SKLEP/1 '), (11, 308, 0, 'RO/@numer/@rok', 'SKLEP/2'), (12, 302, 0, 'FA/@numer/@rok', 'SKLEP/3')")
-        S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO CDN.DokAtrybuty (DAt_TrNId, DAt_DeAId, DAt_Kod, DAt_WartoscTxt) VALUES " &
-                  "(10, 1, 'APLIKACJA', '" & Aplikacja & " 1.0'), (10, 2, 'STATUS', 'Zrealizowane'), " &
-                  "(11, 1, 'APLIKACJA', 'Inny program'), (12, 1, 'APLIKACJA', '" & Aplikacja & "')")
+        Sql("INSERT INTO CDN.DefAtrybuty (DeA_Kod) VALUES ('APLIKACJA'), ('STATUS')")
+        Sql("INSERT INTO CDN.TraNag (TrN_TypDokumentu, TrN_Bufor, TrN_NumerString, TrN_NumerObcy) VALUES (308, 0, 'RO/@numer/@rok', 'SKLEP/1 '), " &
+            "(308, 0, 'RO/@numer/@rok', 'SKLEP/2'), (302, 0, 'FA/@numer/@rok', 'SKLEP/3')")
+        Sql("INSERT INTO CDN.DokAtrybuty (DAt_TrNId, DAt_DeAId, DAt_Kod, DAt_WartoscTxt) VALUES " &
+            "(1, 1, 'APLIKACJA', '" & Aplikacja & " 1.0'), (1, 2, 'STATUS', 'Zrealizowane'), (2, 1, 'APLIKACJA', 'Inny program'), (3, 1, 'APLIKACJA', '" & Aplikacja & "')")
     End Sub
 
     ''' <summary>
-    ''' An order from a customer (RO, type 308) in Optima, with one position (3 x 10.00, VAT 23%), and
-    ''' the definition of invoices (FA, type 302). Optima's session connects to the company's
-    ''' database, which the fixture's server holds.
+    ''' A document of that type in Optima with one position (3 x 10.00, VAT 23%) for the unspecified
+    ''' contractor, and the definition of invoices (FA, type 302); gives its ID.
     ''' </summary>
-    Private Function Zamowienie_W_Optimie(Bufor As Integer) As CDN.DokumentHaMag
-        Firma.Polaczenie = "Data Source=" & S.Adres & ";Initial Catalog=" & SqlSerwer.Baza_Firmy & ";user id=sa;password=test"
-        Dim Towar = Firma.Dodaj(New CDN.Towar With {.Kod = "T1", .Nazwa = "Towar 1", .JM = "szt", .Stawka = 23})
-        Dim Definicja = Firma.Dodaj(New CDN.DefinicjaDokumentu With {.Symbol = "FA", .Klasa = 302, .Numeracja = "@symbol/@numer/@rok"})
-        Dim Zamowienie = Firma.Dodaj(New CDN.DokumentHaMag With {.TypDokumentu = 308, .Bufor = Bufor, .NumerPelny = "RO/1/2025", .Platnik = Firma.Lista(Of CDN.Kontrahent)()(0)})
-        Dim Pozycja As CDN.ElementHaMag = CType(Zamowienie.Elementy.AddNew(), CDN.ElementHaMag)
-        Pozycja.Lp = 1
-        Pozycja.TowarKod = "T1"
-        Pozycja.IloscJM = 3
-        Pozycja.CenaT = 10
-        Sprzatanie.Add(Sub()
-                           Firma.Lista(Of CDN.DokumentHaMag)().RemoveAll(Function(d) d Is Zamowienie OrElse d.OryginalID = Zamowienie.ID)
-                           Firma.Lista(Of CDN.Towar)().Remove(Towar)
-                           Firma.Lista(Of CDN.DefinicjaDokumentu)().Remove(Definicja)
-                           Firma.Polaczenie = ""
-                       End Sub)
-        Return Zamowienie
+    Private Function Dokument_W_Optimie(Typ As Integer, Bufor As Integer) As Integer
+        Dim Towar = Sql("INSERT INTO CDN.Towary (Twr_Kod, Twr_Nazwa, Twr_Stawka) VALUES ('T1', 'Towar 1', 23)")
+        Sql("INSERT INTO CDN.DokDefinicje (DDf_Symbol, DDf_Klasa) VALUES ('FA', 302)")
+        Dim ID = Sql("INSERT INTO CDN.TraNag (TrN_TypDokumentu, TrN_Bufor, TrN_NumerPelny, TrN_PlatnikID, TrN_PodID) VALUES (" & Typ & ", " & Bufor & ", 'DOK/1/2025', 1, 1)")
+        Sql("INSERT INTO CDN.TraElem (TrE_TrNId, TrE_Lp, TrE_TwrId, TrE_TwrNazwa, TrE_JM, TrE_Ilosc, TrE_Stawka, TrE_Cena0) VALUES (" & ID & ", 1, " & Towar & ", 'Towar 1', 'szt', 3, 23, 10)")
+        Return ID
     End Function
 
     <Fact>
     Public Sub Document_out_of_the_buffer_is_converted_to_the_new_type()
-        Dim Zamowienie = Zamowienie_W_Optimie(0)
+        Dim Zamowienie = Dokument_W_Optimie(308, 0)
+        Assert.True(Zaloguj())
 
-        Dim Wynik = New JK_Module_Optima.JK_OPT_przeksztalczenia_dokumentow().przeksztalc_dokumentHA(Sesja(), Zamowienie.ID, 302)
+        Dim Wynik = New JK_Module_Optima.JK_OPT_przeksztalczenia_dokumentow().przeksztalc_dokumentHA(JK_Module_Optima.JK_OPT_Sesja, Zamowienie, 302)
 
         Assert.Equal("Przekształcono dokument poprawnie.", Wynik.za)
-        Dim Faktura = Firma.Lista(Of CDN.DokumentHaMag)().Single(Function(d) d.ID = Wynik.new_ID)
-        Assert.Equal(302, Faktura.TypDokumentu)
-        Assert.Equal(Zamowienie.ID, Faktura.OryginalID)
-        Assert.Equal("FA/1/" & Today.Year, Faktura.NumerPelny)
-        Assert.Equal(36.9, Faktura.RazemBruttoWal)
+        Dim Faktura = Wiersze("SELECT * FROM CDN.TraNag WHERE TrN_TrNID = " & Wynik.new_ID)(0)
+        Assert.Equal(302, CInt(Faktura("TrN_TypDokumentu")))
+        Assert.Equal(Zamowienie, CInt(Faktura("TrN_OryginalID")))
+        Assert.Equal("FA/1/" & Today.Year, Faktura("TrN_NumerPelny"))
+        Assert.Equal(36.9D, CDec(Faktura("TrN_RazemBruttoWal")))
     End Sub
 
     <Fact>
     Public Sub Document_in_the_buffer_is_not_converted()
-        Dim Zamowienie = Zamowienie_W_Optimie(1)
+        Dim Zamowienie = Dokument_W_Optimie(308, 1)
+        Assert.True(Zaloguj())
 
-        Dim Wynik = New JK_Module_Optima.JK_OPT_przeksztalczenia_dokumentow().przeksztalc_dokumentHA(Sesja(), Zamowienie.ID, 302)
+        Dim Wynik = New JK_Module_Optima.JK_OPT_przeksztalczenia_dokumentow().przeksztalc_dokumentHA(JK_Module_Optima.JK_OPT_Sesja, Zamowienie, 302)
 
         Assert.Equal(-1, Wynik.new_ID)
         Assert.Contains("Dokument jest w Buforze!", Wynik.za)
-        Assert.Same(Zamowienie, Assert.Single(Firma.Lista(Of CDN.DokumentHaMag)()))
+        Assert.Equal(1, Sql("SELECT COUNT(*) FROM CDN.TraNag"))
+    End Sub
+
+    <Fact>
+    Public Sub Advance_invoice_of_a_pro_forma_takes_its_share_and_the_next_one_is_limited_to_the_rest()
+        ' A pro-forma (type 320) of gross 36.90; the first advance is 20.00 of it.
+        Dim Proforma = Dokument_W_Optimie(320, 0)
+        Assert.True(Zaloguj())
+        Dim Konwersja As New JK_Module_Optima.JK_OPT_przeksztalczenia_dokumentow()
+
+        Dim Wynik = Konwersja.przeksztalc_dokumentHA_FPF_do_Zaliczki_DleteInsert(JK_Module_Optima.JK_OPT_Sesja, Proforma, 20, {}, False)
+
+        Dim Zaliczka = Wiersze("SELECT TrN_TypDokumentu, TrN_OryginalID, TrN_Bufor, TrV_NettoWal, TrV_VatWal FROM CDN.TraNag INNER JOIN CDN.TraVaT ON TrV_TrNID = TrN_TrNID WHERE TrN_TrNID = " & Wynik.new_ID)(0)
+        Assert.Equal(Proforma, CInt(Zaliczka("TrN_OryginalID")))
+        Assert.Equal(20D, CDec(Zaliczka("TrV_NettoWal")) + CDec(Zaliczka("TrV_VatWal")))
+        ' The advance invoice is saved in the buffer: a further one is refused until it is confirmed.
+        Sql("UPDATE CDN.TraNag SET TrN_Bufor = 0 WHERE TrN_TrNID = " & Wynik.new_ID)
+        Assert.StartsWith("#CKowta zaliczki", Konwersja.przeksztalc_dokumentHA_FPF_do_Zaliczki_DleteInsert(JK_Module_Optima.JK_OPT_Sesja, Proforma, 20, {}, False).za)
+        Assert.True(Konwersja.przeksztalc_dokumentHA_FPF_do_Zaliczki_DleteInsert(JK_Module_Optima.JK_OPT_Sesja, Proforma, 16.5, {}, False).new_ID > 0)
     End Sub
 
     <Fact>
@@ -141,61 +115,46 @@ Public Class Optima_SQLTests
         Assert.Equal({"SKLEP/2", "SKLEP/3", "SKLEP/4"}, Lista.Dokumenty_HA.Select(Function(d) d.NumerObcyDokumentu))
     End Sub
 
-    ''' <summary>
-    ''' The contractor table of Optima's database (the rows given: ID, code, NIP) and the party of a
-    ''' VAT document (PL 5260250274) that JK_OPT_Dodaj_KNT_dla_VAT looks for in it.
-    ''' </summary>
-    Private Function Kontrahent_Dokumentu_VAT(ParamArray Wiersze() As String) As Object
-        Tabela("CDN.Kontrahenci", "Knt_KntID int NOT NULL, Knt_Kod nvarchar(50) NOT NULL, Knt_Nip nvarchar(13) NULL")
-        For Each Wiersz In Wiersze
-            S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO CDN.Kontrahenci VALUES (" & Wiersz & ")")
-        Next
+    ''' <summary>The party of a VAT document (PL 5260250274) that JK_OPT_Dodaj_KNT_dla_VAT looks for in Optima's contractors.</summary>
+    Private Function Kontrahent_Dokumentu_VAT() As Object
         Dim Podmiot As New JK_Struktury.Podmiot(True)
         Podmiot.Nip_Kraj = "PL"
         Podmiot.Nip = "5260250274"
         Podmiot.Nazwa_rozbij_na_123("Alfa Sp. z o.o.")
-        Dim Sesja_Dokumentu = Sesja()
-        Dim Dokument As Object = Sesja_Dokumentu.CreateObject("CDN.RejestryVAT").AddNew
-        Return JK_Module_Optima.JK_OPT_Dodaj_KNT_dla_VAT(JK_Module_Optima.JK_OPT_Login, Sesja_Dokumentu, Dokument, False, Podmiot)
+        Assert.True(Zaloguj())
+        Dim Dokument As Object = JK_Module_Optima.JK_OPT_Sesja.CreateObject("CDN.RejestryVAT").AddNew
+        Return JK_Module_Optima.JK_OPT_Dodaj_KNT_dla_VAT(JK_Module_Optima.JK_OPT_Login, JK_Module_Optima.JK_OPT_Sesja, Dokument, False, Podmiot)
     End Function
 
     <Fact>
-    Public Sub Contractor_of_a_VAT_document_is_found_by_NIP_in_Optimas_table()
-        Dim Alfa = Firma.Dodaj(New CDN.Kontrahent With {.Akronim = "ALFA", .NipE = "526-025-02-74", .Nazwa1 = "Alfa"})
-        Sprzatanie.Add(Sub() Firma.Lista(Of CDN.Kontrahent)().Remove(Alfa))
-        Dim Liczba_Kontrahentow = Firma.Lista(Of CDN.Kontrahent)().Count
+    Public Sub Contractor_of_a_VAT_document_is_found_by_NIP_and_left_unchanged()
+        Dim Alfa = Sql("INSERT INTO CDN.Kontrahenci (Knt_Kod, Knt_Nazwa1, Knt_Nip, Knt_NipE, Knt_NipKraj) VALUES ('ALFA', 'Alfa', '5260250274', '526-025-02-74', 'PL')")
 
-        Dim Knt As Object = Kontrahent_Dokumentu_VAT(Alfa.ID & ", 'ALFA', '5260250274'")
+        Dim Knt As Object = Kontrahent_Dokumentu_VAT()
 
-        Assert.Equal(Alfa.ID, Knt.ID)
-        Assert.Equal(Liczba_Kontrahentow, Firma.Lista(Of CDN.Kontrahent)().Count)
+        Assert.Equal(Alfa, CInt(Knt.ID))
+        Assert.Equal(2, Sql("SELECT COUNT(*) FROM CDN.Kontrahenci"))
+        ' The look-up's own session filled the found card with the party's data but was not saved:
+        ' the card is unchanged in the caller's session and in Optima.
+        Assert.Equal("ALFA", Knt.Akronim)
+        Assert.Equal("Alfa", Knt.Nazwa1)
+        Assert.Equal("ALFA", Wiersze("SELECT Knt_Kod FROM CDN.Kontrahenci WHERE Knt_KntID = " & Alfa)(0)(0))
     End Sub
 
     <Fact>
     Public Sub Contractor_of_a_VAT_document_missing_from_Optimas_table_is_added()
-        Dim Liczba_Kontrahentow = Firma.Lista(Of CDN.Kontrahent)().Count
-        Sprzatanie.Add(Sub() Firma.Lista(Of CDN.Kontrahent)().RemoveAll(Function(k) k.Akronim = "PL5260250274"))
-
-        Dim Knt As Object = Kontrahent_Dokumentu_VAT("1, '!NIEOKREŚLONY!', ''")
+        Dim Knt As Object = Kontrahent_Dokumentu_VAT()
 
         ' Without Optima's automatic numbering of contractors (CDN.Firma 2177) the code is country + NIP.
-        Dim Nowy As CDN.Kontrahent = Firma.Lista(Of CDN.Kontrahent)().Single(Function(k) k.ID = CInt(Knt.ID))
-        Assert.Equal("PL5260250274", Nowy.Akronim)
-        Assert.Equal("Alfa Sp. z o.o.", Nowy.Nazwa1)
-        Assert.Equal(Liczba_Kontrahentow + 1, Firma.Lista(Of CDN.Kontrahent)().Count)
+        Dim Nowy = Wiersze("SELECT * FROM CDN.Kontrahenci WHERE Knt_KntID = " & CInt(Knt.ID))(0)
+        Assert.Equal("PL5260250274", Nowy("Knt_Kod"))
+        Assert.Equal("Alfa Sp. z o.o.", Nowy("Knt_Nazwa1"))
+        Assert.Equal(2, Sql("SELECT COUNT(*) FROM CDN.Kontrahenci"))
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Zalogowano Then JK_Module_Optima.Wylogowanie(Nothing, True)
-        For Each Okno In Okna_Testu
-            Okno.Dispose()
-        Next
-        For Each Akcja In Sprzatanie
-            Akcja()
-        Next
-        For Each Nazwa In Tabele
-            S.Wykonaj(SqlSerwer.Baza_Firmy, "DROP TABLE " & Nazwa)
-        Next
+    Public Overrides Sub Dispose()
+        Okno_Komunikatu.Dispose()
+        MyBase.Dispose()
     End Sub
 
 End Class

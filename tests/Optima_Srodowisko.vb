@@ -2,10 +2,11 @@ Imports FenmeRia
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Base of the Optima test classes: an installation of the Optima stand-in as its installer and a
-''' user would leave it (operator ADMIN with password "haslo", company DEMO, Optima's folder in
-''' HKLM\SOFTWARE\CDN\TargetDir, the program's login settings in its registry key), and the clean-up
-''' after each test (log-out, registry values, working folder, the stand-in's shared data).
+''' Base of the Optima test classes (collection "SQL"): the program started against the SQL Server
+''' stand-in, whose configuration database holds Optima's operator ADMIN (password "haslo") and the
+''' company, and whose company database Optima's tables as its installer leaves them (empty again for
+''' each test); Optima's folder in HKLM\SOFTWARE\CDN\TargetDir and the program's login settings in
+''' its registry key, put back after each test.
 ''' </summary>
 Public MustInherit Class Optima_Srodowisko
     Implements IDisposable
@@ -13,7 +14,7 @@ Public MustInherit Class Optima_Srodowisko
     Protected Const Klucz_TargetDir As String = "SOFTWARE\CDN\TargetDir"
     Protected Const Wymagane_Moduly As String = "Wymagane moduły Optimy <KB;KB+;HA;HA+;KP;KH;KH+>"
 
-    Protected ReadOnly Firma As CDNBase.Firma
+    Protected ReadOnly S As SqlSerwer
     ''' <summary>Temporary folder of the test.</summary>
     Protected ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "Optima_" & Guid.NewGuid.ToString("N"))
     ''' <summary>
@@ -24,24 +25,20 @@ Public MustInherit Class Optima_Srodowisko
 
     Private ReadOnly Katalog_Roboczy As String = Environment.CurrentDirectory
     Private ReadOnly Windir As String = Environment.GetEnvironmentVariable("windir")
-    Private ReadOnly Zapisane As New List(Of String) From {"Nakladka_Operator", "Nakladka_Haslo", "Serwer_Baza_Akronim", "Serwer_HASP", Wymagane_Moduly,
-        "Ścieżka do Optimy x64", "Aktualizuj Operatora dla Aplikacji valrelio zalogowany do Opimy jest inny <Tak/Nie>"}
+    Private ReadOnly Rejestr As IDisposable
     Private ReadOnly Okno_Demo As IDisposable = Okna.Zamykaj_Zawsze(Of JK_Form_Autor)("Button1")
     Private ReadOnly Limit As IDisposable = Okna.Bezpiecznik(20000)
 
-    Protected Sub New()
+    Protected Sub New(_S As SqlSerwer)
+        S = _S
+        S.Polacz()
+        S.Optima_Od_Nowa(SqlSerwer.Baza_Firmy)
+        Rejestr = Klucz_Rejestru.Zachowaj()
         IO.Directory.CreateDirectory(Sciezka_Optimy)
-        CDNBase.Application.Operatorzy.Clear()
-        CDNBase.Application.Firmy.Clear()
-        CDNBase.Application.Operatorzy("ADMIN") = "haslo"
-        Firma = CDNBase.Application.Dodaj_Firme("DEMO")
 
-        For Each Nazwa In Zapisane
-            JK_Rejestry.Rejestr_Usun(Nazwa)
-        Next
         JK_Rejestry.Rejestr_Zapisz("Nakladka_Operator", "ADMIN")
         JK_Rejestry.Rejestr_Zapisz("Nakladka_Haslo", Module_JK_Funkcje.JK_Kr("haslo", True, ""))
-        JK_Rejestry.Rejestr_Zapisz("Serwer_Baza_Akronim", "DEMO")
+        JK_Rejestry.Rejestr_Zapisz("Serwer_Baza_Akronim", SqlSerwer.Akronim)
         JK_Rejestry.Rejestr_Zapisz(Wymagane_Moduly, "")
         ' No HASP server of its own (Rejestr_Czy_jest can't see a missing value under Mono).
         JK_Rejestry.Rejestr_Zapisz("Serwer_HASP", "")
@@ -52,9 +49,6 @@ Public MustInherit Class Optima_Srodowisko
         ' tell that setting missing (GetValueKind doesn't throw), so it is set as after a first read.
         JK_Rejestry.Rejestr_Zapisz("Ścieżka do Optimy x64", Sciezka_Optimy)
 
-        ' A program working with Optima without its own SQL database (the status tree is kept in
-        ' its window only).
-        Module_JK_Tabele._Czy_Jest_SQL = False
         ' Errors are shown, not logged (the log file's folder would be asked for in a dialog).
         JK_Module1._Bledy_Do_Logu = False
         If Module_Form_Status.Form_Status_Okno IsNot Nothing Then Module_Form_Status.Form_Status_Okno.LV_Opis.Items.Clear()
@@ -69,9 +63,23 @@ Public MustInherit Class Optima_Srodowisko
         Return Wynik
     End Function
 
-    ''' <summary>Sets a value of the program's registry key for this test (removed after it).</summary>
+    ''' <summary>Runs SQL on the company's database, as Optima or its user would (the new row's ID for an INSERT).</summary>
+    Protected Function Sql(Polecenie As String) As Integer
+        Dim Wynik = S.Wartosc(SqlSerwer.Baza_Firmy, Polecenie & If(Polecenie.StartsWith("INSERT"), "; SELECT CAST(SCOPE_IDENTITY() AS int)", ""))
+        Return If(Wynik Is Nothing OrElse IsDBNull(Wynik), 0, CInt(Wynik))
+    End Function
+
+    ''' <summary>Rows of a query on the company's database.</summary>
+    Protected Function Wiersze(Zapytanie As String) As DataRowCollection
+        Dim Tabela As New DataTable
+        Using Adapter As New SqlClient.SqlDataAdapter(Zapytanie, "Data Source=" & S.Adres & ";Initial Catalog=" & SqlSerwer.Baza_Firmy & ";user id=sa;password=test")
+            Adapter.Fill(Tabela)
+        End Using
+        Return Tabela.Rows
+    End Function
+
+    ''' <summary>Sets a value of the program's registry key for this test (put back after it).</summary>
     Protected Sub Ustaw_Rejestr(Nazwa As String, Wartosc As String)
-        If Not Zapisane.Contains(Nazwa) Then Zapisane.Add(Nazwa)
         JK_Rejestry.Rejestr_Zapisz(Nazwa, Wartosc)
     End Sub
 
@@ -81,20 +89,15 @@ Public MustInherit Class Optima_Srodowisko
         Return Okno IsNot Nothing AndAlso Okno.LV_Opis.Items.Cast(Of ListViewItem)().Any(Function(w) w.SubItems(1).Text.Contains(Tekst))
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
         JK_Module_Optima.Wylogowanie(Nothing, True)
         JK_Module_Optima.JK_OPT_Sesja = Nothing
         JK_Module_Optima.JK_OPT_Czy_Wymagany_Klucz_Partnerski = False
-        Module_JK_Tabele._Czy_Jest_SQL = True
         JK_Module1._Bledy_Do_Logu = True
         Environment.CurrentDirectory = Katalog_Roboczy
         Environment.SetEnvironmentVariable("windir", Windir)
-        For Each Nazwa In Zapisane
-            JK_Rejestry.Rejestr_Usun(Nazwa)
-        Next
+        Rejestr.Dispose()
         Registry.LocalMachine.DeleteSubKeyTree(Klucz_TargetDir, False)
-        CDNBase.Application.Operatorzy.Clear()
-        CDNBase.Application.Firmy.Clear()
         Okno_Demo.Dispose()
         Limit.Dispose()
         Try

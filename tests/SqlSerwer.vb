@@ -7,8 +7,9 @@ Imports Microsoft.Win32
 ''' <summary>
 ''' Test support: the SQL Server stand-in (stubs/SqlServerStandIn, built with the tests) on a free
 ''' loopback port with an empty data directory, shared by the test classes of the "SQL" collection
-''' and stopped after them. It holds the databases an Optima installation leaves on a server: the
-''' configuration database (CDN.Bazy lists the companies) and the company database (CDN.Firma).
+''' and stopped after them. It holds the databases an Optima installation leaves on a server
+''' (stubs/Optima/Konfiguracja.sql and Firma.sql): the configuration database (the company in
+''' CDN.Bazy, Optima's operator ADMIN in CDN.Operatorzy) and the company database.
 ''' Pierwsze_Uruchomienie starts the program against it as a user does the first time; the
 ''' program's registry key is put back as it was when the collection ends.
 ''' </summary>
@@ -46,23 +47,20 @@ Public Class SqlSerwer
         ' The stand-in writes one line once it listens.
         If _proces.StandardOutput.ReadLine() Is Nothing Then Throw New InvalidOperationException("The SQL Server stand-in did not start.")
 
-        ' What Optima's installer leaves: the configuration database with the list of companies, the
-        ' company database with its settings (NIP), and Optima's version assembly under windir.
+        ' What Optima's installer leaves: the configuration database with the company and Optima's
+        ' operator, the company database with its settings (NIP), and Optima's version assembly under windir.
         Wykonaj("master", "CREATE DATABASE [" & Baza_KNF & "]")
         Wykonaj("master", "CREATE DATABASE [" & Baza_Firmy & "]")
-        Wykonaj(Baza_KNF, "CREATE TABLE CDN.Bazy (Baz_BazId int IDENTITY(1,1) NOT NULL, Baz_Nazwa nvarchar(40) NOT NULL, Baz_NazwaBazy nvarchar(128) NULL, " &
-                "Baz_SerwerBazy nvarchar(128) NULL, Baz_NazwaSerwera nvarchar(128) NULL, Baz_NIP nvarchar(20) NULL, Baz_Nieaktywna tinyint NOT NULL DEFAULT 0)")
+        Optima_Od_Nowa(Baza_KNF, "Konfiguracja.sql")
+        Optima_Od_Nowa(Baza_Firmy, "Firma.sql")
         Wykonaj(Baza_KNF, "INSERT INTO CDN.Bazy (Baz_Nazwa, Baz_NazwaBazy, Baz_SerwerBazy, Baz_NazwaSerwera) VALUES ('" & Akronim & "', '" & Baza_Firmy & "', '" & Adres & "', '" & Adres & "')")
-        Wykonaj(Baza_Firmy, "CREATE TABLE CDN.Firma (Fir_FirId int IDENTITY(1,1) NOT NULL, Fir_Numer int NOT NULL, Fir_Wartosc nvarchar(1024) NULL)")
+        Wykonaj(Baza_KNF, "INSERT INTO CDN.Operatorzy (Ope_Kod, Ope_Haslo) VALUES ('ADMIN', 'haslo')")
         Wykonaj(Baza_Firmy, "INSERT INTO CDN.Firma (Fir_Numer, Fir_Wartosc) VALUES (1101, '" & NIP_Firmy & "'), (1156, 'Firma Testowa'), (1157, 'Sp. z o.o.')")
         Dim GAC As String = IO.Path.Combine(_Windir_Testu, "Microsoft.NET", "assembly", "GAC_64", "ICDNBase", "v4.0_2024.5.1.0__0000000000000000")
         IO.Directory.CreateDirectory(GAC)
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ICDNBase", "ICDNBase.dll"), IO.Path.Combine(GAC, "ICDNBase.dll"))
         Environment.SetEnvironmentVariable("windir", _Windir_Testu)
         IO.Directory.CreateDirectory(Folder_Optimy)
-        ' Optima's operator and the company, as its installation holds them (Optima stand-in).
-        CDNBase.Application.Operatorzy("ADMIN") = "haslo"
-        CDNBase.Application.Dodaj_Firme(Akronim)
 
         _Rejestr_Przed = Klucz_Rejestru.Odczytaj(Sciezka_Rejestru)
         ' The licence look-up and the acceptance of the terms go to the vendor's service (stand-in).
@@ -90,6 +88,30 @@ Public Class SqlSerwer
                 cmd.ExecuteNonQuery()
             End Using
         End Using
+    End Sub
+
+    ''' <summary>The first value of a query on a database.</summary>
+    Public Function Wartosc(baza As String, sql As String) As Object
+        Using c As New SqlConnection("Data Source=" & Adres & ";Initial Catalog=" & baza & ";user id=sa;password=test")
+            c.Open()
+            Using cmd As New SqlCommand(sql, c)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Creates the tables of an Optima installation's schema file (stubs/Optima, batches split at
+    ''' lines holding only GO) as its installer leaves them, dropping the ones there (Optima's data
+    ''' of earlier tests); CDN.Firma, the company's settings, stays once it is there.
+    ''' </summary>
+    Public Sub Optima_Od_Nowa(baza As String, Optional plik As String = "Firma.sql")
+        For Each Partia In Text.RegularExpressions.Regex.Split(IO.File.ReadAllText(IO.Path.Combine(Repozytorium(), "stubs", "Optima", plik)), "^\s*GO\s*$", Text.RegularExpressions.RegexOptions.Multiline)
+            Dim Tabela = Text.RegularExpressions.Regex.Match(Partia, "CREATE TABLE (\S+)").Groups(1).Value
+            If Tabela = "CDN.Firma" AndAlso Wartosc(baza, "SELECT OBJECT_ID('CDN.Firma')") IsNot DBNull.Value Then Continue For
+            If Tabela <> "" Then Wykonaj(baza, "IF OBJECT_ID('" & Tabela & "') IS NOT NULL DROP TABLE " & Tabela)
+            If Partia.Trim <> "" Then Wykonaj(baza, Partia)
+        Next
     End Sub
 
     ''' <summary>
@@ -227,12 +249,16 @@ Public Class SqlSerwer
         Siatka.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("DGV_Dodatkowe_OPIS").Value) = Opis).Cells("DGV_Dodatkowe_Wartosc").Value = Wartosc
     End Sub
 
-    Private Shared Function Exe() As String
+    Private Shared Function Repozytorium() As String
         Dim dir = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         While Not IO.Directory.Exists(IO.Path.Combine(dir.FullName, "stubs", "SqlServerStandIn"))
             dir = dir.Parent
         End While
-        Return IO.Directory.GetFiles(IO.Path.Combine(dir.FullName, "stubs", "SqlServerStandIn", "bin"), "SqlServerStandIn.exe", IO.SearchOption.AllDirectories).
+        Return dir.FullName
+    End Function
+
+    Private Shared Function Exe() As String
+        Return IO.Directory.GetFiles(IO.Path.Combine(Repozytorium(), "stubs", "SqlServerStandIn", "bin"), "SqlServerStandIn.exe", IO.SearchOption.AllDirectories).
             OrderByDescending(Function(f) IO.File.GetLastWriteTimeUtc(f)).First()
     End Function
 
@@ -246,8 +272,6 @@ Public Class SqlSerwer
         _Rejestr_Przed?.Zapisz(Registry.CurrentUser, Sciezka_Rejestru)
         Environment.SetEnvironmentVariable("windir", _Windir)
         Environment.CurrentDirectory = _Katalog_Roboczy
-        CDNBase.Application.Operatorzy.Remove("ADMIN")
-        CDNBase.Application.Firmy.Remove(Akronim)
         _Uslugi?.Dispose()
         SqlConnection.ClearAllPools()
         If Not _proces.HasExited Then _proces.Kill()
