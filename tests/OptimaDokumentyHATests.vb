@@ -87,13 +87,13 @@ Public Class OptimaDokumentyHATests
 
     <Fact>
     Public Sub Position_given_by_EAN_only_takes_the_product_of_that_EAN()
-        Dim Towar = Firma.Dodaj(New CDN.Towar With {.Kod = "T3", .EAN = "5900000000024"})
+        Sql("INSERT INTO CDN.Towary (Twr_Kod, Twr_Nazwa, Twr_JM, Twr_EAN) VALUES ('T3', 'Towar 3', 'szt', '5900000000024')")
         Dim Dokument As Object = Nowa_Faktura()
         Dim Po_EAN = Pozycja(Nothing, 1, 10)
         Po_EAN.EAN = "5900000000024"
 
         Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Pozycje_HA(JK_Module_Optima.JK_OPT_Sesja, Dokument, {Po_EAN}))
-        Assert.Same(Towar, Assert.Single(CType(Dokument, CDN.DokumentHaMag).Elementy.Lista).Towar)
+        Assert.Equal("T3", Assert.Single(CType(Dokument, CDN.DokumentHaMag).Elementy.Lista).TowarKod)
     End Sub
 
     <Fact>
@@ -185,9 +185,9 @@ Public Class OptimaDokumentyHATests
     <Fact>
     Public Sub Document_attribute_added_by_its_definition_ID()
         Dim Dokument As Object = Nowa_Faktura()
-        Dim Uwagi = Firma.Lista(Of CDN.DefAtrybut)().Find(Function(d) d.Kod = "UWAGI")
+        Dim Uwagi As Integer = Wiersze("SELECT DeA_DeAID FROM CDN.DefAtrybuty WHERE DeA_Kod = 'UWAGI'")(0)(0)
 
-        Assert.Equal("Dodano atrybut: UWAGI = ZAM/78", JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Dokumentu(Dokument, Uwagi.ID, "ZAM/78"))
+        Assert.Equal("Dodano atrybut: UWAGI = ZAM/78", JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Dokumentu(Dokument, Uwagi, "ZAM/78"))
         Assert.Equal("UWAGI", Assert.Single(CType(Dokument, CDN.DokumentHaMag).Atrybuty.Lista).Kod)
     End Sub
 
