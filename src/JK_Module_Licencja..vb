@@ -554,7 +554,7 @@ Public Module Module_JK_Licencja
         End If
         '-------------------------------------------------------------
         If Przekopiowac_Licencje Or _Wymus_Pobranie_Licencji = True Then
-
+            _Wymus_Pobranie_Licencji = False
             Try
                 Dim zabezpieczenie As String = ""
                 Dim Tab_B As DataTable = Nothing

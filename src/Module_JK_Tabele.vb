@@ -759,7 +759,7 @@ Optional ByVal _proba_Nr As Integer = 0) As Integer
                 Dim Form_Konfiguracji As Form
                 Form_Konfiguracji = New JK_Form_Konfiguracja
                 If Form_Konfiguracji.ShowDialog = DialogResult.OK Then
-                    Ustal_Connection(_Forma_Wolajaca, Czy_Pokazac_Okno_Logowania_Do_App, _Licencje_Optimy, test_daty_produkcji)
+                    Return Ustal_Connection(_Forma_Wolajaca, Czy_Pokazac_Okno_Logowania_Do_App, _Licencje_Optimy, test_daty_produkcji)
                 Else
                     Module_Komunikat.JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga, "Błąd", "Bez poprawnego ustalenia połączenia z SQL dalsza praca nie jest mozliwa!", "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, True, -1, DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
                     _Forma_Wolajaca.Tag = False

@@ -15,7 +15,11 @@ Public Class StartTests
 
     <Fact>
     Public Sub Pierwszy_start_prowadzi_przez_rejestracje_i_konfiguracje_do_okna_glownego()
-        Using Glowna As New Form_Glowna
+        ' The program starts afresh: its demo state not checked yet (the licence workers' first call
+        ' of JK_Czy_Demo_DLL then runs the full check).
+        GetType(Module_JK_Licencja).GetField("_Czy_Wersja_Demo_sprawdzono", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, False)
+        Dim Licencje As Integer = 0
+        Using Glowna As New Form_Glowna, L = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Licencje)(Sub(f) Licencje += 1)
             Dim Okna_Startu = S.Pierwsze_Uruchomienie(Glowna)
 
             ' The gate comes first, then the message of the missing SQL settings and the window
@@ -23,7 +27,11 @@ Public Class StartTests
             Assert.StartsWith("JK_Form_Rejestracja_Aplikacji", Okna_Startu(0))
             Assert.Contains("Połączenie z serwerem SQL NIE powiodło się", Okna_Startu(1))
             Assert.StartsWith("JK_Form_Konfiguracja", Okna_Startu(2))
-            Assert.Contains(Okna_Startu, Function(o) o.StartsWith("JK_Form_Logowanie_Kafelki"))
+            ' The start after the configuration runs once: one login, one licence look-up (none
+            ' inside another after the registration), and the licence stays DEMO.
+            Assert.Single(Okna_Startu.Where(Function(o) o.StartsWith("JK_Form_Logowanie_Kafelki")))
+            Assert.Equal(1, Licencje)
+            Assert.True(Module_JK_Licencja._Czy_Wersja_Demo)
             Assert.True(Not Okna_Startu.Any(Function(o) o.StartsWith("Wyjątek")), String.Join(vbLf, Okna_Startu))
             Assert.True(True.Equals(Glowna.Tag))
             Assert.True(Glowna.Visible)

@@ -8,7 +8,9 @@
 ' part of Mono; it needs libsqlite3), other databases are ATTACHed for cross-database names, and
 ' every statement is translated from T-SQL (TSql.vb) and really run there. Any login is accepted.
 '
-' Usage: mono SqlServerStandIn.exe <port> <datadir>
+' Usage: mono SqlServerStandIn.exe <port> <datadir> [<database> <file.sql>]...
+' Each <database> not in the data directory yet is created and <file.sql> is run in it, batch by
+' batch (batches end at lines holding only GO), before the server listens (stubs/Start.sh).
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Threading
@@ -20,7 +22,7 @@ Module Program
 
     Function Main(args As String()) As Integer
         If args.Length < 2 Then
-            Console.Error.WriteLine("usage: SqlServerStandIn.exe <port> <datadir>")
+            Console.Error.WriteLine("usage: SqlServerStandIn.exe <port> <datadir> [<database> <file.sql>]...")
             Return 2
         End If
         DataDir = Path.GetFullPath(args(1))
@@ -28,6 +30,16 @@ Module Program
         Mono.Data.Sqlite.SqliteFunction.RegisterFunction(GetType(CiCollation))
         Mono.Data.Sqlite.SqliteFunction.RegisterFunction(GetType(LikeFunction))
         Catalog.CreateDatabase("master", True)
+        For k = 2 To args.Length - 2 Step 2
+            If Catalog.DbFile(args(k)) IsNot Nothing Then Continue For
+            Catalog.CreateDatabase(args(k), False)
+            Dim ses As New Session
+            ses.Open(args(k))
+            For Each batch In Text.RegularExpressions.Regex.Split(File.ReadAllText(args(k + 1)), "^\s*GO\s*$", Text.RegularExpressions.RegexOptions.Multiline Or Text.RegularExpressions.RegexOptions.IgnoreCase)
+                If batch.Trim() <> "" Then ses.Run(batch, Nothing, False)
+            Next
+            ses.Close()
+        Next
         Dim listener As New TcpListener(IPAddress.Loopback, CInt(args(0)))
         listener.Start()
         Console.WriteLine("SqlServerStandIn listening on 127.0.0.1:" & args(0) & ", data in " & DataDir)
