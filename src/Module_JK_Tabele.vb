@@ -1305,7 +1305,6 @@ Koniec:
     Public Function Tabela_Dodaj_Valrelio_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Kolumna_IDENTITY As String) As Tabela_Dodaj_Valrelio_Nie_Ma_wynik
         Tabela_Dodaj_Valrelio_Nie_Ma = Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
         If _Ustanowione_Connection = False Then
-            Tabela_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Nie_Ustanowione_Connection
             Exit Function
         End If
 

@@ -114,6 +114,9 @@ Public Class StartTests
             Assert.Contains(Okna_Startu, Function(o) o.StartsWith("JK_Form_Licencja"))
             Assert.Equal("Nie", JK_Rejestry.Rejestr_Odczytaj("Parametry L"))
             Assert.False(Glowna.Visible)
+            ' Without the connection a table is not added, and its caller stops before marking the
+            ' table's update done.
+            Assert.Equal(Module_JK_Tabele.Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania, Module_JK_Tabele.Tabela_Dodaj_Valrelio_Nie_Ma("dbo", SqlSerwer.Baza_Firmy, "JK_Operatorzy", "ID"))
         End Using
     End Sub
 
