@@ -41,6 +41,7 @@ Public Class Form_JK_DGV_Cfg
         Dim pTag As Object() = Oddaj_Tag_Kolumny()
         Dim pItem As New ListViewItem With {.Text = Oddaj_Podpis_Kolumny(pTag), .Tag = pTag}
         ListView_Lista_Opcji.Items.Add(pItem)
+        ListView_Lista_Opcji.SelectedItems.Clear()
         pItem.Selected = True
     End Sub
 
@@ -530,6 +531,7 @@ Public Class Form_JK_DGV_Cfg
             Dim pPodpis As String = Oddaj_Podpis_Kolumny(pItem.Tag)
             If TypeOf Me.Tag Is JKDGV_Class Then
                 Dim pJKDGV As JKDGV_Class = Me.Tag
+                If Not pJKDGV._Header.Columns.Contains(pNazwa & "_JKDGV_Header") Then Continue For
                 If pWidoczna Then pJKDGV.Pokaz_Kolumne(pNazwa) Else pJKDGV.Ukryj_Kolumne(pNazwa)
                 If pPodpis <> "" Then pJKDGV.Ustaw_HeaderText_Kolumny(pNazwa, pPodpis)
             ElseIf TypeOf Me.Tag Is DataGridView Then

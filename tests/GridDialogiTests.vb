@@ -97,7 +97,7 @@ Public Class GridDialogiTests
     End Sub
 
     <Fact>
-    Public Sub Grid_settings_window_adds_a_column_of_a_field_picked_from_the_given_object()
+    Public Sub Grid_settings_window_adds_columns_of_fields_picked_from_the_given_object_one_after_the_other()
         Const nazwa As String = "DGV_Test_Cfg_Pole"
         Dim okno As New Form With {.Size = New Size(400, 200)}
         Dim dgv As New DataGridView With {.Name = nazwa, .Dock = DockStyle.Fill, .AutoGenerateColumns = False}
@@ -122,18 +122,54 @@ Public Class GridDialogiTests
                         Assert.Equal("Description", o.Label_ZawartoscKolumnyPoleObiektu.Text)
                         o.CheckBox_Kolumna_Widoczna.Checked = True
                         Okna.Kliknij(o, "Button_Opcje_Zapisz")
+                        ' A second column added after it: what the user edits and saves now is the new column alone.
+                        Wpisz_Podpis(o.DGV_Jezyk_Opcje, "Kod")
+                        Okna.Kliknij(o, "Button_Dodaj")
+                        Okna.Gdy_Otwarte(Of JK_Form_Wprowadz_Lista)(
+                            Sub(l)
+                                l.ComboBox1.SelectedItem = "Value"
+                                Okna.Kliknij(l, "Button_OK")
+                            End Sub)
+                        Okna.Kliknij(o, "Button_ZawartoscKolumnyPoleObiektu")
+                        Okna.Kliknij(o, "Button_Opcje_Zapisz")
                         Okna.Kliknij(o, "Button_Zapisz")
                     End Sub)
                 Assert.Equal(DialogResult.OK, f.ShowDialog())
             End Using
             Application.DoEvents()
             Assert.Equal("Forma płatności", dgv.Columns("Description").HeaderText)
+            Assert.Equal("Kod", dgv.Columns("Value").HeaderText)
             Assert.True(dgv.Columns("Description").Visible)
             Assert.Equal("Gotówka", dgv.Rows(0).Cells("Description").FormattedValue)
         Finally
             okno.Dispose()
             GridTests.Wyczysc_Rejestr(nazwa)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Grid_settings_window_passes_over_a_column_the_grid_lacks_and_applies_the_others()
+        Using o = GridTests.Otworz("Form_Test_Grid_Cfg")
+            Try
+                Using f As New Form_JK_DGV_Cfg With {.Tag = o.G}
+                    Okna.Gdy_Otwarte(Of Form_JK_DGV_Cfg)(
+                        Sub(c)
+                            Wpisz_Podpis(c.DGV_Jezyk_Opcje, "Bez pola")
+                            Okna.Kliknij(c, "Button_Dodaj")
+                            Wpisz_Podpis(c.DGV_Jezyk_Opcje, "Kwota brutto")
+                            c.TextBox_ZawartoscKolumnySQL.Text = "Kwota"
+                            Okna.Kliknij(c, "Button_Dodaj")
+                            Okna.Kliknij(c, "Button_Zapisz")
+                        End Sub)
+                    Assert.Equal(DialogResult.OK, f.ShowDialog())
+                End Using
+                Assert.Equal("Kwota brutto", o.H.Columns("Kwota_JKDGV_Header").HeaderText)
+            Finally
+                GridTests.Wyczysc_Rejestr(o.F.Name)
+                ' The grid's footer leaves the shared block on saving plain grids' column widths set.
+                JK_Funkcje_DGV._Blokada_Zapisu_DGV_Columns_Width = False
+            End Try
+        End Using
     End Sub
 
     <Fact>
