@@ -87,6 +87,16 @@ Public Class GridDialogiTests
         End Try
     End Sub
 
+    ''' <summary>The user picks a field of the object given to the window for the column's content.</summary>
+    Private Shared Sub Wybierz_Pole(o As Form_JK_DGV_Cfg, pole As String)
+        Okna.Gdy_Otwarte(Of JK_Form_Wprowadz_Lista)(
+            Sub(l)
+                l.ComboBox1.SelectedItem = pole
+                Okna.Kliknij(l, "Button_OK")
+            End Sub)
+        Okna.Kliknij(o, "Button_ZawartoscKolumnyPoleObiektu")
+    End Sub
+
     ''' <summary>The user types a caption for the first language listed (PL) in a column window's language grid.</summary>
     Private Shared Sub Wpisz_Podpis(jezyki As DataGridView, podpis As String)
         Assert.Equal("PL", jezyki.Rows(0).Cells("DGV_Jezyk_Opcje_Opis").Value)
@@ -113,24 +123,14 @@ Public Class GridDialogiTests
                         Okna.Kliknij(o, "Button_Dodaj")
                         ' The added column is edited as the others: its content becomes a field of the object.
                         o.RB_ZawartoscKolumnyPoleObiektu.Checked = True
-                        Okna.Gdy_Otwarte(Of JK_Form_Wprowadz_Lista)(
-                            Sub(l)
-                                l.ComboBox1.SelectedItem = "Description"
-                                Okna.Kliknij(l, "Button_OK")
-                            End Sub)
-                        Okna.Kliknij(o, "Button_ZawartoscKolumnyPoleObiektu")
+                        Wybierz_Pole(o, "Description")
                         Assert.Equal("Description", o.Label_ZawartoscKolumnyPoleObiektu.Text)
                         o.CheckBox_Kolumna_Widoczna.Checked = True
                         Okna.Kliknij(o, "Button_Opcje_Zapisz")
                         ' A second column added after it: what the user edits and saves now is the new column alone.
                         Wpisz_Podpis(o.DGV_Jezyk_Opcje, "Kod")
                         Okna.Kliknij(o, "Button_Dodaj")
-                        Okna.Gdy_Otwarte(Of JK_Form_Wprowadz_Lista)(
-                            Sub(l)
-                                l.ComboBox1.SelectedItem = "Value"
-                                Okna.Kliknij(l, "Button_OK")
-                            End Sub)
-                        Okna.Kliknij(o, "Button_ZawartoscKolumnyPoleObiektu")
+                        Wybierz_Pole(o, "Value")
                         Okna.Kliknij(o, "Button_Opcje_Zapisz")
                         Okna.Kliknij(o, "Button_Zapisz")
                     End Sub)
