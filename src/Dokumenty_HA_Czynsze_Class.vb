@@ -315,8 +315,13 @@ Partial Public Class JK_Struktury
                     ' The loop runs backwards so that RemoveAt does not shift items that are still
                     ' to be checked. Every line with the GUID is removed, not just the first.
                     For i = _List.Count - 1 To 0 Step -1
-                        If _List(i).GUID = GUID Then _List.RemoveAt(i)
+                        If _List(i).GUID = GUID Then
+                            RazemNetto -= _List(i).CenaT * _List(i).Ilosc
+                            RazemVAT -= Math.Round(_List(i).CenaT * _List(i).Ilosc * (_List(i).StawkaVAT / 100), 2, MidpointRounding.AwayFromZero)
+                            _List.RemoveAt(i)
+                        End If
                     Next
+                    RazemBrutto = RazemNetto + RazemVAT
                     Pozycje = _List
                 End If
             End Sub
@@ -327,17 +332,17 @@ Partial Public Class JK_Struktury
             ''' </summary>
             Public Sub DodajPozycje(Pozycja As Pozycja_HA_Czynsze)
                 If IsNothing(Pozycje) Then Pozycje = New List(Of Pozycja_HA_Czynsze)
-                If IsNothing(Pozycja.Pozycja_Lp) OrElse Pozycja.Pozycja_Lp = 0 Then Pozycja.Pozycja_Lp = Pozycje.Count
+                If IsNothing(Pozycja.Pozycja_Lp) OrElse Pozycja.Pozycja_Lp = 0 Then Pozycja.Pozycja_Lp = Pozycje.Count + 1
                 ' Any GUID the caller set is always replaced, so Remove_By_GUID needs the value
                 ' written here.
                 Pozycja.GUID = Guid.NewGuid
                 Pozycje.Add(Pozycja)
 
-                RazemNetto += Pozycja.CenaT
-                ' VAT is rounded per line before it is added. Example: CenaT 10.01 at 23 gives
+                RazemNetto += Pozycja.CenaT * Pozycja.Ilosc
+                ' VAT is rounded per line before it is added. Example: a line net of 10.01 at 23 gives
                 ' 2.3023, which adds 2.30. The document total is therefore a sum of rounded line
                 ' amounts, not the rounded VAT of the whole sum.
-                RazemVAT += Math.Round(Pozycja.CenaT * (Pozycja.StawkaVAT / 100), 2, MidpointRounding.AwayFromZero)
+                RazemVAT += Math.Round(Pozycja.CenaT * Pozycja.Ilosc * (Pozycja.StawkaVAT / 100), 2, MidpointRounding.AwayFromZero)
                 ' The gross total is rebuilt from the two running totals on every add, not
                 ' accumulated separately.
                 RazemBrutto = RazemNetto + RazemVAT

@@ -52,7 +52,7 @@ Public Class DokumentyTests
         Assert.Equal(187 + 8.52 + 120, CDbl(fa.RazemVAT_Z_Pozycji), 6)
 
         ' Lines are numbered and get their own GUID; removing by GUID drops that line.
-        Assert.Equal({0, 1, 2}, fa.Pozycje.Select(Function(p) p.Pozycja_Lp))
+        Assert.Equal({1, 2, 3}, fa.Pozycje.Select(Function(p) p.Pozycja_Lp))
         fa.Remove_By_GUID(fa.Pozycje(1).GUID)
         Assert.Equal(0.0, fa.Marketing)
         Assert.Equal(2, fa.Pozycje.Count)
@@ -71,6 +71,21 @@ Public Class DokumentyTests
         Assert.Equal(187 + 8.52, CDbl(fa.RazemVAT_Z_Pozycji), 6)
         Assert.Equal(1000.0, fa.Woda)
         Assert.Equal(45.54, fa.Marketing)
+    End Sub
+
+    <Fact>
+    Public Sub Rent_invoice_stored_totals_count_the_quantity_and_drop_a_removed_line()
+        Dim fa As New Dokument_Czynsze With {.Typ_NB = JK_Struktury.Dokument_Typ_NB_Enum.Liczony_Od_Netto}
+        fa.DodajPozycje(Pozycja(Dokument_Czynsze.Pozycja_HA_Czynsze_RodzajCzynszu.Ogrzewanie, 8.13, 100, 23))
+        fa.DodajPozycje(Pozycja(Dokument_Czynsze.Pozycja_HA_Czynsze_RodzajCzynszu.Czynsz, 1500, 1, 8))
+        Assert.Equal(2313.0, fa.RazemNetto, 6)
+        Assert.Equal(306.99, fa.RazemVAT, 6)
+        Assert.Equal(2619.99, fa.RazemBrutto, 6)
+
+        fa.Remove_By_GUID(fa.Pozycje(0).GUID)
+        Assert.Equal(1500.0, fa.RazemNetto, 6)
+        Assert.Equal(120.0, fa.RazemVAT, 6)
+        Assert.Equal(1620.0, fa.RazemBrutto, 6)
     End Sub
 
     <Fact>
