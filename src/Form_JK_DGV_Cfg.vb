@@ -339,6 +339,12 @@ Public Class Form_JK_DGV_Cfg
                                                                     Button4.BackColor.ToArgb}
         ListView_Lista_Kolorow.SelectedItems(0).ForeColor = Button4.ForeColor
         ListView_Lista_Kolorow.SelectedItems(0).BackColor = Button4.BackColor
+        Dim MyFontStyle As New System.Drawing.FontStyle
+        MyFontStyle = IIf(CheckBox_Podkreslenie.Checked, System.Drawing.FontStyle.Underline, 0) Or
+                      IIf(CheckBox_Pogrubienie.Checked, System.Drawing.FontStyle.Bold, 0) Or
+                      IIf(CheckBox_Kursywa.Checked, System.Drawing.FontStyle.Italic, 0) Or
+                      IIf(CheckBox_Przekreslenie.Checked, System.Drawing.FontStyle.Strikeout, 0)
+        ListView_Lista_Kolorow.SelectedItems(0).Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
 
         ' Re-enabled only by selecting an item again.
         Button_Opcje_Zapisz_Kolor.Enabled = False
