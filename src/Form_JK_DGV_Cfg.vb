@@ -485,7 +485,7 @@ Public Class Form_JK_DGV_Cfg
         For Each Wiersz As System.Windows.Forms.DataGridViewRow In DGV_Jezyk_Opcje.Rows
             ' Index 2 is the caption column (DGV_Jezyk_Opcje_Wartosc), based on the column order
             ' in the designer's AddRange. Reordering the columns changes what this reads.
-            If Wiersz.Cells(2).Value.ToString.Trim <> "" Then
+            If Wiersz.Cells(2).Value IsNot Nothing AndAlso Wiersz.Cells(2).Value.ToString.Trim <> "" Then
                 Opis = True
                 Exit For
             End If

@@ -8,6 +8,8 @@ Imports FenmeRia.JKDGV_Class
 Partial Public Class Form_JK_DGV_Kolumny_Cfg
     Inherits Form_Pusta
 
+    Private _Przywracanie_Komorki As Boolean = False
+
 
     ''' <summary>
     ''' Changing columns with unsaved edits asks first. OK saves through the save button, Abort
@@ -15,6 +17,7 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
     ''' them.
     ''' </summary>
     Private Sub DGV_Kolumny_SelectionChanged(sender As Object, e As EventArgs) Handles DGV_Kolumny.SelectionChanged
+        If _Przywracanie_Komorki Then Exit Sub
         If _czy_Byly_Zmiany Then
             Dim DialogResult As DialogResult = JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Szary, JK_Funkcje_Graficzne._Ikona.ICO_Pytanie, "", "||Czy zapisać zmiany w kolumnie?", "Zapisz", JK_Funkcje_Graficzne._Button_Ikona.ICO_Zapisz, "Nie zapisuj", JK_Funkcje_Graficzne._Button_Ikona.ICO_Zamknij, True, -1, Windows.Forms.DialogResult.OK, -1, "Edytuj dalej", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
 
@@ -23,7 +26,14 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
             ElseIf DialogResult = DialogResult.Abort Then
                 ' The Abort branch exits before the flag is cleared, so the edits stay marked as
                 ' unsaved.
-                DGV_Kolumny.CurrentCell = _DGV_Last_Cell
+                Me.BeginInvoke(New MethodInvoker(Sub()
+                                                     _Przywracanie_Komorki = True
+                                                     Try
+                                                         DGV_Kolumny.CurrentCell = _DGV_Last_Cell
+                                                     Finally
+                                                         _Przywracanie_Komorki = False
+                                                     End Try
+                                                 End Sub))
                 Exit Sub
             End If
             _czy_Byly_Zmiany = False
@@ -360,7 +370,7 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
     Private Sub DGV_Jezyk_Opcje_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV_Jezyk_Opcje.CellEndEdit
         Dim _czy_ok As Boolean = False
         For Each row As DataGridViewRow In DGV_Jezyk_Opcje.Rows
-            If row.Cells(2).Value.ToString.Trim <> "" Then
+            If row.Cells(2).Value IsNot Nothing AndAlso row.Cells(2).Value.ToString.Trim <> "" Then
                 _czy_ok = True
                 Exit For
             End If
