@@ -17,13 +17,12 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
                 GroupBox_Kolumna_Typ_Liczba.Enabled = False
                 GroupBox_CellAlignment.Enabled = False
             Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.BOOL_Image
-            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Lista_Values_From_SQL
+            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Lista_Values_From_SQL, JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Lista_Values_From_Values_List
                 GroupBox_Kolumna_Typ_CheckBox.Enabled = False
                 GroupBox_Kolumna_Typ_Lista.Enabled = True
                 GroupBox_DGV_Display_Format.Enabled = False
                 GroupBox_Kolumna_Typ_Liczba.Enabled = False
                 GroupBox_CellAlignment.Enabled = False
-            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Lista_Values_From_Values_List
             Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Tekst_Bez_Szukania
                 GroupBox_Kolumna_Typ_CheckBox.Enabled = False
                 GroupBox_Kolumna_Typ_Lista.Enabled = False
@@ -36,15 +35,13 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
                 GroupBox_DGV_Display_Format.Enabled = True
                 GroupBox_Kolumna_Typ_Liczba.Enabled = False
                 GroupBox_CellAlignment.Enabled = False
-            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Liczba_Naturalna
-            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Liczba_Rzeczywista
+            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Liczba_Naturalna, JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Liczba_Rzeczywista
                 GroupBox_Kolumna_Typ_CheckBox.Enabled = False
                 GroupBox_Kolumna_Typ_Lista.Enabled = False
                 GroupBox_DGV_Display_Format.Enabled = True
                 GroupBox_Kolumna_Typ_Liczba.Enabled = True
                 GroupBox_CellAlignment.Enabled = False
-            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Data
-            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Data_Czas
+            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Data, JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Data_Czas
                 GroupBox_Kolumna_Typ_CheckBox.Enabled = False
                 GroupBox_Kolumna_Typ_Lista.Enabled = False
                 GroupBox_DGV_Display_Format.Enabled = False
