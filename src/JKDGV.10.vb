@@ -28,7 +28,7 @@ Partial Public Class JKDGV
         ''' header row and row 0 the filter row.
         ''' </summary>
         Private Sub JKDGV_Header_CellPainting(sender As DataGridView, e As DataGridViewCellPaintingEventArgs)
-            If e.RowIndex = -1 And sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" And JKDGV_Header__Pokaz_Column_CheckBox Then
+            If e.RowIndex = -1 And e.ColumnIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" And JKDGV_Header__Pokaz_Column_CheckBox Then
                 Dim rect As Rectangle = e.CellBounds
 
                 ' Inset by a pixel or two so the cell border stays visible.
@@ -37,14 +37,14 @@ Partial Public Class JKDGV
                 Controls.Item("DGV_Filtruj").Height = rect.Height - 3
                 Controls.Item("DGV_Filtruj").Width = rect.Width - 2
 
-            ElseIf e.RowIndex = 0 And sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" And JKDGV_Header__Pokaz_Column_CheckBox Then
+            ElseIf e.RowIndex = 0 And e.ColumnIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" And JKDGV_Header__Pokaz_Column_CheckBox Then
                 Dim rect As Rectangle = e.CellBounds
                 Controls.Item("DGV_WyczyscAllFiltr").Top = rect.Top
                 Controls.Item("DGV_WyczyscAllFiltr").Left = rect.Left + 1
                 Controls.Item("DGV_WyczyscAllFiltr").Height = rect.Height - 1
                 Controls.Item("DGV_WyczyscAllFiltr").Width = rect.Width - 2
 
-            ElseIf e.RowIndex = 0 And e.ColumnIndex > -1 And (Not JKDGV_Header__Pokaz_Column_CheckBox Or (Not sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" And JKDGV_Header__Pokaz_Column_CheckBox)) Then
+            ElseIf e.RowIndex = 0 And e.ColumnIndex > -1 AndAlso (Not JKDGV_Header__Pokaz_Column_CheckBox Or (Not sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" And JKDGV_Header__Pokaz_Column_CheckBox)) Then
                 ' Default painting goes first and the icon on top; Handled stops the grid painting
                 ' over it. The first two branches leave Handled False, so those cells still paint
                 ' normally.
@@ -117,8 +117,8 @@ Partial Public Class JKDGV
                     Dim jestwartosc As Boolean = False
 
                     For Each Cell As DataGridViewCell In Rows(0).Cells
-                        If TypeOf Columns(e.ColumnIndex) Is DataGridViewCheckBoxColumn Then
-                            If Rows(e.RowIndex).Cells(e.ColumnIndex).FormattedValue = True Then 'DAŁEM TYLKO FormattedValue, BO VALUEXsc
+                        If TypeOf Columns(Cell.ColumnIndex) Is DataGridViewCheckBoxColumn Then
+                            If Cell.FormattedValue = True Then 'DAŁEM TYLKO FormattedValue, BO VALUEXsc
                                 jestwartosc = True
                                 Exit For 'Tak chcę tylko dla checkBoxa
                             Else
@@ -325,15 +325,22 @@ Partial Public Class JKDGV
         End Sub
 
         ''' <summary>
-        ''' While the kill flag is set, a removed column is put back, again only on a form, and
-        ''' ColumnRemoved is not raised.
+        ''' While the kill flag is set, a removed column is put back at its parent column's index,
+        ''' again only on a form, and ColumnRemoved is not raised.
         ''' </summary>
         Protected Overrides Sub OnColumnRemoved(ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs)
             If Not JKDGV_Header__killRemoveColumns Then
                 MyBase.OnColumnRemoved(e)
             Else
                 Dim pomForm As Form = FindForm()
-                If Not IsNothing(pomForm) Then Columns.Insert(e.Column.Index, e.Column)
+                If Not IsNothing(pomForm) Then
+                    ' The removed column's own index is gone; a header column stands at its parent
+                    ' column's index. The add lock is lifted, or OnColumnAdded removes it again.
+                    Dim pomKolumna As DataGridViewColumn = JKDGV_Header__parentDGV.Columns(e.Column.Name.Replace("_JKDGV_Header", ""))
+                    JKDGV_Header__killAddColumns = False
+                    Columns.Insert(If(IsNothing(pomKolumna), Columns.Count, Math.Min(pomKolumna.Index, Columns.Count)), e.Column)
+                    JKDGV_Header__killAddColumns = True
+                End If
             End If
         End Sub
 
