@@ -192,7 +192,7 @@ Partial Public Class JKDGV
                     ' A cell that has never been set gets a two-element Tag, so the Select below
                     ' can read Tag(0). Element 0 is the filter kind and element 1 is a flag that
                     ' is saved as "1" or "0".
-                    Me.Rows(Info_IndexWiersza_IndexKolumny(1)).Cells(Info_IndexWiersza_IndexKolumny(2)).Tag = {Rodzaj_Sumowania.Brak, False}
+                    Me.Rows(Info_IndexWiersza_IndexKolumny(1)).Cells(Info_IndexWiersza_IndexKolumny(2)).Tag = {Rodzaj_Filtrowania.Zawiera, False}
                 End If
 
 
@@ -262,7 +262,7 @@ Partial Public Class JKDGV
             Info_IndexWiersza_IndexKolumny = DirectCast(Header_ContextMenuStrip_Filtrowanie.Tag, Int32())
 
             If IsNothing(Me.Rows(Info_IndexWiersza_IndexKolumny(1)).Cells(Info_IndexWiersza_IndexKolumny(2)).Tag) Then
-                ' This default differs from the one in Opening. If "clear" is the first click on
+                ' This default matches the one in Opening. If "clear" is the first click on
                 ' an untouched cell, Zawiera is saved as its kind.
                 Me.Rows(Info_IndexWiersza_IndexKolumny(1)).Cells(Info_IndexWiersza_IndexKolumny(2)).Tag = {Rodzaj_Filtrowania.Zawiera, False}
             End If
