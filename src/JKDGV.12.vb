@@ -277,9 +277,13 @@ Partial Public Class JKDGV
                                             If JKDGV_Header__parentDGV.Columns(nCell.ColumnIndex).ValueType.Name = "Decimal" Or JKDGV_Header__parentDGV.Columns(nCell.ColumnIndex).ValueType.Name = "Integer" Or JKDGV_Header__parentDGV.Columns(nCell.ColumnIndex).ValueType.Name = "Int32" Then
                                                 Dim Cena As String = JKDGV_Header__Filtruj_TextBox.Text.Trim.Replace(".", ",").Replace(" ", "")
                                                 If Cena.Trim = "" Then Cena = "0"
-                                                Dim PomDou As Double = CDbl(IIf(Mid(Cena, 1, 1) = ",", "0" & Cena, Cena))
+                                                If IsNumeric(IIf(Mid(Cena, 1, 1) = ",", "0" & Cena, Cena)) Then
+                                                    Dim PomDou As Double = CDbl(IIf(Mid(Cena, 1, 1) = ",", "0" & Cena, Cena))
 
-                                                resFiltruj_TextBox_Filtr = PomDou.ToString.Replace(",", ".")
+                                                    resFiltruj_TextBox_Filtr = PomDou.ToString.Replace(",", ".")
+                                                Else
+                                                    resFiltruj_TextBox_Filtr = JKDGV_Header__Filtruj_TextBox.Text.Trim.Replace("'", "''")
+                                                End If
 
                                             Else
 
@@ -294,7 +298,7 @@ Partial Public Class JKDGV
                             End If
 
                             If ((IsNothing(nCell.Value) = True OrElse nCell.Value.ToString.Trim = "") = False) _
-                            Or (IsNothing(nCell.Value) = True AndAlso (nCell.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or nCell.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
+                            Or (IsNothing(nCell.Value) = True AndAlso IsNothing(nCell.Tag) = False AndAlso (nCell.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or nCell.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
 
                                 sAnd = sAnd & IIf(sAnd.Trim <> "", " and ", "")
 
@@ -315,9 +319,13 @@ Partial Public Class JKDGV
                                         If IsNothing(nCell.Value) = False Then
                                             Dim Cena As String = nCell.Value.ToString.Replace(".", ",").Replace(" ", "")
                                             If Cena.Trim = "" Then Cena = "0"
-                                            Dim PomDou As Double = CDbl(IIf(Mid(Cena, 1, 1) = ",", "0" & Cena, Cena))
+                                            If IsNumeric(IIf(Mid(Cena, 1, 1) = ",", "0" & Cena, Cena)) Then
+                                                Dim PomDou As Double = CDbl(IIf(Mid(Cena, 1, 1) = ",", "0" & Cena, Cena))
 
-                                            resFiltruj_TextBox_Filtr = PomDou.ToString.Replace(",", ".")
+                                                resFiltruj_TextBox_Filtr = PomDou.ToString.Replace(",", ".")
+                                            Else
+                                                resFiltruj_TextBox_Filtr = nCell.Value.ToString.Trim.Replace("'", "''")
+                                            End If
                                         End If
 
                                     Else
