@@ -16,11 +16,11 @@ Partial Public Class JKDGV
                 Case JK_Hydra.Rodzaj_Filtrowania.NieRowne
                     Return " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) <> '" & pom_wartosc & "' ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.JestWieksze
-                    Return " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) >= '" & pom_wartosc & "' ) "
+                    Return " ( " & Oddaj_Porownanie_SQLDataTable(pom_cel, _JKDGV_Kolumna, pom_wartosc, ">=") & " ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.JestMniejsze
-                    Return " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) <= '" & pom_wartosc & "' ) "
+                    Return " ( " & Oddaj_Porownanie_SQLDataTable(pom_cel, _JKDGV_Kolumna, pom_wartosc, "<=") & " ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.Puste
-                    Return " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) like '' ) "
+                    Return " ( ISNULL(CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")), '') like '' ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.NiePuste
                     Return " ( not ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) like '' ) ) "
 
@@ -37,6 +37,13 @@ Partial Public Class JKDGV
                     Return " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) like '%" & pom_wartosc & "%' ) "
             End Select
 
+        End Function
+        Private Function Oddaj_Porownanie_SQLDataTable(ByRef pom_cel As DataGridViewCell, ByVal _JKDGV_Kolumna As String, ByVal pom_wartosc As String, ByVal pom_operator As String) As String
+            Select Case JKDGV_Header__parentDGV.Columns(pom_cel.ColumnIndex).ValueType.Name
+                Case "Decimal", "Integer", "Int32"
+                    If Decimal.TryParse(pom_wartosc, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Nothing) Then Return "(" & _JKDGV_Kolumna & ") " & pom_operator & " " & pom_wartosc
+            End Select
+            Return "CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) " & pom_operator & " '" & pom_wartosc & "'"
         End Function
         Private Function Oddaj_Filtr_DataSource_Type_Enum_LocalDataTable() As String
             Dim pom_sql As String = ""
@@ -69,6 +76,7 @@ Partial Public Class JKDGV
 
                                     Dim pom_liczba = JKDGV_Header__Filtruj_TextBox.Text.Trim.Replace(".", ",").Replace(" ", "")
                                     If pom_liczba.Trim = "" Then pom_liczba = "0"
+                                    If Not IsNumeric(IIf(Mid(pom_liczba, 1, 1) = ",", "0" & pom_liczba, pom_liczba)) Then GoTo nast_linia1
                                     pom_word = CDbl(IIf(Mid(pom_liczba, 1, 1) = ",", "0" & pom_liczba, pom_liczba)).ToString.Replace(",", ".")
 
                                 Else
@@ -82,7 +90,7 @@ Partial Public Class JKDGV
 nast_linia1:
 
                         If (Not IsNothing(pom_cel.Value) AndAlso pom_cel.Value.ToString.Trim <> "") Or
-                            (IsNothing(pom_cel.Value) AndAlso (pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
+                            (IsNothing(pom_cel.Value) AndAlso Not IsNothing(pom_cel.Tag) AndAlso (pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
 
                             sql &= IIf(sql.Trim <> "", " and ", "")
 
@@ -101,7 +109,11 @@ nast_linia1:
                                     If Not IsNothing(pom_cel.Value) Then
                                         Dim pom_liczba = pom_cel.Value.ToString.Replace(".", ",").Replace(" ", "").Trim
                                         If pom_liczba.Trim = "" Then pom_liczba = "0"
-                                        pom_wartosc_filtr = CDbl(IIf(Mid(pom_liczba, 1, 1) = ",", "0" & pom_liczba, pom_liczba)).ToString.Replace(",", ".")
+                                        If IsNumeric(IIf(Mid(pom_liczba, 1, 1) = ",", "0" & pom_liczba, pom_liczba)) Then
+                                            pom_wartosc_filtr = CDbl(IIf(Mid(pom_liczba, 1, 1) = ",", "0" & pom_liczba, pom_liczba)).ToString.Replace(",", ".")
+                                        Else
+                                            pom_wartosc_filtr = pom_cel.Value.ToString.Trim.Replace("'", "''")
+                                        End If
                                     End If
                                 Else
                                     pom_wartosc_filtr = (pom_cel.Value & "").ToString.Replace("'", "''")
@@ -133,11 +145,11 @@ nast_linia1:
                 Case JK_Hydra.Rodzaj_Filtrowania.NieRowne
                     Return " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <> '" & pom_wartosc & "' ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.JestWieksze
-                    Return " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) >= '" & pom_wartosc & "' ) "
+                    Return " ( " & Oddaj_Porownanie_LocalDataTable(_JKDGV_Kolumna, pom_wartosc, ">=") & " ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.JestMniejsze
-                    Return " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <= '" & pom_wartosc & "' ) "
+                    Return " ( " & Oddaj_Porownanie_LocalDataTable(_JKDGV_Kolumna, pom_wartosc, "<=") & " ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.Puste
-                    Return " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '' ) "
+                    Return " ( ISNULL(CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ), '') like '' ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.NiePuste
                     Return " ( not ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '' ) ) "
 
@@ -154,6 +166,13 @@ nast_linia1:
                     Return " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '%" & pom_wartosc & "%' ) "
             End Select
 
+        End Function
+        Private Function Oddaj_Porownanie_LocalDataTable(ByVal _JKDGV_Kolumna As String, ByVal pom_wartosc As String, ByVal pom_operator As String) As String
+            Select Case JKDGV_Header__parentDGV.Columns(_JKDGV_Kolumna).ValueType.Name
+                Case "Decimal", "Integer", "Int32"
+                    If Decimal.TryParse(pom_wartosc, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Nothing) Then Return "[" & _JKDGV_Kolumna & "] " & pom_operator & " " & pom_wartosc
+            End Select
+            Return "CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) " & pom_operator & " '" & pom_wartosc & "'"
         End Function
 
         Private Function Kolumna_Oddaj_DataColumnName_by_DataName(ByVal _DataName As String) As String
