@@ -466,13 +466,13 @@ Partial Public Class JKDGV
                 For Each _Kolumna As Kolumna_Class In Kolumy_Oddaj()
                     If IsNothing(_Kolumna.ColumnHeaderText) OrElse _Kolumna.ColumnHeaderText.Trim = "" Then
 
-                        ' An item is pre-checked when its column name occurs anywhere in the saved
+                        ' An item is pre-checked when its column name is one of the names in the saved
                         ' "~"-joined string.
-                        .CheckedListBox.Items.Add(New ListItem With {.Name = _Kolumna.DataColumnName, .Value = _Kolumna.DataColumnName}, Filtruj_TextBox_Filtr.Contains(_Kolumna.DataColumnName))
+                        .CheckedListBox.Items.Add(New ListItem With {.Name = _Kolumna.DataColumnName, .Value = _Kolumna.DataColumnName}, ("~" & Filtruj_TextBox_Filtr & "~").Contains("~" & _Kolumna.DataColumnName & "~"))
 
                     Else
 
-                        .CheckedListBox.Items.Add(New ListItem With {.Name = _Kolumna.ColumnHeaderText, .Value = _Kolumna.DataColumnName}, Filtruj_TextBox_Filtr.Contains(_Kolumna.DataColumnName))
+                        .CheckedListBox.Items.Add(New ListItem With {.Name = _Kolumna.ColumnHeaderText, .Value = _Kolumna.DataColumnName}, ("~" & Filtruj_TextBox_Filtr & "~").Contains("~" & _Kolumna.DataColumnName & "~"))
 
                     End If
                 Next
@@ -501,6 +501,8 @@ Partial Public Class JKDGV
                 Filtruj_TextBox_Filtr = _Filtr
 
             End With
+
+            Form_Filtr.Dispose()
 
         End If
     End Sub
