@@ -49,7 +49,7 @@ Partial Public Class JKDGV
                             Item.Name = Kolumna.DataColumnName
                             Item.Value = Kolumna.DataColumnName
 
-                            .Add(Item, Filtruj_TextBox_Filtr.Contains(Kolumna.DataColumnName))
+                            .Add(Item, (Filtruj_TextBox_Filtr & "~").Contains("~" & Kolumna.DataColumnName & "~"))
 
                         End With
                     Else
@@ -60,7 +60,7 @@ Partial Public Class JKDGV
                             Item.Name = Kolumna.ColumnHeaderText
                             Item.Value = Kolumna.DataColumnName
 
-                            .Add(Item, Filtruj_TextBox_Filtr.Contains(Kolumna.DataColumnName))
+                            .Add(Item, (Filtruj_TextBox_Filtr & "~").Contains("~" & Kolumna.DataColumnName & "~"))
 
 
                         End With
@@ -97,6 +97,7 @@ Partial Public Class JKDGV
                     Filtr &= "~" & aa.Value
 
                 Next
+                JK_Form_Checked.Dispose()
                 ' This key uses "." as the separator, while the column settings use "#".
                 JK_Rejestry.Rejestr_ZapiszPath("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Filtrowanie", Filtr, False)
                 Filtruj_TextBox_Filtr = Filtr
@@ -217,6 +218,7 @@ Partial Public Class JKDGV
         End With
 
         If _Pokaz_Column_CheckBox Then
+            New_Kolumna_Class = New Kolumna_Class
             With New_Kolumna_Class
                 .DomyslnieWidoczna = False
                 .DataColumnSQL = "Column_CheckBox"
@@ -271,9 +273,8 @@ Partial Public Class JKDGV
     End Sub
 
     Private Sub Kolumny_DodajKolumne(ByVal _Kolumna As Kolumna_Class)
-        MsgBox("Kolumny_DodajKolumne")
 
-        If _Kolumna.DataColumnName.Trim = "" = False Then
+        If (IsNothing(_Kolumna.DataColumnName) = False AndAlso _Kolumna.DataColumnName.Trim <> "") OrElse (IsNothing(_Kolumna.DataColumnSQL) = False AndAlso _Kolumna.DataColumnSQL.Trim <> "") Then
             Try
                 If IsNothing(_Kolumny) Then
                     ReDim Preserve _Kolumny(0)
