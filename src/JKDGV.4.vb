@@ -82,7 +82,7 @@ Partial Public Class JKDGV
                     JKDGV_Column.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     JKDGV_Column.Resizable = DataGridViewTriState.[False]
                     JKDGV_Column.HeaderText = " " & vbNewLine & " "
-                    If JKDGV_Footer_Column.Name = "Column_CheckBox_JKDGV_Footer" Then
+                    If JKDGV_Column.Name = "Column_CheckBox_JKDGV_Footer" Then
                         JKDGV_Column.Width = 24
                         JKDGV_Column.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
                         JKDGV_Column.DisplayIndex = 0
@@ -101,7 +101,7 @@ Partial Public Class JKDGV
 
                     Me.Columns.Add(JKDGV_Column)
 
-                    Columns(JKDGV_Footer_Column.Index).FillWeight = JKDGV_Footer_Column.FillWeight
+                    JKDGV_Column.FillWeight = JKDGV_Footer_Column.FillWeight
 
                     ' The footer has a single row, made with the first column; every Tag below
                     ' goes on Rows(0).
