@@ -116,8 +116,8 @@ Partial Public Class JKDGV
             Dim m() As Integer = CType(JKDGV_Footer_ContextMenuStrip_WierszSum.Tag, Integer())
             ' Footer column names are the parent grid's column names plus "_JKDGV_Footer". Opening
             ' is cancelled over the checkbox column's footer cell, so no aggregate can be set
-            ' there. This check runs before the index test below and reads m(2) directly.
-            If Columns(m(2)).Name = JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName & "_JKDGV_Footer" Then
+            ' there. This check runs before the index test below and tests m(2) itself first.
+            If m(2) > -1 AndAlso Columns(m(2)).Name = JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName & "_JKDGV_Footer" Then
                 e.Cancel = True
             End If
             If m(1) > -1 And m(2) > -1 Then
@@ -245,10 +245,11 @@ Partial Public Class JKDGV
                     ' The copied cell is always taken from row 0 of the clicked column.
                     JK_Funkcje_DGV.JK_Funkcje_DGV_CtrlC(JK_Funkcje_DGV.JK_Funkcje_DGV_CtrlC_Typ.Text, Rows(0).Cells(m(2)))
 
-                ' Every footer cell's Tag must already be set here; a cell whose Tag is Nothing
-                ' makes Tag(0) throw. Each column gets Brak in the grid and in the registry.
+                ' A footer cell with no Tag array yet is given one here. Each column gets Brak in
+                ' the grid and in the registry.
                 Case "TSMI_WierszSum_KasujSumy".ToUpper
                     For Each col As DataGridViewColumn In Columns
+                        If IsNothing(Rows(m(1)).Cells(col.Index).Tag) Then Rows(m(1)).Cells(col.Index).Tag = New Object() {JK_Hydra.Rodzaj_Sumowania.Brak, False}
                         Rows(m(1)).Cells(col.Index).Tag(0) = JK_Hydra.Rodzaj_Sumowania.Brak
                         Rows(m(1)).Cells(col.Index).Value = Nothing
                         ' After the loop the list is empty whatever it held before.
