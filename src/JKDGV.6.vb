@@ -118,10 +118,12 @@ Partial Public Class JKDGV
 
 
             ElseIf (dataType = "Int32" Or dataType = "Decimal" Or dataType = "Integer" Or dataType = "Double") And rodzaj_sumowania = JK_Hydra.Rodzaj_Sumowania.Minimum Then
-                ' An empty grid leaves suma as Nothing. Otherwise the first row's value is the
-                ' seed, with a null seed taken as 0.
+                ' An empty grid leaves suma as Nothing. Otherwise, outside ticked-only mode, the
+                ' first row's value is the seed, with a null seed taken as 0.
                 If Me.JKDGV_Footer__parentDGV.Rows.Count > 0 Then
-                    If IsDBNull(Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value) OrElse IsNothing(Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value) Then
+                    If Me.JKDGV_Footer__TSMI_WierszSum_Zaznaczone_Checked = True Then
+                        suma = Nothing
+                    ElseIf IsDBNull(Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value) OrElse IsNothing(Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value) Then
                         suma = 0
                     Else
                         suma = Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value
@@ -143,7 +145,7 @@ Partial Public Class JKDGV
                             Else
                                 a_Select = CBool(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value)
                             End If
-                            If a_Select = True AndAlso (suma > Impulsy) Then suma = Impulsy
+                            If a_Select = True AndAlso (IsNothing(suma) OrElse suma > Impulsy) Then suma = Impulsy
                         End If
                     Next
                 End If
@@ -159,7 +161,7 @@ Partial Public Class JKDGV
                         Impulsy = CDbl(r.Cells(col_Name).Value)
                     End If
                     If Me.JKDGV_Footer__TSMI_WierszSum_Zaznaczone_Checked = False Then
-                        If (suma < Impulsy) Then suma = Impulsy
+                        If (IsNothing(suma) OrElse suma < Impulsy) Then suma = Impulsy
                     Else
                         Dim a_Select As Boolean = False
                         If IsDBNull(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value) Then
@@ -167,16 +169,18 @@ Partial Public Class JKDGV
                         Else
                             a_Select = CBool(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value)
                         End If
-                        If a_Select = True AndAlso (suma < Impulsy) Then suma = Impulsy
+                        If a_Select = True AndAlso (IsNothing(suma) OrElse suma < Impulsy) Then suma = Impulsy
                     End If
                 Next
 
 
             ElseIf (dataType = "String") And (rodzaj_sumowania = JK_Hydra.Rodzaj_Sumowania.Minimum) Then
                 If Me.JKDGV_Footer__parentDGV.Rows.Count > 0 Then
-                    ' The seed for the string minimum is the first row's text, and a null becomes
-                    ' an empty string.
-                    If IsDBNull(Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value) OrElse IsNothing(Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value) Then
+                    ' Outside ticked-only mode, the seed for the string minimum is the first row's
+                    ' text, and a null becomes an empty string.
+                    If Me.JKDGV_Footer__TSMI_WierszSum_Zaznaczone_Checked = True Then
+                        suma = Nothing
+                    ElseIf IsDBNull(Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value) OrElse IsNothing(Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value) Then
                         suma = ""
                     Else
                         suma = Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value
@@ -198,7 +202,7 @@ Partial Public Class JKDGV
                             Else
                                 a_Select = CBool(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value)
                             End If
-                            If a_Select = True AndAlso (suma > Impulsy) Then suma = Impulsy
+                            If a_Select = True AndAlso (IsNothing(suma) OrElse suma > Impulsy) Then suma = Impulsy
                         End If
                     Next
                 End If
