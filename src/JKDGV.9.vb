@@ -213,7 +213,7 @@ Diialej_Pomija:
 
                     cWidth.Name = Column.Name & "_JKDGV_Header"
                     cWidth.DataPropertyName = ""
-                    If Column.Name = "Column_CheckBox_JKDGV_Header" Then
+                    If cWidth.Name = "Column_CheckBox_JKDGV_Header" Then
                         cWidth.Resizable = DataGridViewTriState.False
                         cWidth.DefaultCellStyle.Alignment = DataGridViewContentAlignment.TopCenter
 
@@ -247,7 +247,7 @@ Diialej_Pomija:
                     cWidth.DefaultCellStyle.ApplyStyle(cWidth.DefaultCellStyle)
                     cWidth.Visible = Column.Visible
                     Columns.Add(cWidth)
-                    Columns(Column.Index).FillWeight = Column.FillWeight
+                    cWidth.FillWeight = Column.FillWeight
                     ' All filter cells live in a single row, which is created only once.
                     If RowCount = 0 Then
                         Rows.Add()
@@ -290,6 +290,7 @@ Diialej_Pomija:
                 End If
                 Me._Kolumna_Blokada_Podczas_Odczytu_Width = False
             Catch ex As Exception
+                Me._Kolumna_Blokada_Podczas_Odczytu_Width = False
                 MsgBox("Błąd!" & vbCrLf & ex.Message)
             End Try
         End Sub
