@@ -29,6 +29,7 @@ Partial Public Class JKDGV_Class
 
             Dim countRows As Integer = 0
             Dim totalRows As Integer = 0
+            Dim czy_Blad_Wczytania As Boolean = False
             Try
                 Dim czy_Wyjac_Nazwy_Kolumn As Boolean = False
                 Dim struktur_wiersza As New List(Of JK_Struktury.Parametry_Struktury)
@@ -104,6 +105,9 @@ Partial Public Class JKDGV_Class
                 TSL_Status_Ustaw_IkoneTekst(CType(JKDGV_Header__parentDGV.TopLevelControl, Form_Pusta), My.Resources.Puste_16x16, "", False, False)
             Catch ex As Exception
                 oo()
+                czy_Blad_Wczytania = True
+                JKDGV_Header__PubliczneZrodloDanych.Rows.Clear()
+                JKDGV_Header__PubliczneZrodloDanych.EndLoadData()
             End Try
 
             'Zwolnienie nieuzywanej pamięci RAM
@@ -113,7 +117,7 @@ Partial Public Class JKDGV_Class
             ' This runs whether or not the load succeeded, before the once-only flag is set.
             Sprawdz_Czy_Sa_Kolumny_Column_ID_AutoIncrement_Column_CheckBox(JKDGV_Header__PubliczneZrodloDanych)
 
-            czy_bylo_Ustaw_kolumnyDGV = True
+            If Not czy_Blad_Wczytania Then czy_bylo_Ustaw_kolumnyDGV = True
         End Sub
     End Class
 End Class
