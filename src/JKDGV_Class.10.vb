@@ -71,6 +71,9 @@ Partial Public Class JKDGV_Class
                 Case "TSMI_WierszSum_KasujSumy".ToUpper
                     For jki = 0 To Columns.Count - 1
                         With Columns(jki)
+                            If IsNothing(Rows(WierszSumCell_array(1)).Cells(.Index).Tag) Then
+                                Rows(WierszSumCell_array(1)).Cells(.Index).Tag = New Object() {Rodzaj_Sumowania.Brak, False}
+                            End If
                             Rows(WierszSumCell_array(1)).Cells(.Index).Tag(0) = Rodzaj_Sumowania.Brak
                             Rows(WierszSumCell_array(1)).Cells(.Index).Value = Nothing
                             JKDGV_Footer__columnsToSum = New List(Of String)
@@ -261,9 +264,9 @@ Partial Public Class JKDGV_Class
                 If jkp Then
                     For jki = 0 To JKDGV_Footer__parentDGV.Rows.Count - 1
                         With JKDGV_Footer__parentDGV.Rows(jki)
-                            ' A checkbox cell that is Nothing counts as unticked, the same as
-                            ' False.
-                            If IsNothing(.Cells(jkColsh).Value) Or .Cells(jkColsh).Value = False Then
+                            ' A checkbox cell that is Nothing or DBNull counts as unticked, the
+                            ' same as False.
+                            If IsNothing(.Cells(jkColsh).Value) OrElse IsDBNull(.Cells(jkColsh).Value) OrElse .Cells(jkColsh).Value = False Then
                                 jkstr += .Cells(jkColID).Value & ", "
                             End If
                         End With
@@ -408,7 +411,7 @@ Partial Public Class JKDGV_Class
                 ' A non-right click on the checkbox column toggles the parent cell, and a DBNull
                 ' value becomes True. The parent's column index is compared with the footer
                 ' column's index.
-                If JKDGV_Footer__Pokaz_Column_CheckBox AndAlso Me.Columns.Contains(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName & "_JKDGV_Footer") AndAlso e.ColumnIndex = Me.Columns(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName & "_JKDGV_Footer").Index Then
+                If e.RowIndex >= 0 AndAlso JKDGV_Footer__Pokaz_Column_CheckBox AndAlso Me.Columns.Contains(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName & "_JKDGV_Footer") AndAlso e.ColumnIndex = Me.Columns(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName & "_JKDGV_Footer").Index Then
                     If IsDBNull(JKDGV_Footer__parentDGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then
                         JKDGV_Footer__parentDGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = True
                     Else

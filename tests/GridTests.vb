@@ -227,6 +227,25 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub Footer_totals_of_checked_rows_take_an_empty_tick_as_unticked()
+        ' The table brings its own tick column, left empty in the rows nobody ticked.
+        Dim dt = Tabela()
+        dt.Columns.Add("Column_CheckBox", GetType(Boolean))
+        Using o = Otworz("Form_Test_Grid_Suma_Puste", dt:=dt)
+            Try
+                For Each w As Integer In {0, 1, 3}
+                    Menu(o.H.Header_ContextMenuStrip_Cells, w, o.DGV.Columns("Nazwa").Index, o.H.Header_TSMI_Cells_Zaznacz)
+                Next
+                Suma(o, "Kwota", o.S.JKDGV_Footer_TSMI_WierszSum_Suma)
+                Suma(o, "Kwota", o.S.JKDGV_Footer_TSMI_WierszSum_Zaznaczone)
+                Assert.Equal(34.5D, Stopka(o, "Kwota"))
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Checked_rows_are_given_back_and_enable_the_controls_that_need_them()
         Using o = Otworz("Form_Test_Grid_Zaznacz")
             Try
