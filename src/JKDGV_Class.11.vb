@@ -208,7 +208,12 @@ Partial Public Class JKDGV_Class
             Else
                 Dim pomform As Form = Me.FindForm
                 If Not IsNothing(pomform) Then
-                    Me.Columns.Insert(e.Column.Index, e.Column)
+                    ' The removed column's own index is gone; a footer column stands at its parent
+                    ' column's index. The add lock is lifted, or OnColumnAdded removes it again.
+                    Dim pomKolumna As DataGridViewColumn = Me.JKDGV_Footer__parentDGV.Columns(e.Column.Name.Replace("_JKDGV_Footer", ""))
+                    Me.JKDGV_Footer__killAddColumns = False
+                    Me.Columns.Insert(If(IsNothing(pomKolumna), Me.Columns.Count, Math.Min(pomKolumna.Index, Me.Columns.Count)), e.Column)
+                    Me.JKDGV_Footer__killAddColumns = True
                 End If
             End If
         End Sub
