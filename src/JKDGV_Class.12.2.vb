@@ -259,17 +259,17 @@ ByRef JKDGV_Header_Przekazany_Obiekt_Struktury As Object
 
         Private JKDGV_Header__czy_parentDGV_ColumnHeadersHeightChanged As Boolean = False
 
-        Private JKDGV_Header_pom_Icon_RownaSie_16x16 As Icon = System.Drawing.Icon.FromHandle(My.Resources.RownaSie_16x16.GetHicon)
-        Private JKDGV_Header_pom_Icon_NieRowne_16x16 As Icon = System.Drawing.Icon.FromHandle(My.Resources.NieRowne_16x16.GetHicon)
-        Private JKDGV_Header_pom_Icon_WiekszeRowne_16x16 As Icon = System.Drawing.Icon.FromHandle(My.Resources.WiekszeRowne_16x16.GetHicon)
-        Private JKDGV_Header_pom_Icon_MniejszeRowne_16x16 As Icon = System.Drawing.Icon.FromHandle(My.Resources.MniejszeRowne_16x16.GetHicon)
-        Private JKDGV_Header_pom_Icon_Litera_P_16x16 As Icon = System.Drawing.Icon.FromHandle(My.Resources.Litera_P_16x16.GetHicon)
-        Private JKDGV_Header_pom_Icon_Litera_nieP_16x16 As Icon = System.Drawing.Icon.FromHandle(My.Resources.Litera_nieP_16x16.GetHicon)
+        Private JKDGV_Header_pom_Icon_RownaSie_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.RownaSie_16x16)
+        Private JKDGV_Header_pom_Icon_NieRowne_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.NieRowne_16x16)
+        Private JKDGV_Header_pom_Icon_WiekszeRowne_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.WiekszeRowne_16x16)
+        Private JKDGV_Header_pom_Icon_MniejszeRowne_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.MniejszeRowne_16x16)
+        Private JKDGV_Header_pom_Icon_Litera_P_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.Litera_P_16x16)
+        Private JKDGV_Header_pom_Icon_Litera_nieP_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.Litera_nieP_16x16)
 
-        Private JKDGV_Header_pom_Icon_Zawiera_16x16 As Icon = System.Drawing.Icon.FromHandle(My.Resources.Zawiera_16x16.GetHicon)
-        Private JKDGV_Header_pom_Icon_NieZawiera_16x16 As Icon = System.Drawing.Icon.FromHandle(My.Resources.NieZawiera_16x16.GetHicon)
-        Private JKDGV_Header_pom_Icon_ZaczynaSieOd_16x16 As Icon = System.Drawing.Icon.FromHandle(My.Resources.ZaczynaSieOd_16x16.GetHicon)
-        Private JKDGV_Header_pom_Icon_KonczySieNa_16x16 As Icon = System.Drawing.Icon.FromHandle(My.Resources.KonczySieNa_16x16.GetHicon)
+        Private JKDGV_Header_pom_Icon_Zawiera_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.Zawiera_16x16)
+        Private JKDGV_Header_pom_Icon_NieZawiera_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.NieZawiera_16x16)
+        Private JKDGV_Header_pom_Icon_ZaczynaSieOd_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.ZaczynaSieOd_16x16)
+        Private JKDGV_Header_pom_Icon_KonczySieNa_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.KonczySieNa_16x16)
 
 
         Private JKDGV_Header_Kolumna_Oddaj_DisplayIndex_OLD As List(Of System.Tuple(Of String, Integer))
@@ -278,7 +278,7 @@ ByRef JKDGV_Header_Przekazany_Obiekt_Struktury As Object
         Private Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex As New System.Collections.Generic.Dictionary(Of String, Int32)
 
         Private Function JKDGV_Header_Kolumna_Oddaj_DisplayIndex(_parent_DGV As DataGridView, _ColumnName As String) As Integer
-            If IsNothing(Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex) Then
+            If Not Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.ContainsKey(_ColumnName) Then
                 Dim pomKolumna As Kolumny_Class.Kolumna_Class = JKDGV_Header__Kolumny.Oddaj_Kolumne(_ColumnName)
                 ' Key under "Ustawienia DGV": form#grid#column#DisplayIndex, with the header
                 ' suffix removed. Example: form "Frm", grid "Dgv1JKDGV_Header", column "Nazwa"
@@ -291,13 +291,32 @@ ByRef JKDGV_Header_Przekazany_Obiekt_Struktury As Object
                 If Not Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.ContainsKey(_ColumnName) Then Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.Add(_ColumnName, CInt(pomDisplayIndex))
                 Return CInt(pomDisplayIndex)
             Else
-                ' A column that is not in the cache gets 999, because TryGetValue leaves the
-                ' variable at its default only on a hit. Note: on a miss TryGetValue resets
-                ' pomIndex to 0, so 999 is not preserved.
+                ' Only a column that is already in the cache reaches this branch, so
+                ' TryGetValue returns the cached value.
                 Dim pomIndex As Integer = 999
                 Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.TryGetValue(_ColumnName, pomIndex)
                 Return pomIndex
             End If
+        End Function
+
+        <System.Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="DestroyIcon")>
+        Private Shared Function JKDGV_Header_DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+        End Function
+
+        ''' <summary>
+        ''' The icon is a copy that owns its handle, so the handle made from the bitmap is destroyed
+        ''' at once (Mono has no DestroyIcon).
+        ''' </summary>
+        Private Shared Function JKDGV_Header_Icon_Z_Bitmapy(ByVal myBitmap As Bitmap) As Icon
+            Dim myHicon As IntPtr = myBitmap.GetHicon()
+            Try
+                Return CType(System.Drawing.Icon.FromHandle(myHicon).Clone(), Icon)
+            Finally
+                Try
+                    JKDGV_Header_DestroyIcon(myHicon)
+                Catch ex As TypeLoadException
+                End Try
+            End Try
         End Function
 
 
