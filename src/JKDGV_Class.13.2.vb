@@ -126,8 +126,8 @@ Partial Public Class JKDGV_Class
             Try
                 If JKDGV_Header__parentDGV.Columns.Count > 0 Then
                     ' The two flags stay in their in-progress state while the column is built. If
-                    ' an exception reaches the Catch, the reset at the end is skipped and they
-                    ' keep that state.
+                    ' an exception reaches the Catch, the reset at the end is skipped and the
+                    ' Catch resets them.
                     JKDGV_Header__killAddColumns = False
                     _Blokada_Zapisu_DGV_Columns_Width = True
                     Dim c As DataGridViewColumn = JKDGV_Header__parentDGV.Columns(_ColumnName)
@@ -137,7 +137,7 @@ Partial Public Class JKDGV_Class
                         Dim h As New DataGridViewTextBoxColumn()
                         h.Name = c.Name & "_JKDGV_Header"
                         h.DataPropertyName = ""
-                        If c.Name = "Column_CheckBox_JKDGV_Header" Then
+                        If h.Name = "Column_CheckBox_JKDGV_Header" Then
                             h.Resizable = DataGridViewTriState.False
                             h.DefaultCellStyle.Alignment = DataGridViewContentAlignment.TopCenter
                             h.Width = 24
@@ -174,11 +174,7 @@ Partial Public Class JKDGV_Class
                             h.Visible = c.Visible
                         End If
                         Me.Columns.Add(h)
-                        ' FillWeight is copied only when this grid already has a column at the
-                        ' parent column's index.
-                        If Me.Columns.Count > c.Index Then
-                            Me.Columns(c.Index).FillWeight = c.FillWeight
-                        End If
+                        h.FillWeight = c.FillWeight
                         ' The single filter row is created together with the first filter column.
                         ' Later columns reuse it.
                         If Me.RowCount = 0 Then Me.Rows.Add()
@@ -201,7 +197,10 @@ Partial Public Class JKDGV_Class
                     JKDGV_Header__killAddColumns = True
                 End If
             Catch ex As Exception
+                _Blokada_Zapisu_DGV_Columns_Width = False
+                JKDGV_Header__killAddColumns = True
                 Module_JK_Funkcje.oo()
+                MsgBox("Błąd!" & vbCrLf & ex.Message)
             End Try
         End Sub
 
@@ -213,13 +212,14 @@ Partial Public Class JKDGV_Class
                 Dim _odczyt_z_rejestru As String = Rejestr_OdczytajPath("Ustawienia DGV", JKDGV_Header__parentDGV.TopLevelControl.Name & "#" & JKDGV_Header__parentDGV.Name & "#" & _Column_Name & "#ColumnWidth", False)
                 If IsNothing(_odczyt_z_rejestru) = False AndAlso _odczyt_z_rejestru.Trim <> "" Then
                     ' A non-numeric saved width throws here. The message box is then shown and the
-                    ' blocking flag stays True.
+                    ' blocking flag is cleared.
                     If Me.Columns(_Column_Name & "_JKDGV_Header").Width <> _odczyt_z_rejestru Then Me.Columns(_Column_Name & "_JKDGV_Header").Width = CInt(_odczyt_z_rejestru)
                 Else
                     If Me.Columns(_Column_Name & "_JKDGV_Header").Width <> cWidth Then Me.Columns(_Column_Name & "_JKDGV_Header").Width = cWidth
                 End If
                 _Kolumna_Blokada_Podczas_Odczytu_Width = False
             Catch ex As Exception
+                _Kolumna_Blokada_Podczas_Odczytu_Width = False
                 MsgBox("Błąd!" & vbCrLf & ex.Message)
             End Try
         End Sub
@@ -341,13 +341,13 @@ Partial Public Class JKDGV_Class
         ''' icon.
         ''' </summary>
         Private Sub JKDGV_Header_CellPainting(ByVal sender As DataGridView, ByVal e As DataGridViewCellPaintingEventArgs) Handles Me.CellPainting
-            If e.RowIndex = -1 AndAlso JKDGV_Header__Pokaz_Column_CheckBox AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" Then
+            If e.RowIndex = -1 AndAlso JKDGV_Header__Pokaz_Column_CheckBox AndAlso e.ColumnIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" Then
                 Dim cBounds As Rectangle = e.CellBounds
                 Me.Controls.Item("DGV_Filtruj").Top = cBounds.Top + 2
                 Me.Controls.Item("DGV_Filtruj").Left = cBounds.Left + 1
                 Me.Controls.Item("DGV_Filtruj").Height = cBounds.Height - 3
                 Me.Controls.Item("DGV_Filtruj").Width = cBounds.Width - 2
-            ElseIf e.RowIndex = 0 AndAlso JKDGV_Header__Pokaz_Column_CheckBox AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" Then
+            ElseIf e.RowIndex = 0 AndAlso JKDGV_Header__Pokaz_Column_CheckBox AndAlso e.ColumnIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" Then
                 Dim cBounds As Rectangle = e.CellBounds
                 Me.Controls.Item("DGV_WyczyscAllFiltr").Top = cBounds.Top
                 Me.Controls.Item("DGV_WyczyscAllFiltr").Left = cBounds.Left + 1
