@@ -68,6 +68,7 @@ Partial Public Class JKDGV_Class
             'SOLLAZO 20-08-2025
             ClearSelection()
 
+            Try
             'SOLLAZO 22-06-2022 -wstrzymanie sumowania 
             Wstrzymaj_Sumowanie_JKDGV_Class = True
 
@@ -376,6 +377,17 @@ Partial Public Class JKDGV_Class
 
             ' Runs after all SubDGV_ controls were disposed and the rows were reloaded.
             Odswiez_DGV_Podrzedne()
+
+            Finally
+                JKDGV_Header__LokalneZrodloDanych.EndLoadData()
+                _Blokada_Zapisu_DGV_Columns_Width = False
+                Wstrzymaj_Sumowanie_JKDGV_Class = False
+                Try
+                    Okno_Nadrzedne.TS_ProgressBar.Visible = False
+                Catch ex As Exception
+
+                End Try
+            End Try
 
         End Sub
 

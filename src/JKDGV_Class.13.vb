@@ -51,6 +51,7 @@ Partial Public Class JKDGV_Class
                 Me.ClearSelection()
                 '----------------------
 
+                Try
                 ' Wstrzymuje sumowanie w JKDGV_Class na czas odświeżania
                 Wstrzymaj_Sumowanie_JKDGV_Class = True
 
@@ -399,6 +400,17 @@ Partial Public Class JKDGV_Class
                 ' The subordinate grids disposed at the start are rebuilt only after the parent
                 ' grid has its rows and totals.
                 Odswiez_DGV_Podrzedne()
+
+                Finally
+                    JKDGV_Header__LokalneZrodloDanych.EndLoadData()
+                    JK_Funkcje_DGV._Blokada_Zapisu_DGV_Columns_Width = False
+                    Wstrzymaj_Sumowanie_JKDGV_Class = False
+                    Try
+                        Form_Pusta_Obj.TS_ProgressBar.Visible = False
+                    Catch ex As Exception
+
+                    End Try
+                End Try
 
 
             End If
