@@ -32,8 +32,8 @@ Partial Public Class JKDGV_Class
                     If Not IsNothing(Me.JKDGV_Header__Filtruj_Button_Kasuj) Or Not IsNothing(Me.JKDGV_Header__Filtruj_Button) Then
                         Dim czy_jest_cos_wpisane As Boolean = False
                         For Each komorka_naglowka As DataGridViewCell In Me.Rows(0).Cells
-                            If TypeOf Me.Columns(wybrana_kolumna) Is DataGridViewCheckBoxColumn Then
-                                If Me.Rows(wybrany_wiersz).Cells(wybrana_kolumna).FormattedValue = True Then
+                            If TypeOf Me.Columns(komorka_naglowka.ColumnIndex) Is DataGridViewCheckBoxColumn Then
+                                If komorka_naglowka.FormattedValue = True Then
                                     czy_jest_cos_wpisane = True
                                     Exit For
                                 End If
@@ -160,8 +160,8 @@ Partial Public Class JKDGV_Class
                 If Not IsNothing(Me.JKDGV_Header__Filtruj_Button_Kasuj) Or Not IsNothing(Me.JKDGV_Header__Filtruj_Button) Then
                     Dim czy_jest_cos_wpisane As Boolean = False
                     For Each komorka_naglowka As DataGridViewCell In Me.Rows(0).Cells
-                        If TypeOf Me.Columns(e.ColumnIndex) Is DataGridViewCheckBoxColumn Then
-                            If Me.Rows(e.RowIndex).Cells(e.ColumnIndex).FormattedValue = True Then
+                        If TypeOf Me.Columns(komorka_naglowka.ColumnIndex) Is DataGridViewCheckBoxColumn Then
+                            If komorka_naglowka.FormattedValue = True Then
                                 czy_jest_cos_wpisane = True
                                 Exit For
                             End If
@@ -190,16 +190,16 @@ Partial Public Class JKDGV_Class
 
                         Dim pole As Object
                         If TypeOf sender.Rows(e.RowIndex).Cells(e.ColumnIndex) Is JK_DGV_ComboBox_Cell Then
-                            pole = DirectCast(sender.currentcell, JK_DGV_ComboBox_Cell).EditedFormattedValue
-                            Dim ss As Object = DirectCast(sender.currentcell, JK_DGV_ComboBox_Cell).FormattedValue
-                            Dim pole2 As Object = DirectCast(sender.currentcell, JK_DGV_ComboBox_Cell).Value
+                            pole = DirectCast(sender.Rows(e.RowIndex).Cells(e.ColumnIndex), JK_DGV_ComboBox_Cell).EditedFormattedValue
+                            Dim ss As Object = DirectCast(sender.Rows(e.RowIndex).Cells(e.ColumnIndex), JK_DGV_ComboBox_Cell).FormattedValue
+                            Dim pole2 As Object = DirectCast(sender.Rows(e.RowIndex).Cells(e.ColumnIndex), JK_DGV_ComboBox_Cell).Value
 
                             ' For combo cells the committed Value, not the displayed text, is what
                             ' gets stored and compared.
-                            pole = DirectCast(sender.currentcell, JK_DGV_ComboBox_Cell).Value
+                            pole = DirectCast(sender.Rows(e.RowIndex).Cells(e.ColumnIndex), JK_DGV_ComboBox_Cell).Value
 
                         Else
-                            pole = DirectCast(sender.currentcell, DataGridViewTextBoxCell).FormattedValue
+                            pole = DirectCast(sender.Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewTextBoxCell).FormattedValue
                         End If
 
 
