@@ -164,7 +164,7 @@ Partial Public Class JKDGV_Class
 
                         newCol.Name = i.Name & "_JKDGV_Header"
                         newCol.DataPropertyName = ""
-                        If i.Name = "Column_CheckBox_JKDGV_Header" Then     'Nie jest tak łatwo bo to zintegrowane z Screamo
+                        If newCol.Name = "Column_CheckBox_JKDGV_Header" Then     'Nie jest tak łatwo bo to zintegrowane z Screamo
                             newCol.Resizable = DataGridViewTriState.False
                             newCol.DefaultCellStyle.Alignment = DataGridViewContentAlignment.TopCenter
                             newCol.Width = 24
@@ -194,9 +194,7 @@ Partial Public Class JKDGV_Class
                         ' is visible.
                         If kk.DGV_Zablokuj_Pokazanie_Kolumny = True Then newCol.Visible = False Else newCol.Visible = i.Visible
                         Me.Columns.Add(newCol)
-                        ' This assumes this grid's column at the parent's index is the matching
-                        ' one.
-                        If Me.Columns.Count > i.Index Then Me.Columns(i.Index).FillWeight = i.FillWeight
+                        newCol.FillWeight = i.FillWeight
                         'Dodaję jeden wiersz aby wypełnić dodane kolumny
                         If Me.RowCount = 0 Then Me.Rows.Add
                         'teraz czas na wypełnianie tagami 
@@ -223,6 +221,8 @@ Partial Public Class JKDGV_Class
                     JKDGV_Header__killAddColumns = True
                 End If
             Catch ex As Exception
+                JK_Funkcje_DGV._Blokada_Zapisu_DGV_Columns_Width = False
+                JKDGV_Header__killAddColumns = True
                 JK_Error_Message()
             End Try
 
@@ -242,6 +242,7 @@ Partial Public Class JKDGV_Class
                 End If
                 _Kolumna_Blokada_Podczas_Odczytu_Width = False
             Catch ex As Exception
+                _Kolumna_Blokada_Podczas_Odczytu_Width = False
                 MsgBox("Błąd!" & vbNewLine & ex.Message)
             End Try
         End Sub
@@ -368,7 +369,7 @@ Partial Public Class JKDGV_Class
         Private Sub JKDGV_Header_CellPainting(sender As DataGridView, e As DataGridViewCellPaintingEventArgs) Handles Me.CellPainting
             Dim RowIndex As Integer = e.RowIndex
             Dim ColumnIndex As Integer = e.ColumnIndex
-            If RowIndex = -1 AndAlso JKDGV_Header__Pokaz_Column_CheckBox = True AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" Then
+            If RowIndex = -1 AndAlso JKDGV_Header__Pokaz_Column_CheckBox = True AndAlso e.ColumnIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" Then
                 'Nagłówek
                 'pobieram rectangla
                 Dim ss As Rectangle = e.CellBounds
@@ -378,7 +379,7 @@ Partial Public Class JKDGV_Class
                 Me.Controls("DGV_Filtruj").Left = ss.Left + 1
                 Me.Controls("DGV_Filtruj").Height = ss.Height - 3
                 Me.Controls("DGV_Filtruj").Width = ss.Width - 2
-            ElseIf e.RowIndex = 0 AndAlso JKDGV_Header__Pokaz_Column_CheckBox = True AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" Then
+            ElseIf e.RowIndex = 0 AndAlso JKDGV_Header__Pokaz_Column_CheckBox = True AndAlso e.ColumnIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" Then
                 Dim ss As Rectangle = e.CellBounds
                 Me.Controls("DGV_WyczyscAllFiltr").Top = ss.Top
                 Me.Controls("DGV_WyczyscAllFiltr").Left = ss.Left + 1
