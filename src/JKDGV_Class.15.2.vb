@@ -159,7 +159,7 @@ Partial Public Class JKDGV_Class
             AddHandler Me.Header_TSMI_Cells_Odswiez.Click, AddressOf Header_ContextMenuStrip_Cells_Click
             'TSMI_AutomatycznaWysokoscWierszy
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Checked = False
-            Me.Header_TSMI_AutomatycznaWysokoscWierszy.CheckState = System.Windows.Forms.CheckState.Checked
+            Me.Header_TSMI_AutomatycznaWysokoscWierszy.CheckState = System.Windows.Forms.CheckState.Unchecked
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Name = "TSMI_AutomatycznaWysokoscWierszy"
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Size = New System.Drawing.Size(231, 22)
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Text = "Automatyczna wysokość wierszy"

@@ -189,9 +189,7 @@ Partial Public Class JKDGV
             ' AutomatycznaWysokoscWierszy
             '
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Checked = False
-            ' CheckState is assigned after Checked, and setting it to Checked also sets Checked to
-            ' True, so this item starts ticked.
-            Me.Header_TSMI_AutomatycznaWysokoscWierszy.CheckState = CheckState.Checked
+            Me.Header_TSMI_AutomatycznaWysokoscWierszy.CheckState = CheckState.Unchecked
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Name = "TSMI_AutomatycznaWysokoscWierszy"
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Size = New System.Drawing.Size(231, 22)
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Text = "Automatyczna wysokość wierszy"

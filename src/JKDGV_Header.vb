@@ -208,9 +208,7 @@ Partial Public Class JKDGV_Class
             'TSMI_AutomatycznaWysokoscWierszy
             '
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Checked = False
-            ' CheckState and Checked are one state, so this later assignment wins and the item
-            ' starts checked despite the False above.
-            Me.Header_TSMI_AutomatycznaWysokoscWierszy.CheckState = CheckState.Checked
+            Me.Header_TSMI_AutomatycznaWysokoscWierszy.CheckState = CheckState.Unchecked
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Name = "TSMI_AutomatycznaWysokoscWierszy"
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Size = New System.Drawing.Size(231, 22)
             Me.Header_TSMI_AutomatycznaWysokoscWierszy.Text = "Automatyczna wysokość wierszy"
