@@ -30,12 +30,11 @@ Partial Public Class JKDGV_Class
                     If Not IsNothing(Me.JKDGV_Header__Filtruj_Button_Kasuj) Or Not IsNothing(Me.JKDGV_Header__Filtruj_Button) Then
                         Dim czyJestWartosc_WKolumnie As Boolean = False
 
-                        ' Row 0 is the filter row. For a check box column, only the edited cell's
-                        ' checked state decides. For any other column, any non-blank filter cell
-                        ' does.
+                        ' Row 0 is the filter row. A check box filter cell counts when it is
+                        ' checked. Any other filter cell counts when it is not blank.
                         For Each Celll As DataGridViewCell In Me.Rows(0).Cells
-                            If TypeOf Me.Columns(ColumnIndex) Is DataGridViewCheckBoxColumn Then
-                                If CType(sender, DataGridView).Rows(RowIndex).Cells(ColumnIndex).FormattedValue = True Then
+                            If TypeOf Me.Columns(Celll.ColumnIndex) Is DataGridViewCheckBoxColumn Then
+                                If Celll.FormattedValue = True Then
                                     czyJestWartosc_WKolumnie = True
                                     Exit For
                                 End If
@@ -160,8 +159,8 @@ Partial Public Class JKDGV_Class
 
                     For i As Integer = 0 To Me.Rows(0).Cells.Count - 1
                         Dim Celll As DataGridViewCell = Me.Rows(0).Cells(i)
-                        If TypeOf Me.Columns(e.ColumnIndex) Is DataGridViewCheckBoxColumn Then
-                            If Me.Rows(e.RowIndex).Cells(e.ColumnIndex).FormattedValue = True Then
+                        If TypeOf Me.Columns(i) Is DataGridViewCheckBoxColumn Then
+                            If Celll.FormattedValue = True Then
                                 czyJestWartosc_WKolumnie = True
                                 Exit For
                             End If
@@ -200,14 +199,14 @@ Partial Public Class JKDGV_Class
                         Dim Value2 As Object
 
                         If TypeOf sender.Rows(e.RowIndex).Cells(e.ColumnIndex) Is JK_DGV_ComboBox_Cell Then
-                            Dim EditedFormattedValue As Object = CType(sender.currentcell, JK_DGV_ComboBox_Cell).EditedFormattedValue
-                            Dim FFormattedValue As Object = CType(sender.currentcell, JK_DGV_ComboBox_Cell).FormattedValue
-                            Dim Value As Object = CType(sender.currentcell, JK_DGV_ComboBox_Cell).Value
+                            Dim EditedFormattedValue As Object = CType(sender.Rows(e.RowIndex).Cells(e.ColumnIndex), JK_DGV_ComboBox_Cell).EditedFormattedValue
+                            Dim FFormattedValue As Object = CType(sender.Rows(e.RowIndex).Cells(e.ColumnIndex), JK_DGV_ComboBox_Cell).FormattedValue
+                            Dim Value As Object = CType(sender.Rows(e.RowIndex).Cells(e.ColumnIndex), JK_DGV_ComboBox_Cell).Value
                             ' For this cell type the raw Value is compared, not the displayed
                             ' text.
-                            Value2 = CType(sender.currentcell, JK_DGV_ComboBox_Cell).Value
+                            Value2 = CType(sender.Rows(e.RowIndex).Cells(e.ColumnIndex), JK_DGV_ComboBox_Cell).Value
                         Else
-                            Value2 = CType(sender.currentcell, DataGridViewTextBoxCell).FormattedValue
+                            Value2 = CType(sender.Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewTextBoxCell).FormattedValue
                         End If
 
 
