@@ -111,7 +111,7 @@ Partial Public Class JKDGV_Class
 
 
                 Case "TSMI_Cells_FiltrujWgCelli".ToUpper
-                    If Not IsDBNull(JKDGV_Header__parentDGV.Rows(Indeksy(1)).Cells(Indeksy(2)).Value) Then
+                    If Not IsNothing(JKDGV_Header__parentDGV.Rows(Indeksy(1)).Cells(Indeksy(2)).Value) AndAlso Not IsDBNull(JKDGV_Header__parentDGV.Rows(Indeksy(1)).Cells(Indeksy(2)).Value) Then
                         ' Checked rows are remembered before the filter changes and restored after
                         ' it, and then the sums are recalculated.
                         RaiseEvent Zapamietaj_Zaznaczone_Wiersze()

@@ -86,7 +86,7 @@ Partial Public Class JKDGV_Class
                     End If
 
                 Case "TSMI_Cells_FiltrujWgCelli".ToUpper
-                    If Not IsDBNull(JKDGV_Header__parentDGV.Rows(dRC(1)).Cells(dRC(2)).Value) Then
+                    If Not IsNothing(JKDGV_Header__parentDGV.Rows(dRC(1)).Cells(dRC(2)).Value) AndAlso Not IsDBNull(JKDGV_Header__parentDGV.Rows(dRC(1)).Cells(dRC(2)).Value) Then
                         ' Selection is remembered before the header value changes and restored
                         ' after it. Totals are recalculated last.
                         RaiseEvent Zapamietaj_Zaznaczone_Wiersze()
