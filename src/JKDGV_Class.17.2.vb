@@ -94,11 +94,11 @@ Partial Public Class JKDGV_Class
 
                     End If
 
-                    Pom_Filtruj_TextBox1_Jest_Filtr = ((Not IsNothing(pom_cel.Value) AndAlso pom_cel.Value.ToString.Trim <> "") Or (IsNothing(pom_cel.Value) AndAlso (pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)))
+                    Pom_Filtruj_TextBox1_Jest_Filtr = ((Not IsNothing(pom_cel.Value) AndAlso pom_cel.Value.ToString.Trim <> "") Or (IsNothing(pom_cel.Value) AndAlso Not IsNothing(pom_cel.Tag) AndAlso (pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)))
 
                     ' A cell counts as a filter when it holds non-blank text, or when it holds no
                     ' value and its mode is Puste or NiePuste, which need no text.
-                    If (Not IsNothing(pom_cel.Value) AndAlso pom_cel.Value.ToString.Trim <> "") Or (IsNothing(pom_cel.Value) AndAlso (pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
+                    If (Not IsNothing(pom_cel.Value) AndAlso pom_cel.Value.ToString.Trim <> "") Or (IsNothing(pom_cel.Value) AndAlso Not IsNothing(pom_cel.Tag) AndAlso (pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or pom_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
 
                         ' The " and " joiner is added only after the first condition.
                         Filtr1 &= IIf(Filtr1.Trim <> "", " and ", "")
@@ -119,9 +119,12 @@ Partial Public Class JKDGV_Class
                                     If pom_filtr.Trim = "" Then
                                         pom_filtr = "0"
                                     End If
-                                    ' A header value that CDbl cannot read raises an exception out
-                                    ' of this function.
-                                    _JKDGV_Wartosc = CDbl(IIf(Mid(pom_filtr, 1, 1) = ",", "0" & pom_filtr, pom_filtr)).ToString.Replace(",", ".")
+                                    ' A header value that CDbl cannot read is compared as text.
+                                    Try
+                                        _JKDGV_Wartosc = CDbl(IIf(Mid(pom_filtr, 1, 1) = ",", "0" & pom_filtr, pom_filtr)).ToString.Replace(",", ".")
+                                    Catch ex As Exception
+                                        _JKDGV_Wartosc = pom_cel.Value.ToString.Trim
+                                    End Try
                                 End If
                             Else
                                 ' Concatenating with "" turns a missing value into an empty
@@ -168,17 +171,16 @@ Partial Public Class JKDGV_Class
                     Result = " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) <> '" & pom_wartosc & "' ) "
 
                 Case JK_Hydra.Rodzaj_Filtrowania.JestWieksze
-                    ' Both sides are nvarchar, so this compares text, not numbers: '10' >= '9' is
-                    ' false.
-                    Result = " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) >= '" & pom_wartosc & "' ) "
+                    ' Numeric columns compare as numbers; other columns compare as text.
+                    Result = " ( " & Oddaj_Porownanie_SQLDataTable(pom_cel, _JKDGV_Kolumna, pom_wartosc, ">=") & " ) "
 
                 Case JK_Hydra.Rodzaj_Filtrowania.JestMniejsze
-                    Result = " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) <= '" & pom_wartosc & "' ) "
+                    Result = " ( " & Oddaj_Porownanie_SQLDataTable(pom_cel, _JKDGV_Kolumna, pom_wartosc, "<=") & " ) "
 
                 Case JK_Hydra.Rodzaj_Filtrowania.Puste
-                    ' LIKE '' matches only an empty string. A NULL column converts to NULL, so
-                    ' neither Puste nor NiePuste selects it.
-                    Result = " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) like '' ) "
+                    ' LIKE '' matches only an empty string. A NULL column counts as empty for
+                    ' Puste, and NiePuste does not select it.
+                    Result = " ( ISNULL(CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")), '') like '' ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.NiePuste
                     Result = " ( not ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) like '' ) ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.Zawiera
@@ -198,6 +200,14 @@ Partial Public Class JKDGV_Class
             End Select
 
             Return Result
+        End Function
+
+        Private Function Oddaj_Porownanie_SQLDataTable(pom_cel As DataGridViewCell, _JKDGV_Kolumna As String, pom_wartosc As String, pom_operator As String) As String
+            Select Case Me.JKDGV_Header__parentDGV.Columns(pom_cel.ColumnIndex).ValueType.Name
+                Case "Decimal", "Integer", "Int32"
+                    If Decimal.TryParse(pom_wartosc, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Nothing) Then Return "(" & _JKDGV_Kolumna & ") " & pom_operator & " " & pom_wartosc
+            End Select
+            Return "CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) " & pom_operator & " '" & pom_wartosc & "'"
         End Function
 
 

@@ -100,8 +100,8 @@ Partial Public Class JKDGV_Class
                             ' ------------------------------------------------------------
 
 
-                            If (Not IsNothing(_cel.Value) AndAlso _cel.Value.ToString.Trim <> "") Or (IsNothing(_cel.Value) AndAlso (_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or _cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
-                                If (Not IsNothing(_cel.Value) AndAlso _cel.Value.ToString.Trim <> "") Or (IsNothing(_cel.Value) AndAlso (_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or _cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
+                            If (Not IsNothing(_cel.Value) AndAlso _cel.Value.ToString.Trim <> "") Or (IsNothing(_cel.Value) AndAlso Not IsNothing(_cel.Tag) AndAlso (_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or _cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
+                                If (Not IsNothing(_cel.Value) AndAlso _cel.Value.ToString.Trim <> "") Or (IsNothing(_cel.Value) AndAlso Not IsNothing(_cel.Tag) AndAlso (_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or _cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
                                     ' The conditions from the filter cells are joined with " and
                                     ' ".
                                     pom_wynik &= IIf(pom_wynik.Trim <> "", " and ", "")
@@ -159,16 +159,15 @@ Partial Public Class JKDGV_Class
                     Return " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) = '" & pom_wartosc & "' ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.NieRowne
                     Return " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) <> '" & pom_wartosc & "' ) "
-                ' These compare nvarchar strings and include equality. The order is by character,
-                ' so '10' <= '9' holds.
+                ' These include equality. Numeric columns compare as numbers; other columns compare
+                ' as text.
                 Case JK_Hydra.Rodzaj_Filtrowania.JestWieksze
-                    Return " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) >= '" & pom_wartosc & "' ) "
+                    Return " ( " & Oddaj_Porownanie_SQLDataTable(pom_cel, _JKDGV_Kolumna, pom_wartosc, ">=") & " ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.JestMniejsze
-                    Return " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) <= '" & pom_wartosc & "' ) "
+                    Return " ( " & Oddaj_Porownanie_SQLDataTable(pom_cel, _JKDGV_Kolumna, pom_wartosc, "<=") & " ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.Puste
-                    ' A NULL column converts to NULL, and LIKE on NULL is unknown. Such rows match
-                    ' neither Puste nor NiePuste.
-                    Return " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) like '' ) "
+                    ' A NULL column counts as empty for Puste, and NiePuste does not select it.
+                    Return " ( ISNULL(CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")), '') like '' ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.NiePuste
                     Return " ( not ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) like '' ) ) "
                 Case JK_Hydra.Rodzaj_Filtrowania.Zawiera
@@ -182,6 +181,14 @@ Partial Public Class JKDGV_Class
             End Select
             ' Any mode not listed above falls back to "contains".
             Return " ( CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) like '%" & pom_wartosc & "%' ) "
+        End Function
+
+        Private Function Oddaj_Porownanie_SQLDataTable(pom_cel As DataGridViewCell, _JKDGV_Kolumna As String, pom_wartosc As String, pom_operator As String) As String
+            Select Case Me.JKDGV_Header__parentDGV.Columns(pom_cel.ColumnIndex).ValueType.Name
+                Case "Decimal", "Integer", "Int32"
+                    If Decimal.TryParse(pom_wartosc, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Nothing) Then Return "(" & _JKDGV_Kolumna & ") " & pom_operator & " " & pom_wartosc
+            End Select
+            Return "CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) " & pom_operator & " '" & pom_wartosc & "'"
         End Function
 
 
@@ -251,8 +258,8 @@ Partial Public Class JKDGV_Class
 
                             ' ------------------------------------------------------------
 
-                            If (Not IsNothing(_cel.Value) AndAlso _cel.Value.ToString.Trim <> "") Or (IsNothing(_cel.Value) AndAlso (_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or _cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
-                                If (Not IsNothing(_cel.Value) AndAlso _cel.Value.ToString.Trim <> "") Or (IsNothing(_cel.Value) AndAlso (_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or _cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
+                            If (Not IsNothing(_cel.Value) AndAlso _cel.Value.ToString.Trim <> "") Or (IsNothing(_cel.Value) AndAlso Not IsNothing(_cel.Tag) AndAlso (_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or _cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
+                                If (Not IsNothing(_cel.Value) AndAlso _cel.Value.ToString.Trim <> "") Or (IsNothing(_cel.Value) AndAlso Not IsNothing(_cel.Tag) AndAlso (_cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.Puste Or _cel.Tag(0) = JK_Hydra.Rodzaj_Filtrowania.NiePuste)) Then
                                     pom_wynik &= IIf(pom_wynik.Trim <> "", " and ", "")
                                     If _cel.ValueType.Name = "Boolean" Then
                                         If IsNothing(_cel.Value) Then
