@@ -67,7 +67,7 @@ Partial Public Class JKDGV_Class
         <AttributeOpis(Opis:="Pozycje JPK_ST_KR")>
         JK_Struktury_JPK_ST_KR_Pozycje = 125
 
-        <AttributeOpis(Opis:="Pozycje JPK_MAG")>
+        <AttributeOpis(Opis:="Pozycje obiektu własnego")>
         JK_Struktury_Pozycje_Obiekt_Wlasny_Class = 9991
 
     End Enum
@@ -263,11 +263,11 @@ Partial Public Class JKDGV_Class
                     End If
                 End If
 
-                Dim pom_Value As Boolean = Not IsNothing(Cell.Value) AndAlso Cell.Value.ToString.Trim <> "" Or (IsNothing(Cell.Value) AndAlso (Cell.Tag(0) = Rodzaj_Filtrowania.Puste Or Cell.Tag(0) = Rodzaj_Filtrowania.NiePuste))
+                Dim pom_Value As Boolean = Not IsNothing(Cell.Value) AndAlso Cell.Value.ToString.Trim <> "" Or (IsNothing(Cell.Value) AndAlso Not IsNothing(Cell.Tag) AndAlso (Cell.Tag(0) = Rodzaj_Filtrowania.Puste Or Cell.Tag(0) = Rodzaj_Filtrowania.NiePuste))
                 ' A cell takes part when it holds non-blank text. An empty cell takes part only
                 ' when its mode is Puste or NiePuste, so in that case Tag must already hold the
                 ' mode array.
-                If Not IsNothing(Cell.Value) AndAlso Cell.Value.ToString.Trim <> "" Or (IsNothing(Cell.Value) AndAlso (Cell.Tag(0) = Rodzaj_Filtrowania.Puste Or Cell.Tag(0) = Rodzaj_Filtrowania.NiePuste)) Then
+                If Not IsNothing(Cell.Value) AndAlso Cell.Value.ToString.Trim <> "" Or (IsNothing(Cell.Value) AndAlso Not IsNothing(Cell.Tag) AndAlso (Cell.Tag(0) = Rodzaj_Filtrowania.Puste Or Cell.Tag(0) = Rodzaj_Filtrowania.NiePuste)) Then
                     pom_Filtr1 &= IIf(pom_Filtr1.Trim <> "", " and ", "")
 
                     If Cell.ValueType.Name = "Boolean" Then
@@ -287,7 +287,11 @@ Partial Public Class JKDGV_Class
                             If Not IsNothing(Cell.Value) Then
                                 Dim _Cell_Value As String = Cell.Value.ToString.Replace(".", ",").Replace(" ", "").Trim
                                 If _Cell_Value.Trim = "" Then _Cell_Value = "0"
-                                pom_FiltrWartosc = CDbl(IIf(Mid(_Cell_Value, 1, 1) = ",", "0" & _Cell_Value, _Cell_Value)).ToString.Replace(",", ".")
+                                Try
+                                    pom_FiltrWartosc = CDbl(IIf(Mid(_Cell_Value, 1, 1) = ",", "0" & _Cell_Value, _Cell_Value)).ToString.Replace(",", ".")
+                                Catch ex As Exception
+                                    pom_FiltrWartosc = Cell.Value.ToString.Trim.Replace("'", "''")
+                                End Try
                             End If
 
                             pom_Filtr1 &= Oddaj_Filtr1_DataSource_Type_Enum_LocalDataTable(Cell, _JKDGV_Kolumna, pom_FiltrWartosc)
@@ -334,14 +338,14 @@ Partial Public Class JKDGV_Class
                     pom_Filtr = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) = '" & pom_wartosc & "' ) "
                 Case Rodzaj_Filtrowania.NieRowne
                     pom_Filtr = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <> '" & pom_wartosc & "' ) "
-                ' JestWieksze and JestMniejsze are inclusive (>=, <=) and compare the column's
-                ' text form, so ordering follows characters, not numeric or date value.
+                ' JestWieksze and JestMniejsze are inclusive (>=, <=). Numeric columns compare as
+                ' numbers; other columns compare the column's text form.
                 Case Rodzaj_Filtrowania.JestWieksze
-                    pom_Filtr = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) >= '" & pom_wartosc & "' ) "
+                    pom_Filtr = " ( " & Oddaj_Porownanie_LocalDataTable(_JKDGV_Kolumna, pom_wartosc, ">=") & " ) "
                 Case Rodzaj_Filtrowania.JestMniejsze
-                    pom_Filtr = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <= '" & pom_wartosc & "' ) "
+                    pom_Filtr = " ( " & Oddaj_Porownanie_LocalDataTable(_JKDGV_Kolumna, pom_wartosc, "<=") & " ) "
                 Case Rodzaj_Filtrowania.Puste
-                    pom_Filtr = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '' ) "
+                    pom_Filtr = " ( ISNULL(CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ), '') like '' ) "
                 Case Rodzaj_Filtrowania.NiePuste
                     pom_Filtr = " ( not ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '' ) ) "
                 Case Rodzaj_Filtrowania.Zawiera
@@ -359,9 +363,18 @@ Partial Public Class JKDGV_Class
 
         End Function
 
+        Private Function Oddaj_Porownanie_LocalDataTable(_JKDGV_Kolumna As String, pom_wartosc As String, pom_operator As String) As String
+            Select Case JKDGV_Header__parentDGV.Columns(_JKDGV_Kolumna).ValueType.Name
+                Case "Decimal", "Integer", "Int32"
+                    If Decimal.TryParse(pom_wartosc, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Nothing) Then Return "[" & _JKDGV_Kolumna & "] " & pom_operator & " " & pom_wartosc
+            End Select
+            Return "CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) " & pom_operator & " '" & pom_wartosc & "'"
+        End Function
+
         ''' <summary>
-        ''' Builds exactly the same expressions as the non-date version above, keyed on the same
-        ''' Tag(0) mode.
+        ''' Builds the same expressions as the non-date version above, keyed on the same Tag(0)
+        ''' mode, except that JestWieksze and JestMniejsze compare in time order when pom_wartosc
+        ''' parses as a date.
         ''' </summary>
         Private Function Oddaj_Filtr1_DataSource_Type_Enum_LocalDataTable_DateTime(ByRef pom_cel As DataGridViewCell, _JKDGV_Kolumna As String, pom_wartosc As String) As String
 
@@ -376,11 +389,21 @@ Partial Public Class JKDGV_Class
                 Case Rodzaj_Filtrowania.NieRowne
                     pom_Filtr = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <> '" & pom_wartosc & "' ) "
                 Case Rodzaj_Filtrowania.JestWieksze
-                    pom_Filtr = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) >= '" & pom_wartosc & "' ) "
+                    Dim pom_data As Date
+                    If Date.TryParse(pom_wartosc, pom_data) Then
+                        pom_Filtr = " ( [" & _JKDGV_Kolumna & "] >= #" & pom_data.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# ) "
+                    Else
+                        pom_Filtr = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) >= '" & pom_wartosc & "' ) "
+                    End If
                 Case Rodzaj_Filtrowania.JestMniejsze
-                    pom_Filtr = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <= '" & pom_wartosc & "' ) "
+                    Dim pom_data As Date
+                    If Date.TryParse(pom_wartosc, pom_data) Then
+                        pom_Filtr = " ( [" & _JKDGV_Kolumna & "] <= #" & pom_data.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# ) "
+                    Else
+                        pom_Filtr = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <= '" & pom_wartosc & "' ) "
+                    End If
                 Case Rodzaj_Filtrowania.Puste
-                    pom_Filtr = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '' ) "
+                    pom_Filtr = " ( ISNULL(CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ), '') like '' ) "
                 Case Rodzaj_Filtrowania.NiePuste
                     pom_Filtr = " ( not ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '' ) ) "
                 Case Rodzaj_Filtrowania.Zawiera

@@ -119,10 +119,13 @@ Partial Public Class JKDGV_Class
                                             If IsNothing(_cel.Value) = False Then
                                                 Dim _value = _cel.Value.ToString.Replace(".", ",").Replace(" ", "")
                                                 If _value.Trim = "" Then _value = "0"
-                                                ' Same normalisation as the search text, but without
-                                                ' a Try. A non-numeric cell value raises out of this
-                                                ' method instead of being skipped.
-                                                pom_wart = CDbl(IIf(Mid(_value, 1, 1) = ",", "0" & _value, _value)).ToString.Replace(",", ".")
+                                                ' Same normalisation as the search text. A
+                                                ' non-numeric cell value is compared as text.
+                                                Try
+                                                    pom_wart = CDbl(IIf(Mid(_value, 1, 1) = ",", "0" & _value, _value)).ToString.Replace(",", ".")
+                                                Catch ex As Exception
+                                                    pom_wart = _cel.Value.ToString.Trim
+                                                End Try
                                             End If
                                         Else
                                             ' Appending "" turns a Nothing value into an empty
@@ -275,7 +278,11 @@ Partial Public Class JKDGV_Class
                                                 ' then "12.5".
                                                 Dim _value = _cel.Value.ToString.Replace(".", ",").Replace(" ", "").Trim
                                                 If _value.Trim = "" Then _value = "0"
-                                                pom_wart = CDbl(IIf(Mid(_value, 1, 1) = ",", "0" & _value, _value)).ToString.Replace(",", ".")
+                                                Try
+                                                    pom_wart = CDbl(IIf(Mid(_value, 1, 1) = ",", "0" & _value, _value)).ToString.Replace(",", ".")
+                                                Catch ex As Exception
+                                                    pom_wart = _cel.Value.ToString.Trim
+                                                End Try
                                             End If
                                             pom_wynik &= Oddaj_Filtr1_DataSource_Type_Enum_LocalDataTable(_cel, _JKDGV_Kolumna, pom_wart)
                                         Else
