@@ -275,6 +275,7 @@ Partial Public Class JKDGV_Class
                     ' These names resolve without an assembly qualifier because each is a core
                     ' library type.
                     Dim typ As Type = Type.GetType(typStr)
+                    If IsNothing(typ) Then Continue For
                     Dim Parametry_Struktury_Cl As New JK_Struktury.Parametry_Struktury
                     Parametry_Struktury_Cl.fieldName = ColRow.SQL_DataColumn_Alias
                     Parametry_Struktury_Cl.typFullName = typ.FullName
@@ -380,7 +381,7 @@ Partial Public Class JKDGV_Class
                                               .DataType = Type.GetType(
                                               IIf(InStr(ColRow.typFullName, "FenmeRia.JK_Struktury+") > 0,
                                               "System.String",
-                                              ColRow.typFullName))
+                                              If(Nullable.GetUnderlyingType(ColRow.type) Is Nothing, ColRow.typFullName, Nullable.GetUnderlyingType(ColRow.type).FullName)))
                                               })
                 End If
 
