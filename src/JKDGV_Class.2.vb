@@ -201,11 +201,11 @@ Partial Public Class JKDGV_Class
                     Next
                     If Jest_Kolumna = False Then
                         '3. Dodaję Parametr
-                        Dim Type_Name As String = ""
+                        Dim Type_Name As String = "System.String"
                         '1. Jezeli istnieje Typ_Kolumny - to na jego podstawie tworzę najpierw Typ_Kolumny
                         Select Case LK.SQL_DataColumn_Typ_Danych
                             ' Decimal maps to Double and AutoIncrement to Int32, and Image is
-                            ' stored as a byte array. Typ_XML sets no type name.
+                            ' stored as a byte array. Typ_XML keeps the String default.
                             Case JKDGV_Class.Kolumny_Class.Kolumna_Class.SQL_DataColumn_Typ_Danych_Enum.Typ_String
                                 Type_Name = "System.String"
                             Case JKDGV_Class.Kolumny_Class.Kolumna_Class.SQL_DataColumn_Typ_Danych_Enum.Typ_AutoIncrement, JKDGV_Class.Kolumny_Class.Kolumna_Class.SQL_DataColumn_Typ_Danych_Enum.Typ_Integer
@@ -276,9 +276,9 @@ Partial Public Class JKDGV_Class
                 ElseIf Strings.InStr(PS.typFullName, "System.Nullable`1[[System.Double,") > 0 Then
                     _ZrodloDanych.Columns.Add(New DataColumn With {.Caption = CStr(IIf(Strings.InStr(PS.typFullName, "FenmeRia.JK_Struktury+") > 0, PS.typFullName & "#", "")) & PS.fieldName, .ColumnName = CStr(IIf(parentName.Trim <> "", parentName & "__", "")) & PS.fieldName, .DataType = Type.GetType(CStr(IIf(Strings.InStr(PS.typFullName, "FenmeRia.JK_Struktury+") > 0, "System.String", "System.Double")))})
                 Else
-                    ' Every other type is resolved from its full name alone, so the name in
-                    ' typFullName must be resolvable by Type.GetType without an assembly name.
-                    _ZrodloDanych.Columns.Add(New DataColumn With {.Caption = CStr(IIf(Strings.InStr(PS.typFullName, "FenmeRia.JK_Struktury+") > 0, PS.typFullName & "#", "")) & PS.fieldName, .ColumnName = CStr(IIf(parentName.Trim <> "", parentName & "__", "")) & PS.fieldName, .DataType = Type.GetType(CStr(IIf(Strings.InStr(PS.typFullName, "FenmeRia.JK_Struktury+") > 0, "System.String", PS.typFullName)))})
+                    ' Every other type is taken from the field's own type, and a nullable type
+                    ' is stored as its underlying type.
+                    _ZrodloDanych.Columns.Add(New DataColumn With {.Caption = CStr(IIf(Strings.InStr(PS.typFullName, "FenmeRia.JK_Struktury+") > 0, PS.typFullName & "#", "")) & PS.fieldName, .ColumnName = CStr(IIf(parentName.Trim <> "", parentName & "__", "")) & PS.fieldName, .DataType = If(Strings.InStr(PS.typFullName, "FenmeRia.JK_Struktury+") > 0, GetType(String), If(Nullable.GetUnderlyingType(PS.type), PS.type))})
                 End If
                 '4. Tworzy strukture danych
                 Ustaw_KolumnyDGV(Lista_Kolumn, PS, parentName)

@@ -335,6 +335,71 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub Each_colour_condition_of_a_column_is_evaluated_with_its_own_expression()
+        Dim k = Kolumny()
+        Dim kw = k.Oddaj_Kolumne("Kwota")
+        kw.DGV_Display_Font_Color_Warunek = "Red^Kwota > 25^Bold^duża~Blue^Kwota < 5^Italic^mała"
+        k.Kolumny(k.Oddaj_Kolumne_By_SQL_DataColumn_Alias_ret_Index("Kwota")) = kw
+        Using o = Otworz("Form_Test_Grid_Kolory_Dwa", k)
+            Try
+                o.G.Odswiez_DGV(False)
+                o.DGV.Refresh()
+                Application.DoEvents()
+                Assert.Equal({"", "", "duża", "mała"}, o.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("Kwota").ToolTipText))
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub A_row_added_to_the_shown_table_gets_the_next_row_number()
+        Using o = Otworz("Form_Test_Grid_Numer")
+            Try
+                Dim dt = CType(o.DGV.DataSource, DataTable)
+                Dim r = dt.NewRow()
+                r("Nazwa") = "Epsilon"
+                r("Kwota") = 5D
+                dt.Rows.Add(r)
+                Assert.Equal(5, CInt(r("Column_ID_AutoIncrement")))
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>A position of the program's own kind, with an amount that may be missing.</summary>
+    Public Class Pozycja_Testowa
+        Public Nazwa As String
+        Public Kwota As Decimal?
+    End Class
+
+    <Fact>
+    Public Sub Grid_over_own_positions_takes_nullable_fields_and_listed_XML_columns()
+        Dim k As New JKDGV_Class.Kolumny_Class
+        k.AddNew(Kolumna("Nazwa"))
+        Dim x = Kolumna("Opis")
+        x.SQL_DataColumn_Typ_Danych = JKDGV_Class.Kolumny_Class.Kolumna_Class.SQL_DataColumn_Typ_Danych_Enum.Typ_XML
+        k.AddNew(x)
+        Dim pozycje = {New Pozycja_Testowa With {.Nazwa = "Alfa", .Kwota = 10D}, New Pozycja_Testowa With {.Nazwa = "Beta"}}
+        Using f As New Form_Pusta With {.Name = "Form_Test_Grid_Obiekt", .Size = New Size(640, 360)}
+            Try
+                Dim dgv As New DataGridView With {.Name = "DGV", .Size = New Size(620, 260), .AllowUserToAddRows = False, .RowHeadersVisible = False, .ReadOnly = True}
+                f.Controls.Add(dgv)
+                f.Show()
+                Dim g As New JKDGV_Class(dgv, k, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, True, Nothing, Nothing, Nothing, Nothing, Nothing,
+                                         JKDGV_Class.DataSource_Type_Enum.JK_Struktury_Pozycje_Obiekt_Wlasny_Class, Nothing, Nothing, Nothing, Nothing, False, -1, Nothing, pozycje)
+                Application.DoEvents()
+                Dim dt = CType(dgv.DataSource, DataTable)
+                Assert.Equal(GetType(Decimal), dt.Columns("Kwota").DataType)
+                Assert.True(dt.Columns.Contains("Opis"))
+            Finally
+                Wyczysc_Rejestr(f.Name)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Double_click_with_edit_on_grid_opens_the_editor_of_the_column_type()
         Dim dt As New DataTable
         For Each n In {"T", "N", "C", "B", "D", "M"} : dt.Columns.Add(n, If(n = "N", GetType(Decimal), If(n = "D", GetType(Date), GetType(String)))) : Next
