@@ -120,7 +120,7 @@ Partial Public Class JKDGV_Class
                 ' AllowDBNull is set only after every row has a number, because a column that
                 ' still holds nulls cannot be made non-null.
                 _Zrodlo_Danych.Columns("Column_ID_AutoIncrement").AllowDBNull = False
-                _Zrodlo_Danych.Columns("Column_ID_AutoIncrement").AutoIncrementSeed = 1
+                _Zrodlo_Danych.Columns("Column_ID_AutoIncrement").AutoIncrementSeed = seed
                 _Zrodlo_Danych.Columns("Column_ID_AutoIncrement").AutoIncrementStep = 1
                 _Zrodlo_Danych.Columns("Column_ID_AutoIncrement").AutoIncrement = True
                 ' Accepting here keeps the filled-in numbers from counting as pending row changes.

@@ -146,7 +146,7 @@ Partial Public Class JKDGV_Class
                 ' Null is forbidden only after every existing row has a number, because turning it
                 ' off while nulls remain would throw.
                 _Zrodlo_Danych.Columns("Column_ID_AutoIncrement").AllowDBNull = False
-                _Zrodlo_Danych.Columns("Column_ID_AutoIncrement").AutoIncrementSeed = 1
+                _Zrodlo_Danych.Columns("Column_ID_AutoIncrement").AutoIncrementSeed = Licznik
                 _Zrodlo_Danych.Columns("Column_ID_AutoIncrement").AutoIncrementStep = 1
                 _Zrodlo_Danych.Columns("Column_ID_AutoIncrement").AutoIncrement = True
                 _Zrodlo_Danych.AcceptChanges()
