@@ -103,7 +103,7 @@ Partial Public Class JKDGV_Class
             btnScrollToTop.BackColor = Color.LightGray
             btnScrollToTop.FlatAppearance.BorderColor = Color.LightGray
             btnScrollToTop.Cursor = Cursors.Hand
-            btnScrollToTop.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            btnScrollToTop.Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
             btnScrollToTop.Height = 22
             ' The two buttons are stacked at the right edge. With a grid 300 high, this one sits
             ' at 256 and the bottom one at 278, each 22 high.
