@@ -257,11 +257,11 @@ Partial Public Class JKDGV_Class
                     ' never offered.
                     If Kanal.DGV_ColumnHeaderText <> "Column_CheckBox" And Kanal.DGV_ColumnHeaderText <> "Column_ID_AutoIncrement" And Not Kanal.DGV_Zablokuj_Pokazanie_Kolumny Then
                         If IsNothing(Kanal.DGV_ColumnHeaderText) OrElse Kanal.DGV_ColumnHeaderText.Trim = "" Then
-                            ' Contains is a substring test, so the alias "Nr" starts ticked when
-                            ' the saved string is "~Nr_Dok".
-                            .CheckedListBox.Items.Add(New ListItem With {.Name = Kanal.SQL_DataColumn_Alias, .Value = Kanal.SQL_DataColumn_Alias}, Filtruj_TextBox_Filtr.Contains(Kanal.SQL_DataColumn_Alias))
+                            ' Each alias is matched between "~" separators, so the alias "Nr" does
+                            ' not start ticked when the saved string is "~Nr_Dok".
+                            .CheckedListBox.Items.Add(New ListItem With {.Name = Kanal.SQL_DataColumn_Alias, .Value = Kanal.SQL_DataColumn_Alias}, ("~" & Filtruj_TextBox_Filtr & "~").Contains("~" & Kanal.SQL_DataColumn_Alias & "~"))
                         Else
-                            .CheckedListBox.Items.Add(New ListItem With {.Name = Kanal.DGV_ColumnHeaderText, .Value = Kanal.SQL_DataColumn_Alias}, Filtruj_TextBox_Filtr.Contains(Kanal.SQL_DataColumn_Alias))
+                            .CheckedListBox.Items.Add(New ListItem With {.Name = Kanal.DGV_ColumnHeaderText, .Value = Kanal.SQL_DataColumn_Alias}, ("~" & Filtruj_TextBox_Filtr & "~").Contains("~" & Kanal.SQL_DataColumn_Alias & "~"))
                         End If
                     End If
                 Next
@@ -296,6 +296,7 @@ Partial Public Class JKDGV_Class
             ' This key uses "." as the separator, while the column settings use "#".
             JK_Rejestry.Rejestr_ZapiszPath("Ustawienia DGV", _LocalDGV.TopLevelControl.Name + "." + _LocalDGV.Name + ".Filtrowanie", Kolumny, False)
             Filtruj_TextBox_Filtr = Kolumny
+            Form_CheckedListBox.Dispose()
         End If
     End Sub
 
@@ -312,9 +313,9 @@ Partial Public Class JKDGV_Class
                     If Kanal.DGV_ColumnHeaderText <> "Column_CheckBox" And Kanal.DGV_ColumnHeaderText <> "Column_ID_AutoIncrement" And Not Kanal.DGV_Zablokuj_Pokazanie_Kolumny Then
                         ' The alias is also shown when the header text equals it.
                         If IsNothing(Kanal.DGV_ColumnHeaderText) OrElse (Kanal.DGV_ColumnHeaderText.Trim = "" Or Kanal.SQL_DataColumn_Alias = Kanal.DGV_ColumnHeaderText) Then
-                            .CheckedListBox.Items.Add(New ListItem With {.Name = Kanal.SQL_DataColumn_Alias, .Value = Kanal.SQL_DataColumn_Alias}, Filtruj_TextBox_Filtr.Contains(Kanal.SQL_DataColumn_Alias))
+                            .CheckedListBox.Items.Add(New ListItem With {.Name = Kanal.SQL_DataColumn_Alias, .Value = Kanal.SQL_DataColumn_Alias}, ("~" & Filtruj_TextBox_Filtr & "~").Contains("~" & Kanal.SQL_DataColumn_Alias & "~"))
                         Else
-                            .CheckedListBox.Items.Add(New ListItem With {.Name = Kanal.DGV_ColumnHeaderText, .Value = Kanal.SQL_DataColumn_Alias}, Filtruj_TextBox_Filtr.Contains(Kanal.SQL_DataColumn_Alias))
+                            .CheckedListBox.Items.Add(New ListItem With {.Name = Kanal.DGV_ColumnHeaderText, .Value = Kanal.SQL_DataColumn_Alias}, ("~" & Filtruj_TextBox_Filtr & "~").Contains("~" & Kanal.SQL_DataColumn_Alias & "~"))
                         End If
                     End If
                 Next
@@ -342,6 +343,7 @@ Partial Public Class JKDGV_Class
 
             JK_Rejestry.Rejestr_ZapiszPath("Ustawienia DGV", _LocalDGV.TopLevelControl.Name + "." + _LocalDGV.Name + ".Filtrowanie", Kolumny, False)
             Filtruj_TextBox_Filtr = Kolumny
+            Form_CheckedListBox.Dispose()
         Else
         End If
     End Sub
@@ -415,8 +417,8 @@ Partial Public Class JKDGV_Class
         If _Pokaz_Column_CheckBox Then
 
             _zaznaczone_Wiersze.ClearItem()
-            ' Rows whose GUID is not in the list keep their current cell value. Only the
-            ' collection is cleared.
+            ' Rows whose GUID is not in the list are unticked in the grid, matching the
+            ' cleared collection.
             For Each dr As DataGridViewRow In _LocalDGV.Rows
 
                 If wiersze.Contains(dr.DataBoundItem.Row.Item("GUID")) Then
@@ -426,9 +428,11 @@ Partial Public Class JKDGV_Class
                     If _LocalDGV.Columns.Contains("GUID") Then
                         _zaznaczone_Wiersze.AddItem(dr.Index, dr.DataBoundItem.Row.Item("Column_ID_AutoIncrement"), dr.DataBoundItem.Row.Item("GUID"), False)
                     Else
-                        _zaznaczone_Wiersze.AddItem(dr.Index, dr.DataBoundItem.Row.Item("Column_ID_AutoIncrement"), System.Guid.NewGuid, False)
+                        _zaznaczone_Wiersze.AddItem(dr.Index, dr.DataBoundItem.Row.Item("Column_ID_AutoIncrement"), dr.DataBoundItem.Row.Item("GUID"), False)
                     End If
 
+                Else
+                    dr.Cells("Column_CheckBox").Value = False
                 End If
 
             Next
