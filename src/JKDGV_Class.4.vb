@@ -175,6 +175,7 @@ Partial Public Class JKDGV_Class
                 ' The height is measured with the width limited to the cell width, so the result
                 ' is the height the text would need when wrapped.
                 Dim _Szerokosc_Wiersza = e.Graphics.MeasureString(e.FormattedValue, e.CellStyle.Font, e.CellBounds.Size.Width, sf)
+                sf.Dispose()
 
                 If _Szerokosc_Wiersza.Height > e.CellBounds.Height Then
                     If e.CellStyle.WrapMode <> DataGridViewTriState.False Then
@@ -268,6 +269,7 @@ Partial Public Class JKDGV_Class
                                 ' Row 0 is the row just imported, so any computed column sees only
                                 ' this row's values.
                                 _Wynik_Evaluacji = dtJednegoWiersza.Rows(0)("exp_" & e.ColumnIndex)
+                                dtJednegoWiersza.Columns.Remove("exp_" & e.ColumnIndex)
                             End If
 
                             ' Only a Boolean, the exact string "True", or a value that converts to
