@@ -13,11 +13,11 @@ Partial Public Class JKDGV_Class
         If _Pokaz_Column_CheckBox = True Then
             _zaznaczone_Wiersze.ClearItem()
             Dim TB As DataTable = _LocalDGV.DataSource
-            ' If no row has the checkbox column set True, restoring is skipped and the remembered
-            ' list stays empty after the clear above.
+            ' Remembered rows are re-ticked also when no row has the checkbox column set True,
+            ' e.g. on a freshly loaded list.
             Dim K = TB.Compute("count([" & _LocalDGV.Columns("Column_CheckBox").DataPropertyName & "])", _LocalDGV.Columns("Column_CheckBox").DataPropertyName & " = True ")
             'Zaznaczone wiersze z JKDGV_Class
-            If K > 0 Then
+            If K > 0 OrElse IsNothing(pZaznaczoneWiersze) = False Then
                 For Each Row As DataGridViewRow In _LocalDGV.Rows
                     ' Rows are matched by the Column_ID_AutoIncrement of the bound DataRow, not by
                     ' grid index, so remembered selections survive re-sorting. Late binding
@@ -53,7 +53,7 @@ Partial Public Class JKDGV_Class
         If e.Button = MouseButtons.Right Then
             Exit Sub
         End If
-        If e.RowIndex <> -1 AndAlso _LocalDGV.Rows(e.RowIndex).Cells(e.ColumnIndex).IsInEditMode = True Then
+        If e.ColumnIndex = -1 OrElse (e.RowIndex <> -1 AndAlso _LocalDGV.Rows(e.RowIndex).Cells(e.ColumnIndex).IsInEditMode = True) Then
             Exit Sub
         End If
         If e.RowIndex <> -1 AndAlso _Pokaz_Column_CheckBox = True AndAlso _LocalDGV.Columns(e.ColumnIndex).Name <> "Column_CheckBox_JKDGV_Header" AndAlso _LocalDGV.Columns(e.ColumnIndex).Name <> "Column_CheckBox" Then
@@ -74,12 +74,12 @@ Partial Public Class JKDGV_Class
                 Dim _Name As String = ""
                 Dim _Value As Object = Nothing
                 If Not IsNothing(xKolumna.SQL_DataColumn_Alias) Then
-                    ' These read the row of the first selected cell, not e.RowIndex.
-                    _Name = "Name_" & _LocalDGV.Rows(_LocalDGV.SelectedCells(0).RowIndex).Cells(xKolumna.SQL_DataColumn_Alias).ColumnIndex
-                    _Value = _LocalDGV.Rows(_LocalDGV.SelectedCells(0).RowIndex).Cells(xKolumna.SQL_DataColumn_Alias).Value
+                    ' These read the row that was double-clicked.
+                    _Name = "Name_" & _LocalDGV.Rows(e.RowIndex).Cells(xKolumna.SQL_DataColumn_Alias).ColumnIndex
+                    _Value = _LocalDGV.Rows(e.RowIndex).Cells(xKolumna.SQL_DataColumn_Alias).Value
                 Else
-                    _Name = "Name_" & _LocalDGV.Rows(_LocalDGV.SelectedCells(0).RowIndex).Cells(xKolumna.SQL_DataColumn_Select).ColumnIndex
-                    _Value = _LocalDGV.Rows(_LocalDGV.SelectedCells(0).RowIndex).Cells(xKolumna.SQL_DataColumn_Select).Value
+                    _Name = "Name_" & _LocalDGV.Rows(e.RowIndex).Cells(xKolumna.SQL_DataColumn_Select).ColumnIndex
+                    _Value = _LocalDGV.Rows(e.RowIndex).Cells(xKolumna.SQL_DataColumn_Select).Value
                 End If
 
                 Select Case xKolumna.DGV_Typ_Kolumny
@@ -139,8 +139,8 @@ Partial Public Class JKDGV_Class
                                             ' first row's value wins. An empty or null value
                                             ' column falls back to the display text as the value.
                                             For Each y As DataRow In TB.Rows
-                                                xX = y(xKolumna._ComboBox_DisplayDataColumnSQL)
-                                                If IsDBNull(xX) = False Then
+                                                If IsDBNull(y(xKolumna._ComboBox_DisplayDataColumnSQL)) = False Then
+                                                    xX = y(xKolumna._ComboBox_DisplayDataColumnSQL)
                                                     If DisplayList_TMP.Contains(xX) = False Then
                                                         DisplayList_TMP.Add(xX)
                                                         Dim xY = y(xKolumna._ComboBox_ValueDataColumnSQL)
@@ -156,8 +156,8 @@ Partial Public Class JKDGV_Class
 
                                         Else
                                             For Each y As DataRow In TB.Rows
-                                                xX = y(xKolumna._ComboBox_DisplayDataColumnSQL)
-                                                If IsDBNull(xX) = False Then
+                                                If IsDBNull(y(xKolumna._ComboBox_DisplayDataColumnSQL)) = False Then
+                                                    xX = y(xKolumna._ComboBox_DisplayDataColumnSQL)
                                                     If DisplayList_TMP.Contains(xX) = False Then
                                                         DisplayList_TMP.Add(xX)
                                                         NewColl.Add(New JK_ComboBox_Item_From_Array_Class(xX, xX))
@@ -172,11 +172,11 @@ Partial Public Class JKDGV_Class
                                     End If
 
                                     ' CE is replaced only when the query succeeds. If it throws,
-                                    ' the empty cell created above is still installed, and editing
-                                    ' starts with no items.
+                                    ' no editor is opened.
                                     CE = New JK_DGV_ComboBox_Cell With {.DataSource = NewColl, .DisplayMember = "Description", .ValueMember = "Value"}
                                 Catch ex As Exception
                                     Module_JK_Funkcje.oo()
+                                    Exit Sub
                                 End Try
 
                             Else
@@ -188,13 +188,15 @@ Partial Public Class JKDGV_Class
                                         For Each y As String In xKolumna._ComboBox_DisplayDataValues
                                             If DisplayList_TMP.Contains(y) = False Then
                                                 DisplayList_TMP.Add(y)
+                                                NewColl.Add(New JK_ComboBox_Item_From_Array_Class(y, y))
                                             End If
                                         Next
                                     Else
                                         DisplayList_TMP.Add("Brak dostępnych wartości!")
+                                        NewColl.Add(New JK_ComboBox_Item_From_Array_Class("Brak dostępnych wartości!", Nothing))
                                     End If
 
-                                    CE = New JK_DGV_ComboBox_Cell With {.DataSource = DisplayList_TMP, .DisplayMember = "Description", .ValueMember = "Value"}
+                                    CE = New JK_DGV_ComboBox_Cell With {.DataSource = NewColl, .DisplayMember = "Description", .ValueMember = "Value"}
                                 Catch ex As Exception
                                     Module_JK_Funkcje.oo()
                                 End Try
@@ -295,7 +297,7 @@ x:
     ''' Finds the passed structure whose GUID equals the row's GUID and sets the member named by the
     ''' column's DataPropertyName, converted by the column's ValueType. It then updates the matching
     ''' row of the header's public table. A GUID column is required, the passed object must be an
-    ''' array, and any exception is swallowed.
+    ''' array, and an exception is shown as the cell's error text when an object was passed.
     ''' </summary>
     Private Sub Aktualizuj_Dane_W_Przekazany_Obiekt_Struktury(ByVal _RowIndex As Integer, ByVal _ColumnIndex As Integer, ByVal _NewValue As Object)
         Try
@@ -333,6 +335,7 @@ x:
                         ' Notifications, constraints and index upkeep are suspended while the
                         ' single row is changed.
                         _Header.JKDGV_Header__PubliczneZrodloDanych.BeginLoadData()
+                        Try
                         For Each x As DataRow In _Header.JKDGV_Header__PubliczneZrodloDanych.Rows
                             ' The table row receives the raw _NewValue, not the converted string
                             ' written to the structure.
@@ -341,7 +344,9 @@ x:
                                 Exit For
                             End If
                         Next
+                        Finally
                         _Header.JKDGV_Header__PubliczneZrodloDanych.EndLoadData()
+                        End Try
                         ' A successful write clears any earlier error on the cell.
                         _LocalDGV.Rows(_RowIndex).Cells(_ColumnIndex).ErrorText = ""
                         ' Only the first structure with a matching GUID is updated.
@@ -353,6 +358,7 @@ x:
             End If
         Catch ex As Exception
             Module_JK_Funkcje.oo()
+            If IsNothing(_Przekazany_Obiekt_Struktury) = False Then _LocalDGV.Rows(_RowIndex).Cells(_ColumnIndex).ErrorText = ex.Message
         End Try
     End Sub
 End Class
