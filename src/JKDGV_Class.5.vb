@@ -280,13 +280,13 @@ Partial Public Class JKDGV_Class
             Okno_CheckBox_Filtr.CheckedListBox.Items.Add(New ListItem With {
               .Name = Kolumna.SQL_DataColumn_Alias,
               .Value = Kolumna.SQL_DataColumn_Alias
-            }, Filtruj_TextBox_Filtr.Contains(Kolumna.SQL_DataColumn_Alias))
+            }, (Filtruj_TextBox_Filtr & "~").Contains("~" & Kolumna.SQL_DataColumn_Alias & "~"))
           Else
 
             Okno_CheckBox_Filtr.CheckedListBox.Items.Add(New ListItem With {
               .Name = Kolumna.DGV_ColumnHeaderText,
               .Value = Kolumna.SQL_DataColumn_Alias
-            }, Filtruj_TextBox_Filtr.Contains(Kolumna.SQL_DataColumn_Alias))
+            }, (Filtruj_TextBox_Filtr & "~").Contains("~" & Kolumna.SQL_DataColumn_Alias & "~"))
 
           End If
 
@@ -319,6 +319,7 @@ Partial Public Class JKDGV_Class
         ' Each checked alias is prefixed with "~". With nothing checked the saved filter is "".
         Filtr &= "~" & Item.Value
       Next
+      Okno_CheckBox_Filtr.Dispose()
       ' Filter keys use "." as the separator, e.g. "Form1.DGV1.Filtrowanie", while column keys use
       ' "#".
       JK_Rejestry.Rejestr_ZapiszPath("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Filtrowanie", Filtr, False)
@@ -344,14 +345,14 @@ Partial Public Class JKDGV_Class
             Okno_CheckBox_Filtr.CheckedListBox.Items.Add(New ListItem With {
               .Name = Kolumna.SQL_DataColumn_Alias,
               .Value = Kolumna.SQL_DataColumn_Alias
-            }, Filtruj_TextBox_Filtr.Contains(Kolumna.SQL_DataColumn_Alias))
+            }, (Filtruj_TextBox_Filtr & "~").Contains("~" & Kolumna.SQL_DataColumn_Alias & "~"))
 
           Else
 
             Okno_CheckBox_Filtr.CheckedListBox.Items.Add(New ListItem With {
               .Name = Kolumna.DGV_ColumnHeaderText,
               .Value = Kolumna.SQL_DataColumn_Alias
-            }, Filtruj_TextBox_Filtr.Contains(Kolumna.SQL_DataColumn_Alias))
+            }, (Filtruj_TextBox_Filtr & "~").Contains("~" & Kolumna.SQL_DataColumn_Alias & "~"))
 
           End If
         End If
@@ -376,6 +377,7 @@ Partial Public Class JKDGV_Class
       For Each Item As ListItem In Okno_CheckBox_Filtr.CheckedListBox.CheckedItems
         Filtr &= "~" & Item.Value
       Next
+      Okno_CheckBox_Filtr.Dispose()
       JK_Rejestry.Rejestr_ZapiszPath("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Filtrowanie", Filtr, False)
       Filtruj_TextBox_Filtr = Filtr
 
@@ -452,10 +454,12 @@ Partial Public Class JKDGV_Class
           If _LocalDGV.Columns.Contains("GUID") Then
             _zaznaczone_Wiersze.AddItem(row.Index, row.DataBoundItem.Row.Item("Column_ID_AutoIncrement"), row.DataBoundItem.Row.Item("GUID"), False)
           Else
-            _zaznaczone_Wiersze.AddItem(row.Index, row.DataBoundItem.Row.Item("Column_ID_AutoIncrement"), Guid.NewGuid, False)
+            _zaznaczone_Wiersze.AddItem(row.Index, row.DataBoundItem.Row.Item("Column_ID_AutoIncrement"), row.DataBoundItem.Row.Item("GUID"), False)
           End If
 
 
+        Else
+          row.Cells("Column_CheckBox").Value = False
         End If
       Next
       ' Enabled states are updated once, after all rows are processed.

@@ -478,4 +478,23 @@ Public Class GridTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Rows_ticked_by_GUID_replace_the_earlier_ticks()
+        Dim dt = Tabela()
+        dt.Columns.Add("GUID", GetType(Guid))
+        For Each r As DataRow In dt.Rows : r("GUID") = Guid.NewGuid : Next
+        Using o = Otworz("Form_Test_Grid_GUID", dt:=dt)
+            Try
+                Menu(o.H.Header_ContextMenuStrip_Cells, 0, o.DGV.Columns("Nazwa").Index, o.H.Header_TSMI_Cells_Zaznacz)
+                Dim wybrane As New List(Of Guid) From {CType(dt.Rows(1)("GUID"), Guid), CType(dt.Rows(3)("GUID"), Guid)}
+                o.G.Ustaw_Zaznaczone_Wiersze_By_GUID(wybrane)
+                Application.DoEvents()
+                Assert.Equal({"Beta", "Delta"}, o.G.Oddaj_Zaznaczone_Wiersze("Nazwa").Cast(Of String))
+                Assert.Equal(2, o.G.GetChecked_Dictionary.Count)
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
 End Class
