@@ -179,7 +179,7 @@ Partial Public Class JKDGV_Class
                     End If
                     If IsNothing(_DGV_TylkoDoOdczytu) = False Then
                         nazwa_kolumny.DGV_TylkoDoOdczytu = _DGV_TylkoDoOdczytu.Value
-                        _DGV.Columns.Item(nazwa_kolumny.SQL_DataColumn_Select).ReadOnly = _DGV_TylkoDoOdczytu.Value
+                        _DGV.Columns.Item(nazwa_kolumny.SQL_DataColumn_Alias).ReadOnly = _DGV_TylkoDoOdczytu.Value
 
                     End If
 
@@ -193,7 +193,7 @@ Partial Public Class JKDGV_Class
                             _DGV.Columns.Item(nazwa_kolumny.SQL_DataColumn_Select).DefaultCellStyle.Format = _DGV_Display_Format
 
                         End If
-                        _DGV.Columns.Item(nazwa_kolumny.SQL_DataColumn_Select).DefaultCellStyle.ApplyStyle(_DGV.Columns.Item(nazwa_kolumny.SQL_DataColumn_Select).DefaultCellStyle)
+                        _DGV.Columns.Item(nazwa_kolumny.SQL_DataColumn_Alias).DefaultCellStyle.ApplyStyle(_DGV.Columns.Item(nazwa_kolumny.SQL_DataColumn_Alias).DefaultCellStyle)
 
                         If nazwa_kolumny.DGV_Typ_Kolumny = DGV_Typ_Kolumny_Enum._NumericUpDown And InStr(_DGV_Display_Format, ".") > 0 Then
                             ' The decimal places are the characters after the first ".", so "0.00"
