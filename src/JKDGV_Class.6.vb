@@ -27,10 +27,10 @@ Partial Public Class JKDGV_Class
             Dim _LocalSum = _TDataDGV.Compute("count([" & _LocalDGV.Columns("Column_CheckBox").DataPropertyName & "])", _LocalDGV.Columns("Column_CheckBox").DataPropertyName & " = True ")
 
 
-            ' The loop only runs when at least one table row already has the checkbox column True.
-            ' If the count is 0, no remembered ID is re-ticked, even when pZaznaczoneWiersze has
-            ' entries.
-            If _LocalSum > 0 Then
+            ' The loop runs when at least one table row already has the checkbox column True, or
+            ' when a list of remembered IDs is set, so remembered rows are re-ticked on a fresh
+            ' list too.
+            If _LocalSum > 0 OrElse IsNothing(pZaznaczoneWiersze) = False Then
                 For Each _tDGVRow As DataGridViewRow In _LocalDGV.Rows
                     ' DataBoundItem is used late-bound through .Row, so each grid row must be
                     ' bound to a row view that has Column_ID_AutoIncrement.
@@ -68,11 +68,11 @@ Partial Public Class JKDGV_Class
 
 #Region "JKDGV_Class - (Not Working Now, only for Future) JKDGV_Header_DGV_parentDGV_CellMouseDoubleClick for 'Egzemplarze' column"
     Private Sub JKDGV_Header_DGV_parentDGV_CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles _LocalDGV.CellMouseDoubleClick
-        ' A right double-click does nothing. The header row (-1) and cells already in edit mode
-        ' are skipped too.
+        ' A right double-click does nothing. The header row and the row headers (-1) and cells
+        ' already in edit mode are skipped too.
         If e.Button = MouseButtons.Right Then
 
-        ElseIf e.RowIndex <> -1 AndAlso _LocalDGV.Rows(e.RowIndex).Cells(e.ColumnIndex).IsInEditMode = False Then
+        ElseIf e.RowIndex <> -1 AndAlso e.ColumnIndex <> -1 AndAlso _LocalDGV.Rows(e.RowIndex).Cells(e.ColumnIndex).IsInEditMode = False Then
             ' The checkbox columns never get a replacement editor, and no editor is made unless
             ' the checkbox column is shown.
             If _Pokaz_Column_CheckBox = True AndAlso _LocalDGV.Columns(e.ColumnIndex).Name <> "Column_CheckBox_JKDGV_Header" AndAlso _LocalDGV.Columns(e.ColumnIndex).Name <> "Column_CheckBox" Then
@@ -94,11 +94,9 @@ Partial Public Class JKDGV_Class
                     Dim pValue As Object = _LocalDGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
                     Dim pCellNameWithIndex As String = "" : Dim pCellData As Object
 
-                    ' The value is read from the row of the first selected cell, not from
-                    ' e.RowIndex. At least one cell must be selected here, or SelectedCells(0)
-                    ' throws.
-                    If IsNothing(pKolumna.SQL_DataColumn_Alias) = False Then : pCellNameWithIndex = "Name_" & _LocalDGV.Rows(_LocalDGV.SelectedCells(0).RowIndex).Cells(pKolumna.SQL_DataColumn_Alias).ColumnIndex : pCellData = _LocalDGV.Rows(_LocalDGV.SelectedCells(0).RowIndex).Cells(pKolumna.SQL_DataColumn_Alias).Value
-                    Else : pCellNameWithIndex = "Name_" & _LocalDGV.Rows(_LocalDGV.SelectedCells(0).RowIndex).Cells(pKolumna.SQL_DataColumn_Select).ColumnIndex : pCellData = _LocalDGV.Rows(_LocalDGV.SelectedCells(0).RowIndex).Cells(pKolumna.SQL_DataColumn_Select).Value : End If
+                    ' The value is read from the row that was double-clicked.
+                    If IsNothing(pKolumna.SQL_DataColumn_Alias) = False Then : pCellNameWithIndex = "Name_" & _LocalDGV.Rows(e.RowIndex).Cells(pKolumna.SQL_DataColumn_Alias).ColumnIndex : pCellData = _LocalDGV.Rows(e.RowIndex).Cells(pKolumna.SQL_DataColumn_Alias).Value
+                    Else : pCellNameWithIndex = "Name_" & _LocalDGV.Rows(e.RowIndex).Cells(pKolumna.SQL_DataColumn_Select).ColumnIndex : pCellData = _LocalDGV.Rows(e.RowIndex).Cells(pKolumna.SQL_DataColumn_Select).Value : End If
 
                     Select Case pKolumna.DGV_Typ_Kolumny
                         Case DGV_Typ_Kolumny_Enum._Text
@@ -152,7 +150,7 @@ Partial Public Class JKDGV_Class
 
                         Case DGV_Typ_Kolumny_Enum._ComboBox
                             Dim pArray_TDT As DataTable
-                            Dim pDescription As String
+                            Dim pDescription As Object
                             Dim pValueCF As Object
                             Try
                                 Dim pListOfDistinctMemeberCBox As New ArrayList
@@ -209,9 +207,9 @@ Partial Public Class JKDGV_Class
                                         NewComboBoxCell = pComboBoxCell
 
                                     Catch ex As Exception
-                                        ' On a query failure NewComboBoxCell keeps the empty cell
-                                        ' created above, and the editor still opens with no items.
+                                        ' On a query failure no editor is opened.
                                         oo()
+                                        Exit Sub
                                     End Try
                                 Else
                                     Try
@@ -221,14 +219,15 @@ Partial Public Class JKDGV_Class
                                             For Each pComboBoxMember As String In pKolumna._ComboBox_DisplayDataValues
                                                 If pListOfDistinctMemeberCBox.Contains(pComboBoxMember) = False Then
                                                     pListOfDistinctMemeberCBox.Add(pComboBoxMember)
+                                                    pListDataWithValueParam.Add(New JK_ComboBox_Item_From_Array_Class(pComboBoxMember, pComboBoxMember))
                                                 End If
                                             Next
                                         Else
-                                            pListOfDistinctMemeberCBox.Add("Brak dostępnych wartości!")
+                                            pListDataWithValueParam.Add(New JK_ComboBox_Item_From_Array_Class("Brak dostępnych wartości!", Nothing))
                                         End If
 
                                         Dim pComboBoxCell As New JK_DGV_ComboBox_Cell
-                                        pComboBoxCell.DataSource = pListOfDistinctMemeberCBox
+                                        pComboBoxCell.DataSource = pListDataWithValueParam
                                         pComboBoxCell.DisplayMember = "Description"
                                         pComboBoxCell.ValueMember = "Value"
                                         NewComboBoxCell = pComboBoxCell
@@ -371,14 +370,14 @@ Partial Public Class JKDGV_Class
                             Case "System.String"
                                 ' Concatenating with "" turns Nothing into an empty string.
                                 _pKlasaTablicStruktur.Ustaw_Wartosc_Struktury(_pStructElement, _LocalDGV.Columns(_ColumnIndex).DataPropertyName, "" & _NewValue, _pStructElement.GetType)
-                            Case "System.Integer"
+                            Case "System.Int32"
                                 ' The dot is turned into a comma before conversion, e.g. "12.5"
                                 ' becomes "12,5". The text is then read with a comma as decimal
                                 ' separator.
                                 _pKlasaTablicStruktur.Ustaw_Wartosc_Struktury(_pStructElement, _LocalDGV.Columns(_ColumnIndex).DataPropertyName, CInt(("" & _NewValue).ToString.Replace(".", ",")) & "", _pStructElement.GetType)
                             Case "System.Double"
                                 _pKlasaTablicStruktur.Ustaw_Wartosc_Struktury(_pStructElement, _LocalDGV.Columns(_ColumnIndex).DataPropertyName, CDbl(("" & _NewValue).ToString.Replace(".", ",")) & "", _pStructElement.GetType)
-                            Case "System.Date"
+                            Case "System.DateTime"
                                 _pKlasaTablicStruktur.Ustaw_Wartosc_Struktury(_pStructElement, _LocalDGV.Columns(_ColumnIndex).DataPropertyName, JK_Data_Parse("" & _NewValue, "") & "", _pStructElement.GetType)
                             Case "System.Byte[]"
 
@@ -395,14 +394,17 @@ Partial Public Class JKDGV_Class
                         ' while the row changes. EndLoadData turns them back on and can throw if a
                         ' constraint no longer holds.
                         _Header.JKDGV_Header__PubliczneZrodloDanych.BeginLoadData()
-                        For Each _DataRow As DataRow In _Header.JKDGV_Header__PubliczneZrodloDanych.Rows
-                            If _DataRow.Item("GUID") = _LocalDGV.Rows(_RowIndex).Cells("GUID").Value Then
-                                _DataRow.Item(_LocalDGV.Columns(_ColumnIndex).DataPropertyName) = _NewValue
-                                ' Only the first table row with this GUID is updated.
-                                Exit For
-                            End If
-                        Next
-                        _Header.JKDGV_Header__PubliczneZrodloDanych.EndLoadData()
+                        Try
+                            For Each _DataRow As DataRow In _Header.JKDGV_Header__PubliczneZrodloDanych.Rows
+                                If _DataRow.Item("GUID") = _LocalDGV.Rows(_RowIndex).Cells("GUID").Value Then
+                                    _DataRow.Item(_LocalDGV.Columns(_ColumnIndex).DataPropertyName) = _NewValue
+                                    ' Only the first table row with this GUID is updated.
+                                    Exit For
+                                End If
+                            Next
+                        Finally
+                            _Header.JKDGV_Header__PubliczneZrodloDanych.EndLoadData()
+                        End Try
 
                         ' The error mark is cleared only after both targets were updated.
                         _LocalDGV.Rows(_RowIndex).Cells(_ColumnIndex).ErrorText = ""
@@ -417,6 +419,7 @@ Partial Public Class JKDGV_Class
             End If
         Catch ex As Exception
             oo()
+            If IsNothing(_Przekazany_Obiekt_Struktury) = False Then _LocalDGV.Rows(_RowIndex).Cells(_ColumnIndex).ErrorText = ex.Message
         End Try
 
     End Sub

@@ -277,6 +277,23 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub Ticked_rows_stay_ticked_when_the_list_is_filtered_by_a_cell_value()
+        Using o = Otworz("Form_Test_Grid_Filtr_Zaznaczone")
+            Try
+                For Each w As Integer In {1, 3}
+                    Menu(o.H.Header_ContextMenuStrip_Cells, w, o.DGV.Columns("Nazwa").Index, o.H.Header_TSMI_Cells_Zaznacz)
+                Next
+                Menu(o.H.Header_ContextMenuStrip_Cells, 1, o.DGV.Columns("Nazwa").Index, o.H.Header_TSMI_Cells_FiltrujWgCelli)
+                Assert.Equal({"Beta"}, o.Wartosci("Nazwa"))
+                Assert.Equal({"Beta"}, o.G.Oddaj_Zaznaczone_Wiersze("Nazwa").Cast(Of String))
+                Assert.Equal(1, o.G.GetChecked_Dictionary.Count)
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Column_layout_is_saved_per_window_and_restored_when_it_opens_again()
         Const nazwa As String = "Form_Test_Grid_Uklad"
         Try
@@ -438,6 +455,27 @@ Public Class GridTests
                 Next
                 Assert.True(CType(o.DGV.Rows(5).Cells("M"), JK_DGV_TextBox_Cell).MultiLine)
                 Assert.Equal("1", JK_Rejestry.Rejestr_OdczytajPath("Ustawienia DGV", o.F.Name & ".DGV.DGV_Czy_EditOnGrid"))
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Combo_editor_of_a_fixed_list_starts_on_the_cell_value()
+        Dim dt As New DataTable
+        dt.Columns.Add("C", GetType(String))
+        dt.Rows.Add("A") : dt.Rows.Add("B")
+        Dim k As New JKDGV_Class.Kolumny_Class
+        Dim c = Kolumna("C", JKDGV_Class.DGV_Typ_Kolumny_Enum._ComboBox)
+        c._ComboBox_DisplayDataValues = New List(Of String) From {"A", "B"}
+        k.AddNew(c)
+        Using o = Otworz("Form_Test_Grid_Edycja_Lista", k, dt, False)
+            Try
+                o.G._Czy_EditOnGrid.Checked = True
+                o.DGV.CurrentCell = o.DGV.Rows(1).Cells("C")
+                Zdarzenie(o.DGV, "OnCellMouseDoubleClick", New DataGridViewCellMouseEventArgs(o.DGV.Columns("C").Index, 1, 5, 5, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)))
+                Assert.Equal(1, CType(o.DGV.Rows(1).Cells("C"), JK_DGV_ComboBox_Cell).SelectedIndex)
             Finally
                 Wyczysc_Rejestr(o.F.Name)
             End Try
