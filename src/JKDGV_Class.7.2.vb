@@ -16,10 +16,9 @@ Partial Public Class JKDGV_Class
                 Try
                     ' List.Find returns a default Kolumna_Class (Alias Nothing, Index 0) when
                     ' nothing matches, so the caller never gets Nothing back. The match ignores
-                    ' case and surrounding spaces, and the first entry wins when aliases repeat. A
-                    ' Nothing alias in the argument or in any entry checked throws, and the catch
-                    ' leaves the default structure.
-                    pomKolumna = Kolumny.Find(Function(p) p.SQL_DataColumn_Alias.Trim.ToUpper = Column_Alias.Trim.ToUpper)
+                    ' case and surrounding spaces, and the first entry wins when aliases repeat.
+                    ' Entries with a Nothing alias are skipped.
+                    pomKolumna = Kolumny.Find(Function(p) Not IsNothing(p.SQL_DataColumn_Alias) AndAlso p.SQL_DataColumn_Alias.Trim.ToUpper = Column_Alias.Trim.ToUpper)
                 Catch ex As Exception
                     MsgBox("Oddaj_Kolumne(Column_Alias as string)")
                 End Try
@@ -56,7 +55,7 @@ Partial Public Class JKDGV_Class
                     ' with it. For example, " nazwa " finds an entry with alias "NAZWA".
                     Column_Alias = Column_Alias.Trim.ToUpper
                     For _idx As Integer = 0 To Kolumny.Count - 1
-                        If Kolumny(_idx).SQL_DataColumn_Alias.Trim.ToUpper = Column_Alias Then
+                        If Not IsNothing(Kolumny(_idx).SQL_DataColumn_Alias) AndAlso Kolumny(_idx).SQL_DataColumn_Alias.Trim.ToUpper = Column_Alias Then
                             pom_ContainsKey = True : Exit For
                         End If
                     Next
@@ -184,7 +183,7 @@ Partial Public Class JKDGV_Class
                     _col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     _col.Resizable = DataGridViewTriState.[False]
                     _col.HeaderText = " " & vbCrLf & " "
-                    Select Case _column.Name
+                    Select Case _col.Name
                         Case "Column_CheckBox_JKDGV_Footer"
                             ' This fixed 24-pixel column is frozen at display position 0, so it
                             ' stays at the left edge when the grid scrolls horizontally.
@@ -212,7 +211,7 @@ Partial Public Class JKDGV_Class
                         JKDGV_Footer__Pokaz_Column_CheckBox_ColumnIndex = JKDGV_Footer__parentDGV.Columns("Column_CheckBox").Index
                     End If
                     'Kopiowanie właściwości FillWeight pomiedzy DGV a DGV_Footer.
-                    If Me.Columns.Count > _column.Index Then Me.Columns(_column.Index).FillWeight = _column.FillWeight
+                    _col.FillWeight = _column.FillWeight
 
                     ' The footer has exactly one row. It is created with the first added column,
                     ' and every summary tag lives in Rows(0).
