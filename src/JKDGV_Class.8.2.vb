@@ -161,7 +161,7 @@ Partial Public Class JKDGV_Class
 
             ' The footer column for the checkbox column has the parent column's name plus
             ' "_JKDGV_Footer". It gets no summary menu.
-            If Me.Columns(m(2)).Name = JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName & "_JKDGV_Footer" Then
+            If m(2) > -1 AndAlso Me.Columns(m(2)).Name = JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName & "_JKDGV_Footer" Then
                 e.Cancel = True
             End If
 
@@ -276,9 +276,10 @@ Partial Public Class JKDGV_Class
                 Case "TSMI_WierszSum_KasujSumy".ToUpper
 
                     ' Resets every footer column, not just the clicked one, and writes Brak to the
-                    ' registry for each. Each cell is expected to already hold its Tag array here.
+                    ' registry for each. A cell with no Tag array yet is given one here.
                     For Each columnId As DataGridViewColumn In Me.Columns
 
+                        If IsNothing(Me.Rows(m(1)).Cells(columnId.Index).Tag) Then Me.Rows(m(1)).Cells(columnId.Index).Tag = New Object() {JK_Hydra.Rodzaj_Sumowania.Brak, False}
                         Me.Rows(m(1)).Cells(columnId.Index).Tag(0) = JK_Hydra.Rodzaj_Sumowania.Brak
                         Me.Rows(m(1)).Cells(columnId.Index).Value = Nothing
                         ' Replaced inside the loop, so the list is empty once the loop ends
