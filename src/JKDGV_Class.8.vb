@@ -102,9 +102,9 @@ Partial Public Class JKDGV_Class
                     End If
                     If Not IsNothing(_DGV_TylkoDoOdczytu) Then
                         t.DGV_TylkoDoOdczytu = _DGV_TylkoDoOdczytu.Value
-                        ' The grid column is found by the SELECT text; a name the grid does not
-                        ' hold throws and ends in the message box.
-                        _DGV.Columns(t.SQL_DataColumn_Select).ReadOnly = _DGV_TylkoDoOdczytu.Value
+                        ' The grid column is found by the alias when one is set, otherwise by the
+                        ' SELECT text; a name the grid does not hold throws and ends in the message box.
+                        _DGV.Columns(If(Not IsNothing(t.SQL_DataColumn_Alias) AndAlso t.SQL_DataColumn_Alias.Trim <> "", t.SQL_DataColumn_Alias, t.SQL_DataColumn_Select)).ReadOnly = _DGV_TylkoDoOdczytu.Value
                     End If
                     If Not IsNothing(_DGV_Display_Format) Then
                         t.DGV_Display_Format = _DGV_Display_Format
@@ -116,7 +116,7 @@ Partial Public Class JKDGV_Class
                         Else
                             _DGV.Columns(t.SQL_DataColumn_Select).DefaultCellStyle.Format = _DGV_Display_Format
                         End If
-                        _DGV.Columns(t.SQL_DataColumn_Select).DefaultCellStyle.ApplyStyle(_DGV.Columns(t.SQL_DataColumn_Select).DefaultCellStyle)
+                        _DGV.Columns(If(Not IsNothing(t.SQL_DataColumn_Alias) AndAlso t.SQL_DataColumn_Alias.Trim <> "", t.SQL_DataColumn_Alias, t.SQL_DataColumn_Select)).DefaultCellStyle.ApplyStyle(_DGV.Columns(If(Not IsNothing(t.SQL_DataColumn_Alias) AndAlso t.SQL_DataColumn_Alias.Trim <> "", t.SQL_DataColumn_Alias, t.SQL_DataColumn_Select)).DefaultCellStyle)
 
                         ' This check runs after the type is set above, so a type passed in the
                         ' same call counts. Decimal places are the characters after the first dot:
@@ -162,10 +162,10 @@ Partial Public Class JKDGV_Class
             If Not IsNothing(Kolumny) Then
 
                 Try
-                    ' Compares only the alias, not the SELECT text. An entry with a Nothing alias
-                    ' checked before a match throws and ends in the message box. With no match, on
+                    ' Compares only the alias, not the SELECT text. Entries with a Nothing alias
+                    ' are skipped. With no match, on
                     ' error, or with no list, the caller gets an empty Kolumna_Class.
-                    _Kolumna_Class = Kolumny.Find(Function(p) p.SQL_DataColumn_Alias.Trim.ToUpper = Column_Alias.Trim.ToUpper)
+                    _Kolumna_Class = Kolumny.Find(Function(p) Not IsNothing(p.SQL_DataColumn_Alias) AndAlso p.SQL_DataColumn_Alias.Trim.ToUpper = Column_Alias.Trim.ToUpper)
 
                     Return _Kolumna_Class
                 Catch ex As Exception
@@ -207,11 +207,11 @@ Partial Public Class JKDGV_Class
             Dim Ret As Boolean = False
             If Not IsNothing(Kolumny) Then
                 Try
-                    ' Only the alias is compared. A Nothing alias met before a match shows the
-                    ' message and gives False.
+                    ' Only the alias is compared. Entries with a Nothing alias are
+                    ' skipped.
                     Column_Alias = Column_Alias.Trim.ToUpper
                     For i = 0 To Kolumny.Count - 1
-                        If Kolumny(i).SQL_DataColumn_Alias.Trim.ToUpper = Column_Alias Then
+                        If Not IsNothing(Kolumny(i).SQL_DataColumn_Alias) AndAlso Kolumny(i).SQL_DataColumn_Alias.Trim.ToUpper = Column_Alias Then
                             Ret = True
                             Exit For
                         End If
@@ -403,7 +403,7 @@ Partial Public Class JKDGV_Class
                     ' The check-box column stays a fixed 24 pixels wide, first and frozen. Other
                     ' footer columns copy width, sizing, position and freezing from the parent
                     ' column, so each total stays under its column.
-                    If ParentColumn.Name = "Column_CheckBox_JKDGV_Footer" Then
+                    If ParentColumn.Name = "Column_CheckBox" Then
 
                         Nowa_Kolumna_JKDGV_Footer.Width = 24
                         Nowa_Kolumna_JKDGV_Footer.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
@@ -430,11 +430,7 @@ Partial Public Class JKDGV_Class
                     If Nowa_Kolumna_JKDGV_Footer.Name = "Column_CheckBox_JKDGV_Footer" Then
                         JKDGV_Footer__Pokaz_Column_CheckBox_ColumnIndex = JKDGV_Footer__parentDGV.Columns("Column_CheckBox").Index
                     End If
-                    ' This is indexed by the parent's index, which points at the new footer column
-                    ' only while footer columns are added in the parent's column order.
-                    If Me.Columns.Count > ParentColumn.Index Then
-                        Me.Columns(ParentColumn.Index).FillWeight = ParentColumn.FillWeight
-                    End If
+                    Nowa_Kolumna_JKDGV_Footer.FillWeight = ParentColumn.FillWeight
 
                     ' The footer holds a single row for the totals, added together with its first
                     ' column.
