@@ -196,8 +196,8 @@ Partial Public Class JKDGV_Class
             If czy_OdwrocWybor = True Then
 
                 For Each item As DataGridViewRow In Me.JKDGV_Footer__parentDGV.Rows
-                    ' A Nothing value counts as unticked, the same as False.
-                    If IsNothing(item.Cells(colIND_CheckBox).Value) = True Or item.Cells(colIND_CheckBox).Value = False Then
+                    ' A Nothing or database null value counts as unticked, the same as False.
+                    If IsNothing(item.Cells(colIND_CheckBox).Value) = True OrElse IsDBNull(item.Cells(colIND_CheckBox).Value) = True OrElse item.Cells(colIND_CheckBox).Value = False Then
                         pom_Where = pom_Where & item.Cells(colIND_ID).Value & ", "
                     End If
                 Next
@@ -635,7 +635,12 @@ Partial Public Class JKDGV_Class
                 Dim myForm As Form = Me.FindForm
 
                 If IsNothing(myForm) = False Then
-                    Me.Columns.Insert(e.Column.Index, e.Column)
+                    ' The removed column's own index is gone; a footer column stands at its parent
+                    ' column's index. The add lock is lifted, or OnColumnAdded removes it again.
+                    Dim pomKolumna As DataGridViewColumn = Me.JKDGV_Footer__parentDGV.Columns(e.Column.Name.Replace("_JKDGV_Footer", ""))
+                    Me.JKDGV_Footer__killAddColumns = False
+                    Me.Columns.Insert(If(IsNothing(pomKolumna), Me.Columns.Count, Math.Min(pomKolumna.Index, Me.Columns.Count)), e.Column)
+                    Me.JKDGV_Footer__killAddColumns = True
                 End If
 
             End If
