@@ -206,7 +206,7 @@ Partial Public Class JKDGV_Class
             ' Footer columns take the parent column name plus "_JKDGV_Footer". For example,
             ' "Column_CheckBox" becomes "Column_CheckBox_JKDGV_Footer". The menu is cancelled on
             ' the tick-box column because that column has no total.
-            If Me.Columns.Item(pIndeksy_Kolumn_Wierszy(2)).Name = JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName & "_JKDGV_Footer" Then
+            If pIndeksy_Kolumn_Wierszy(2) > -1 AndAlso Me.Columns.Item(pIndeksy_Kolumn_Wierszy(2)).Name = JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName & "_JKDGV_Footer" Then
                 e.Cancel = True
             End If
 
