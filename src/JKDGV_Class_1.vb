@@ -145,7 +145,7 @@ Partial Public Class JKDGV_Class
         '#End Region
 
         '#Region "Formatowanie kolorow wiersza i debugowanie"
-        If _Kolumny_New.ContainsKey(_LocalDGV.Columns(e.ColumnIndex).Name.ToUpper) Then
+        If e.ColumnIndex >= 0 AndAlso _Kolumny_New.ContainsKey(_LocalDGV.Columns(e.ColumnIndex).Name.ToUpper) Then
             Dim Kolumna As Kolumny_Class.Kolumna_Class
             Kolumna = _Kolumny_New.Oddaj_Kolumne(_LocalDGV.Columns(e.ColumnIndex).Name.ToUpper)
 
@@ -167,6 +167,7 @@ Partial Public Class JKDGV_Class
                     ' Measured at the cell width with LineLimit, so the height returned counts
                     ' only whole wrapped lines.
                     Dim requiredSize As SizeF = e.Graphics.MeasureString(e.FormattedValue, e.CellStyle.Font, e.CellBounds.Size.Width, MySG)
+                    MySG.Dispose()
 
                     If requiredSize.Height > e.CellBounds.Height Then
                         If Not e.CellStyle.WrapMode = DataGridViewTriState.False Then
@@ -198,7 +199,7 @@ Partial Public Class JKDGV_Class
                     _ColorName = Color.FromName(Kolumna.DGV_Display_Font_Color_Warunek.Split("^")(0))
                     If _ColorName.IsKnownColor = True Then
                         Dim _Warunek_Kolorowania As String = Kolumna.DGV_Display_Font_Color_Warunek.Split("^")(1)
-                        Dim _Value As String = e.Value.ToString.Trim
+                        Dim _Value As String = If(e.Value Is Nothing, "", e.Value.ToString.Trim)
                         Dim wynikWarunku As Boolean = False
                         Try
 
@@ -281,7 +282,7 @@ Partial Public Class JKDGV_Class
                         _ColorName = Color.FromName(item.Kolor_Czcionki_Pola)
                         If _ColorName.IsKnownColor = True Then
                             Dim _Warunek_Kolorowania As String = item.Warunek
-                            Dim _Value As String = e.Value.ToString.Trim
+                            Dim _Value As String = If(e.Value Is Nothing, "", e.Value.ToString.Trim)
                             Dim wynikWarunku As Boolean = False
                             Try
                                 Dim _Compute2 As Object
