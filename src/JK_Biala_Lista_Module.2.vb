@@ -29,13 +29,17 @@ Public Module JK_Biala_Lista_Module
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
             Dim Request As WebRequest = WebRequest.Create(New Uri("https://wl-api.mf.gov.pl/api/search/nips/" & String.Join(",", _Szukane_Nipy) & "?date=" & Format(Now, "yyyy-MM-dd")))
             Request.Method = "GET"
-            Dim Response As WebResponse = Request.GetResponse()
-            Dim ResponseStream As Stream = Response.GetResponseStream()
-            Dim ResponseReader As StreamReader = New StreamReader(ResponseStream)
-            Dim _s As String = ResponseReader.ReadToEnd()
-            ResponseStream.Close()
-            ResponseReader.Close()
-            Response.Close()
+            Dim _s As String = ""
+            Using Response As WebResponse = Request.GetResponse()
+                Using ResponseStream As Stream = Response.GetResponseStream()
+                    Using ResponseReader As StreamReader = New StreamReader(ResponseStream)
+                        _s = ResponseReader.ReadToEnd()
+                        ResponseStream.Close()
+                        ResponseReader.Close()
+                        Response.Close()
+                    End Using
+                End Using
+            End Using
 
             Dim Output As New Dictionary(Of String, String)
 
@@ -60,8 +64,11 @@ Public Module JK_Biala_Lista_Module
                     If _Element.Trim <> "" Then
                         Dim _Nip As String = Mid(_Element, InStr(_Element, """") + 1)
                         _Nip = Mid(_Nip, 1, InStr(_Nip, """") - 1)
-                        Dim accountNumbersX As String = Mid(_Element, InStr(_Element, """accountNumbers"":[") + Len("""accountNumbers"":["))
-                        accountNumbersX = Mid(accountNumbersX, 1, InStr(accountNumbersX, "]") - 1)
+                        Dim accountNumbersX As String = ""
+                        If InStr(_Element, """accountNumbers"":[") > 0 Then
+                            accountNumbersX = Mid(_Element, InStr(_Element, """accountNumbers"":[") + Len("""accountNumbers"":["))
+                            accountNumbersX = Mid(accountNumbersX, 1, InStr(accountNumbersX, "]") - 1)
+                        End If
 
                         _Wynik.RachunkiBankowe.Add(_Nip, accountNumbersX.Trim.Replace("""", ""))
                     End If
@@ -90,13 +97,17 @@ Public Module JK_Biala_Lista_Module
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
             Dim Request As WebRequest = WebRequest.Create(New Uri("https://wl-api.mf.gov.pl/api/search/bank-accounts/" & String.Join(",", _Szukane_RachunkiBankowe) & "?date=" & Format(Now, "yyyy-MM-dd")))
             Request.Method = "GET"
-            Dim Response As WebResponse = Request.GetResponse()
-            Dim ResponseStream As Stream = Response.GetResponseStream()
-            Dim ResponseReader As StreamReader = New StreamReader(ResponseStream)
-            Dim _s As String = ResponseReader.ReadToEnd()
-            ResponseStream.Close()
-            ResponseReader.Close()
-            Response.Close()
+            Dim _s As String = ""
+            Using Response As WebResponse = Request.GetResponse()
+                Using ResponseStream As Stream = Response.GetResponseStream()
+                    Using ResponseReader As StreamReader = New StreamReader(ResponseStream)
+                        _s = ResponseReader.ReadToEnd()
+                        ResponseStream.Close()
+                        ResponseReader.Close()
+                        Response.Close()
+                    End Using
+                End Using
+            End Using
 
             Dim Output As New Dictionary(Of String, String)
 
@@ -125,7 +136,7 @@ Public Module JK_Biala_Lista_Module
                             Dim accountNumbersX As String = Mid(_Element, InStr(_Element, """accountNumbers"":[") + Len("""accountNumbers"":["))
                             accountNumbersX = Mid(accountNumbersX, 1, InStr(accountNumbersX, "]") - 1)
 
-                            _Wynik.RachunkiBankowe.Add(_Nip, accountNumbersX.Trim.Replace("""", ""))
+                            _Wynik.RachunkiBankowe(_Nip) = accountNumbersX.Trim.Replace("""", "")
                         End If
                     End If
                 Next

@@ -32,14 +32,16 @@ Public Module JK_Biala_Lista_Module
             req.Method = "GET"
 
 
-            Dim resp As WebResponse = req.GetResponse()
-            Dim dataStream As IO.Stream = resp.GetResponseStream()
-            Dim sr As New IO.StreamReader(dataStream)
-            Dim Deserializacja As String = sr.ReadToEnd
+            Dim Deserializacja As String
+            Using resp As WebResponse = req.GetResponse()
+                Dim dataStream As IO.Stream = resp.GetResponseStream()
+                Dim sr As New IO.StreamReader(dataStream)
+                Deserializacja = sr.ReadToEnd
 
-            dataStream.Close()
-            sr.Close()
-            resp.Close()
+                dataStream.Close()
+                sr.Close()
+                resp.Close()
+            End Using
 
             Dim _Dane_Odp As New Dictionary(Of String, String)
 
@@ -76,8 +78,11 @@ Public Module JK_Biala_Lista_Module
                         _ID = Mid(_ID, 1, InStr(_ID, """") - 1)
 
 
-                        Dim Rachunki_Bankowe As String = Mid(_Wezel, InStr(_Wezel, """accountNumbers"":[") + Len("""accountNumbers"":["))
-                        Rachunki_Bankowe = Mid(Rachunki_Bankowe, 1, InStr(Rachunki_Bankowe, "]") - 1)
+                        Dim Rachunki_Bankowe As String = ""
+                        If InStr(_Wezel, """accountNumbers"":[") > 0 Then
+                            Rachunki_Bankowe = Mid(_Wezel, InStr(_Wezel, """accountNumbers"":[") + Len("""accountNumbers"":["))
+                            Rachunki_Bankowe = Mid(Rachunki_Bankowe, 1, InStr(Rachunki_Bankowe, "]") - 1)
+                        End If
 
                         _Odp.RachunkiBankowe.Add(_ID, Rachunki_Bankowe.Trim.Replace("""", ""))
                     End If

@@ -15,6 +15,15 @@ Public Class BialaListaTests
     End Sub
 
     <Fact>
+    Public Sub A_NIP_not_on_the_white_list_gets_no_accounts()
+        Using S As Serwer = Serwer.Uslugi(), Demo = Okna_Wczytane.Zamykaj_Okno_Demo()
+            Dim Odp = JK_Biala_Lista_Module.Obsluga_Biala_Lista_Wiele({"5261000036", "1111111111"})
+            Assert.Equal("", Odp.RachunkiBankowe("1111111111"))
+            Assert.Equal("35102010260000000004400000,11114020040000000009900000", Odp.RachunkiBankowe("5261000036"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Checks_bank_accounts_on_the_white_list()
         Using S As Serwer = Serwer.Uslugi(), Demo = Okna_Wczytane.Zamykaj_Okno_Demo()
             Dim Odp = JK_Biala_Lista_Module.Obsluga_Biala_Lista_Wiele_RachunkowBankowych({"68102010260000000004400182", "83114020040000000009900159"})
