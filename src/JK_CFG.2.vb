@@ -16,7 +16,7 @@ Public Module JK_CFG
 
     ''' <summary>
     ''' Saves one value under the key of parameter, database, application, workstation, user,
-    ''' session and profile. It updates the matching row and inserts a new one only when the update
+    ''' session, profile and type. It updates the matching row and inserts a new one only when the update
     ''' returns 0. _Baza must not be Nothing, because Trim is called on it.
     ''' </summary>
     Public Sub JK_CFG_Zapisz(_Parametr As String, _Wartosc As String, Optional _Baza As String = "", Optional _Aplikacja As String = Nothing, Optional _Stanowisko As String = Nothing, Optional _Uzytkownik As String = Nothing, Optional _SessionID As String = Nothing, Optional _Profil As String = Nothing, Optional _Uwagi As String = Nothing, Optional _Typ As MyApp_CFG_Parametry_Enum_Typ = MyApp_CFG_Parametry_Enum_Typ.Tekst, Optional _ListaWartosci As String = Nothing, Optional _GrupaPar As String = Nothing)
@@ -110,9 +110,9 @@ Public Module JK_CFG
             End If
 
 
-            ' These seven columns form the key. Type, remarks, value list and group are not part
-            ' of it, so a second save with a different type updates the same row.
-            Dim Warunki_Where_Stale As String = " CFG_Parametr = N'" & SQL_Tekst(_Parametr) & "' and CFG_Baza = N'" & SQL_Tekst(_Baza) & "' and CFG_Aplikacja = N'" & SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'" & SQL_Tekst(_SessionID) & "' and CFG_Profil = N'" & SQL_Tekst(_Profil) & "'"
+            ' These seven columns and the type form the key. Remarks, value list and group are not
+            ' part of it, so a second save with a different type inserts a separate row.
+            Dim Warunki_Where_Stale As String = " CFG_Typ = N'" & My_CFG_Typ & "' and CFG_Parametr = N'" & SQL_Tekst(_Parametr) & "' and CFG_Baza = N'" & SQL_Tekst(_Baza) & "' and CFG_Aplikacja = N'" & SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'" & SQL_Tekst(_SessionID) & "' and CFG_Profil = N'" & SQL_Tekst(_Profil) & "'"
 
 
 

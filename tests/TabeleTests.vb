@@ -117,6 +117,21 @@ Public Class TabeleTests
     End Sub
 
     <Fact>
+    Public Sub Odczyt_ustawienia_jako_tekst_nie_nadpisuje_listy_o_tej_samej_nazwie()
+        Module_JK_Tabele.Tabela_WykonajPolecenie("DELETE FROM dbo.JK_CFG WHERE CFG_Parametr LIKE N'TabeleTests%'", True)
+        Dim Lista = JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ.CheckBoxList
+
+        ' The ticked items kept as a list; a reader of the same name as text finds no text and
+        ' keeps its default as text.
+        JK_CFG.JK_CFG_Zapisz("TabeleTests_Typ", "Nazwa~NIP", SqlSerwer.Baza_Firmy, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Lista, Nothing, Nothing)
+        Assert.Equal("5", JK_CFG.JK_CFG_Odczytaj_Wartosc("TabeleTests_Typ", SqlSerwer.Baza_Firmy, "5"))
+
+        Dim Zaznaczone = JK_CFG.JK_CFG_Odczytaj_ArrayList("TabeleTests_Typ", SqlSerwer.Baza_Firmy, JK_CFG.JK_CFG_Parametr_Odczytaj_Wartosci_ParametrTyp_Enum.Rowna_Sie, Lista, "My.Application.Info.AssemblyName", "My.User.Name", "My.Computer.Name", "Podstawowy", "")
+        Assert.Equal("Nazwa~NIP", CType(Assert.Single(Zaznaczone), Object())(1))
+        Assert.Equal("5", JK_CFG.JK_CFG_Odczytaj_Wartosc("TabeleTests_Typ", SqlSerwer.Baza_Firmy, "6"))
+    End Sub
+
+    <Fact>
     Public Sub Aktualizacja_tabel_mapowan_dodaje_kolumne_do_starszej_tabeli_a_ponowna_niczego_nie_zmienia()
         ' The mapping table as an earlier version left it (without the company's acronym), with a
         ' mapping in it; no table of mapping elements yet.
