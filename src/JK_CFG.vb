@@ -2,8 +2,8 @@ Option Explicit On
 Option Strict Off
 ''' <summary>
 ''' Reads and writes options in dbo.JK_CFG. Each row is keyed by parameter, company database,
-''' application, workstation, user, session ID and profile. The read functions here always match an
-''' empty session ID.
+''' application, workstation, user, session ID and profile. The read functions here match an empty
+''' session ID unless one is given.
 ''' </summary>
 Public Module JK_CFG
 
@@ -34,8 +34,8 @@ Public Module JK_CFG
     End Function
 
     ''' <summary>
-    ''' Updates the row matching the seven key columns, or inserts one if none matches. On an
-    ''' existing row only CFG_Wartosc changes; type, notes, value list and group are written only on
+    ''' Updates the row matching the seven key columns and the type, or inserts one if none matches.
+    ''' On an existing row only CFG_Wartosc changes; notes, value list and group are written only on
     ''' insert.
     ''' </summary>
     Public Sub JK_CFG_Zapisz(ByVal _Parametr As String, ByVal _Wartosc As String, Optional ByVal _Baza As String = "", Optional ByVal _Aplikacja As String = Nothing, Optional ByVal _Stanowisko As String = Nothing, Optional ByVal _Uzytkownik As String = Nothing, Optional ByVal _SessionID As String = Nothing, Optional ByVal _Profil As String = Nothing, Optional ByVal _Uwagi As String = Nothing, Optional ByVal _Typ As JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ = JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ.Tekst, Optional ByVal _ListaWartosci As String = Nothing, Optional ByVal _GrupaPar As String = Nothing)
@@ -63,8 +63,8 @@ Public Module JK_CFG
             If IsNothing(_Aplikacja) OrElse _Aplikacja.Trim = "" Then _Aplikacja = My.Application.Info.AssemblyName
             If IsNothing(_Stanowisko) OrElse _Stanowisko.Trim = "" Then _Stanowisko = My.Computer.Name
             If IsNothing(_Uzytkownik) OrElse _Uzytkownik.Trim = "" Then _Uzytkownik = My.User.Name
-            ' A Nothing session ID is stored as empty. The readers only find rows whose
-            ' CFG_SessionID is empty.
+            ' A Nothing session ID is stored as empty. Readers given no session ID only find rows
+            ' whose CFG_SessionID is empty.
             If IsNothing(_SessionID) Then _SessionID = ""
             If IsNothing(_Profil) OrElse _Profil.Trim = "" Then _Profil = "Podstawowy"
             If IsNothing(_Uwagi) Then _Uwagi = ""
@@ -88,10 +88,10 @@ Public Module JK_CFG
             If IsNothing(_ListaWartosci) Then _ListaWartosci = ""
             If IsNothing(_GrupaPar) Then _GrupaPar = ""
 
-            ' CFG_Typ is not part of this key. A write under a different type therefore updates an
-            ' existing row with the same key and keeps that row's old CFG_Typ.
+            ' CFG_Typ is part of this key, as in the readers. A write under a different type
+            ' inserts a separate row.
             Dim _Where As String =
-                          " CFG_Parametr = N'" & JK_SQL_Tekst(_Parametr) & "' and CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'" & JK_SQL_Tekst(_SessionID) & "' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
+                          " CFG_Typ = N'" & _Typ_Nazwa & "' and CFG_Parametr = N'" & JK_SQL_Tekst(_Parametr) & "' and CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'" & JK_SQL_Tekst(_SessionID) & "' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
 
             ' A result of 0 from the update is what triggers the insert below. Any other result
             ' leaves the table as updated.
@@ -348,20 +348,20 @@ Public Module JK_CFG
             Case JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ.Tablica : _Typ_Nazwa = "Tablica"
         End Select
 
-        ' _SessionID is not used in any of these filters. Every mode matches only rows with an
+        ' Every mode matches the given _SessionID; a Nothing session ID matches only rows with an
         ' empty session ID.
         Select Case _Dopasowanie
             Case JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum.Rowna_Sie
-                _Where = " CFG_Typ = N'" & _Typ_Nazwa & "' and CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Parametr = N'" & JK_SQL_Tekst(_Parametr) & "' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
+                _Where = " CFG_Typ = N'" & _Typ_Nazwa & "' and CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Parametr = N'" & JK_SQL_Tekst(_Parametr) & "' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'" & JK_SQL_Tekst(_SessionID) & "' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
 
             Case JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum.Like_Zawiera_Sie
-                _Where = " CFG_Typ = N'" & _Typ_Nazwa & "' and  CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Parametr Like N'%" & JK_SQL_Tekst(_Parametr) & "%' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
+                _Where = " CFG_Typ = N'" & _Typ_Nazwa & "' and  CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Parametr Like N'%" & JK_SQL_Tekst(_Parametr) & "%' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'" & JK_SQL_Tekst(_SessionID) & "' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
             Case JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum.Like_Nie_Zawiera
-                _Where = " CFG_Typ = N'" & _Typ_Nazwa & "' and  CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Parametr Not Like N'%" & JK_SQL_Tekst(_Parametr) & "%' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
+                _Where = " CFG_Typ = N'" & _Typ_Nazwa & "' and  CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Parametr Not Like N'%" & JK_SQL_Tekst(_Parametr) & "%' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'" & JK_SQL_Tekst(_SessionID) & "' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
             Case JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum.Like_Zaczyna_Sie_Od
-                _Where = " CFG_Typ = N'" & _Typ_Nazwa & "' and  CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Parametr Like N'" & JK_SQL_Tekst(_Parametr) & "%' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
+                _Where = " CFG_Typ = N'" & _Typ_Nazwa & "' and  CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Parametr Like N'" & JK_SQL_Tekst(_Parametr) & "%' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'" & JK_SQL_Tekst(_SessionID) & "' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
             Case JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum.Like_Konczy_Sie_Na
-                _Where = " CFG_Typ = N'" & _Typ_Nazwa & "' and  CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Parametr Like N'%" & JK_SQL_Tekst(_Parametr) & "' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
+                _Where = " CFG_Typ = N'" & _Typ_Nazwa & "' and  CFG_Baza = N'" & JK_SQL_Tekst(_Baza) & "' and CFG_Parametr Like N'%" & JK_SQL_Tekst(_Parametr) & "' and CFG_Aplikacja = N'" & JK_SQL_Tekst(_Aplikacja) & "' and CFG_Stanowisko = N'" & JK_SQL_Tekst(_Stanowisko) & "' and CFG_Uzytkownik = N'" & JK_SQL_Tekst(_Uzytkownik) & "' and CFG_SessionID = N'" & JK_SQL_Tekst(_SessionID) & "' and CFG_Profil = N'" & JK_SQL_Tekst(_Profil) & "'"
 
         End Select
 
@@ -376,8 +376,8 @@ Public Module JK_CFG
         ' Example: a stored value of "  " with a default of "5" writes "5" and returns it. A
         ' stored value of "" with a default of "" writes nothing and returns "".
         If _Wartosc.Trim = "" And If(_Wartosc, "").ToString.Trim <> _Dopisz_Wartosc_Valrelio_Nie_Ma.Trim Then
-            ' With a non-empty _SessionID the default goes into a row that this lookup never
-            ' matches, so the next read finds nothing again and writes it again.
+            ' With a non-empty _SessionID the default goes into the row for that session ID,
+            ' which this lookup matches on the next read.
             JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Valrelio_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, _SessionID, _Profil,
                    _Uwagi, _Typ, _ListaWartosci, _GrupaPar)
             _Wartosc = _Dopisz_Wartosc_Valrelio_Nie_Ma
