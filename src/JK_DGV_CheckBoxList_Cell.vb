@@ -209,15 +209,15 @@ Public Class JK_DGV_CheckBoxList_Cell
 
 
     ''' <summary>
-    ''' The ErrorIcon flag is toggled for the base call. When the grid requests that part, this
-    ''' removes it, so only the icon chosen in PaintErrorIcon is drawn.
+    ''' The ErrorIcon flag is removed for the base call, so only the icon chosen in
+    ''' PaintErrorIcon is drawn.
     ''' </summary>
     Protected Overrides Sub Paint(ByVal graphics As System.Drawing.Graphics, ByVal clipBounds As System.Drawing.Rectangle, ByVal cellBounds As System.Drawing.Rectangle, ByVal rowIndex As Integer,
             ByVal cellState As System.Windows.Forms.DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, ByVal errorText As String,
             ByVal cellStyle As System.Windows.Forms.DataGridViewCellStyle, ByVal advancedBorderStyle As System.Windows.Forms.DataGridViewAdvancedBorderStyle, ByVal paintParts As System.Windows.Forms.DataGridViewPaintParts)
 
         ' First paint the borders and background of the cell.
-        MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts Xor DataGridViewPaintParts.ErrorIcon)
+        MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts And Not DataGridViewPaintParts.ErrorIcon)
 
         'Jesli jakis blad
         If Not String.IsNullOrEmpty(errorText) Then
@@ -239,9 +239,13 @@ Public Class JK_DGV_CheckBoxList_Cell
             ' Only these two message texts draw an icon, matched as substrings. Any other error
             ' text leaves the icon area blank.
             If InStr(errorText, "Uzupełnij pole!") <> 0 Then
-                graphics.DrawImage(My.Resources.Uwaga_16x16, errorIconBounds)
+                Using uwaga As Bitmap = My.Resources.Uwaga_16x16
+                    graphics.DrawImage(uwaga, errorIconBounds)
+                End Using
             ElseIf InStr(errorText, "Zapisz dane!") <> 0 Then
-                graphics.DrawImage(JK_Polacz_Image(My.Resources.ZAPISZ_OK_16x16, 1, 1, 16, 16, My.Resources.Piorun_16x16, 1, 1, 16, 16, JK_Img_Struc.Size.Wielkosc_Image_16x16), errorIconBounds)
+                Using zapisz As Bitmap = My.Resources.ZAPISZ_OK_16x16, piorun As Bitmap = My.Resources.Piorun_16x16, polaczony As Image = JK_Polacz_Image(zapisz, 1, 1, 16, 16, piorun, 1, 1, 16, 16, JK_Img_Struc.Size.Wielkosc_Image_16x16)
+                    graphics.DrawImage(polaczony, errorIconBounds)
+                End Using
             End If
         End If
 
