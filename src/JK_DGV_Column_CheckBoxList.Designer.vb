@@ -95,7 +95,7 @@ Public Class JK_DGV_Column_CheckBoxList
         Set(ByVal value As System.Windows.Forms.DataGridViewCell)
 
             If Not value Is Nothing AndAlso _
-                Not value.[GetType]().IsAssignableFrom(GetType(JK_DGV_CheckBoxList_Cell)) Then
+                Not GetType(JK_DGV_CheckBoxList_Cell).IsAssignableFrom(value.[GetType]()) Then
 
                 Throw New InvalidCastException("Must be an CheckBoxList")
 
