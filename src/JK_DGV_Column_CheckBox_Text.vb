@@ -30,8 +30,8 @@ Public Class JK_DGV_Column_CheckBox_Text
         Set(value As String)
             Form_Status_Dodaj_Opis_Debug("Class JK_DGV_Column_CheckBox_Text => Text (SET): " & value, False, "", False)
             __Text = value
-            ' This CType relies on the CellTemplate setter below, which rejects template types
-            ' that this cell type cannot be assigned to.
+            ' This CType relies on the CellTemplate setter below, which rejects Nothing and any
+            ' template that is not this cell type or a type derived from it.
             Dim Komorka As JK_DGV_CheckBox_Text_Cell = CType(CellTemplate, JK_DGV_CheckBox_Text_Cell)
             Komorka.Label_Text = value
         End Set
@@ -120,9 +120,9 @@ Public Class JK_DGV_Column_CheckBox_Text
             Return MyBase.CellTemplate
         End Get
         Set(ByVal value As DataGridViewCell)
-            ' Nothing is let through. Any other template throws unless this cell type can be
-            ' assigned to that template's type.
-            If value IsNot Nothing AndAlso Not value.GetType().IsAssignableFrom(GetType(JK_DGV_CheckBox_Text_Cell)) Then
+            ' Nothing throws, and so does any template that is not this cell type or a type
+            ' derived from it.
+            If value Is Nothing OrElse Not GetType(JK_DGV_CheckBox_Text_Cell).IsAssignableFrom(value.GetType()) Then
                 Throw New InvalidCastException("Must be an Boolean")
             End If
             MyBase.CellTemplate = value
@@ -255,12 +255,17 @@ Class JK_DGV_CheckBox_Text_Cell
         rtCB.Width = 16
         rtCB.Height = 16
 
-        ' Only a value equal to 1 draws the checked image. Anything else, including the 0 from
-        ' DefaultNewRowValue, draws the unchecked one.
-        If value = 1 Then
-            graphics.DrawImage(My.Resources.Resources.CheckBox_Checked_16x16, rtCB)
+        ' Only a value equal to 1, or a true Boolean (also as the text "True" the editor writes
+        ' back to a text column), draws the checked image. Anything else, including the 0 from
+        ' DefaultNewRowValue and a null, draws the unchecked one.
+        If If(Boolean.TryParse(Convert.ToString(value), Nothing), CBool(value), Not IsDBNull(value) AndAlso value = 1) Then
+            Using pObraz As Bitmap = My.Resources.Resources.CheckBox_Checked_16x16
+                graphics.DrawImage(pObraz, rtCB)
+            End Using
         Else
-            graphics.DrawImage(My.Resources.Resources.CheckBox_UnChecked_16x16, rtCB)
+            Using pObraz As Bitmap = My.Resources.Resources.CheckBox_UnChecked_16x16
+                graphics.DrawImage(pObraz, rtCB)
+            End Using
         End If
 
         '---Rysuję Tekst---
@@ -278,7 +283,9 @@ Class JK_DGV_CheckBox_Text_Cell
                 ' rowIndex is used as an index into the table's DefaultView, so the grid rows must
                 ' be in the same order as that view.
                 Dim pDataTableIndex As Integer = CType(DataGridView.DataSource, DataTable).DefaultView.Table.Columns.Item(Label_Text_DataPropertyName).Ordinal
-                CB_Label_Text = CStr(CType(DataGridView.DataSource, DataTable).DefaultView.Item(rowIndex).Row.ItemArray(pDataTableIndex))
+                If rowIndex < CType(DataGridView.DataSource, DataTable).DefaultView.Count Then
+                    CB_Label_Text = Convert.ToString(CType(DataGridView.DataSource, DataTable).DefaultView.Item(rowIndex).Row.ItemArray(pDataTableIndex))
+                End If
             End If
         End If
 
@@ -319,7 +326,10 @@ Class JK_DGV_CheckBox_Text_Cell
         End Select
 
         'Rysuję tekst
-        graphics.DrawString(CB_Label_Text, DataGridView.Font, New System.Drawing.SolidBrush(cellStyle.ForeColor), rtt_CB_Text, LabelText_StringFormat)
+        Using pLabelBrush As New System.Drawing.SolidBrush(cellStyle.ForeColor)
+            graphics.DrawString(CB_Label_Text, DataGridView.Font, pLabelBrush, rtt_CB_Text, LabelText_StringFormat)
+        End Using
+        LabelText_StringFormat.Dispose()
     End Sub
 
     ''' <summary>
@@ -374,13 +384,15 @@ Class JK_DGV_CheckBox_Text_Cell
                 Dim pDataTableIndex As Integer = CType(DataGridView.DataSource, DataTable).DefaultView.Table.Columns.Item(Label_Text_DataPropertyName).Ordinal
                 ' This overwrites this cell's own Label_Text with the caption from the row, and
                 ' that value is then passed on to the control.
-                Label_Text = CStr(CType(DataGridView.DataSource, DataTable).DefaultView.Item(rowIndex).Row.ItemArray(pDataTableIndex))
+                If rowIndex < CType(DataGridView.DataSource, DataTable).DefaultView.Count Then
+                    Label_Text = Convert.ToString(CType(DataGridView.DataSource, DataTable).DefaultView.Item(rowIndex).Row.ItemArray(pDataTableIndex))
+                End If
             End If
         End If
         ctl.Label_Text = Me.Label_Text
 
         'Potem ustawiam Value
-        ctl.Checked = CBool(IIf(CBool(Value), True, False)) 'Jeżeli jest checked
+        ctl.Checked = CBool(IIf(Not IsDBNull(Value) AndAlso CBool(Value), True, False)) 'Jeżeli jest checked
     End Sub
 
 #Region "Właściwości komórki w trybie edycji"

@@ -166,6 +166,37 @@ Public Class GridColumnsTests
     End Sub
 
     <Fact>
+    Public Sub Check_box_with_label_column_paints_and_edits_a_row_without_values_and_the_new_row()
+        Dim dt As New DataTable
+        dt.Columns.Add("Wybor", GetType(String))
+        dt.Columns.Add("Opis", GetType(String))
+        ' "True" is what the editor writes back to a text column when the box is ticked.
+        dt.Rows.Add("True", "pierwszy")
+        dt.Rows.Add(DBNull.Value, DBNull.Value)
+        Dim kol As New JK_DGV_Column_CheckBox_Text With {.DataPropertyName = "Wybor", .Label_Text_DataPropertyName = "Opis"}
+        Dim f As New Form With {.Size = New Size(400, 200)}
+        Dim dgv As New DataGridView With {.Dock = DockStyle.Fill, .RowHeadersVisible = False, .AutoGenerateColumns = False}
+        dgv.Columns.Add(kol)
+        f.Controls.Add(dgv)
+        f.Show()
+        Try
+            dgv.DataSource = dt
+            ' Both rows and the new row below them are drawn.
+            Using bmp As New Bitmap(dgv.Width, dgv.Height)
+                dgv.DrawToBitmap(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height))
+            End Using
+            For Each w In {1, 2}
+                dgv.CurrentCell = dgv.Rows(w).Cells(0)
+                Assert.True(dgv.BeginEdit(False))
+                Assert.Equal("", Assert.IsType(Of JK_DGV_CheckBox_Text_EditingControl)(dgv.EditingControl).Label_Text)
+                dgv.CancelEdit()
+            Next
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Progress_bar_cell_fills_the_part_of_its_range_the_value_reaches()
         Dim dgv = Siatka(New JK_DGV_Column_ProgressBar(200, 0), 50)
         Try
