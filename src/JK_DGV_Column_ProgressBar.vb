@@ -4,8 +4,8 @@
 ''' </summary>
 Public Class JK_DGV_Column_ProgressBar
     Inherits DataGridViewTextBoxColumn
-    Public Sub New(Optional ByVal _Maximum As Integer = 0,
-       Optional ByVal _Mimimum As Integer = 100)
+    Public Sub New(Optional ByVal _Maximum As Integer = 100,
+       Optional ByVal _Mimimum As Integer = 0)
         ' The template must be set before Maximum and Mimimum, because their getters cast
         ' CellTemplate to JK_DGV_Column_ProgressBar_Cell.
         Me.CellTemplate = New JK_DGV_Column_ProgressBar_Cell
