@@ -204,6 +204,7 @@ Public Class JK_DGV_ComboBox_Cell
             ' queued.
             If czy_TextChange = True Then Return
             czy_TextChange = True
+            Try
 
             If IsNothing(value) Then
                 value = ""
@@ -260,7 +261,9 @@ Public Class JK_DGV_ComboBox_Cell
             ' The text is stored before validating because WalidujDane reads _CurrentText.
             _CurrentText = value
             WalidujDane()
-            czy_TextChange = False
+            Finally
+                czy_TextChange = False
+            End Try
         End Set
     End Property
 
@@ -483,9 +486,13 @@ Public Class JK_DGV_ComboBox_Cell
             ' Only these two texts produce an image; any other error text draws nothing. They
             ' match as substrings, and the first one checked wins if both appear.
             If InStr(errorText, "Uzupełnij pole!") <> 0 Then
-                graphics.DrawImage(My.Resources.Resources.Uwaga_16x16, errorIconBounds)
+                Using ikona As Bitmap = My.Resources.Resources.Uwaga_16x16
+                    graphics.DrawImage(ikona, errorIconBounds)
+                End Using
             ElseIf InStr(errorText, "Zapisz dane!") <> 0 Then
-                graphics.DrawImage(JK_Polacz_Image(My.Resources.Resources.ZAPISZ_OK_16x16, 1, 1, 16, 16, My.Resources.Resources.Piorun_16x16, 1, 1, 16, 16, JK_Funkcje_Graficzne.JK_Img_Struc.Size.Wielkosc_Image_16x16), errorIconBounds)
+                Using zapisz As Bitmap = My.Resources.Resources.ZAPISZ_OK_16x16, piorun As Bitmap = My.Resources.Resources.Piorun_16x16, polaczony As Image = JK_Polacz_Image(zapisz, 1, 1, 16, 16, piorun, 1, 1, 16, 16, JK_Funkcje_Graficzne.JK_Img_Struc.Size.Wielkosc_Image_16x16)
+                    graphics.DrawImage(polaczony, errorIconBounds)
+                End Using
 
             End If
         End If

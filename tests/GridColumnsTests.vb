@@ -72,6 +72,24 @@ Public Class GridColumnsTests
     End Sub
 
     <Fact>
+    Public Sub Combo_cell_takes_new_texts_after_a_search_that_failed_on_an_item_without_a_name()
+        Dim dt As New DataTable
+        dt.Columns.Add("Nazwa", GetType(String))
+        dt.Columns.Add("Id", GetType(Integer))
+        dt.Rows.Add(DBNull.Value, 1)
+        dt.Rows.Add("Beta", 2)
+        Dim cell As New JK_DGV_ComboBox_Cell With {.DataSource = dt, .DisplayMember = "Nazwa", .ValueMember = "Id"}
+        Try
+            cell.CurrentText = "Beta"
+        Catch ex As InvalidCastException
+        End Try
+        dt.Rows(0)("Nazwa") = "Alfa"
+        cell.CurrentText = "Beta"
+        Assert.Equal("Beta", cell.CurrentText)
+        Assert.Equal(2, cell.SelectedValue)
+    End Sub
+
+    <Fact>
     Public Sub Combo_column_shows_the_texts_of_its_list_for_the_stored_values()
         Dim kol As New JK_DGV_Column_ComboBox
         Dim dgv = Siatka(kol, "P")
