@@ -43,7 +43,7 @@ Public Class JK_DGV_HTML_Cell
     Protected Overrides Sub Paint(ByVal graphics As Graphics, ByVal clipBounds As Rectangle, ByVal cellBounds As Rectangle, ByVal rowIndex As Integer, ByVal cellState As DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, ByVal errorText As String, ByVal cellStyle As DataGridViewCellStyle, ByVal advancedBorderStyle As DataGridViewAdvancedBorderStyle, ByVal paintParts As DataGridViewPaintParts)
         ' Keeps the base from drawing the standard error icon; the custom icon is painted after
         ' it, over the cell content.
-        paintParts = paintParts Xor DataGridViewPaintParts.ErrorIcon
+        paintParts = paintParts And Not DataGridViewPaintParts.ErrorIcon
         MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts)
         If Not String.IsNullOrEmpty(errorText) Then
             ' Cells too small for the icon get an empty rectangle.
@@ -56,9 +56,15 @@ Public Class JK_DGV_HTML_Cell
         If InStr(DataGridView.Name, "_Header") = 0 AndAlso InStr(DataGridView.Name, "_Footer") = 0 Then
             ' Only these two message texts draw an icon; any other error text draws nothing.
             If InStr(errorText, "Uzupełnij pole!") <> 0 Then
-                graphics.DrawImage(My.Resources.Uwaga_16x16, errorIconBounds)
+                Using uwaga As Bitmap = My.Resources.Uwaga_16x16
+                    graphics.DrawImage(uwaga, errorIconBounds)
+                End Using
             ElseIf InStr(errorText, "Zapisz dane!") <> 0 Then
-                graphics.DrawImage(JK_Funkcje_Graficzne.JK_Polacz_Image(My.Resources.ZAPISZ_OK_16x16, 1, 1, 16, 16, My.Resources.Piorun_16x16, 1, 1, 16, 16, JK_Funkcje_Graficzne.JK_Img_Struc.Size.Wielkosc_Image_16x16), errorIconBounds)
+                Using zapisz As Bitmap = My.Resources.ZAPISZ_OK_16x16, piorun As Bitmap = My.Resources.Piorun_16x16
+                    Using composite As Image = JK_Funkcje_Graficzne.JK_Polacz_Image(zapisz, 1, 1, 16, 16, piorun, 1, 1, 16, 16, JK_Funkcje_Graficzne.JK_Img_Struc.Size.Wielkosc_Image_16x16)
+                        graphics.DrawImage(composite, errorIconBounds)
+                    End Using
+                End Using
             End If
         End If
     End Sub
