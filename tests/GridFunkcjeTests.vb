@@ -44,13 +44,35 @@ Public Class GridFunkcjeTests
             h.Rows(0).Cells(1).Tag = JK_Hydra.Rodzaj_Filtrowania.JestWieksze
             h.Rows(0).Cells(1).Value = "1,5"
             Assert.Equal(2, ile_szukan)
-            Assert.Equal(" ( CONVERT(nvarchar (max) , t.Nazwa) like '%O''Brien%' )  and  ( CONVERT(nvarchar (max) , t.Kwota) >= '1.5' ) ", h.JK_DGV_Header_Oddaj_Filtr())
+            Assert.Equal(" ( CONVERT(nvarchar (max) , t.Nazwa) like '%O''Brien%' )  and  ( t.Kwota >= 1.5 ) ", h.JK_DGV_Header_Oddaj_Filtr())
             h.JK_DGV_Header_Wyczysc()
             Assert.Equal("", h.JK_DGV_Header_Oddaj_Filtr())
             Assert.False(kasuj.Enabled)
             ' Sorting in the header sorts the grid.
             h.Sort(h.Columns(0), ComponentModel.ListSortDirection.Ascending)
             Assert.Equal("Alfa", dgv.Rows(0).Cells(0).Value)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = kultura
+            dgv.FindForm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Standalone_header_skips_an_emptied_or_non_numeric_amount_and_puts_an_inserted_column_in_place()
+        Dim dgv = Okno("DGV_Naglowek_Kolumny")
+        Dim kultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pl-PL")
+        Try
+            Dim h As New JK_DGV_Header_Class.JK_DGV_Header(dgv, False, Nothing, Nothing) With {._TextBox_Filtruj = New TextBox}
+            h.Rows(0).Cells(0).Value = "Alfa"
+            ' The user deletes the amount, then types text that is no number: neither filters.
+            h.Rows(0).Cells(1).Value = ""
+            Assert.Equal(" ( CONVERT(nvarchar (max) , t.Nazwa) like '%Alfa%' ) ", h.JK_DGV_Header_Oddaj_Filtr())
+            h.Rows(0).Cells(1).Value = "abc"
+            Assert.Equal(" ( CONVERT(nvarchar (max) , t.Nazwa) like '%Alfa%' ) ", h.JK_DGV_Header_Oddaj_Filtr())
+            ' A column inserted in the middle of the grid gets its filter column in the middle too.
+            dgv.Columns.Insert(1, New DataGridViewTextBoxColumn With {.Name = "Opis"})
+            Assert.Equal({"Nazwa_JK_DGV_Header", "Opis_JK_DGV_Header", "Kwota_JK_DGV_Header"}, h.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Name))
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = kultura
             dgv.FindForm.Dispose()

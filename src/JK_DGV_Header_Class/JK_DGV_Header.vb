@@ -200,13 +200,16 @@ Namespace JK_DGV_Header_Class
                                 ' Numeric filter text is normalised before parsing. Dots become
                                 ' commas and spaces are dropped, so "1 234.50" becomes "1234,50".
                                 ' The parse follows the current culture, so this path expects a
-                                ' comma decimal separator. Text that is not a number makes the
-                                ' conversion throw.
+                                ' comma decimal separator. Text that is not a number adds no
+                                ' condition.
                                 Dim dVariant As String = Cell.Value.ToString.Replace(".", ",").Replace(" ", "")
-                                ' A cell holding only spaces filters for 0 here instead of being
-                                ' skipped.
-                                If dVariant.Trim = "" Then dVariant = "0"
-                                Dim dValue As Double = IIf(Mid(dVariant, 1, 1) = ",", "0" & dVariant, dVariant)
+                                ' An empty cell or one holding only spaces is skipped, and the
+                                ' joining " and " added above is taken back.
+                                Dim dValue As Double
+                                If dVariant.Trim = "" OrElse Not Double.TryParse(If(Mid(dVariant, 1, 1) = ",", "0" & dVariant, dVariant), dValue) Then
+                                    If resultS.EndsWith(" and ") Then resultS = resultS.Substring(0, resultS.Length - 5)
+                                    Continue For
+                                End If
                                 Dim helpString As String = dValue.ToString.Replace(",", ".")
                                 ' A cell with no mode yet defaults to Zawiera, and the default is
                                 ' stored in its Tag so later painting and menus see it.
@@ -217,11 +220,11 @@ Namespace JK_DGV_Header_Class
                                     Case JK_Hydra.Rodzaj_Filtrowania.NieRowne
                                         resultS = resultS & " ( CONVERT(nvarchar (max) , " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & ") <> '" & helpString & "' ) "
                                     Case JK_Hydra.Rodzaj_Filtrowania.JestWieksze
-                                        resultS = resultS & " ( CONVERT(nvarchar (max) , " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & ") >= '" & helpString & "' ) "
+                                        resultS = resultS & " ( " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & " >= " & helpString & " ) "
                                     Case JK_Hydra.Rodzaj_Filtrowania.JestMniejsze
-                                        resultS = resultS & " ( CONVERT(nvarchar (max) , " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & ") <= '" & helpString & "' ) "
+                                        resultS = resultS & " ( " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & " <= " & helpString & " ) "
                                     Case JK_Hydra.Rodzaj_Filtrowania.Puste
-                                        resultS = resultS & " ( CONVERT(nvarchar (max) , " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & ") like '' ) "
+                                        resultS = resultS & " ( ISNULL(CONVERT(nvarchar (max) , " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & "), '') like '' ) "
                                     Case JK_Hydra.Rodzaj_Filtrowania.NiePuste
                                         resultS = resultS & " ( not ( CONVERT(nvarchar (max) , " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & ") like '' ) ) "
                                     Case JK_Hydra.Rodzaj_Filtrowania.Zawiera
@@ -252,10 +255,7 @@ Namespace JK_DGV_Header_Class
                                     Case JK_Hydra.Rodzaj_Filtrowania.JestMniejsze
                                         resultS = resultS & " ( CONVERT(nvarchar (max) , " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & ") <= '" & filterValue & "' ) "
                                     Case JK_Hydra.Rodzaj_Filtrowania.Puste
-                                        ' Matches only an empty string. Under SQL rules a NULL
-                                        ' column is matched neither here nor by the negated form,
-                                        ' because NULL like '' is unknown.
-                                        resultS = resultS & " ( CONVERT(nvarchar (max) , " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & ") like '' ) "
+                                        resultS = resultS & " ( ISNULL(CONVERT(nvarchar (max) , " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & "), '') like '' ) "
                                     Case JK_Hydra.Rodzaj_Filtrowania.NiePuste
                                         resultS = resultS & " ( not ( CONVERT(nvarchar (max) , " & Me._parentDGV.Columns(Cell.ColumnIndex).Tag(2) & ") like '' ) ) "
                                     Case JK_Hydra.Rodzaj_Filtrowania.Zawiera
@@ -320,7 +320,7 @@ Namespace JK_DGV_Header_Class
                     addedColumn.Resizable = column.Resizable
                     addedColumn.HeaderText = column.HeaderText
                     addedColumn.Visible = column.Visible
-                    Me.Columns.Add(addedColumn)
+                    Me.Columns.Insert(column.Index, addedColumn)
                     ' Addresses the header column by the parent column's index. This holds only
                     ' while columns are added in the parent's order.
                     Me.Columns(column.Index).Frozen = column.Frozen
@@ -376,7 +376,9 @@ Namespace JK_DGV_Header_Class
             Else
                 Dim FORMULARZ As Form = Me.FindForm
                 If Not IsNothing(FORMULARZ) Then
-                    Me.Columns.Insert(e.Column.Index, e.Column)
+                    _killAddColumns = False
+                    Me.Columns.Insert(_parentDGV.Columns(e.Column.Name.Replace("_JK_DGV_Header", "")).Index, e.Column)
+                    _killAddColumns = True
                 End If
             End If
         End Sub
@@ -533,7 +535,7 @@ Namespace JK_DGV_Header_Class
         End Sub
 
         Private Sub ChangeName(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs) Handles _parentDGV.ColumnNameChanged
-            Me.Columns(e.Column.DisplayIndex).Name = e.Column.Name + "_JK_DGV_Header"
+            Me.Columns(e.Column.Index).Name = e.Column.Name + "_JK_DGV_Header"
         End Sub
 
         Private Sub ResizeRowHeader(ByVal sender As Object, ByVal e As EventArgs) Handles _parentDGV.RowHeadersWidthChanged
@@ -672,7 +674,7 @@ Namespace JK_DGV_Header_Class
 
         Public ReadOnly Property Value(ByVal columnName As String) As Double
             Get
-                Dim valString As String = Rows(0).Cells(columnName + "_JK_DGV_Header").Value, val As Double = 0
+                Dim valString As String = Rows(0).Cells(columnName + "_JK_DGV_Header").Value & "", val As Double = 0
 
                 valString = If(valString.IndexOf(Me._valueSuffix) > 0, valString.Substring(0, valString.IndexOf(Me._valueSuffix) - 1).Trim(), valString.Trim())
 
@@ -760,6 +762,8 @@ Namespace JK_DGV_Header_Class
         End Property
 
 
+        Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
         ''' <summary>
         ''' Only the filter row is custom-painted. Background and content are drawn, then the mode
         ''' icon is placed 2 px inside the cell, and Handled stops the default painting.
@@ -800,7 +804,10 @@ Namespace JK_DGV_Header_Class
                         gIcon = Drawing.Icon.FromHandle(My.Resources.Zawiera_16x16.GetHicon)
                 End Select
 
-                If Not IsNothing(gIcon) Then e.Graphics.DrawIcon(gIcon, e.CellBounds.X + 2, e.CellBounds.Y + 2)
+                If Not IsNothing(gIcon) Then
+                    e.Graphics.DrawIcon(gIcon, e.CellBounds.X + 2, e.CellBounds.Y + 2)
+                    If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(gIcon.Handle)
+                End If
 
 
                 e.Handled = True
