@@ -104,11 +104,12 @@ Public Class JK_DataGridViewCell_TextBox_with_ICO
                         Dim _myForeColor As Color = .InheritedStyle.ForeColor
                         If (cellState And DataGridViewElementStates.Selected) = DataGridViewElementStates.Selected Then _myForeColor = .InheritedStyle.SelectionForeColor
 
+                        Using _myBrush As New SolidBrush(_myForeColor)
                         If _ICO_Align = JK_DataGridViewColumn_TextBox_with_ICO.IconAlignEnum.Left Then
                             ' The text starts after the icon plus 2 px, for example 100+16+2 =
                             ' 118. It is drawn at a point, with no clipping rectangle.
                             graphics.DrawString(CStr(value), _
-                                _myFont, New SolidBrush(_myForeColor), _
+                                _myFont, _myBrush, _
                                 cellBounds.X + _iIconWidth + 2, _
                                 cellBounds.Y + _Labels_Text_BEgin_Point)
                         Else
@@ -120,9 +121,10 @@ Public Class JK_DataGridViewCell_TextBox_with_ICO
                             ' px.
                             rf.Width = cellBounds.Width - _iIconWidth - 2
                             graphics.DrawString(CStr(value), _
-                                _myFont, New SolidBrush(_myForeColor), rf)
+                                _myFont, _myBrush, rf)
 
                         End If
+                        End Using
                     End If
                 End If
             End With
