@@ -56,9 +56,9 @@ Public Class JK_DGV_Column_ComboBox
             Return MyBase.CellTemplate
         End Get
         Set(ByVal value As DataGridViewCell)
-            ' Nothing is accepted. Any other template passes only if JK_DGV_ComboBox_Cell can be
-            ' assigned to its type; otherwise the set throws.
-            If Not (value Is Nothing) AndAlso Not value.GetType().IsAssignableFrom(GetType(JK_DGV_ComboBox_Cell)) Then
+            ' Nothing is accepted. Any other template passes only if it is a JK_DGV_ComboBox_Cell
+            ' or derives from it; otherwise the set throws.
+            If Not (value Is Nothing) AndAlso Not GetType(JK_DGV_ComboBox_Cell).IsAssignableFrom(value.GetType()) Then
                 Throw New InvalidCastException("Must be an combobox")
             End If
 

@@ -11,7 +11,7 @@ Public Class JK_DGV_Column_HTML
         End Get
         Set(ByVal value As DataGridViewCell)
             ' A Nothing template skips the type check and is stored as is.
-            If value IsNot Nothing AndAlso Not value.[GetType]().IsAssignableFrom(GetType(JK_DGV_HTML_Cell)) Then
+            If value IsNot Nothing AndAlso Not GetType(JK_DGV_HTML_Cell).IsAssignableFrom(value.[GetType]()) Then
                 Throw New InvalidCastException("Must be an HTML")
             End If
             MyBase.CellTemplate = value

@@ -16,7 +16,7 @@ Public Class JK_DGV_Column_TextBox
         End Get
         Set(ByVal value As DataGridViewCell)
             ' Nothing is allowed through and leaves the column without a template.
-            If value IsNot Nothing AndAlso Not value.[GetType]().IsAssignableFrom(GetType(JK_DGV_TextBox_Cell)) Then
+            If value IsNot Nothing AndAlso Not GetType(JK_DGV_TextBox_Cell).IsAssignableFrom(value.[GetType]()) Then
                 Throw New InvalidCastException("Must be an TextBox")
             End If
             MyBase.CellTemplate = value

@@ -58,7 +58,7 @@ Public Class JK_DGV_NUD_Column
         Set(ByVal value As DataGridViewCell)
             'Ensure that the cell used for the template is a JK_DGV_NUD_Cell.
             If (Not (value Is Nothing) AndAlso
-                    Not value.GetType().IsAssignableFrom(GetType(JK_DGV_NUD_Cell))) Then
+                    Not GetType(JK_DGV_NUD_Cell).IsAssignableFrom(value.GetType())) Then
                 Throw New InvalidCastException("Must be an Integer")
             End If
             MyBase.CellTemplate = value

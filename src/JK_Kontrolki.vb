@@ -334,8 +334,8 @@ Public Class JK_DGV_NUD_Column
             Return MyBase.CellTemplate
         End Get
         Set(value As DataGridViewCell)
-            ' Accepts Nothing, or a cell whose type is JK_DGV_NUD_Cell or one of its base classes.
-            If value IsNot Nothing AndAlso Not value.[GetType]().IsAssignableFrom(GetType(JK_DGV_NUD_Cell)) Then
+            ' Accepts Nothing, or a cell whose type is JK_DGV_NUD_Cell or derives from it.
+            If value IsNot Nothing AndAlso Not GetType(JK_DGV_NUD_Cell).IsAssignableFrom(value.[GetType]()) Then
                 Throw New InvalidCastException("Must be an Integer")
             End If
             MyBase.CellTemplate = value
