@@ -167,7 +167,7 @@ Friend Class JK_DGV_SubDGV_Cell
 
     Protected Overrides Sub Paint(graphics As System.Drawing.Graphics, clipBounds As System.Drawing.Rectangle, cellBounds As System.Drawing.Rectangle, rowIndex As Integer, elementState As System.Windows.Forms.DataGridViewElementStates, value As Object, formattedValue As Object, errorText As String, cellStyle As System.Windows.Forms.DataGridViewCellStyle, advancedBorderStyle As System.Windows.Forms.DataGridViewAdvancedBorderStyle, paintParts As System.Windows.Forms.DataGridViewPaintParts)
 
-        MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts)
+        MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts And Not DataGridViewPaintParts.ContentForeground)
 
         Dim panRect As Rectangle = cellBounds
         ' The text starts 16 px right of the cell's left edge and keeps the same right edge. For
@@ -175,11 +175,14 @@ Friend Class JK_DGV_SubDGV_Cell
         panRect.X = panRect.X + 16
         panRect.Width = panRect.Width - 16
 
-        Dim sf As New StringFormat()
-        sf.LineAlignment = StringAlignment.Center
-        sf.Alignment = StringAlignment.Near
+        Using sf As New StringFormat()
+            sf.LineAlignment = StringAlignment.Center
+            sf.Alignment = StringAlignment.Near
 
-        graphics.DrawString(CStr(formattedValue), Me.DataGridView.Font, New SolidBrush(cellStyle.ForeColor), panRect, sf)
+            Using br As New SolidBrush(cellStyle.ForeColor)
+                graphics.DrawString(CStr(formattedValue), Me.DataGridView.Font, br, panRect, sf)
+            End Using
+        End Using
 
         If Not IsNothing(Me.DataGridView) Then
 
