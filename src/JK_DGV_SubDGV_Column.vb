@@ -179,7 +179,7 @@ Public Class JK_DGV_SubDGV_Column
         Set(ByVal value As System.Windows.Forms.DataGridViewCell)
 
             If Not value Is Nothing AndAlso _
-                Not value.[GetType]().IsAssignableFrom(GetType(JK_DGV_SubDGV_Cell)) Then
+                Not GetType(JK_DGV_SubDGV_Cell).IsAssignableFrom(value.[GetType]()) Then
 
                 Throw New InvalidCastException("Must be an DataGridView")
 
