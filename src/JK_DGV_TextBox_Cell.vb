@@ -151,7 +151,7 @@ Public Class JK_DGV_TextBox_Cell
         ' non-empty e-mail value shows it when the address check returns False. Everything else
         ' clears it.
         If _Czy_Wartosc_Wymagana = True Then
-            If _TextBox_Text.Trim = "" Then
+            If String.IsNullOrWhiteSpace(_TextBox_Text) Then
                 Validated_PictureBox_Visible = True
                 Exit Sub
             Else
@@ -164,7 +164,7 @@ Public Class JK_DGV_TextBox_Cell
                 End If
             End If
         Else
-            If _Text_Typ_Email = True And _TextBox_Text.Trim <> "" Then
+            If _Text_Typ_Email = True AndAlso Not String.IsNullOrWhiteSpace(_TextBox_Text) Then
                 Validated_PictureBox_Visible = Not JK_Poczta_Sprawdz_eMail(_TextBox_Text, False)
                 Exit Sub
             Else
@@ -240,13 +240,10 @@ Public Class JK_DGV_TextBox_Cell
     End Property
 
     Protected Overloads Overrides Sub Paint(ByVal graphics As Graphics, ByVal clipBounds As Rectangle, ByVal cellBounds As Rectangle, ByVal rowIndex As Integer, ByVal cellState As DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, ByVal errorText As String, ByVal cellStyle As DataGridViewCellStyle, ByVal advancedBorderStyle As DataGridViewAdvancedBorderStyle, ByVal paintParts As DataGridViewPaintParts)
-        ' Assumes that the cell paint information is not shared and
-        ' that the ErrorIcon part needs to be painted too.
-        paintParts = paintParts Xor DataGridViewPaintParts.ErrorIcon
+        paintParts = paintParts And Not DataGridViewPaintParts.ErrorIcon
 
         ' With the bit cleared, the base class draws no standard icon, and the custom icon is
-        ' drawn below. If ErrorIcon was not requested, Xor adds it and the base draws its own icon
-        ' as well.
+        ' drawn below.
         MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState,
             value, formattedValue, errorText, cellStyle, advancedBorderStyle,
             paintParts)
@@ -266,9 +263,14 @@ Public Class JK_DGV_TextBox_Cell
         ' show icons. Only the two known texts draw anything, and they are matched as substrings.
         If InStr(Me.DataGridView.Name, "_Header") = 0 AndAlso InStr(Me.DataGridView.Name, "_Footer") = 0 Then
             If InStr(errorText, "Uzupełnij pole!") <> 0 Then
-                graphics.DrawImage(My.Resources.Uwaga_16x16, errorIconBounds)
+                Using uwaga As Image = My.Resources.Uwaga_16x16
+                    graphics.DrawImage(uwaga, errorIconBounds)
+                End Using
             ElseIf InStr(errorText, "Zapisz dane!") <> 0 Then
-                graphics.DrawImage(JK_Funkcje_Graficzne.JK_Polacz_Image(My.Resources.ZAPISZ_OK_16x16, 1, 1, 16, 16, My.Resources.Piorun_16x16, 1, 1, 16, 16, JK_Funkcje_Graficzne.JK_Img_Struc.Size.Wielkosc_Image_16x16), errorIconBounds)
+                Using zapisz As Image = My.Resources.ZAPISZ_OK_16x16, piorun As Image = My.Resources.Piorun_16x16,
+                    polaczony As Image = JK_Funkcje_Graficzne.JK_Polacz_Image(zapisz, 1, 1, 16, 16, piorun, 1, 1, 16, 16, JK_Funkcje_Graficzne.JK_Img_Struc.Size.Wielkosc_Image_16x16)
+                    graphics.DrawImage(polaczony, errorIconBounds)
+                End Using
             End If
         End If
     End Sub

@@ -48,6 +48,13 @@ Public Class GridColumnsTests
     End Sub
 
     <Fact>
+    Public Sub Text_cell_without_a_text_validates_as_empty()
+        Assert.True(New JK_DGV_TextBox_Cell().Validated_OK)
+        Assert.True(New JK_DGV_TextBox_Cell With {.Text_Typ_Email = True}.Validated_OK)
+        Assert.False(New JK_DGV_TextBox_Cell With {.Czy_Wartosc_Wymagana = True}.Validated_OK)
+    End Sub
+
+    <Fact>
     Public Sub Combo_cell_editor_shows_the_cell_text_and_requires_a_choice()
         Dim dgv = Siatka(New JK_DGV_Column_ComboBox, "Beta")
         Try
