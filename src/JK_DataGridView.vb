@@ -119,7 +119,7 @@ Namespace JK_DGV_Column_CheckBox_Text_Namespace
 
             Set(ByVal value As DataGridViewCell)
                 If (Not (value) Is Nothing) _
-                        AndAlso (Not value.GetType().IsAssignableFrom(GetType(JK_DGV_Column_CheckBox_Text_Cell))) Then
+                        AndAlso (Not GetType(JK_DGV_Column_CheckBox_Text_Cell).IsAssignableFrom(value.GetType())) Then
                     Throw New InvalidCastException("Must be an Boolean")
                 End If
                 MyBase.CellTemplate = value
@@ -190,6 +190,11 @@ Namespace JK_DGV_Column_CheckBox_Text_Namespace
         Public Sub New()
         End Sub
 
+        Private Shared Function Label_Value_Text(ByVal pValue As Object) As String
+            If IsDBNull(pValue) Then Return ""
+            Return CType(pValue, String)
+        End Function
+
 
         ''' <summary>
         ''' Override the Paint method to draw the checkbox near the left border.
@@ -220,9 +225,9 @@ Namespace JK_DGV_Column_CheckBox_Text_Namespace
             checkBoxArea.Width = 16
             checkBoxArea.Height = 16
 
-            ' Only a stored value equal to 1 draws the checked image. 0 and Nothing draw the
-            ' unchecked one.
-            If (value = 1) Then
+            ' Only a stored value equal to 1, or a Boolean true, draws the checked image. 0,
+            ' Nothing and a null draw the unchecked one.
+            If If(TypeOf value Is Boolean, CBool(value), Not IsDBNull(value) AndAlso value = 1) Then
                 graphics.DrawImage(My.Resources.CheckBox_Checked_16x16, checkBoxArea)
             Else
                 graphics.DrawImage(My.Resources.CheckBox_UnChecked_16x16, checkBoxArea)
@@ -235,17 +240,18 @@ Namespace JK_DGV_Column_CheckBox_Text_Namespace
             ' area at X=16 with Width=104.
             textArea.X += 16
             textArea.Width -= 16
-            ' Label_Text is used only while the cell has no grid. Inside a grid it is replaced by
+            ' Label_Text is used only while the cell has no grid or its row is outside the
+            ' DefaultView. Otherwise it is replaced by
             ' that row's value from the Label_Text_DataPropertyName column.
             Dim value__1 As String = Label_Text
             Dim pDataGridViewColumn_Index_DataProperty As Integer
-            If Not IsNothing(DataGridView) Then
+            If Not IsNothing(DataGridView) AndAlso rowIndex < CType(DataGridView.DataSource, DataTable).DefaultView.Count Then
                 ' The grid row index is used as a position in the table's DefaultView, so grid
                 ' rows must line up one to one with that view. Columns returns Nothing for an
                 ' unknown name, so Label_Text_DataPropertyName must name an existing column of the
                 ' DataTable that is the DataSource.
                 pDataGridViewColumn_Index_DataProperty = CType(DataGridView.DataSource, DataTable).DefaultView.Table.Columns(Me.Label_Text_DataPropertyName).Ordinal
-                value__1 = CType(CType(DataGridView.DataSource, DataTable).DefaultView(rowIndex).Row.ItemArray(pDataGridViewColumn_Index_DataProperty), String)
+                value__1 = Label_Value_Text(CType(DataGridView.DataSource, DataTable).DefaultView(rowIndex).Row.ItemArray(pDataGridViewColumn_Index_DataProperty))
             End If
 
 
@@ -284,8 +290,11 @@ Namespace JK_DGV_Column_CheckBox_Text_Namespace
             End Select
 
             ' The label uses the grid's Font and the cell style's ForeColor.
-            graphics.DrawString(value__1, Me.DataGridView.Font, New SolidBrush(cellStyle.ForeColor),
-                textArea, pStringForamt)
+            Using pBrush As New SolidBrush(cellStyle.ForeColor)
+                graphics.DrawString(value__1, Me.DataGridView.Font, pBrush,
+                    textArea, pStringForamt)
+            End Using
+            pStringForamt.Dispose()
         End Sub
 
         ''' <summary>
@@ -343,7 +352,7 @@ Namespace JK_DGV_Column_CheckBox_Text_Namespace
                 ' The label is reread from the row each time editing starts, and it overwrites
                 ' this cell's own Label_Text.
                 Dim pDataTableColumn_Index As Integer = CType(DataGridView.DataSource, DataTable).DefaultView.Table.Columns(Label_Text_DataPropertyName).Ordinal
-                Label_Text = CType(CType(DataGridView.DataSource, DataTable).DefaultView(rowIndex).Row.ItemArray(pDataTableColumn_Index), String)
+                Label_Text = Label_Value_Text(CType(DataGridView.DataSource, DataTable).DefaultView(rowIndex).Row.ItemArray(pDataTableColumn_Index))
             End If
 
             ctl.Label_Text = Label_Text
