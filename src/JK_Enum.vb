@@ -68,10 +68,10 @@ Public Module JK_ENUM
     ''' <remarks></remarks>
     Public Function JK_Enum_GetNames_WithValues(_Enum As [Enum]) As Dictionary(Of String, Integer)
         Dim _WyjscioweDictionary As New Dictionary(Of String, Integer)
-        For Each value In [Enum].GetValues(_Enum.GetType)
-            ' Members sharing a numeric value produce the same name here, so Add throws on the
-            ' second one.
-            _WyjscioweDictionary.Add(value.ToString, CInt(value))
+        For Each _Nazwa As String In [Enum].GetNames(_Enum.GetType)
+            ' Each member is taken by its own name, so members sharing a numeric value are all
+            ' listed under their own keys.
+            _WyjscioweDictionary.Add(_Nazwa, CInt([Enum].Parse(_Enum.GetType, _Nazwa)))
         Next
         Return _WyjscioweDictionary
     End Function
