@@ -52,7 +52,9 @@ Public Module JK_Form_KomprsjaZdjec_Module
                 Try
                     ' At 10 percent, 1000x800 becomes 900x720 on the first pass and 810x648 on the
                     ' second.
+                    Dim pom_poprzednie As System.Drawing.Image = zdjecie
                     zdjecie = New Bitmap(zdjecie, zdjecie.Width * (1 - (pom_procent / 100)), zdjecie.Height * (1 - (pom_procent / 100)))
+                    pom_poprzednie.Dispose()
                 Catch EX As Exception
                     GenerujZdjecia_BLAD = True
                     If IsNothing(EX.InnerException) = False Then
@@ -60,6 +62,7 @@ Public Module JK_Form_KomprsjaZdjec_Module
                     Else
                         Form_Status_Dodaj_Opis("#C     Błąd kompresji pliku - tworzenie nowej bitmapy!" & vbCrLf & vbCrLf & EX.Message, False, "", False, False)
                     End If
+                    Exit Do
                 End Try
 
                 '-- pomniejszanie poprzez kompresję
@@ -67,7 +70,9 @@ Public Module JK_Form_KomprsjaZdjec_Module
                     ' Each pass resamples from the untouched original zdjecie2, so quality does
                     ' not degrade with the pass count. Only the dimensions come from the shrunken
                     ' copy.
+                    Dim pom_poprzednie As System.Drawing.Image = zdjecie
                     zdjecie = Resize_Image(zdjecie2, zdjecie.Width, zdjecie.Height)
+                    pom_poprzednie.Dispose()
                 Catch EX As Exception
                     If IsNothing(EX.InnerException) = False Then
                         Form_Status_Dodaj_Opis("#C     Błąd kompresji pliku - zmiana rozmiaru bitmapy!" & vbCrLf & vbCrLf & EX.Message & vbCrLf & vbCrLf & EX.InnerException.Message, False, "", False, False)
@@ -103,6 +108,8 @@ Public Module JK_Form_KomprsjaZdjec_Module
                 pom = 0
             Catch EX As Exception
                 pom_error = _Folder_tymczasowy_foto1 & "_" & Mid(nazwa_Zdjecia, 1, InStrRev(nazwa_Zdjecia, ".") - 1) & Mid(nazwa_Zdjecia, InStrRev(nazwa_Zdjecia, ".")).ToUpper
+                GenerujZdjecia_BLAD = True
+                Form_Status_Dodaj_Opis("#C     Błąd kompresji pliku - zapis pliku " & pom_error & "!" & vbCrLf & vbCrLf & EX.Message, False, "", False, False)
                 pom = 0
             End Try
 
@@ -159,7 +166,9 @@ Public Module JK_Form_KomprsjaZdjec_Module
                 memoryStream = New MemoryStream
 
                 Try
+                    Dim pom_poprzednie As System.Drawing.Image = zdjecie
                     zdjecie = New Bitmap(zdjecie, zdjecie.Width * (1 - (pom_procent / 100)), zdjecie.Height * (1 - (pom_procent / 100)))
+                    pom_poprzednie.Dispose()
                 Catch EX As Exception
                     GenerujZdjecia_BLAD = True
                     If IsNothing(EX.InnerException) = False Then
@@ -167,11 +176,14 @@ Public Module JK_Form_KomprsjaZdjec_Module
                     Else
                         Form_Status_Dodaj_Opis("#C     Błąd kompresji pliku - tworzenie nowej bitmapy!" & vbCrLf & vbCrLf & EX.Message, False, "", False, False)
                     End If
+                    Exit Do
                 End Try
 
                 '-- pomniejszanie poprzez kompresję
                 Try
+                    Dim pom_poprzednie As System.Drawing.Image = zdjecie
                     zdjecie = Resize_Image(zdjecie2, zdjecie.Width, zdjecie.Height)
+                    pom_poprzednie.Dispose()
                 Catch EX As Exception
                     If IsNothing(EX.InnerException) = False Then
                         Form_Status_Dodaj_Opis("#C     Błąd kompresji pliku - zmiana rozmiaru bitmapy!" & vbCrLf & vbCrLf & EX.Message & vbCrLf & vbCrLf & EX.InnerException.Message, False, "", False, False)
@@ -201,6 +213,8 @@ Public Module JK_Form_KomprsjaZdjec_Module
                 Pusta_Instrukcja()
             Catch EX As Exception
                 pom_error = _Folder_tymczasowy_foto1 & "_" & Mid(nazwa_Zdjecia, 1, InStrRev(nazwa_Zdjecia, ".") - 1) & Mid(nazwa_Zdjecia, InStrRev(nazwa_Zdjecia, ".")).ToUpper
+                GenerujZdjecia_BLAD = True
+                Form_Status_Dodaj_Opis("#C     Błąd kompresji pliku - zapis pliku " & pom_error & "!" & vbCrLf & vbCrLf & EX.Message, False, "", False, False)
                 Pusta_Instrukcja()
             End Try
 

@@ -634,6 +634,26 @@ Public Class DialogiTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A shrunk photo that can't be written to the target folder is reported as an error.
+    ''' </summary>
+    <Fact>
+    Public Sub KomprsjaZdjec_reports_a_photo_it_cannot_save()
+        Dim zrodlo As String = IO.Path.Combine(IO.Path.GetTempPath(), "Zdjecia_" & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(zrodlo)
+        Zapisz_Zdjecie(zrodlo & "dom.jpg", 400, 300, Imaging.ImageFormat.Jpeg)
+        JK_Form_KomprsjaZdjec_Module.GenerujZdjecia_BLAD = False
+        Try
+            Using b = Okna.Bezpiecznik(30000)
+                JK_Kompresuj_Zdjecie(zrodlo, "dom.jpg", zrodlo & "brak" & IO.Path.DirectorySeparatorChar, 0, 10000000, 10)
+            End Using
+            Assert.True(JK_Form_KomprsjaZdjec_Module.GenerujZdjecia_BLAD)
+        Finally
+            If Not IsNothing(Module_Form_Status.Form_Status_Okno) Then Module_Form_Status.Form_Status_Okno.Close()
+            IO.Directory.Delete(zrodlo, True)
+        End Try
+    End Sub
+
 #End Region
 
 #Region " Help, author and small windows "
