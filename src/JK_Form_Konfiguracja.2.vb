@@ -69,7 +69,7 @@ Public Class JK_Form_Konfiguracja
                 _Sql_Connection_Path = Mid(_Sql_Connection_Path, 1, InStr(_Sql_Connection_Path, ",") - 1)
                 _Serwer_Nazwa_Komputera_Bez_Instancji = _Sql_Connection_Path.Replace("\\", "\")
 
-                If InStr(_Sql_Connection_Path, ",NT=1") > 0 Then
+                If InStr(Connect_Str, ",NT=1") > 0 Then
                     _Serwer_NT = True
                 End If
 
@@ -104,9 +104,9 @@ Public Class JK_Form_Konfiguracja
                 End If
             Else
                 If _Serwer_NT Then
-                    RadioButton_SQL.Checked = True
-                Else
                     RadioButton_NT.Checked = True
+                Else
+                    RadioButton_SQL.Checked = True
                 End If
             End If
 
@@ -371,9 +371,10 @@ Public Class JK_Form_Konfiguracja
             Exit Sub
         Else
             Try
-                ' The whole trimmed text must parse as one System.Net.Mail.MailAddress. A
-                ' FormatException keeps the dialog open with a message.
-                Dim Adresy As New System.Net.Mail.MailAddress(TextBox_Powiadomienia.Text.Trim)
+                ' Every address in the trimmed, semicolon-separated text must parse as a
+                ' System.Net.Mail address. A FormatException keeps the dialog open with a message.
+                Dim Adresy As New System.Net.Mail.MailAddressCollection
+                Adresy.Add(TextBox_Powiadomienia.Text.Trim.Replace(";", ","))
             Catch ex As System.FormatException
                 TabControl1.SelectTab(TabControl1.TabPages("TabPage_Powiadomienia"))
                 JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga, "", "||Podany adres (adresy) nie jest poprawnym adresem poczty!||" & TextBox_Powiadomienia.Text.Trim, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, True, -1, Windows.Forms.DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
@@ -419,13 +420,13 @@ Public Class JK_Form_Konfiguracja
         End If
 
 
-        ' Each extra parameter is saved under the text of its OPIS cell. Appending "" turns a
+        ' Each extra parameter is saved under the first line of its OPIS cell. Appending "" turns a
         ' Nothing value into an empty string, and any exception writes an empty value instead.
         For Each DGV_Row As DataGridViewRow In DGV_Dodatkowe.Rows
             Try
-                JK_Rejestry.Rejestr_Zapisz(DGV_Row.Cells("DGV_Dodatkowe_OPIS").Value, DGV_Row.Cells("DGV_Dodatkowe_Wartosc").Value & "", False)
+                JK_Rejestry.Rejestr_Zapisz((DGV_Row.Cells("DGV_Dodatkowe_OPIS").Value & "").Split(New String() {vbCrLf}, StringSplitOptions.None)(0), DGV_Row.Cells("DGV_Dodatkowe_Wartosc").Value & "", False)
             Catch ex As Exception
-                JK_Rejestry.Rejestr_Zapisz(DGV_Row.Cells("DGV_Dodatkowe_OPIS").Value, "", False)
+                JK_Rejestry.Rejestr_Zapisz((DGV_Row.Cells("DGV_Dodatkowe_OPIS").Value & "").Split(New String() {vbCrLf}, StringSplitOptions.None)(0), "", False)
             End Try
         Next
 
@@ -654,9 +655,10 @@ Public Class JK_Form_Konfiguracja
             Next
             TextBox_Powiadomienia.Text = AA
             Try
-                ' Same rule as save: the joined text must parse as one MailAddress. The outer Try
+                ' Same rule as save: every address in the joined text must parse. The outer Try
                 ' discards any other exception.
-                Dim Adresy As New System.Net.Mail.MailAddress(TextBox_Powiadomienia.Text)
+                Dim Adresy As New System.Net.Mail.MailAddressCollection
+                Adresy.Add(TextBox_Powiadomienia.Text.Replace(";", ","))
             Catch ex As System.FormatException
                 TabControl1.SelectTab(TabControl1.TabPages("TabPage_Powiadomienia"))
                 JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga, "", "||Podany adres (adresy) nie jest poprawnym adresem poczty!||" & TextBox_Powiadomienia.Text, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, True, -1, Windows.Forms.DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
@@ -780,6 +782,7 @@ Public Class JK_Form_Konfiguracja
 
 
                 End If
+                Check_Box_List.Dispose()
                 ' Moving the current cell off the value column stops the grid from trying to start
                 ' the same edit again.
                 DGV_Dodatkowe.CurrentCell = DGV_Dodatkowe.Rows(e.RowIndex).Cells("DGV_Dodatkowe_OPIS")

@@ -153,6 +153,37 @@ Public Class LogowanieTests
     End Sub
 
     <Fact>
+    Public Sub Konfiguracja_bez_zapisanej_autentykacji_bierze_ja_z_logowania_Optimy()
+        ' Optima's login keeps its configuration connection in KonfigConnectStr; ",NT=1" marks
+        ' Windows authentication. The program has no authentication of its own saved yet.
+        Const Klucz_Optimy As String = "HKEY_CURRENT_USER\Software\CDN\CDN Opt!ma\CDN Opt!ma\Login"
+        Dim Poprzedni = Microsoft.Win32.Registry.GetValue(Klucz_Optimy, "KonfigConnectStr", Nothing)
+        Dim Wybrane As New List(Of String)
+        Using Rejestr = Klucz_Rejestru.Zachowaj(),
+              K = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f) SqlSerwer.Zamknij_Komunikat(f, ""))
+            JK_Rejestry.Rejestr_Usun("Serwer_Integrated_Security")
+            Try
+                For Each Polaczenie In {"NET:CDN_KNF_Konfiguracja,SERWER\OPTIMA,NT=0", "NET:CDN_KNF_Konfiguracja,SERWER\OPTIMA,NT=1"}
+                    Microsoft.Win32.Registry.SetValue(Klucz_Optimy, "KonfigConnectStr", Polaczenie)
+                    Using Konfiguracja As New JK_Form_Konfiguracja
+                        Okna.Gdy_Otwarte(Of JK_Form_Konfiguracja)(Sub(f)
+                                                                     Wybrane.Add(If(f.RadioButton_SQL.Checked, "SQL", "") & If(f.RadioButton_NT.Checked, "NT", ""))
+                                                                     f.Close()
+                                                                 End Sub)
+                        Konfiguracja.ShowDialog()
+                    End Using
+                Next
+            Finally
+                Using Login = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\CDN\CDN Opt!ma\CDN Opt!ma\Login", True)
+                    If Poprzedni Is Nothing Then Login.DeleteValue("KonfigConnectStr", False) Else Login.SetValue("KonfigConnectStr", Poprzedni)
+                End Using
+            End Try
+        End Using
+
+        Assert.Equal({"SQL", "NT"}, Wybrane)
+    End Sub
+
+    <Fact>
     Public Sub Starsze_okno_ustawien_serwera_otwiera_sie_z_zapisanymi_ustawieniami()
         Using Okno As New JK_Form_Log_Serwer,
               K = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f) SqlSerwer.Zamknij_Komunikat(f, ""))
