@@ -64,7 +64,7 @@ Public Class JK_Form_Konfiguracja
                 TraceSQL_Serwer = Mid(ticket, InStr(ticket, ",", CompareMethod.Binary) + 1) 'Odcięcie do pierwszego przecinka
                 TraceSQL_Serwer = Mid(TraceSQL_Serwer, 1, InStr(TraceSQL_Serwer, ",", CompareMethod.Binary) - 1) 'Pobranie serwera
                 TraceSQL_Baza = TraceSQL_Serwer.Replace("\\", "\")
-                If InStr(TraceSQL_Serwer, ",NT=1", CompareMethod.Binary) > 0 Then
+                If InStr(ticket, ",NT=1", CompareMethod.Binary) > 0 Then
                     IntegratedSecurity = True
                 End If
                 'Pobranie konfiguracji
@@ -95,9 +95,9 @@ Public Class JK_Form_Konfiguracja
                 End If
             Else
                 If IntegratedSecurity Then
-                    RadioButton_SQL.Checked = True
-                Else
                     RadioButton_NT.Checked = True
+                Else
+                    RadioButton_SQL.Checked = True
                 End If
             End If
             If JK_Rejestry.Rejestr_Czy_jest("Nakladka_Operator", False) Then
@@ -392,15 +392,15 @@ Public Class JK_Form_Konfiguracja
                                     ' Value & "" turns a Nothing cell into an empty string. If the
                                     ' write fails, the parameter is written again as empty, so one
                                     ' bad value does not stop the save.
-                                    JK_CFG.JK_CFG_Zapisz(VarRow.Cells("DGV_Dodatkowe_OPIS").Value, VarRow.Cells("DGV_Dodatkowe_Wartosc").Value & "", TextBox_Baza.Text, Nothing, Nothing, TextBox_Nakladka_Operator.Text, Nothing, Nothing, Nothing, JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ.Tekst, Nothing, "Konfiguracja_Aplikacji")
+                                    JK_CFG.JK_CFG_Zapisz(Split(VarRow.Cells("DGV_Dodatkowe_OPIS").Value & "", vbCrLf)(0), VarRow.Cells("DGV_Dodatkowe_Wartosc").Value & "", TextBox_Baza.Text, Nothing, Nothing, TextBox_Nakladka_Operator.Text, Nothing, Nothing, Nothing, JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ.Tekst, Nothing, "Konfiguracja_Aplikacji")
                                 Catch ex As Exception
-                                    JK_CFG.JK_CFG_Zapisz(VarRow.Cells("DGV_Dodatkowe_OPIS").Value, "", TextBox_Baza.Text, Nothing, Nothing, TextBox_Nakladka_Operator.Text, Nothing, Nothing, Nothing, JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ.Tekst, Nothing, "Konfiguracja_Aplikacji")
+                                    JK_CFG.JK_CFG_Zapisz(Split(VarRow.Cells("DGV_Dodatkowe_OPIS").Value & "", vbCrLf)(0), "", TextBox_Baza.Text, Nothing, Nothing, TextBox_Nakladka_Operator.Text, Nothing, Nothing, Nothing, JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ.Tekst, Nothing, "Konfiguracja_Aplikacji")
                                 End Try
                             Else
                                 Try
-                                    JK_Rejestry.Rejestr_Zapisz(VarRow.Cells("DGV_Dodatkowe_OPIS").Value, VarRow.Cells("DGV_Dodatkowe_Wartosc").Value & "", False)
+                                    JK_Rejestry.Rejestr_Zapisz(Split(VarRow.Cells("DGV_Dodatkowe_OPIS").Value & "", vbCrLf)(0), VarRow.Cells("DGV_Dodatkowe_Wartosc").Value & "", False)
                                 Catch ex As Exception
-                                    JK_Rejestry.Rejestr_Zapisz(VarRow.Cells("DGV_Dodatkowe_OPIS").Value, "", False)
+                                    JK_Rejestry.Rejestr_Zapisz(Split(VarRow.Cells("DGV_Dodatkowe_OPIS").Value & "", vbCrLf)(0), "", False)
                                 End Try
                             End If
                         Next
@@ -740,6 +740,7 @@ Public Class JK_Form_Konfiguracja
                     Next
                     DGV_Dodatkowe.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = String.Join(";", ListaWartosci)
                 End If
+                CheckedListBox.Dispose()
                 ' Moves the current cell to the description, so the value cell is not left current
                 ' after the dialog.
                 DGV_Dodatkowe.CurrentCell = DGV_Dodatkowe.Rows(e.RowIndex).Cells("DGV_Dodatkowe_OPIS")
