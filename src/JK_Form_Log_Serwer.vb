@@ -243,7 +243,7 @@ Public Class JK_Form_Log_Serwer
                         Me.RadioButton_NT.Checked = True
                         _Serwer_Integrated_Security = True
                     Else
-                        Me.RadioButton_NT.Checked = False
+                        Me.RadioButton_SQL.Checked = True
                         _Serwer_Integrated_Security = False
                     End If
                 Else
@@ -272,7 +272,7 @@ Public Class JK_Form_Log_Serwer
                 Dim S(-1) As String
                 S = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Serwer_Haslo", True)
                 If IsNothing(S) = False AndAlso S.Length > 0 Then
-                    Me.TextBox_Haslo.Text = S(0).Trim
+                    Me.TextBox_Haslo.Text = JK_Kr(S(0).Trim, False, "")
                 Else
                     Me.TextBox_Haslo.Text = ""
                 End If
@@ -302,19 +302,19 @@ Public Class JK_Form_Log_Serwer
                         Else
                             Dim S2(-1) As String
                             S2 = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Nakladka_Operator", True)
-                            If IsNothing(S) = False AndAlso S2.Length > 0 Then
+                            If IsNothing(S2) = False AndAlso S2.Length > 0 Then
                                 Me.TextBox_Nakladka_Operator.Text = S2(0).Trim
                             Else
                                 Me.TextBox_Nakladka_Operator.Text = ""
                             End If
                         End If
                         If JK_Rejestry.Rejestr_Czy_jest("Nakladka_Haslo", False) Then
-                            Me.TextBox_Nakladka_Haslo.Text = JK_Rejestry.Rejestr_Odczytaj("Nakladka_Haslo", False)
+                            Me.TextBox_Nakladka_Haslo.Text = JK_Kr(JK_Rejestry.Rejestr_Odczytaj("Nakladka_Haslo", False), False, "")
                         Else
                             Dim S2(-1) As String
                             S2 = JK_Rejestry.Rejestr_Odszukaj_Klucz_W_Aplikacjach_By_Data_Ostatniego_Uruchomienia("Nakladka_Haslo", True)
-                            If IsNothing(S) = False AndAlso S2.Length > 0 Then
-                                Me.TextBox_Nakladka_Haslo.Text = S2(0).Trim
+                            If IsNothing(S2) = False AndAlso S2.Length > 0 Then
+                                Me.TextBox_Nakladka_Haslo.Text = JK_Kr(S2(0).Trim, False, "")
                             Else
                                 Me.TextBox_Nakladka_Haslo.Text = ""
                             End If
@@ -479,13 +479,13 @@ Public Class JK_Form_Log_Serwer
 
 
         Dim i As DataGridViewRow
-        ' Each row is saved under the text of its OPIS cell as the registry key name. A missing
+        ' Each row is saved under the first line of its OPIS cell as the registry key name. A missing
         ' value becomes "" through the concatenation.
         For Each i In Me.DGV_Dodatkowe.Rows
             Try
-                JK_Rejestry.Rejestr_Zapisz(CType(i.Cells("DGV_Dodatkowe_OPIS").Value, String), i.Cells("DGV_Dodatkowe_Wartosc").Value & "", False)
+                JK_Rejestry.Rejestr_Zapisz(Klucz_Parametru(CType(i.Cells("DGV_Dodatkowe_OPIS").Value, String)), i.Cells("DGV_Dodatkowe_Wartosc").Value & "", False)
             Catch ex As Exception
-                JK_Rejestry.Rejestr_Zapisz(CType(i.Cells("DGV_Dodatkowe_OPIS").Value, String), "", False)
+                JK_Rejestry.Rejestr_Zapisz(Klucz_Parametru(CType(i.Cells("DGV_Dodatkowe_OPIS").Value, String)), "", False)
             End Try
         Next i
 
@@ -494,6 +494,11 @@ Public Class JK_Form_Log_Serwer
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
+
+    Private Function Klucz_Parametru(ByVal Opis As String) As String
+        If IsNothing(Opis) OrElse InStr(Opis, vbNewLine) = 0 Then Return Opis
+        Return Mid(Opis, 1, InStr(Opis, vbNewLine) - 1)
+    End Function
 
     Private Sub Odczytaj_I_Dodaj_Wiersz_Parametrow_Dodatkowych_Par_New()
 
