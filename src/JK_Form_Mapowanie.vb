@@ -22,6 +22,7 @@ Public Class JK_Form_Mapowanie
     ''' Any answer other than Button_Ok discards the changes. Closing goes ahead in both cases.
     ''' </summary>
     Private Sub JK_Form_Mapowanie_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Me.pom_excelConnection IsNot Nothing Then Me.pom_excelConnection.Dispose()
         If _Czy_sa_dane_do_zapisania Then
             Dim W_Komunikat_Return As Integer = FenmeRia.JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Pytanie, "", "||Czy zapisać zmiany?", "Tak", JK_Funkcje_Graficzne._Button_Ikona.ICO_Zapisz, "Nie", JK_Funkcje_Graficzne._Button_Ikona.ICO_Zamknij, True, -1, Windows.Forms.DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
             If W_Komunikat_Return = Module_Komunikat.JK_Komunikat_DialogResult_Enum.Button_Ok Then Zapisz_Dane()
@@ -323,19 +324,19 @@ Public Class JK_Form_Mapowanie
     ''' Draws a 1-pixel top separator as wide as SplitContainer1, not the panel itself.
     ''' </summary>
     Private Sub Panel1_Paint(sender As Object, e As PaintEventArgs) Handles Panel_Symbol.Paint
-        e.Graphics.DrawLine(New Pen(Color.Black, 1), 0, 0, Me.SplitContainer1.Width, 0)
+        e.Graphics.DrawLine(Pens.Black, 0, 0, Me.SplitContainer1.Width, 0)
     End Sub
 
     Private Sub Panel_XLS_Paint(sender As Object, e As PaintEventArgs) Handles Panel_CFG.Paint
-        e.Graphics.DrawLine(New Pen(Color.Black, 1), 0, 0, Me.SplitContainer1.Width, 0)
+        e.Graphics.DrawLine(Pens.Black, 0, 0, Me.SplitContainer1.Width, 0)
     End Sub
 
     Private Sub SplitContainer1_Paint(sender As Object, e As PaintEventArgs) Handles SplitContainer1.Paint
-        e.Graphics.DrawLine(New Pen(Color.Black, 1), 0, 0, Me.SplitContainer1.Width, 0)
+        e.Graphics.DrawLine(Pens.Black, 0, 0, Me.SplitContainer1.Width, 0)
     End Sub
 
     Private Sub Panel_TXT_Paint(sender As Object, e As PaintEventArgs) Handles Panel_TXT.Paint
-        e.Graphics.DrawLine(New Pen(Color.Black, 1), 0, 0, Me.SplitContainer1.Width, 0)
+        e.Graphics.DrawLine(Pens.Black, 0, 0, Me.SplitContainer1.Width, 0)
     End Sub
 
     Private Sub Button_WczytajPlik_Click(sender As Object, e As EventArgs) Handles Button_WczytajPlik.Click
@@ -389,6 +390,7 @@ Public Class JK_Form_Mapowanie
                             ' ComboBox_Arkusz_XLS_SelectedIndexChanged closes and disposes it
                             ' after the read, so reading a sheet again needs the file to be loaded
                             ' again.
+                            If Me.pom_excelConnection IsNot Nothing Then Me.pom_excelConnection.Dispose()
                             Me.pom_excelConnection = New OleDbConnection(cnnStr)
                             Me.pom_excelConnection.Open()
                             Dim sheetNames As New DataTable
@@ -504,7 +506,7 @@ Public Class JK_Form_Mapowanie
                                     pom_tablica(0) = "Wartosc netto"
                                     pom_tablica(1) = "Wartość VAT"
                                     pom_tablica(2) = "Stawka VAT"
-                                    Call WczytajDane(lista, pom_tablica)
+                                    Call WczytajDane(lista, Me.dane_DGV_Prawe)
 
                                 End If
                                 sr.Close()
@@ -1025,7 +1027,7 @@ Public Class JK_Form_Mapowanie
     End Sub
 
     ''' <summary>
-    ''' Warns when another record of this application uses the symbol captured at selection. Focus
+    ''' Warns when another record of this application uses the typed symbol. Focus
     ''' is returned to the box while the warning shows.
     ''' </summary>
     Private Sub TextBox_Symbol_Mapowania_LostFocus(sender As Object, e As EventArgs) Handles TextBox_Symbol_Mapowania.LostFocus
@@ -1033,7 +1035,7 @@ Public Class JK_Form_Mapowanie
 
         Dim dane_JK_Mapowania As DataTable = Tabela_Select("JK_Mapowania_Symbol",
                                                            "dbo.JK_Mapowania",
-                                                           "JK_Mapowania_Symbol = '" & Me.Current_ComboBox_Symbol_Mapowania_Text.Trim.Replace("'", "''") & "' and JK_Mapowania_ID <> " & Me.Current_ComboBox_Symbol_Mapowania_Value &
+                                                           "JK_Mapowania_Symbol = '" & Me.TextBox_Symbol_Mapowania.Text.Trim.Replace("'", "''") & "' and JK_Mapowania_ID <> " & IIf(Me.Czy_New_Symbol, -99999, Me.Current_ComboBox_Symbol_Mapowania_Value) &
                                                                " and JK_Mapowania_Aplikacja = '" & My.Application.Info.AssemblyName & "' ",
                                                            "",
                                                            JK_Form_Mapowanie_Module._JK_Form_Mapowanie_Tabela_w_KNF,

@@ -93,5 +93,6 @@ Public Class JK_RB
         ' The -1 keeps the 1-pixel frame inside the control, because DrawRectangle covers one
         ' pixel more than the given width and height.
         e.Graphics.DrawRectangle(pen1, 0, 0, Me.Width - 1, Me.Height - 1)
+        pen1.Dispose()
     End Sub
 End Class

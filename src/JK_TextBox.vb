@@ -416,6 +416,7 @@ Public Class JK_TextBox
             ' DrawRectangle covers width+1 by height+1 pixels, so subtracting 1 keeps the border
             ' inside the control.
             e.Graphics.DrawRectangle(pioro, 0, 0, Me.Width - 1, Me.Height - 1)
+            pioro.Dispose()
         End If
     End Sub
 
