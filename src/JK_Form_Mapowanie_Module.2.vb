@@ -253,7 +253,13 @@ Public Module JK_Form_Mapowanie_Module
                     oo()
                 End If
 
-                Return Oddaj_Mapowanie_Formy_Platnosci(_FPL, _Domyslna_FPL, "Mapowanie form platności <Kasa^gotówka#Bank^przelew>", "Kasa^gotówka#Bank^przelew", _Odwrotne_Mapowanie)
+                ' The lookup starts over only when the dialog has created the mapping table;
+                ' otherwise the default FPL, or the input when the default is blank, is returned.
+                If CBool(Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)) Then
+                    Return Oddaj_Mapowanie_Formy_Platnosci(_FPL, _Domyslna_FPL, "Mapowanie form platności <Kasa^gotówka#Bank^przelew>", "Kasa^gotówka#Bank^przelew", _Odwrotne_Mapowanie)
+                End If
+                If _Domyslna_FPL.Trim <> "" Then Return _Domyslna_FPL.ToUpper
+                Return _FPL.ToUpper
 
             End If
         Else
@@ -424,10 +430,9 @@ Public Module JK_Form_Mapowanie_Module
                 End If
 
                 For Each mapowanie As String In _Lista_Mapowan
-                    ' This comparison is case-sensitive against the upper-cased, trimmed table
-                    ' pairs. Only pairs already in upper case count as present; others are
-                    ' inserted as new rows.
-                    If _Lista_Mapowan_z_Tabel.Contains(mapowanie.Trim) = False Then
+                    ' The pair is upper-cased and trimmed like the table pairs, so a pair already
+                    ' stored in any case is not inserted again.
+                    If _Lista_Mapowan_z_Tabel.Contains(mapowanie.Trim.ToUpper) = False Then
 
                         ' Each pair must contain '^'. Quotes are doubled before the values go into
                         ' the SQL text.
@@ -504,8 +509,12 @@ Public Module JK_Form_Mapowanie_Module
             End If
 
             ' The lookup starts over with the literal registry name and default, as in the table
-            ' branch.
-            Return Oddaj_Mapowanie_JM(_JM, _JM_valrelio_nie_znalazlem, "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", "PCE^SZT#L^LITR#L.^LITR", _Odwrotne_Mapowanie)
+            ' branch, only when the dialog has created the mapping table; otherwise the fallback
+            ' unit is returned.
+            If CBool(Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)) Then
+                Return Oddaj_Mapowanie_JM(_JM, _JM_valrelio_nie_znalazlem, "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", "PCE^SZT#L^LITR#L.^LITR", _Odwrotne_Mapowanie)
+            End If
+            Return _JM_valrelio_nie_znalazlem
 
         End If
     End Function
@@ -539,12 +548,12 @@ Public Module JK_Form_Mapowanie_Module
                         Form_Status_Dodaj_Opis("#P jednostką będzie " & _JM_domyslna, False, "", False, False)
                         Return _JM_domyslna
                     Else
-                        ' The stored pair links _jm to _JM_domyslna, while the typed text is only
-                        ' returned. Nothing is stored when the unit already equals the default,
+                        ' The stored pair links _jm to the typed text, which is also returned.
+                        ' Nothing is stored when the unit already equals the typed text,
                         ' ignoring case and spaces.
-                        Dim tekst = Rejestr_Odczytaj_DopiszValrelioNieMa(_Nazwa_Rejestru, _jm & "^" & _JM_domyslna).ToString.Trim
-                        If _jm.Trim.ToUpper <> _JM_domyslna.Trim.ToUpper Then
-                            Rejestr_Zapisz(_Nazwa_Rejestru, tekst & "#" & _jm & "^" & _JM_domyslna, False)
+                        Dim tekst = Rejestr_Odczytaj_DopiszValrelioNieMa(_Nazwa_Rejestru, _Domyslna_Wartosc_Rejestru).ToString.Trim
+                        If _jm.Trim.ToUpper <> _Formy.TextBox.Text.Trim.ToUpper Then
+                            Rejestr_Zapisz(_Nazwa_Rejestru, tekst & "#" & _jm & "^" & _Formy.TextBox.Text.Trim.ToUpper, False)
                         End If
                         Return _Formy.TextBox.Text.Trim.ToUpper
                     End If
