@@ -243,7 +243,7 @@ Public Module JK_Form_Mapowanie_Module
 
 
 
-                Dim JM_dane As DataTable = Tabela_Select("Gru_Nazwa", "CDN.Grupy", "(Gru_Typ = 32) ", "", False, 0)
+                Dim JM_dane As DataTable = Tabela_Select("FPl_Nazwa", "CDN.FormyPlatnosci", "FPl_NieAktywny = 0 ", "", False, 0)
                 Dim Szukaj As Object = JK_Form_Mapowanie_ShowDialog_Prawe_DataTable(JK_Form_Mapowanie_Format.Inne,
                                                                                     JK_Form_Mapowanie_Format_Inne.JM,
                                                                                     "Ustalenie mapowania jednostek miary (JM).",
@@ -259,11 +259,15 @@ Public Module JK_Form_Mapowanie_Module
                     oo()
                 End If
 
-                Return Oddaj_Mapowanie_Formy_Platnosci(_FPL,
-                                                       _Domyslna_FPL,
-                                                       "Mapowanie form platności <Kasa^gotówka#Bank^przelew>",
-                                                       "Kasa^gotówka#Bank^przelew",
-                                                       _Odwrotne_Mapowanie)
+                If CBool(Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)) Then
+                    Return Oddaj_Mapowanie_Formy_Platnosci(_FPL,
+                                                           _Domyslna_FPL,
+                                                           "Mapowanie form platności <Kasa^gotówka#Bank^przelew>",
+                                                           "Kasa^gotówka#Bank^przelew",
+                                                           _Odwrotne_Mapowanie)
+                End If
+                If _Domyslna_FPL.Trim <> "" Then : Return _Domyslna_FPL.ToUpper : End If
+                Return _FPL.ToUpper
             End If
         Else
 
@@ -300,8 +304,8 @@ Public Module JK_Form_Mapowanie_Module
     End Function
     ''' <summary>
     ''' Maps a unit through dbo.JK_Mapowania when that table exists. Otherwise it uses the saved
-    ''' settings string and the dialog. The only return points are a table match and the recursive
-    ''' calls.
+    ''' settings string and the dialog. If the table is still missing after the dialog, it
+    ''' returns _JM_valrelio_nie_znalazlem.
     ''' </summary>
     Public Function Oddaj_Mapowanie_JM(ByVal _JM As String, Optional ByVal _JM_valrelio_nie_znalazlem As String = "szt",
                                        Optional ByVal _Nazwa_Rejestru As String = "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>",
@@ -402,9 +406,9 @@ Public Module JK_Form_Mapowanie_Module
 
             '## - sprawdzam czy JM już nie istnieje, a jeżeli nie, to dodaj
             For Each Element As String In Rejsetr_list
-                ' An entry is inserted only when its trimmed text differs from every stored pair
-                ' string.
-                If Not Mapowania_juz_sa.Contains(Element.Trim) Then
+                ' An entry is inserted only when its trimmed, upper-cased text differs from every
+                ' stored pair string.
+                If Not Mapowania_juz_sa.Contains(Element.Trim.ToUpper) Then
                     ' Each list entry must contain "^", because index 1 is read. Apostrophes are
                     ' doubled for the SQL literal, and the last value, 0, goes to
                     ' JK_Mapowania_Dodatkowe.
@@ -466,11 +470,14 @@ Public Module JK_Form_Mapowanie_Module
                 oo()
             End If
 
-            Return Oddaj_Mapowanie_JM(_JM,
-                                      _JM_valrelio_nie_znalazlem,
-                                      "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>",
-                                      "PCE^SZT#L^LITR#L.^LITR",
-                                      _Odwrotne_Mapowanie)
+            If CBool(Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)) Then
+                Return Oddaj_Mapowanie_JM(_JM,
+                                          _JM_valrelio_nie_znalazlem,
+                                          "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>",
+                                          "PCE^SZT#L^LITR#L.^LITR",
+                                          _Odwrotne_Mapowanie)
+            End If
+            Return _JM_valrelio_nie_znalazlem
         End If
     End Function
     ''' <summary>
@@ -521,13 +528,13 @@ Public Module JK_Form_Mapowanie_Module
                         Return _JM_domyslna 'zwraca domyślną - czyli "szt" || inna valrelio wcześniej ustalono
                     Else
                         ' The saved string is read through Rejestr_Odczytaj_DopiszValrelioNieMa with
-                        ' "_jm^_JM_domyslna" as its default value.
+                        ' _Domyslna_Wartosc_Rejestru as its default value.
                         Dim _Wartosc_Rejestru As String = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(_Nazwa_Rejestru,
-                                                                                                      _jm & "^" & _JM_domyslna).ToString.Trim
-                        ' The pair is appended only when _jm differs from _JM_domyslna, ignoring
+                                                                                                      _Domyslna_Wartosc_Rejestru).ToString.Trim
+                        ' The pair is appended only when _jm differs from the typed value, ignoring
                         ' case and surrounding spaces.
-                        If _jm.Trim.ToUpper <> _JM_domyslna.Trim.ToUpper Then : JK_Rejestry.Rejestr_Zapisz(_Nazwa_Rejestru,
-                                                                                                           _Wartosc_Rejestru & "#" & _jm & "^" & _JM_domyslna,
+                        If _jm.Trim.ToUpper <> FORM.TextBox.Text.Trim.ToUpper Then : JK_Rejestry.Rejestr_Zapisz(_Nazwa_Rejestru,
+                                                                                                           _Wartosc_Rejestru & "#" & _jm & "^" & FORM.TextBox.Text.Trim.ToUpper,
                                                                                                            False) : End If
                         ' The typed text is returned trimmed and upper-cased.
                         Return FORM.TextBox.Text.Trim.ToUpper
