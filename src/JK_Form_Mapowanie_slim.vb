@@ -188,7 +188,7 @@ Public Class JK_Form_Mapowanie_slim
         Dim JK_Mapowania_ID As Integer = 0
         If Tab_Base.Rows.Count = 0 Then
             Dim Insert_Col As String = "JK_Mapowania_Aplikacja, JK_Mapowania_Symbol, JK_Mapowania_Format, JK_Mapowania_KodowanieZnakow, JK_Mapowania_Separator, JK_Mapowania_Nazwa_Arkusza, JK_Mapowania_Akronim_Bazy"
-            Dim Insert_Val As String = "'" & Replace(My.Application.Info.AssemblyName, "'", "''") & "','" & Replace(Mapowania_Symbol, "'", "''") & "','" & Replace(Mapowania_Format, "'", "''") & "','" & Replace(Mapowania_KodowanieZnakow, "'", "''") & "','','','" & Replace(Mapowania_Akronim_Bazy, "'", "''") & "'"
+            Dim Insert_Val As String = "N'" & Replace(Mapowania_Aplikacja, "'", "''") & "',N'" & Replace(Mapowania_Symbol, "'", "''") & "',N'" & Replace(Mapowania_Format, "'", "''") & "','" & Replace(Mapowania_KodowanieZnakow, "'", "''") & "','','','" & Replace(Mapowania_Akronim_Bazy, "'", "''") & "'"
             JK_Mapowania_ID = Tabela_Insert("dbo.JK_Mapowania", Insert_Col, Insert_Val, "JK_Mapowania_ID", "JK_Mapowania_ID", True, 0)
         Else
             JK_Mapowania_ID = Tab_Base.Rows(0)("JK_Mapowania_ID")
@@ -199,7 +199,7 @@ Public Class JK_Form_Mapowanie_slim
 
         For Each it As DataRow In pTab_Mapowania_Prawe.Rows
             Dodatkowe = JK_Null(it("Prawe_Dodane"), False)
-            Insert_ValE = JK_Mapowania_ID & ",'" & it("Prawe_WLewa").ToString.Replace("'", "''") & "','" & it("Prawe_WPrawa").ToString.Replace("'", "''") & "'," & IIf(Dodatkowe, 1, 0)
+            Insert_ValE = JK_Mapowania_ID & ",N'" & it("Prawe_WLewa").ToString.Replace("'", "''") & "',N'" & it("Prawe_WPrawa").ToString.Replace("'", "''") & "'," & IIf(Dodatkowe, 1, 0)
             Tabela_Insert("JK_Mapowania_Elem", Insert_ColE, Insert_ValE, "JK_Mapowania_Elem_ID", "JK_Mapowania_Elem_ID", True, 0)
         Next
         ' Reloading picks up the IDs the database assigned and resets every marker to the blank
@@ -211,7 +211,7 @@ Public Class JK_Form_Mapowanie_slim
     Private Sub Button_Kopiuj_Z_Innej_Bazy_Click(sender As Object, e As EventArgs) Handles Button_Kopiuj_Z_Innej_Bazy.Click
         ' With nothing chosen in the combo box, the click does nothing.
         If ComboBox_Bazy_Wielofirmowosc1.Text.Trim <> "" Then
-            Dim Where As String = "JK_Mapowania.JK_Mapowania_Format = N'" & Replace(Mapowania_Format, "'", "''") & "' and JK_Mapowania.JK_Mapowania_Symbol = N'" & Replace(Mapowania_Symbol, "'", "''") & "' " & " AND JK_Mapowania.JK_Mapowania_Aplikacja = N'" & Replace(Mapowania_Aplikacja, "'", "''") & "' and JK_Mapowania_Akronim_Bazy = '" & Replace(Mapowania_Akronim_Bazy, "'", "''") & "' "
+            Dim Where As String = "JK_Mapowania.JK_Mapowania_Format = N'" & Replace(Mapowania_Format, "'", "''") & "' and JK_Mapowania.JK_Mapowania_Symbol = N'" & Replace(Mapowania_Symbol, "'", "''") & "' " & " AND JK_Mapowania.JK_Mapowania_Aplikacja = N'" & Replace(Mapowania_Aplikacja, "'", "''") & "' and JK_Mapowania_Akronim_Bazy = '" & Replace(CStr(ComboBox_Bazy_Wielofirmowosc1.SelectedItem.key), "'", "''") & "' "
             Dim Tab_Mapowania As DataTable = Tabela_WykonajPolecenie_ExecuteReader("select  JK_Mapowania_Elem.JK_Mapowania_WartoscLewa, JK_Mapowania_Elem.JK_Mapowania_WartoscPrawa  from dbo.JK_Mapowania_Elem INNER JOIN dbo.JK_Mapowania ON JK_Mapowania_Elem.JK_MapowaniaID = JK_Mapowania.JK_Mapowania_ID where " & Where, True, 0)
             If Tab_Mapowania.Rows.Count > 0 Then
                 For Each it_Mapowania As DataRow In Tab_Mapowania.Rows

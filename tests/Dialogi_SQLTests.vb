@@ -275,4 +275,36 @@ Public Class Dialogi_SQLTests
         Assert.Equal({"Nazwa=Knt_Nazwa"}, Pary.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "=" & r(1)))
     End Sub
 
+    ''' <summary>
+    ''' A caller's own application name: the saved pair shows again after the save, and saving twice
+    ''' keeps one header stored under that name.
+    ''' </summary>
+    <Fact>
+    Public Sub Mapowanie_slim_zapisuje_pod_aplikacja_wolajacego()
+        Dim Symbol As String = "Test_" & Guid.NewGuid.ToString("N")
+        Dim Po_Zapisie As Integer = -1
+        Dim Wybierz = Sub(g As DataGridView, i As Integer) g.CurrentCell = g.Rows(i).Cells.Cast(Of DataGridViewCell)().First(Function(c) c.Visible)
+        Using Limit = Okna.Bezpiecznik(),
+              K = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f) SqlSerwer.Zamknij_Komunikat(f, ""))
+            Using f As New JK_Form_Mapowanie_slim With {.Mapowania_Symbol = Symbol, .Mapowania_Format = "CSV", .Mapowania_Aplikacja = "Import_Testowy",
+                .Wartosci_Gora = New List(Of String) From {"NIP", "Nazwa"}, .Wartosci_Dol = New List(Of String) From {"Knt_NIP", "Knt_Nazwa"}}
+                Okna.Gdy_Otwarte(Of JK_Form_Mapowanie_slim)(
+                    Sub(o)
+                        Wybierz(o.DGV_Kolumny, 0) : Wybierz(o.DGV_Lewe_Dol, 0)
+                        Okna.Kliknij(o, "Button_Mapuj")
+                        Okna.Kliknij(o, "Button_Zapisz")
+                        Po_Zapisie = o.DGV_Prawe.Rows.Count
+                        Wybierz(o.DGV_Kolumny, 1) : Wybierz(o.DGV_Lewe_Dol, 1)
+                        Okna.Kliknij(o, "Button_Mapuj")
+                        Okna.Kliknij(o, "Button_Zapisz")
+                        o.Close()
+                    End Sub)
+                f.ShowDialog()
+            End Using
+        End Using
+        Assert.Equal(1, Po_Zapisie)
+        Dim Naglowki = Odczytaj(SqlSerwer.Baza_KNF, "SELECT JK_Mapowania_Aplikacja FROM dbo.JK_Mapowania WHERE JK_Mapowania_Symbol = '" & Symbol & "'")
+        Assert.Equal({"Import_Testowy"}, Naglowki.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
+    End Sub
+
 End Class
