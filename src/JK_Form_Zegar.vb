@@ -110,12 +110,12 @@ Public Class JK_Form_Zegar
             ' key, keypad digits included, is marked handled.
             If e.KeyCode = Keys.D0 Or e.KeyCode = Keys.D1 Or e.KeyCode = Keys.D2 Or e.KeyCode = Keys.D3 Or e.KeyCode = Keys.D4 Or
                 e.KeyCode = Keys.D5 Or e.KeyCode = Keys.D6 Or e.KeyCode = Keys.D7 Or e.KeyCode = Keys.D8 Or e.KeyCode = Keys.D9 Then
-                Return
+                If Not e.Shift Then Return
             End If
             If e.KeyCode = Keys.Delete Or e.KeyCode = Keys.Back Then
                 Return
             End If
-            e.Handled = True
+            e.SuppressKeyPress = True
         End If
 
     End Sub
@@ -155,12 +155,12 @@ Public Class JK_Form_Zegar
         Else
             If e.KeyCode = Keys.D0 Or e.KeyCode = Keys.D1 Or e.KeyCode = Keys.D2 Or e.KeyCode = Keys.D3 Or e.KeyCode = Keys.D4 Or
               e.KeyCode = Keys.D5 Or e.KeyCode = Keys.D6 Or e.KeyCode = Keys.D7 Or e.KeyCode = Keys.D8 Or e.KeyCode = Keys.D9 Then
-                Return
+                If Not e.Shift Then Return
             End If
             If e.KeyCode = Keys.Delete Or e.KeyCode = Keys.Back Then
                 Return
             End If
-            e.Handled = True
+            e.SuppressKeyPress = True
         End If
     End Sub
 
