@@ -127,11 +127,11 @@ Public Module JK_Funkcje_DGV
 
                 Dim _Value As String = JK_Rejestry.Rejestr_OdczytajPath("Ustawienia DGV", _DGV.Name & "_" & _Column.Name & "_ColumnVisible", False)
 
-                ' A missing value, or any value other than "1", hides the column. The
-                ' single-column reader below falls back to a default instead.
+                ' A missing value leaves the column as it is, and any other value than "1" hides
+                ' the column. The single-column reader below falls back to a default instead.
                 If (IsNothing(_Value) = False) AndAlso (_Value.Trim = "1") Then
                     _Column.Visible = True
-                Else
+                ElseIf (IsNothing(_Value) = False) Then
                     _Column.Visible = False
                 End If
 
@@ -205,6 +205,10 @@ Public Module JK_Funkcje_DGV
 
     End Sub
 
+    Private Sub JK_Funkcje_DGV_ColumnDisplayIndexChanged_Save_Handler(sender As Object, e As EventArgs)
+        JK_Funkcje_DGV_ColumnDisplayIndexChanged_Save(CType(sender, DataGridView), e)
+    End Sub
+
     Public Function JK_Funkcje_DGV_Column_DisplayIndex_Read(_DGV As DataGridView, _ColumnName As String) As Integer
 
         ' With no stored value, "999" is the default. A stored value that is not numeric makes
@@ -217,7 +221,7 @@ Public Module JK_Funkcje_DGV
     Public Sub JK_Funkcje_DGV_Columns_DisplayIndex_Read(_DGV As DataGridView)
 
         ' Blokada Zapisu
-        RemoveHandler _DGV.LostFocus, AddressOf JK_Funkcje_DGV_ColumnDisplayIndexChanged_Save
+        RemoveHandler _DGV.LostFocus, AddressOf JK_Funkcje_DGV_ColumnDisplayIndexChanged_Save_Handler
 
         Try
 
@@ -259,7 +263,7 @@ Public Module JK_Funkcje_DGV
         End Try
 
         ' Wznowienie Zapisu
-        AddHandler _DGV.LostFocus, AddressOf JK_Funkcje_DGV_ColumnDisplayIndexChanged_Save
+        AddHandler _DGV.LostFocus, AddressOf JK_Funkcje_DGV_ColumnDisplayIndexChanged_Save_Handler
 
     End Sub
 
@@ -411,6 +415,7 @@ Public Module JK_Funkcje_DGV
             End If
 
         Catch ex As Exception
+            _Blokada_Odczyt_DGV_Columns_Width = False
             Module_JK_Funkcje.oo()
         End Try
 

@@ -117,4 +117,24 @@ Public Class GridFunkcjeTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Plain_grid_with_no_stored_settings_keeps_its_columns_and_saves_widths_after_a_missing_column()
+        Const nazwa As String = "DGV_Nowa_Bez_Ustawien"
+        Try
+            Dim dgv = Okno(nazwa)
+            JK_Funkcje_DGV.JK_Funkcje_DGV_ColumnsVisible_Read(dgv)
+            Assert.True(dgv.Columns("Nazwa").Visible)
+            Assert.True(dgv.Columns("Kwota").Visible)
+            ' A width stored for a column the grid no longer has must not stop later saves.
+            JK_Rejestry.Rejestr_ZapiszPath("Ustawienia DGV", nazwa & "_Usunieta", "-1,-1,80,-1", False)
+            JK_Funkcje_DGV.JK_Funkcje_DGV_Read_Column_Width(dgv, "Usunieta")
+            dgv.Columns("Nazwa").Width = 144
+            JK_Funkcje_DGV.JK_Funkcje_DGV_Save_Columns_Width(dgv)
+            Assert.Equal("-1,-1,144,-1", JK_Rejestry.Rejestr_OdczytajPath("Ustawienia DGV", nazwa & "_Nazwa", False))
+            dgv.FindForm.Dispose()
+        Finally
+            GridTests.Wyczysc_Rejestr(nazwa)
+        End Try
+    End Sub
+
 End Class
