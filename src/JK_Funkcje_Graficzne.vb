@@ -16,6 +16,7 @@ Public Module JK_Funkcje_Graficzne
 
 
     Private Declare Function memcpy Lib "msvcrt.dll" (dest As Byte, src As Byte, count As UInteger) As IntPtr
+    Private Declare Function DestroyIcon Lib "user32.dll" (hIcon As IntPtr) As Boolean
 
     Public Sub JK_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The sender is late-bound, so a sender without a BackgroundImage property fails at run
@@ -79,7 +80,15 @@ Public Module JK_Funkcje_Graficzne
         ' MakeTransparent changes the bitmap passed in, not a copy.
         If makeTransparent Then img.MakeTransparent(colorToMakeTransparent)
         Dim hIcon As IntPtr = img.GetHicon()
-        Return Icon.FromHandle(hIcon)
+        Dim ico As Icon = Icon.FromHandle(hIcon)
+        Dim result As Icon = CType(ico.Clone(), Icon)
+        ico.Dispose()
+        Try
+            DestroyIcon(hIcon)
+        Catch ex As Exception When TypeOf ex Is EntryPointNotFoundException OrElse TypeOf ex Is DllNotFoundException
+            ' No user32 (Mono): its handle is not a Windows icon handle.
+        End Try
+        Return result
     End Function
 
     Public Function JK_Image_To_Byte(_pp As Image) As Byte()
@@ -373,11 +382,12 @@ Public Module JK_Funkcje_Graficzne
         ElseIf (e.State And DrawItemState.Selected And CInt(sender.DroppedDown)) <> 0 Then
             e.Graphics.FillRectangle(Brushes.LightGreen, rect)
         ElseIf (e.State And DrawItemState.Selected And CInt(Not sender.DroppedDown)) <> 0 Then
-            Dim pen1 As New Pen(Color.Black, 1.0F)
+            Using pen1 As New Pen(Color.Black, 1.0F)
             pen1.DashStyle = Drawing2D.DashStyle.Dot
             ' Width and height are reduced by 1 so the right and bottom dotted lines stay inside
             ' the item bounds.
             e.Graphics.DrawRectangle(pen1, New Rectangle(CInt(rect.X), CInt(rect.Y), CInt(rect.Width - 1), CInt(rect.Height - 1)))
+            End Using
 
         Else
             e.Graphics.FillRectangle(Brushes.White, rect)
@@ -388,7 +398,7 @@ Public Module JK_Funkcje_Graficzne
         ' Other sources go through GetItemText.
         If TypeOf (sender.DataSource) Is DataTable Then
             Dim row As DataRowView = CType(sender.Items(e.Index), DataRowView)
-            t = row.Item(sender.DisplayMember)
+            t = row.Item(sender.DisplayMember).ToString
         Else
             t = sender.GetItemText((sender.Items(e.Index)))
         End If
@@ -418,6 +428,10 @@ Public Module JK_Funkcje_Graficzne
 
         Dim bmpA As Bitmap = Image1
         Dim bmpB As Bitmap = Image2
+
+        If bmpA.Width <> bmpB.Width OrElse bmpA.Height <> bmpB.Height Then
+            Return False
+        End If
 
         For x As Integer = 0 To bmpA.Width - 1
             For y As Integer = 0 To bmpB.Height - 1
@@ -575,6 +589,7 @@ Public Module JK_Funkcje_Graficzne
         For Each IMG As JK_Img_Struc.Img In _Tab_IMG.TabOfIMG
             G.DrawImage(IMG.zb, IMG.X, IMG.Y, IMG.Width, IMG.Height)
         Next
+        G.Dispose()
 
         Return Foto
 
@@ -602,6 +617,7 @@ Public Module JK_Funkcje_Graficzne
         For Each IMG As JK_Img_Struc.Img In TabOfIMG
             G.DrawImage(IMG.zb, IMG.X, IMG.Y, IMG.Width, IMG.Height)
         Next
+        G.Dispose()
 
         Return Foto
 
@@ -632,6 +648,7 @@ Public Module JK_Funkcje_Graficzne
         ' The second image is drawn over the first where they overlap.
         G.DrawImage(_1_img, _1_x, _1_y, _1_width, _1_height)
         G.DrawImage(_2_img, _2_x, _2_y, _2_width, _2_height)
+        G.Dispose()
 
         Return Foto
 
@@ -682,6 +699,7 @@ Public Module JK_Funkcje_Graficzne
                     ' 3000000 gives about 3.3, so the next pass keeps 15% of the width and height.
                     Dim Mniej_niz_X_procy = Rozmiar_Docelowy_Bytes * 100 / IIf(_oldlength = 0, Rozmiar_Poczatowy_Bytes, _oldlength)
 
+                    Dim ImagePrev As Image = ImageTemp
                     If Mniej_niz_X_procy < 5 Then
                         ' Each pass rescales the untouched ImageSRC to a fraction of the previous
                         ' pass's size, so the reductions compound without resampling an already
@@ -694,6 +712,7 @@ Public Module JK_Funkcje_Graficzne
                         ' ratio reaches 25, the loop only ends if this value is below 1.
                         ImageTemp = JK_Image_Resize(ImageSRC, ImageTemp.Width * Pomniejszaj_o_procent, ImageTemp.Height * Pomniejszaj_o_procent)
                     End If
+                    ImagePrev.Dispose()
 
                     ' Any value other than PNG produces JPEG output.
                     If _typ = JK_Image_Resize_Typ_Pliku_Enum.PNG Then
@@ -716,6 +735,9 @@ Public Module JK_Funkcje_Graficzne
 
             Catch ex As Exception
                 Return Nothing
+            Finally
+                If ImageTemp IsNot Nothing Then ImageTemp.Dispose()
+                ImageSRC.Dispose()
             End Try
 
         Catch ex As Exception
