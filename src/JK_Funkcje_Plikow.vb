@@ -57,7 +57,7 @@ Public Module JK_Funkcje_Plikow
         Dim _Out As New DataTable
         ' The first record becomes the column names and every later record a row. An empty file
         ' makes index 0 fail, and duplicate header names make Columns.Add throw.
-        Dim _ArrayList As ArrayList = JK_Plik_CSV_to_array(_Path, _Encoding, _HasFieldsEnclosedInQuotes, _Delimiters, _TrimWhiteSpace, _Zamieniaj_LineFeed_na, _Kontrola_Pustego_Rekordu_Nr_Kolumny, False)
+        Dim _ArrayList As ArrayList = JK_Plik_CSV_to_array(_Path, _Encoding, _HasFieldsEnclosedInQuotes, _Delimiters, _TrimWhiteSpace, _Zamieniaj_LineFeed_na, _Kontrola_Pustego_Rekordu_Nr_Kolumny, _Pobieraj_Tylko_Nazwy_Kolumn)
         ' Suspends notifications and index upkeep while rows are added; EndLoadData turns them
         ' back on.
         _Out.BeginLoadData()
@@ -132,7 +132,7 @@ Public Module JK_Funkcje_Plikow
 
                     ' A record with fewer fields than the checked column index throws an exception
                     ' that this Catch does not handle.
-                    If (_Kontrola > -1 And _CurrentRecord(_Kontrola).Trim <> "") Or _Kontrola = -1 Then
+                    If (_Kontrola > -1 AndAlso _CurrentRecord(_Kontrola).Trim <> "") Or _Kontrola = -1 Then
                         If Not IsNothing(_Zamieniaj_LineFeed_na) Then
                             For _i = 0 To _CurrentRecord.Length - 1
                                 ' CR is dropped and LF replaced, e.g. "a" CR LF "b" with " " gives
@@ -189,12 +189,12 @@ Public Module JK_Funkcje_Plikow
                         _CharacterSet = ";CharacterSet=20127"
                     Case JK_CRC32_Module._Encoding_Enum._BigEndianUnicode
                         _Wariant = System.Text.Encoding.BigEndianUnicode
-                        _CharacterSet = ";CharacterSet=12001"
+                        _CharacterSet = ";CharacterSet=1201"
                     Case JK_CRC32_Module._Encoding_Enum._Default
                         _Wariant = System.Text.Encoding.Default
                     Case JK_CRC32_Module._Encoding_Enum._Unicode
                         _Wariant = System.Text.Encoding.Unicode
-                        _CharacterSet = ";CharacterSet=12000"
+                        _CharacterSet = ";CharacterSet=1200"
                     Case JK_CRC32_Module._Encoding_Enum._UTF32
                         _Wariant = System.Text.Encoding.UTF32
                         _CharacterSet = ";CharacterSet=12000"
@@ -219,16 +219,21 @@ Public Module JK_Funkcje_Plikow
                  IIf(_OrderBy.Trim <> "", " ORDER BY " & _OrderBy, "")
 
                 Dim sDBconnection As OleDbConnection = New OleDbConnection(sExcelConnection)
-                sDBconnection.Open()
-                Dim cmd As OleDbCommand = New OleDbCommand(sExcelQuery, sDBconnection)
+                Dim cmd As OleDbCommand = Nothing
+                Dim myDataAdapter As OleDbDataAdapter = Nothing
+                Try
+                    sDBconnection.Open()
+                    cmd = New OleDbCommand(sExcelQuery, sDBconnection)
 
-                Dim myDataAdapter As OleDbDataAdapter = New OleDbDataAdapter(cmd)
+                    myDataAdapter = New OleDbDataAdapter(cmd)
 
-                myDataAdapter.Fill(_NowaTableExcel)
-                myDataAdapter.Dispose()
-                cmd.Dispose()
-                sDBconnection.Close()
-                sDBconnection.Dispose()
+                    myDataAdapter.Fill(_NowaTableExcel)
+                Finally
+                    If myDataAdapter IsNot Nothing Then myDataAdapter.Dispose()
+                    If cmd IsNot Nothing Then cmd.Dispose()
+                    sDBconnection.Close()
+                    sDBconnection.Dispose()
+                End Try
                 _Out = _NowaTableExcel
             Catch ex As Exception
                 _Bledy_Obsluga_Komunikatow_Catch("Brak pliku: " & _Plik_XLS, ex, _Tlo.Czerwony, _Ikona.ICO_Uwaga)
