@@ -56,7 +56,7 @@ Public Module JK_Hydra
         If LL = 0 Then
             ' Passes the same _Czy_Konfiguracja as the update, so both statements target the same
             ' database. Single quotes are doubled so the values stay inside their T-SQL literals.
-            Tabela_WykonajPolecenie("INSERT INTO JK_H_Pro (JK_H_Pro_Aplikacja, JK_H_Pro_Formatka, JK_H_Pro_Grid_Nazwa, JK_H_Pro_Name, JK_H_Pro_Value) VALUES ('" & Replace(Aplikacja, "'", "''") & "', '" & Replace(Formatka, "'", "''") & "','" & Replace(Element, "'", "''") & "', '" & Replace(Pro_Name, "'", "''") & "', '" & Pro_Value.Replace("'", "''") & "')", _Czy_Konfiguracja)
+            Tabela_WykonajPolecenie("INSERT INTO JK_H_Pro (JK_H_Pro_Aplikacja, JK_H_Pro_Formatka, JK_H_Pro_Grid_Nazwa, JK_H_Pro_Name, JK_H_Pro_Value) VALUES (N'" & Replace(Aplikacja, "'", "''") & "', N'" & Replace(Formatka, "'", "''") & "',N'" & Replace(Element, "'", "''") & "', N'" & Replace(Pro_Name, "'", "''") & "', N'" & Pro_Value.Replace("'", "''") & "')", _Czy_Konfiguracja)
         End If
     End Sub
 
