@@ -8,11 +8,12 @@ Public Class JK_KSeF_Dodaj_Atrybuty_Pozycji_Do_KSeFWartosci_Class
         Try
             Dim index As Integer = json.IndexOf(searchKey)
             If index = -1 Then
-                ' With no searchKey present, a new array goes right after the first "{". Its
-                ' trailing comma separates it from the next member.
-                Dim newBlock As String = $"{searchKey}: [{{""Key"": ""{JsonEscape(key)}"", ""Value"": ""{JsonEscape(value)}""}}],"
+                ' With no searchKey present, a new array goes right after the first "{". A
+                ' comma follows it only when another member comes next.
+                Dim newBlock As String = $"{searchKey}: [{{""Key"": ""{JsonEscape(key)}"", ""Value"": ""{JsonEscape(value)}""}}]"
                 Dim insertIndex = json.IndexOf("{"c)
                 If insertIndex = -1 Then Return json
+                If Not json.Substring(insertIndex + 1).TrimStart().StartsWith("}") Then newBlock &= ","
                 json = json.Insert(insertIndex + 1, newBlock)
                 Return json
             End If
@@ -23,12 +24,17 @@ Public Class JK_KSeF_Dodaj_Atrybuty_Pozycji_Do_KSeFWartosci_Class
             Dim level As Integer = 0
             Dim end_ As Integer = -1
             Dim inString As Boolean = False
+            Dim escaped As Boolean = False
 
             For i As Integer = start To json.Length - 1
                 Dim c As Char = json(i)
 
                 ' obsługa stringów (żeby nie zliczać nawiasów w tekście)
-                If c = """"c AndAlso (i = 0 OrElse json(i - 1) <> "\"c) Then
+                If inString AndAlso escaped Then
+                    escaped = False
+                ElseIf inString AndAlso c = "\"c Then
+                    escaped = True
+                ElseIf c = """"c Then
                     inString = Not inString
                 End If
 
