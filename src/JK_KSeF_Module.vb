@@ -27,8 +27,8 @@ Public Module JK_KSeF_Module
             KSeFWartosci += "  ""IntermediaryEntity"": null,"
             KSeFWartosci += "  ""AdditionalDescriptions"": ["
             KSeFWartosci += "    {"
-            KSeFWartosci += "      ""Key"": """ & Klucz & ""","
-            KSeFWartosci += "      ""Value"": """ & Wartosc & """"
+            KSeFWartosci += "      ""Key"": """ & JsonTekst(Klucz) & ""","
+            KSeFWartosci += "      ""Value"": """ & JsonTekst(Wartosc) & """"
             KSeFWartosci += "    }"
             KSeFWartosci += "  ],"
             KSeFWartosci += "  ""SelfDrivenExport"": null"
@@ -48,21 +48,26 @@ Public Module JK_KSeF_Module
             Return KSeFWartosci
         Else
             'dodatkowa linia wymusza dodanie kolejnego elementu do tablicy
-            Dim ksef_wartosciTMP = Mid(KSeFWartosci, 1, InStrRev(KSeFWartosci, "}"))
+            Dim ksef_wartosciTMP = Mid(KSeFWartosci, 1, Math.Max(0, InStrRev(KSeFWartosci, "}") - 1)).TrimEnd()
+            If Not ksef_wartosciTMP.EndsWith("{") Then ksef_wartosciTMP += ","
 
             ksef_wartosciTMP += "  ""AdditionalDescriptions"": ["
 
             ksef_wartosciTMP += "    {"
-            ksef_wartosciTMP += "      ""Key"": """ & Klucz & ""","
-            ksef_wartosciTMP += "      ""Value"": """ & Wartosc & """"
+            ksef_wartosciTMP += "      ""Key"": """ & JsonTekst(Klucz) & ""","
+            ksef_wartosciTMP += "      ""Value"": """ & JsonTekst(Wartosc) & """"
 
             ksef_wartosciTMP += "    }"
             ksef_wartosciTMP += "  ]"
             ksef_wartosciTMP += "}"
 
-            KSeFWartosci += ksef_wartosciTMP
+            KSeFWartosci = ksef_wartosciTMP
             Return KSeFWartosci
         End If
+    End Function
+
+    Private Function JsonTekst(ByVal s As String) As String
+        Return If(s, "").Replace("\", "\\").Replace("""", "\""").Replace(vbCr, "\r").Replace(vbLf, "\n").Replace(vbTab, "\t")
     End Function
 
     '------------------------------
@@ -99,7 +104,7 @@ Public Module JK_KSeF_Module
                     Dim KK As TreeNodeCollection = _Help_TreeNode.Nodes
                     Dim Help_TreeNode As New JK_Struktury.Help_TreeNode_Class
                     With Help_TreeNode
-                        .Poziom = IIf(IsNothing(_pHelp_TreeNode.Poziom), 0, _pHelp_TreeNode.Poziom) + 1
+                        .Poziom = IIf(IsNothing(_Help_TreeNode.Poziom), 0, _Help_TreeNode.Poziom) + 1
                         .Name = _Help_TreeNode.Name.Trim.ToUpper & "\" & _name.Trim.ToUpper
                         .Text = "[" & _name & "] " & _opis
                         .Opis = _opis
@@ -138,7 +143,7 @@ Public Module JK_KSeF_Module
         Try
             Dim wyn As String
             ' odszukanie dokumentacji na podstawie przekazanego "dok" -> "xxxx" :
-            wyn = Mid(dok_caly, InStr(dok_caly, dok))
+            wyn = Mid(dok_caly, InStr(dok_caly, " name=""" & dok & """"))
             wyn = Mid(wyn, 1, InStr(wyn, "</documentation>") - 1)
             wyn = Mid(wyn, InStr(wyn, "documentation>") + Len("documentation>"))
             oddaj_opis_Dodatkowy = " # " & wyn
