@@ -11,8 +11,8 @@ Partial Public Class JKDGV_Class
 
         ''' <summary>
         ''' Builds a DataColumn expression for a local table from the filter kind kept in the cell's
-        ''' Tag. The column is converted to System.String first, so every kind compares text.
-        ''' JestWieksze and JestMniejsze include the bound and order by characters, not by number.
+        ''' Tag. The column is converted to System.String first, so every kind compares text, except
+        ''' that JestWieksze and JestMniejsze include the bound and compare numeric columns as numbers.
         ''' </summary>
         Private Function Oddaj_Filtr1_DataSource_Type_Enum_LocalDataTable(ByRef pom_cel As DataGridViewCell, ByVal _JKDGV_Kolumna As String, pom_wartosc As String) As String
             ' A cell without a Tag gets the default layout {filter kind, False, Nothing}. It is
@@ -21,6 +21,8 @@ Partial Public Class JKDGV_Class
                 pom_cel.Tag = New Object() {Rodzaj_Filtrowania.Zawiera, False, Nothing}
             End If
             Dim pom_filter1 As String
+            Dim pom_wartosc_like As String = Oddaj_Wartosc_Like(pom_wartosc)
+            If pom_wartosc IsNot Nothing Then pom_wartosc = pom_wartosc.Replace("'", "''")
 
             Select Case pom_cel.Tag(0)
                 Case Rodzaj_Filtrowania.Rowne
@@ -28,33 +30,58 @@ Partial Public Class JKDGV_Class
                 Case Rodzaj_Filtrowania.NieRowne
                     pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <> '" & pom_wartosc & "' ) "
                 Case Rodzaj_Filtrowania.JestWieksze
-                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) >= '" & pom_wartosc & "' ) "
+                    pom_filter1 = " ( " & Oddaj_Porownanie_LocalDataTable(_JKDGV_Kolumna, pom_wartosc, ">=") & " ) "
                 Case Rodzaj_Filtrowania.JestMniejsze
-                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <= '" & pom_wartosc & "' ) "
+                    pom_filter1 = " ( " & Oddaj_Porownanie_LocalDataTable(_JKDGV_Kolumna, pom_wartosc, "<=") & " ) "
                 Case Rodzaj_Filtrowania.Puste
-                    ' LIKE '' has no wildcard, so it matches only the empty string.
-                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '' ) "
+                    ' LIKE '' has no wildcard, so it matches only the empty string. A NULL counts
+                    ' as empty.
+                    pom_filter1 = " ( ISNULL(CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ), '') like '' ) "
                 Case Rodzaj_Filtrowania.NiePuste
                     pom_filter1 = " ( not ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '' ) ) "
                 Case Rodzaj_Filtrowania.Zawiera
-                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '%" & pom_wartosc & "%' ) "
+                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '%" & pom_wartosc_like & "%' ) "
                 Case Rodzaj_Filtrowania.NieZawiera
-                    pom_filter1 = " ( not ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '%" & pom_wartosc & "%' ) ) "
+                    pom_filter1 = " ( not ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '%" & pom_wartosc_like & "%' ) ) "
                 Case Rodzaj_Filtrowania.ZaczynaSieOd
-                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '" & pom_wartosc & "%' ) "
+                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '" & pom_wartosc_like & "%' ) "
                 Case Rodzaj_Filtrowania.KonczySieNa
-                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '%" & pom_wartosc & "' ) "
+                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '%" & pom_wartosc_like & "' ) "
                 ' Any other value in Tag(0) falls back to the same expression as Zawiera.
                 Case Else
-                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '%" & pom_wartosc & "%' ) "
+                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '%" & pom_wartosc_like & "%' ) "
             End Select
 
             Return pom_filter1
         End Function
 
+        Private Shared Function Oddaj_Wartosc_Like(ByVal pom_wartosc As String) As String
+            If pom_wartosc Is Nothing Then Return pom_wartosc
+            Dim sb As New System.Text.StringBuilder()
+            For Each c As Char In pom_wartosc
+                If c = "["c OrElse c = "]"c OrElse c = "*"c OrElse c = "%"c Then
+                    sb.Append("[").Append(c).Append("]")
+                ElseIf c = "'"c Then
+                    sb.Append("''")
+                Else
+                    sb.Append(c)
+                End If
+            Next
+            Return sb.ToString()
+        End Function
+
+        Private Function Oddaj_Porownanie_LocalDataTable(ByVal _JKDGV_Kolumna As String, ByVal pom_wartosc As String, ByVal pom_operator As String) As String
+            Select Case JKDGV_Header__parentDGV.Columns(_JKDGV_Kolumna).ValueType.Name
+                Case "Decimal", "Integer", "Int32"
+                    If Decimal.TryParse(pom_wartosc, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Nothing) Then Return "[" & _JKDGV_Kolumna & "] " & pom_operator & " " & pom_wartosc
+            End Select
+            Return "CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) " & pom_operator & " '" & pom_wartosc & "'"
+        End Function
+
         ''' <summary>
-        ''' Produces the same expressions as the text variant. The column is compared in its string
-        ''' form, so pom_wartosc must be written in that same format to match with Rowne.
+        ''' Produces the same expressions as the text variant, except that JestWieksze and JestMniejsze
+        ''' compare in time order when pom_wartosc parses as a date. Otherwise the column is compared
+        ''' in its string form, so pom_wartosc must be written in that same format to match with Rowne.
         ''' </summary>
         Private Function Oddaj_Filtr1_DataSource_Type_Enum_LocalDataTable_DateTime(ByRef pom_cel As DataGridViewCell, ByVal _JKDGV_Kolumna As String, pom_wartosc As String) As String
             ' Same default Tag as the text variant, so both share one Tag layout per cell.
@@ -62,6 +89,7 @@ Partial Public Class JKDGV_Class
                 pom_cel.Tag = New Object() {Rodzaj_Filtrowania.Zawiera, False, Nothing}
             End If
             Dim pom_filter1 As String
+            If pom_wartosc IsNot Nothing Then pom_wartosc = pom_wartosc.Replace("'", "''")
 
             Select Case pom_cel.Tag(0)
                 Case Rodzaj_Filtrowania.Rowne
@@ -69,11 +97,21 @@ Partial Public Class JKDGV_Class
                 Case Rodzaj_Filtrowania.NieRowne
                     pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <> '" & pom_wartosc & "' ) "
                 Case Rodzaj_Filtrowania.JestWieksze
-                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) >= '" & pom_wartosc & "' ) "
+                    Dim pom_data As Date
+                    If Date.TryParse(pom_wartosc, pom_data) Then
+                        pom_filter1 = " ( [" & _JKDGV_Kolumna & "] >= #" & pom_data.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# ) "
+                    Else
+                        pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) >= '" & pom_wartosc & "' ) "
+                    End If
                 Case Rodzaj_Filtrowania.JestMniejsze
-                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <= '" & pom_wartosc & "' ) "
+                    Dim pom_data As Date
+                    If Date.TryParse(pom_wartosc, pom_data) Then
+                        pom_filter1 = " ( [" & _JKDGV_Kolumna & "] <= #" & pom_data.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# ) "
+                    Else
+                        pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) <= '" & pom_wartosc & "' ) "
+                    End If
                 Case Rodzaj_Filtrowania.Puste
-                    pom_filter1 = " ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '' ) "
+                    pom_filter1 = " ( ISNULL(CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ), '') like '' ) "
                 Case Rodzaj_Filtrowania.NiePuste
                     pom_filter1 = " ( not ( CONVERT( ([" & _JKDGV_Kolumna & "]) , 'System.String' ) like '' ) ) "
                 Case Rodzaj_Filtrowania.Zawiera
@@ -244,7 +282,7 @@ Partial Public Class JKDGV_Class
         JK_Struktury_JPK_ST_KR_Dokumenty = 120
         <AttributeOpis(Opis:="Pozycje JPK_ST_KR")>
         JK_Struktury_JPK_ST_KR_Pozycje = 125
-        <AttributeOpis(Opis:="Pozycje JPK_MAG")>
+        <AttributeOpis(Opis:="Pozycje obiektu własnego")>
         JK_Struktury_Pozycje_Obiekt_Wlasny_Class = 9991
     End Enum
 

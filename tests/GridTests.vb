@@ -147,6 +147,44 @@ Public Class GridTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Filter_row_takes_a_quote_and_text_in_an_amount_column()
+        Dim dt = Tabela()
+        dt.Rows.Add("O'Brien", 7D)
+        Using o = Otworz("Form_Test_Grid_Filtr_Znaki", dt:=dt)
+            Try
+                Wpisz_Filtr(o, "Nazwa", "O'B")
+                Assert.Equal({"O'Brien"}, o.Wartosci("Nazwa"))
+                ' letters in the amount filter find no amount, and the filter button still runs
+                Wpisz_Filtr(o, "Nazwa", "")
+                Wpisz_Filtr(o, "Kwota", "10 szt.")
+                o.Filtruj.PerformClick()
+                Application.DoEvents()
+                Assert.Empty(o.Wartosci("Nazwa"))
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Filter_row_compares_amounts_as_numbers_and_empty_takes_missing_names()
+        Dim dt = Tabela()
+        dt.Rows.Add(DBNull.Value, 5D)
+        Using o = Otworz("Form_Test_Grid_Filtr_Liczby", dt:=dt)
+            Try
+                Menu(o.H.Header_ContextMenuStrip_Filtrowanie, 0, o.H.Columns("Kwota_JKDGV_Header").Index, o.H.Header_TSMI_JestWieksze)
+                Wpisz_Filtr(o, "Kwota", "9")
+                Assert.Equal({"Alfa", "Beta", "Gamma"}, o.Wartosci("Nazwa"))
+                Wpisz_Filtr(o, "Kwota", "")
+                Menu(o.H.Header_ContextMenuStrip_Filtrowanie, 0, o.H.Columns("Nazwa_JKDGV_Header").Index, o.H.Header_TSMI_Puste)
+                Assert.Equal({""}, o.Wartosci("Nazwa"))
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>Raises a protected mouse or key event of a control, as the user's click or key does.</summary>
     Friend Shared Sub Zdarzenie(c As Control, metoda As String, e As EventArgs)
         c.GetType().GetMethod(metoda, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
