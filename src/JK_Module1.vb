@@ -50,14 +50,13 @@ Public Module JK_Module1
         'Ustawia katalog aplikacji w użytkowniczych path
         Try
             Dim _PP As String = Environment.GetEnvironmentVariable("path", EnvironmentVariableTarget.User)
-            ' If the user PATH variable is unset, _PP is Nothing and Split throws. The outer Catch
-            ' then runs, and PATH is left unchanged.
-            Dim t As String() = _PP.Split(";"c)
+            ' If the user PATH variable is unset, _PP is Nothing and is treated as an empty list.
+            Dim t As String() = If(_PP, "").Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
             Dim _PP_New As New List(Of String)
             For Each item As String In t
-                ' Drops every entry whose text contains the assembly name, ignoring case, so
+                ' Drops every entry equal to the program folder, ignoring case, so
                 ' repeated calls leave the program folder in PATH only once.
-                If InStr(item.ToUpper, My.Application.Info.AssemblyName.ToUpper) = 0 Then
+                If Not String.Equals(item.Trim.TrimEnd("\"c), My.Application.Info.DirectoryPath.TrimEnd("\"c), StringComparison.OrdinalIgnoreCase) Then
                     _PP_New.Add(item)
                 End If
             Next
@@ -103,14 +102,14 @@ Public Module JK_Module1
         If _Bledy_Do_Statusu Then
             If _Czy_Uzywac_Nowe_Okno_Statusu Then
                 ' The prefix picks the node style: "#C" gives an error on red, "#P" a warning on
-                ' orange, anything else normal on white. Mid from position 3 drops the first two
-                ' characters in every branch, e.g. "#CBrak pliku" becomes "Brak pliku".
+                ' orange, anything else normal on white. Mid from position 3 drops the two prefix
+                ' characters in the prefixed branches, e.g. "#CBrak pliku" becomes "Brak pliku".
                 If Mid(_Komunikat, 1, 2) = "#C" Then
                     Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Blad, Mid(_Komunikat, 3), JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Czerwony, JK_TreeView._TN_Poziom.Top_of_Top)
                 ElseIf Mid(_Komunikat, 1, 2) = "#P" Then
                     Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, Mid(_Komunikat, 3), JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
                 Else
-                    Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Normalny, Mid(_Komunikat, 3), JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Bialy, JK_TreeView._TN_Poziom.Top_of_Top)
+                    Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Normalny, _Komunikat, JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Bialy, JK_TreeView._TN_Poziom.Top_of_Top)
                 End If
             Else
                 ' The older status window gets the full text, prefix included.
@@ -130,8 +129,8 @@ Public Module JK_Module1
         JK_Ikona_Programu = _JK_Ikona_Programu
         _Form.Icon = _JK_Ikona_Programu
         Dim t As System.Reflection.FieldInfo = _Form.GetType().GetField("NotifyIcon1", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
-        If t IsNot Nothing Then
-            ' The reflection check above lets forms without a NotifyIcon1 field skip this.
+        If t IsNot Nothing OrElse _Form.GetType().GetProperty("NotifyIcon1", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance) IsNot Nothing Then
+            ' The reflection check above lets forms without a NotifyIcon1 field or property skip this.
             ' TSMI_WWW below has no such check, so the form must have it.
             _Form.NotifyIcon1.Icon = _JK_Ikona_Programu
         End If
