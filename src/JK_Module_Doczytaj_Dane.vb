@@ -83,14 +83,16 @@ Public Class JK_Module_Doczytaj_Dane_Class
 
                 ' sorstowanie datagrid musi byc posortowany aby można było doczytywać dane 
 
-                If _Wolajacy.DataSource.Rows.Count > 0 Then
-                    ' doać ostatni wiersz
-                    _Ostatnie_ID = _Wolajacy.DataSource.Rows(_Wolajacy.DataSource.Rows.Count - 1).Item(_JK_Grid_Kolumna_Index)
-                Else
-                    ' An empty table starts from key 0, so the filter below never fetches rows
-                    ' whose key is 0 or negative.
-                    _Ostatnie_ID = 0
-                End If
+                _Wolajacy.Invoke(New System.Windows.Forms.MethodInvoker(Sub()
+                                                                            If _Wolajacy.DataSource.Rows.Count > 0 Then
+                                                                                ' doać ostatni wiersz
+                                                                                _Ostatnie_ID = _Wolajacy.DataSource.Rows(_Wolajacy.DataSource.Rows.Count - 1).Item(_JK_Grid_Kolumna_Index_DataProperty)
+                                                                            Else
+                                                                                ' An empty table starts from key 0, so the filter below never fetches rows
+                                                                                ' whose key is 0 or negative.
+                                                                                _Ostatnie_ID = 0
+                                                                            End If
+                                                                        End Sub))
 
                 Dim Licznik As Integer = 0
                 Dim _Daty As New DataTable
@@ -109,7 +111,7 @@ Public Class JK_Module_Doczytaj_Dane_Class
 
                     ' Rows.Add with an ItemArray fills by position, so the query's column order
                     ' must match the bound table's columns.
-                    _Wolajacy.DataSource.Rows.Add(_Daty.Rows(Licznik).ItemArray)
+                    _Wolajacy.Invoke(New System.Windows.Forms.MethodInvoker(Sub() _Wolajacy.DataSource.Rows.Add(_Daty.Rows(Licznik).ItemArray)))
                     ' With 10 ms per row plus 50 ms per pass, a full batch of 50 rows takes at
                     ' least 550 ms.
                     System.Threading.Thread.Sleep(10)
@@ -134,7 +136,7 @@ Public Class JK_Module_Doczytaj_Dane_Class
             If Not IsNothing(_Wolajacy.DataSource) Then
                 If _Wolajacy.DataSource.Rows.Count > 0 Then
                     ' doać ostatni wiersz
-                    _Ostatnie_ID = _Wolajacy.DataSource.Rows(_Wolajacy.DataSource.Rows.Count - 1).Item(_JK_Grid_Kolumna_Index)
+                    _Ostatnie_ID = _Wolajacy.DataSource.Rows(_Wolajacy.DataSource.Rows.Count - 1).Item(_JK_Grid_Kolumna_Index_DataProperty)
 
                 End If
             End If ' If Not IsNothing(_Wolajacy.DataSource) Then
