@@ -48,6 +48,7 @@ Partial Module JK_Module_Optima
             If JKx_OPT_DefAtr.Format = 4 Then
 
                 Try
+                    Dim Wartosc_Daty As Object = JK_Data_to_Data_Clarion(JK_Data_Parse(Mid(Atr_Wartosc, 1, D), "").Value)
 
                     If Czy_Aktualizowac_Valrelio_Jest Then
                         Dim A_Istnieje As Boolean = False
@@ -70,10 +71,10 @@ Partial Module JK_Module_Optima
                         A.Kod = Kod
                     End If
 
-                    A.Wartosc = JK_Data_to_Data_Clarion(JK_Data_Parse(Mid(Atr_Wartosc, 1, D), "").Value)
+                    A.Wartosc = Wartosc_Daty
                     Odp = True
                 Catch ex As Exception
-                    Form_Status_Dodaj_Opis("#P          błąd rozpoznania daty dla atrybutu " & A.Kod & " wartość danych: " & Mid(Atr_Wartosc, 1, D), False, "", False, False)
+                    Form_Status_Dodaj_Opis("#P          błąd rozpoznania daty dla atrybutu " & Kod & " wartość danych: " & Mid(Atr_Wartosc, 1, D), False, "", False, False)
                     Odp = False
                 End Try
 
@@ -233,7 +234,7 @@ Partial Module JK_Module_Optima
                         ' The match also requires number prefix "Symbol/", the given document type
                         ' and an application attribute value starting with this assembly's name.
                         ' top(1) takes one row if several match.
-                        D = Tabela_Select(" top(1) DAt_WartoscTxt ", "CDN.TraNag INNER JOIN CDN.DokAtrybuty ON CDN.TraNag.TrN_TrNID = CDN.DokAtrybuty.DAt_TrNId", "TrN_NumerObcy = '" & Replace(If(_Dokumenty_HA.Dokumenty_HA(i).NumerObcyDokumentu, "").Trim, "'", "''") & "' and DAt_DeAId = " & DtMV_AtrStatus.Rows(0).Item("DeA_DeAId") & " and exists((SELECT DAt_TrNId FROM CDN.DokAtrybuty WHERE DAt_DeAId=" & DtMV_AtrAplikacja.Rows(0).Item("DeA_DeAId") & " AND DAt_WartoscTxt like '" & Replace(My.Application.Info.AssemblyName, "'", "''") & "%') )" & " AND (TrN_NumerString LIKE '" & Replace(Symbol_Dokumentu, "'", "''") & "/%') AND (TrN_TypDokumentu = " & TypDokumentu & ") ", "", False, 0)
+                        D = Tabela_Select(" top(1) DAt_WartoscTxt ", "CDN.TraNag INNER JOIN CDN.DokAtrybuty ON CDN.TraNag.TrN_TrNID = CDN.DokAtrybuty.DAt_TrNId", "TrN_NumerObcy = '" & Replace(If(_Dokumenty_HA.Dokumenty_HA(i).NumerObcyDokumentu, "").Trim, "'", "''") & "' and DAt_DeAId = " & DtMV_AtrStatus.Rows(0).Item("DeA_DeAId") & " and exists((SELECT DAt_TrNId FROM CDN.DokAtrybuty WHERE DAt_DeAId=" & DtMV_AtrAplikacja.Rows(0).Item("DeA_DeAId") & " AND DAt_TrNId = CDN.TraNag.TrN_TrNID AND DAt_WartoscTxt like '" & Replace(My.Application.Info.AssemblyName, "'", "''") & "%') )" & " AND (TrN_NumerString LIKE '" & Replace(Symbol_Dokumentu, "'", "''") & "/%') AND (TrN_TypDokumentu = " & TypDokumentu & ") ", "", False, 0)
 
                         _Dokument_HA = _Dokumenty_HA.Dokumenty_HA(i)
 
@@ -271,9 +272,10 @@ Partial Module JK_Module_Optima
         Dim k As Integer = 0
 
         Dim _lst_StatusyDuplikat As New List(Of String)
-        ' An empty list, or one like "A;;B", has an empty entry. Items with no status are then
-        ' removed too.
-        _lst_StatusyDuplikat.AddRange(StatustPomijane.ToUpper.Split(";"c))
+        ' Entries are trimmed and empty entries are ignored, so items with no status are kept.
+        For Each S As String In StatustPomijane.ToUpper.Split(";"c)
+            If S.Trim <> "" Then _lst_StatusyDuplikat.Add(S.Trim)
+        Next
 
         ' The loop runs backwards so RemoveAt does not shift items not yet visited.
         For i As Integer = _Dokumenty_HA.Dokumenty_HA.Count - 1 To 0 Step -1

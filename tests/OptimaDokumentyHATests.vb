@@ -195,6 +195,9 @@ Public Class OptimaDokumentyHATests
     Public Sub Attributes_take_the_form_of_their_definition()
         Dim Dokument As Object = Nowa_Faktura()
 
+        ' A value that is no date is refused (the user closes the message) and leaves no attribute behind.
+        Okna.Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(k) Okna.Kliknij(k, "OK_Button"))
+        Assert.False(JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Dokument, JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_DokumentuHA, False, "DOSTAWA", "jutro"))
         Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Dokument, JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_DokumentuHA, False, "DOSTAWA", "2024-03-01"))
         Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Dokument, JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_DokumentuHA, False, "WAGA", "12,5"))
         Assert.True(JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Dokument, JK_Module_Optima.JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_DokumentuHA, False, "UWAGI", "pierwsza"))
@@ -242,6 +245,9 @@ Public Class OptimaDokumentyHATests
 
         JK_Module_Optima.Kontrola_Dopuszczenia_Dokumentu_Do_Importu(Zamowienia, "Anulowane;Zrealizowane")
 
+        Assert.Equal({"Z/2", "Z/4"}, Zamowienia.Dokumenty_HA.Select(Function(d) d.NumerObcyDokumentu))
+        ' An empty list skips nothing, also not the order without a status.
+        JK_Module_Optima.Kontrola_Dopuszczenia_Dokumentu_Do_Importu(Zamowienia, "")
         Assert.Equal({"Z/2", "Z/4"}, Zamowienia.Dokumenty_HA.Select(Function(d) d.NumerObcyDokumentu))
     End Sub
 

@@ -97,11 +97,13 @@ Public Class Optima_SQLTests
     <Fact>
     Public Sub Status_of_an_order_is_read_by_its_foreign_number()
         Zamowienia_W_Optimie()
-        Dim Lista = Zamowienia("SKLEP/1", "SKLEP/9")
+        ' SKLEP/2 came from another program: its status is not this program's.
+        Sql("INSERT INTO CDN.DokAtrybuty (DAt_TrNId, DAt_DeAId, DAt_Kod, DAt_WartoscTxt) VALUES (2, 2, 'STATUS', 'Anulowane')")
+        Dim Lista = Zamowienia("SKLEP/1", "SKLEP/2", "SKLEP/9")
 
         JK_Module_Optima.Oddaj_ATR_Status_by_TrN_NumerObcy(Lista, "STATUS", "RO", 308, "APLIKACJA")
 
-        Assert.Equal({"Zrealizowane", Nothing}, Lista.Dokumenty_HA.Select(Function(d) d.StatusDokumentu))
+        Assert.Equal({"Zrealizowane", Nothing, Nothing}, Lista.Dokumenty_HA.Select(Function(d) d.StatusDokumentu))
     End Sub
 
     <Fact>
