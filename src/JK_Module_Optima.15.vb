@@ -83,9 +83,9 @@ Partial Public Module JK_Module_Optima
                     'Towar: (TwrID mam pewne, a kod może być inny ; 202204.20: tu mogłem wrzucić ID, który występuje PO KODZIE pola powyżej)
                     If IsNothing(towar.TwrID) = False AndAlso towar.TwrID <> -2147483647 AndAlso towar.TwrID <> 0 Then
                         _Pozycja_Optima.TowarID = towar.TwrID
-                    ElseIf IsNothing(towar.KodTowaru) = False AndAlso towar.KodTowaru.Trim <> "" Then
-                        If Not IsNothing(Forma_Wolajaca) Then Forma_Wolajaca.TSL_Status.Text = "dodaję pozycję dokumentu: " & vbCrLf & towar.KodTowaru
-                        _Pozycja_Optima.TowarKod = towar.KodTowaru
+                    ElseIf IsNothing(_Znalazlem_Towar) = False Then
+                        If Not IsNothing(Forma_Wolajaca) Then Forma_Wolajaca.TSL_Status.Text = "dodaję pozycję dokumentu: " & vbCrLf & _Znalazlem_Towar.Kod
+                        _Pozycja_Optima.TowarKod = _Znalazlem_Towar.Kod
                     End If
                     '.................................................................................................................
                     'Stawka VAT:
