@@ -13,7 +13,7 @@ Partial Public Module JK_Module_Optima
         Dim Kraj As JK_NIP.Kraje_Class = New JK_NIP.Kraje_Class
 
         'Uzupełniam kraj jeżeli jest pusty
-        If Podmiot.Nip_Kraj = "" AndAlso (IsNothing(Podmiot.Adres.Kraj) = False OrElse Podmiot.Adres.Kraj = "") Then
+        If Podmiot.Nip_Kraj = "" AndAlso (IsNothing(Podmiot.Adres.Kraj) = False AndAlso Podmiot.Adres.Kraj <> "") Then
             Podmiot.Nip_Kraj = Kraj.Oddaj_Kraj_Uniwersalne(Podmiot.Adres.Kraj, JK_NIP.Kraje_Class.Kraj_parametr_Enum.Kod_ISO)
         ElseIf Podmiot.Nip_Kraj = "" AndAlso (IsNothing(Podmiot.Adres.Kraj_ISO) = False OrElse Podmiot.Adres.Kraj_ISO = "") Then
             Podmiot.Nip_Kraj = Kraj.Oddaj_Kraj_Uniwersalne(Podmiot.Adres.Kraj_ISO, JK_NIP.Kraje_Class.Kraj_parametr_Enum.Kod_ISO)
@@ -21,7 +21,7 @@ Partial Public Module JK_Module_Optima
 
         ' Runs after Nip_Kraj may have been filled above, so the country name is built from the
         ' ISO code just worked out.
-        If Podmiot.Adres.Kraj = "" AndAlso (IsNothing(Podmiot.Nip_Kraj) = False OrElse Podmiot.Nip_Kraj = "") Then
+        If Podmiot.Adres.Kraj = "" AndAlso (IsNothing(Podmiot.Nip_Kraj) = False AndAlso Podmiot.Nip_Kraj <> "") Then
             Podmiot.Adres.Kraj = Kraj.Oddaj_Kraj_Uniwersalne(Podmiot.Nip_Kraj, JK_NIP.Kraje_Class.Kraj_parametr_Enum.Nazwa)
         ElseIf Podmiot.Adres.Kraj = "" AndAlso (IsNothing(Podmiot.Adres.Kraj_ISO) = False OrElse Podmiot.Adres.Kraj_ISO = "") Then
             Podmiot.Adres.Kraj = Kraj.Oddaj_Kraj_Uniwersalne(Podmiot.Adres.Kraj_ISO, JK_NIP.Kraje_Class.Kraj_parametr_Enum.Nazwa)
@@ -43,7 +43,7 @@ Partial Public Module JK_Module_Optima
             Return JK_Struktury.RodzajTransakcji_Enum.Dostawa_NabycieWewnatrzwspolnotowa
         ElseIf Podmiot.Nip.Trim <> "" And czy_kraj_UE = False Then
             Return JK_Struktury.RodzajTransakcji_Enum.Eksport_Import
-        ElseIf Podmiot.Nip_Kraj <> "PL" And Podmiot.Nip.Trim = "" And czy_kraj_UE = True Then
+        ElseIf Podmiot.Nip_Kraj.Trim.ToUpper <> "PL" And Podmiot.Nip.Trim = "" And czy_kraj_UE = True Then
             Return JK_Struktury.RodzajTransakcji_Enum.Procedura_OSS
         Else
             Return JK_Struktury.RodzajTransakcji_Enum.Krajowa

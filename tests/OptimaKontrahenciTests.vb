@@ -103,6 +103,14 @@ Public Class OptimaKontrahenciTests
         Dim Zapisany = Kontrahent("DE123456789")
         Assert.Equal("DE", Zapisany("Knt_NipKraj"))
         Assert.Equal(CInt(JK_Struktury.RodzajTransakcji_Enum.Dostawa_NabycieWewnatrzwspolnotowa), CInt(Zapisany("Knt_Export")))
+
+        ' The country given only as the address's ISO code.
+        Dim Z_Kodem_ISO As JK_Struktury.Podmiot = Podmiot("", "", "987654321", "München GmbH")
+        Z_Kodem_ISO.Adres.Kraj_ISO = "DE"
+        JK_Module_Optima.JK_OPT_Dodaj_KNT(JK_Module_Optima.JK_OPT_Login, JK_Module_Optima.JK_OPT_Sesja, Z_Kodem_ISO, False)
+        Zapisany = Kontrahent("DE987654321")
+        Assert.Equal("DE", Zapisany("Knt_NipKraj"))
+        Assert.Equal(CInt(JK_Struktury.RodzajTransakcji_Enum.Dostawa_NabycieWewnatrzwspolnotowa), CInt(Zapisany("Knt_Export")))
     End Sub
 
     <Fact>
