@@ -55,7 +55,7 @@ Partial Public Module JK_Module_Optima
 
                     Form_Status_Dodaj_Opis("Szukam kontrahenta po Knt_NipPelny: " & _Szukana_Wartosc, False, "", False, False)
                     ' Knt_NipPelny is tried first, then Knt_Nip with the same normalized value.
-                    _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_NipPelny = '" & _Nowy_Kontrahent_NIP & "' ")
+                    _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_NipPelny <> '' and Knt_NipPelny = '" & _Nowy_Kontrahent_NIP & "' ")
                     Form_Status_Dodaj_Opis("Znalazłem kontrahenta po Knt_NipPelny: " & _Szukana_Wartosc, False, "", False, False)
 
                 Catch ex2 As Exception
