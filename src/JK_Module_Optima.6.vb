@@ -61,6 +61,7 @@ Partial Public Module JK_Module_Optima
 
             If Check_NIP > 0 Then
 
+                Result.NumerNIP.NIPKraj = ""
                 If Check_NIP = 1 Then
                     Result.NipE = NIP_9
 
@@ -84,9 +85,13 @@ Partial Public Module JK_Module_Optima
         Result.Nazwa2 = Mid(_Nazwa.Trim, 51, 50)
         Result.Nazwa3 = Mid(_Nazwa.Trim, 101, 50)
 
-        ' The fields not set here keep their values from the previous call on the shared record.
+        ' The additional field keeps its value from the previous call on the shared record when not set here.
         If _czy_Dodatkowe Then
             Result.Adres.Dodatkowe = _Dodatkowe.Trim
+            Result.Adres.Ulica = ""
+            Result.Adres.KodPocztowyZKreska = ""
+            Result.Adres.Miasto = ""
+            Result.Adres.Kraj = _Kraj.Trim
         Else
             Result.Adres.Ulica = _Ulica.Trim
             Result.Adres.KodPocztowyZKreska = _KodPocztowy.Trim
