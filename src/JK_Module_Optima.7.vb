@@ -223,8 +223,8 @@ Partial Public Module JK_Module_Optima
                         End Try
                     End If
                 Catch ex As Exception
-                    Form_Status_Dodaj_Opis("#PBłąd dodawania kontrahenta: " & _Nazwa.Trim & " , NIP: " & JK_OPT_Nowy_KNT.NipE & "|Użyję kontrahenta: !NIEOKREŚLONY!", False, "", False, False)
-                    Form_StatusTree_Opis_AddNew(_TN_Status.Blad, "Błąd dodawania kontrahenta: " & _Nazwa.Trim & " , NIP: " & JK_OPT_Nowy_KNT.NipE & "|Użyję kontrahenta: !NIEOKREŚLONY!", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Czerwony, _TN_Poziom.Top_of_Top)
+                    Form_Status_Dodaj_Opis("#PBłąd dodawania kontrahenta: " & _Nazwa.Trim & " , NIP: " & _NIP_Optima & "|Użyję kontrahenta: !NIEOKREŚLONY!", False, "", False, False)
+                    Form_StatusTree_Opis_AddNew(_TN_Status.Blad, "Błąd dodawania kontrahenta: " & _Nazwa.Trim & " , NIP: " & _NIP_Optima & "|Użyję kontrahenta: !NIEOKREŚLONY!", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Czerwony, _TN_Poziom.Top_of_Top)
                     _NIP = ""
                     ' Any exception during creation falls back to the unspecified partner on the
                     ' document.
