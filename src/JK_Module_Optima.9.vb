@@ -61,11 +61,12 @@ Partial Public Module JK_Module_Optima
         ' Kod is never used.
         If _Podmiot.Nip.Trim <> "" Or _Podmiot.Kod.ToString.Trim <> "" Then
 
+            Dim insp As Object = Nothing
             Try
 
                 ' Work happens in a new session made from the login, not in _JK_OPT_Sesja. Nothing
                 ' is written until insp.Save.
-                Dim insp As Object = _JK_OPT_Login.CreateSession
+                insp = _JK_OPT_Login.CreateSession
                 Dim knt As Object = insp.CreateObject("CDN.Kontrahenci")
 
                 Dim ty As Object = Type.GetType("CDNHeal.Kontrahent")
@@ -210,6 +211,8 @@ Partial Public Module JK_Module_Optima
                     Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Błąd dodawania kontrahenta: " & IIf(_Podmiot.Nazwa.Trim = "", _Podmiot.Nazwa1.Trim, _Podmiot.Nazwa.Trim) & " , NIP: " & _Podmiot.Nip_Kraj.Trim & _Podmiot.Nip.Trim, JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
                     JK_Stop("BEZ Użyj nieokreślonego")
                 End If
+            Finally
+                If insp IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(insp) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(insp)
             End Try
         Else
             ' Neither NIP nor Kod was given, so no COM object is created and Nothing is returned.
