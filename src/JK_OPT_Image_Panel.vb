@@ -25,6 +25,14 @@ Public Class JK_OPT_Image_Panel
     ''' <remarks></remarks>
     Public Sub WyczyscPanel()
         'Usunięcie reszty po zmianie KAT_ID lub coś tam jeszcze lub valrelio zwykły reset wypełniającego panel przyciskami
+        For i As Integer = FlowLayoutPanel_Zdjecia.Controls.Count - 1 To 0 Step -1
+            Dim c As Control = FlowLayoutPanel_Zdjecia.Controls(i)
+            If TypeOf c Is JK_PictureBox Then
+                Dim pbx As JK_PictureBox = CType(c, JK_PictureBox)
+                If pbx.PictureBox.Image IsNot Nothing Then pbx.PictureBox.Image.Dispose()
+            End If
+            c.Dispose()
+        Next
         FlowLayoutPanel_Zdjecia.Controls.Clear()
     End Sub
     ''' <summary>
