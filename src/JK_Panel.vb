@@ -53,7 +53,9 @@ Public Class JK_Panel
     End Sub
 
     Private Sub JK_Panel_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
-        If JK_Panel_Height < (31 + JK_Panel_Buttons_Count * 40) Then
+        If JK_Panel_Button_Zwin_Rozwin.Tag <> 1 Then
+            Me.Height = 20
+        ElseIf JK_Panel_Height < (31 + JK_Panel_Buttons_Count * 40) Then
             Me.Height = 31 + JK_Panel_Buttons_Count * 40
         Else
             Me.Height = JK_Panel_Height
@@ -94,8 +96,8 @@ Public Class JK_Panel
         If e.RowIndex > -1 Then
 
             'Checkbox ma być zmieniany zaraz z komórką?
-            If TypeOf DataGridView.Rows(e.RowIndex).Cells(e.ColumnIndex) _
-                Is DataGridViewCheckBoxCell And Not DataGridView.Rows(e.RowIndex).Cells(e.ColumnIndex).ReadOnly Then
+            If e.ColumnIndex > -1 AndAlso (TypeOf DataGridView.Rows(e.RowIndex).Cells(e.ColumnIndex) _
+                Is DataGridViewCheckBoxCell And Not DataGridView.Rows(e.RowIndex).Cells(e.ColumnIndex).ReadOnly) Then
                 ' Switch checkbox state
                 DataGridView.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = _
                     Not DataGridView.Rows(e.RowIndex).Cells(e.ColumnIndex).Value

@@ -141,6 +141,21 @@ Public Class KontrolkiTests
     End Sub
 
     <Fact>
+    Public Sub JK_Panel_stays_folded_when_shown_again_and_takes_a_click_on_a_row_header()
+        Dim p = Pokaz(New JK_Panel With {.JK_Panel_Buttons_Count = 2})
+        p.JK_Panel_Button_Zwin_Rozwin.Tag = 1
+        p.JK_Panel_Button_Zwin_Rozwin.PerformClick()
+        ' Switching tabs hides and shows the panel.
+        p.Visible = False
+        p.Visible = True
+        Assert.Equal(20, p.Height)
+        Dim r = p.DataGridView.Rows.Add(False)
+        ' Mono's own OnCellClick cannot take a row header, so the panel's handler gets the click.
+        p.GetType().GetMethod("JK_Panel_DataGridView_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p, {p.DataGridView, New DataGridViewCellEventArgs(-1, r)})
+        Assert.Equal(False, p.DataGridView.Rows(r).Cells(0).Value)
+    End Sub
+
+    <Fact>
     Public Sub JK_PictureBox_gives_the_space_of_a_hidden_label_to_the_picture()
         Dim p = Pokaz(New JK_PictureBox With {.Label_Text = "foto.jpg"})
         Dim z_podpisem = p.PictureBox.Height
