@@ -326,16 +326,16 @@ Partial Public Class JKDGV
 
             JKDGV_Header__czy_parentDGV_ColumnHeadersHeightChanged = False
 
-            Me.JKDGV_Header_pom_Icon_RownaSie_16x16 = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.RownaSie_16x16)
-            Me.JKDGV_Header_pom_Icon_NieRowne_16x16 = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.NieRowne_16x16)
-            Me.JKDGV_Header_pom_Icon_WiekszeRowne_16x16 = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.WiekszeRowne_16x16)
-            Me.JKDGV_Header_pom_Icon_MniejszeRowne_16x16 = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.MniejszeRowne_16x16)
-            Me.JKDGV_Header_pom_Icon_Litera_P_16x16 = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.Litera_P_16x16)
-            Me.JKDGV_Header_pom_Icon_Litera_nieP_16x16 = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.Litera_nieP_16x16)
-            Me.JKDGV_Header_pom_Icon_Zawiera_16x16 = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.Zawiera_16x16)
-            Me.JKDGV_Header_pom_Icon_NieZawiera_16x16 = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.NieZawiera_16x16)
-            Me.JKDGV_Header_pom_Icon_ZaczynaSieOd_16x16 = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.ZaczynaSieOd_16x16)
-            Me.JKDGV_Header_pom_Icon_KonczySieNa_16x16 = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.KonczySieNa_16x16)
+            Me.JKDGV_Header_pom_Icon_RownaSie_16x16 = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.RownaSie_16x16, False, Nothing)
+            Me.JKDGV_Header_pom_Icon_NieRowne_16x16 = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.NieRowne_16x16, False, Nothing)
+            Me.JKDGV_Header_pom_Icon_WiekszeRowne_16x16 = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.WiekszeRowne_16x16, False, Nothing)
+            Me.JKDGV_Header_pom_Icon_MniejszeRowne_16x16 = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.MniejszeRowne_16x16, False, Nothing)
+            Me.JKDGV_Header_pom_Icon_Litera_P_16x16 = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.Litera_P_16x16, False, Nothing)
+            Me.JKDGV_Header_pom_Icon_Litera_nieP_16x16 = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.Litera_nieP_16x16, False, Nothing)
+            Me.JKDGV_Header_pom_Icon_Zawiera_16x16 = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.Zawiera_16x16, False, Nothing)
+            Me.JKDGV_Header_pom_Icon_NieZawiera_16x16 = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.NieZawiera_16x16, False, Nothing)
+            Me.JKDGV_Header_pom_Icon_ZaczynaSieOd_16x16 = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.ZaczynaSieOd_16x16, False, Nothing)
+            Me.JKDGV_Header_pom_Icon_KonczySieNa_16x16 = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.KonczySieNa_16x16, False, Nothing)
 
             Me.JKDGV_Header__Lista_Kolumn_Do_Pokazania = New List(Of String)
 
@@ -461,19 +461,6 @@ Partial Public Class JKDGV
         Private Sub JKDGV_Header_ColumnDisplayIndexChanged(sender As Object, e As System.Windows.Forms.DataGridViewColumnEventArgs)
 
         End Sub
-
-        <System.Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="DestroyIcon")>
-        Private Shared Function JKDGV_Header_DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-        End Function
-
-        Private Shared Function JKDGV_Header_Icon_Z_Bitmapy(ByVal myBitmap As Bitmap) As Icon
-            Dim myHicon As IntPtr = myBitmap.GetHicon()
-            Try
-                Return CType(Icon.FromHandle(myHicon).Clone(), Icon)
-            Finally
-                JKDGV_Header_DestroyIcon(myHicon)
-            End Try
-        End Function
 
     End Class
 End Class

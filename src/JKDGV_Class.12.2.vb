@@ -259,17 +259,17 @@ ByRef JKDGV_Header_Przekazany_Obiekt_Struktury As Object
 
         Private JKDGV_Header__czy_parentDGV_ColumnHeadersHeightChanged As Boolean = False
 
-        Private JKDGV_Header_pom_Icon_RownaSie_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.RownaSie_16x16)
-        Private JKDGV_Header_pom_Icon_NieRowne_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.NieRowne_16x16)
-        Private JKDGV_Header_pom_Icon_WiekszeRowne_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.WiekszeRowne_16x16)
-        Private JKDGV_Header_pom_Icon_MniejszeRowne_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.MniejszeRowne_16x16)
-        Private JKDGV_Header_pom_Icon_Litera_P_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.Litera_P_16x16)
-        Private JKDGV_Header_pom_Icon_Litera_nieP_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.Litera_nieP_16x16)
+        Private JKDGV_Header_pom_Icon_RownaSie_16x16 As Icon = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.RownaSie_16x16, False, Nothing)
+        Private JKDGV_Header_pom_Icon_NieRowne_16x16 As Icon = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.NieRowne_16x16, False, Nothing)
+        Private JKDGV_Header_pom_Icon_WiekszeRowne_16x16 As Icon = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.WiekszeRowne_16x16, False, Nothing)
+        Private JKDGV_Header_pom_Icon_MniejszeRowne_16x16 As Icon = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.MniejszeRowne_16x16, False, Nothing)
+        Private JKDGV_Header_pom_Icon_Litera_P_16x16 As Icon = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.Litera_P_16x16, False, Nothing)
+        Private JKDGV_Header_pom_Icon_Litera_nieP_16x16 As Icon = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.Litera_nieP_16x16, False, Nothing)
 
-        Private JKDGV_Header_pom_Icon_Zawiera_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.Zawiera_16x16)
-        Private JKDGV_Header_pom_Icon_NieZawiera_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.NieZawiera_16x16)
-        Private JKDGV_Header_pom_Icon_ZaczynaSieOd_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.ZaczynaSieOd_16x16)
-        Private JKDGV_Header_pom_Icon_KonczySieNa_16x16 As Icon = JKDGV_Header_Icon_Z_Bitmapy(My.Resources.KonczySieNa_16x16)
+        Private JKDGV_Header_pom_Icon_Zawiera_16x16 As Icon = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.Zawiera_16x16, False, Nothing)
+        Private JKDGV_Header_pom_Icon_NieZawiera_16x16 As Icon = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.NieZawiera_16x16, False, Nothing)
+        Private JKDGV_Header_pom_Icon_ZaczynaSieOd_16x16 As Icon = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.ZaczynaSieOd_16x16, False, Nothing)
+        Private JKDGV_Header_pom_Icon_KonczySieNa_16x16 As Icon = JK_Funkcje_Graficzne.BitmapToIcon(My.Resources.KonczySieNa_16x16, False, Nothing)
 
 
         Private JKDGV_Header_Kolumna_Oddaj_DisplayIndex_OLD As List(Of System.Tuple(Of String, Integer))
@@ -297,26 +297,6 @@ ByRef JKDGV_Header_Przekazany_Obiekt_Struktury As Object
                 Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.TryGetValue(_ColumnName, pomIndex)
                 Return pomIndex
             End If
-        End Function
-
-        <System.Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="DestroyIcon")>
-        Private Shared Function JKDGV_Header_DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-        End Function
-
-        ''' <summary>
-        ''' The icon is a copy that owns its handle, so the handle made from the bitmap is destroyed
-        ''' at once (Mono has no DestroyIcon).
-        ''' </summary>
-        Private Shared Function JKDGV_Header_Icon_Z_Bitmapy(ByVal myBitmap As Bitmap) As Icon
-            Dim myHicon As IntPtr = myBitmap.GetHicon()
-            Try
-                Return CType(System.Drawing.Icon.FromHandle(myHicon).Clone(), Icon)
-            Finally
-                Try
-                    JKDGV_Header_DestroyIcon(myHicon)
-                Catch ex As TypeLoadException
-                End Try
-            End Try
         End Function
 
 
