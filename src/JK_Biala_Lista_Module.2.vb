@@ -34,9 +34,6 @@ Public Module JK_Biala_Lista_Module
                 Using ResponseStream As Stream = Response.GetResponseStream()
                     Using ResponseReader As StreamReader = New StreamReader(ResponseStream)
                         _s = ResponseReader.ReadToEnd()
-                        ResponseStream.Close()
-                        ResponseReader.Close()
-                        Response.Close()
                     End Using
                 End Using
             End Using
@@ -102,9 +99,6 @@ Public Module JK_Biala_Lista_Module
                 Using ResponseStream As Stream = Response.GetResponseStream()
                     Using ResponseReader As StreamReader = New StreamReader(ResponseStream)
                         _s = ResponseReader.ReadToEnd()
-                        ResponseStream.Close()
-                        ResponseReader.Close()
-                        Response.Close()
                     End Using
                 End Using
             End Using
