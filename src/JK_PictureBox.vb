@@ -48,11 +48,11 @@ Public Class JK_PictureBox
         End Get
         Set(value As Boolean)
             Me.Label.Visible = value
-            ' With the designer layout, hiding gives 94 + 17 = 111. Showing gives 94 - 3 - 3 = 88,
+            ' With the designer layout, hiding gives 94 + 17 - 3 = 108. Showing gives 94 - 3 - 3 = 88,
             ' the designer height; the last 3 is the picture's bottom margin.
             If value = False Then
                 'Powiększenie PictureBox do nieużywanego Label.
-                Me.PictureBox.Height = Me.Label.Top + Me.Label.Height
+                Me.PictureBox.Height = Me.Label.Top + Me.Label.Height - Me.PictureBox.Top
             Else
                 'Zmniejszenie PictureBox o wysokość Label.
                 Me.PictureBox.Height = Me.Label.Top - Me.PictureBox.Top - Me.PictureBox.Margin.Bottom

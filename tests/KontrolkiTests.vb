@@ -161,7 +161,7 @@ Public Class KontrolkiTests
         Dim z_podpisem = p.PictureBox.Height
         p.Label_Visible = False
         Assert.True(p.PictureBox.Height > z_podpisem)
-        Assert.Equal(p.Label.Top + p.Label.Height, p.PictureBox.Height)
+        Assert.Equal(p.Label.Top + p.Label.Height, p.PictureBox.Top + p.PictureBox.Height)
     End Sub
 
     <Fact>
