@@ -90,6 +90,17 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub A_version_missing_on_the_update_server_gives_no_file()
+        Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
+        Using S As Serwer = Serwer_Aktualizacji(Katalog, "2024.6.0.0"), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
+            R.Ustaw("Serwer_WWW1", S.Adres & "Aplikacje/")
+            Assert.Equal("", New JK_Pobieranie_Aplikacji_Class()._Pobieranie_Nowej_Wersji_Aplikacji(My_Nazwa(), "2024_5_0_0"))
+        End Using
+        IO.File.Delete(IO.Path.Combine(IO.Path.GetTempPath(), My_Nazwa() & "_v2024_5_0_0.7z"))
+        IO.Directory.Delete(Katalog, True)
+    End Sub
+
+    <Fact>
     Public Sub Shows_the_better_versions_from_the_vendors_price_list()
         Dim Byla_Wersja As String = Module_JK_Licencja._Licencja_Wersja
         Using S As Serwer = Serwer.Uslugi(), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
