@@ -110,9 +110,9 @@ Public Class JK_ProgressBar_Import_Export
         Button_Uwagi.Text = Uwagi
         ' Counts up to 9999 are bold. Larger counts switch to regular weight.
         If Uwagi > 9999 Then
-            Button_Uwagi.Font = New Font(Button_Uwagi.Font, FontStyle.Regular)
+            If Button_Uwagi.Font.Bold Then Button_Uwagi.Font = New Font(Button_Uwagi.Font, FontStyle.Regular)
         Else
-            Button_Uwagi.Font = New Font(Button_Uwagi.Font, FontStyle.Bold)
+            If Not Button_Uwagi.Font.Bold Then Button_Uwagi.Font = New Font(Button_Uwagi.Font, FontStyle.Bold)
         End If
     End Sub
 
@@ -120,9 +120,9 @@ Public Class JK_ProgressBar_Import_Export
         Bledy = Bledy + ile
         Button_Bledy.Text = Bledy
         If Bledy > 9999 Then
-            Button_Bledy.Font = New Font(Button_Uwagi.Font, FontStyle.Regular)
+            If Button_Bledy.Font.Bold Then Button_Bledy.Font = New Font(Button_Uwagi.Font, FontStyle.Regular)
         Else
-            Button_Bledy.Font = New Font(Button_Uwagi.Font, FontStyle.Bold)
+            If Not Button_Bledy.Font.Bold Then Button_Bledy.Font = New Font(Button_Uwagi.Font, FontStyle.Bold)
         End If
     End Sub
 
@@ -222,6 +222,7 @@ Public Class JK_ProgressBar_Import_Export
     ''' shows black, the same colour as text with no "#".
     ''' </summary>
     Public Sub Status_Dodaj_Opis(Tekst As String, Optional _Ukryj_Liste As Boolean = False)
+        If IsNothing(_Form_Status_Formatka) OrElse _Form_Status_Formatka.IsDisposed Then _Form_Status_Formatka = New JK_Form_Status With {._Identyfikator = Identyfikator_Procesu_Okna_Statusu}
         _Form_Status_Formatka.Form_Status_Dodaj_Opis_wew(Tekst, _Ukryj_Liste, JK_Form_Status.Form_Status_Dodaj_Opis_Kolory.Bialy)
         Dim Status_Bledu As Integer = -1
 

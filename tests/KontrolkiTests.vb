@@ -211,6 +211,12 @@ Public Class KontrolkiTests
         Assert.Equal("2", p.Controls.Find("Button_Uwagi", True)(0).Text)
         Assert.Equal("Brak adresu", p.JK_ProgressBar_w_Text1.Tekst)
         Assert.Equal(Color.Orange, p.JK_ProgressBar_w_Text1.Tekst_ForeColor)
+        ' The user closes the status window; what the job writes next is in it when shown again.
+        p.Pokaz_Okno_Statusu()
+        Application.OpenForms.OfType(Of JK_Form_Status)().Last().Close()
+        p.Status_Dodaj_Opis("#PBrak kodu")
+        p.Pokaz_Okno_Statusu()
+        Assert.Contains("Brak kodu", Application.OpenForms.OfType(Of JK_Form_Status)().Last().LV_Opis.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
         Okna.Kliknij(_Okno, "Button_Pause_Play")
         Assert.True(p.Akcja_Pause)
         Okna.Kliknij(_Okno, "Button_Pause_Play")
