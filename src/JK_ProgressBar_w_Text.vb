@@ -64,29 +64,33 @@ Public Class JK_ProgressBar_w_Text
                 If ((Me.Height - 5 - j) \ 7) * 4 < 1 Then
                     Exit For
                 End If
+                font_brush_tekstu.Dispose()
                 font_brush_tekstu = New Font("Microsoft Sans Serif", ((Me.Height - 5 - j) \ 7) * 4)
                 SizeF_ = e.Graphics.MeasureString(Tekst, font_brush_tekstu)
                 If SizeF_.Width < Me.Width And SizeF_.Height < Me.Height - 5 Then
                     Exit For
                 End If
             Next j
+            Dim pedzel_tekstu As New SolidBrush(Tekst_ForeColor)
             Select Case TextAlign
                 Case TextAlign_Enum.Left
                     e.Graphics.DrawString(Tekst,  _
                                           font_brush_tekstu,  _
-                                          New SolidBrush(Tekst_ForeColor),  _
+                                          pedzel_tekstu,  _
                                           New PointF(0, (Me.Height \ 2) - (CLng(SizeF_.Height) \ 2)))
                 Case TextAlign_Enum.Right
                     e.Graphics.DrawString(Tekst,  _
                                           font_brush_tekstu,  _
-                                          New SolidBrush(Tekst_ForeColor),  _
+                                          pedzel_tekstu,  _
                                           New PointF(Me.Width - SizeF_.Width, (Me.Height \ 2) - (CLng(SizeF_.Height) \ 2)))
                 Case Else
                     e.Graphics.DrawString(Tekst,  _
                                           font_brush_tekstu,  _
-                                          New SolidBrush(Tekst_ForeColor),  _
+                                          pedzel_tekstu,  _
                                           New PointF((Me.Width \ 2) - (CLng(SizeF_.Width) \ 2), (Me.Height \ 2) - (CLng(SizeF_.Height) \ 2)))
             End Select
+            pedzel_tekstu.Dispose()
+            font_brush_tekstu.Dispose()
         End If
     End Sub
 
