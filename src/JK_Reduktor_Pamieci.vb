@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Public Module JK_Reduktor_Pamieci
 
     <DllImport("kernel32.dll", EntryPoint:="SetProcessWorkingSetSize", CharSet:=CharSet.Auto, SetLastError:=True)>
-    Private Function SetProcessWorkingSetSize(ByVal procHandle As IntPtr, ByVal min As Integer, ByVal max As Integer) As Boolean
+    Private Function SetProcessWorkingSetSize(ByVal procHandle As IntPtr, ByVal min As IntPtr, ByVal max As IntPtr) As Boolean
         ' Leave function empty - DllImport attribute forwards calls to Win32 API    
     End Function
 
@@ -20,14 +20,15 @@ Public Module JK_Reduktor_Pamieci
 
     Public Sub JK_Redukuj_Pamiec()
         Try
-            Dim MainWindowHandle As Process = Process.GetCurrentProcess()
-            GC.Collect()
-            GC.WaitForPendingFinalizers()
-            ' The second collection reclaims objects whose finalizers ran after the first one.
-            GC.Collect()
-            GC.WaitForPendingFinalizers()
-            ' Passing -1 for both sizes asks Windows to trim the working set as far as possible.
-            SetProcessWorkingSetSize(MainWindowHandle.Handle.ToInt64, -1, -1)
+            Using MainWindowHandle As Process = Process.GetCurrentProcess()
+                GC.Collect()
+                GC.WaitForPendingFinalizers()
+                ' The second collection reclaims objects whose finalizers ran after the first one.
+                GC.Collect()
+                GC.WaitForPendingFinalizers()
+                ' Passing -1 for both sizes asks Windows to trim the working set as far as possible.
+                SetProcessWorkingSetSize(MainWindowHandle.Handle, New IntPtr(-1), New IntPtr(-1))
+            End Using
 
         Catch ex As Exception
             Module_JK_Funkcje.oo()
@@ -39,16 +40,22 @@ Public Module JK_Reduktor_Pamieci
         ' matches.
         Try
             Dim processes() As System.Diagnostics.Process = Process.GetProcesses
-            For Each MainWindowHandle As Process In processes
-                ' Matching ignores case and surrounding spaces, and every matching process is
-                ' trimmed.
-                If MainWindowHandle.ProcessName.Trim.ToUpper = Nazwa_Aplikacji.Trim.ToUpper Then
-                    GC.Collect()
-                    GC.WaitForPendingFinalizers()
-                    SetProcessWorkingSetSize(MainWindowHandle.Handle.ToInt64, -1, -1)
+            Try
+                For Each MainWindowHandle As Process In processes
+                    ' Matching ignores case and surrounding spaces, and every matching process is
+                    ' trimmed.
+                    If MainWindowHandle.ProcessName.Trim.ToUpper = Nazwa_Aplikacji.Trim.ToUpper Then
+                        GC.Collect()
+                        GC.WaitForPendingFinalizers()
+                        SetProcessWorkingSetSize(MainWindowHandle.Handle, New IntPtr(-1), New IntPtr(-1))
 
-                End If
-            Next MainWindowHandle
+                    End If
+                Next MainWindowHandle
+            Finally
+                For Each p As Process In processes
+                    p.Dispose()
+                Next p
+            End Try
         Catch ex As Exception
             Dim _Sciezka_do_logu As Object = ""
             LOG_Zapisz_do_LOGu("Błąd! (JK_Redukuj_Pamiec_Aplikacji): " & ex.Message, "", "Ścieżka do plików LOG")
