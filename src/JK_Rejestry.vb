@@ -554,7 +554,11 @@ Public Module JK_Rejestry
             If RegistryKey Is Nothing Then
                 RegistryKey = _ParentKey.CreateSubKey(_SubKeyName)
             End If
-            Odp = RegistryKey.GetValue(ValueName)
+            Try
+                Odp = RegistryKey.GetValue(ValueName)
+            Finally
+                RegistryKey.Close()
+            End Try
             If IsNothing(Odp) Then Odp = ""
         Catch ex As Exception
             Odp = ""
@@ -591,7 +595,11 @@ Public Module JK_Rejestry
             If RegistryKey Is Nothing Then
                 RegistryKey = _ParentKey.CreateSubKey(_SubKeyName)
             End If
-            Odp = RegistryKey.GetValue(ValueName)
+            Try
+                Odp = RegistryKey.GetValue(ValueName)
+            Finally
+                RegistryKey.Close()
+            End Try
         Catch ex As Exception
             Odp = ""
         End Try
@@ -683,7 +691,7 @@ Public Module JK_Rejestry
                 If w.ToUpper <> ("Wersja").ToUpper And w.ToUpper <> ("Ścieżka do plików LOG").ToUpper Then
                     ' Every value is written as a quoted string whatever its registry kind, so
                     ' DWORD 5 appears as "5".
-                    reg_tekst = reg_tekst & """" & w & """ = """ & RegistryKey.GetValue(w).ToString.Replace("""", """""") & """" & vbCrLf
+                    reg_tekst = reg_tekst & """" & w.Replace("\", "\\").Replace("""", "\""") & """ = """ & RegistryKey.GetValue(w).ToString.Replace("\", "\\").Replace("""", "\""") & """" & vbCrLf
                 End If
             Next
             For Each w In RegistryKey.GetSubKeyNames
@@ -731,7 +739,11 @@ Public Module JK_Rejestry
             If RegistryKey Is Nothing Then
                 RegistryKey = _ParentKey.CreateSubKey(_SubKeyName)
             End If
-            Odp = RegistryKey.GetValue(ValueName)
+            Try
+                Odp = RegistryKey.GetValue(ValueName)
+            Finally
+                RegistryKey.Close()
+            End Try
 
         Catch ex As Exception
             Odp = ""
@@ -762,7 +774,11 @@ Public Module JK_Rejestry
             If RegistryKey Is Nothing Then
                 RegistryKey = _ParentKey.CreateSubKey(_SubKeyName)
             End If
-            Odp = RegistryKey.GetValue(ValueName)
+            Try
+                Odp = RegistryKey.GetValue(ValueName)
+            Finally
+                RegistryKey.Close()
+            End Try
 
         Catch ex As Exception
             Odp = ""
@@ -949,7 +965,10 @@ Public Module JK_Rejestry
             _ParentKey = Oddaj_ParentKeyHive(_ParentKeyHive)
 
             Dim RegistryKey = _ParentKey.OpenSubKey(_SubKeyName, True)
+            ' A missing value throws here (GetValueKind would not under Mono), so the Catch writes it.
+            If IsNothing(RegistryKey.GetValue(ValueName)) Then Throw New IOException(ValueName)
         Catch ex As Exception
+            Czy_jest = False
             Dim _ParentKey As Microsoft.Win32.RegistryKey
             _ParentKey = Oddaj_ParentKeyHive(_ParentKeyHive)
 
@@ -1003,7 +1022,7 @@ Public Module JK_Rejestry
                 Dim _ParentKey As Microsoft.Win32.RegistryKey
                 _ParentKey = Oddaj_ParentKeyHive(_ParentKeyHive)
 
-                Dim RegistryKey = _ParentKey.OpenSubKey(_SubKeyName, True)
+                Dim RegistryKey = _ParentKey.OpenSubKey(_SubKeyName)
                 If RegistryKey Is Nothing Then
                     RegistryKey = _ParentKey.CreateSubKey(_SubKeyName)
                 End If
@@ -1017,7 +1036,7 @@ Public Module JK_Rejestry
                     Dim _ParentKey As Microsoft.Win32.RegistryKey
                     _ParentKey = Oddaj_ParentKeyHive(_ParentKeyHive)
 
-                    Dim RegistryKey = _ParentKey.OpenSubKey(_SubKeyName, True)
+                    Dim RegistryKey = _ParentKey.OpenSubKey(_SubKeyName)
                     If RegistryKey Is Nothing Then
                         RegistryKey = _ParentKey.CreateSubKey(_SubKeyName)
                     End If
@@ -1072,7 +1091,7 @@ Public Module JK_Rejestry
             ' 2. Open the PATH value as an object of type Object
             Dim RegValue As Object
             ' Registry value names are case-insensitive, so "path" reads the usual "Path" value.
-            RegValue = regKey.GetValue("path")
+            RegValue = regKey.GetValue("path", Nothing, RegistryValueOptions.DoNotExpandEnvironmentNames)
 
             Dim Nazwa_programu As String = My.Application.Info.AssemblyName
 
@@ -1083,21 +1102,21 @@ Public Module JK_Rejestry
             ' inside a longer entry, nothing is changed.
             If InStr(RegValue, sciezka) = 0 Then
                 Dim tekst As String = ""
-                ' Rebuilds PATH, dropping empty entries and every entry that contains the program
-                ' name anywhere. For example, with name "Tool" and folder "D:\Tool",
+                ' Rebuilds PATH, dropping empty entries and every entry whose last folder is the
+                ' program name. For example, with name "Tool" and folder "D:\Tool",
                 ' "C:\Win;;C:\Old\Tool;" becomes "C:\Win;D:\Tool\;".
                 For Each s In w
                     If s <> "" Then
-                        If InStr(s, Nazwa_programu) = 0 Then
+                        If String.Compare(Mid(s.TrimEnd("\"c), InStrRev(s.TrimEnd("\"c), "\") + 1), Nazwa_programu, True) <> 0 Then
                             tekst = tekst & s & ";"
                         End If
                     End If
                 Next
-                If InStr(tekst, Nazwa_programu) = 0 Then
+                If InStr(tekst, sciezka) = 0 Then
                     tekst = tekst & sciezka & "\;"
                 End If
 
-                regKey.SetValue("path", tekst)
+                regKey.SetValue("path", tekst, regKey.GetValueKind("path"))
                 ' Only processes started after the change see the new PATH. No environment-change
                 ' broadcast is sent here, hence the restart notice.
                 JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Zielony, JK_Funkcje_Graficzne._Ikona.ICO_Informacja, "Informacja", "Udało się ustawić ścieżkę dostępu do aplikacji!||Aby dokończyć wprowadzanie zmian należy ponownie uruchomić komputer.|Można tą czynność wykonać później.||Po ponownym uruchomieniu komputera, można uruchamiać aplikację z wiersza poleceń!|wpisując " & Nazwa_programu & " i naciskając Enter", "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, True, -1, DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)

@@ -57,6 +57,17 @@ Public Class PocztaTests
     End Sub
 
     <Fact>
+    Public Sub Without_the_SMTP_switch_mail_goes_to_the_desktop_client()
+        Using R As New Rejestr_Testu
+            R.Usun("SMTP_Wylaczone")
+            Assert.False(JK_Rejestry.Rejestr_CzyJest_DopiszValrelioNieMa("SMTP_Wylaczone", "True"))
+            Assert.Equal("True", JK_Rejestry.Rejestr_Odczytaj("SMTP_Wylaczone"))
+            Assert.True(JK_Rejestry.Rejestr_CzyJest_DopiszValrelioNieMa("SMTP_Wylaczone", "False"))
+            Assert.Equal("True", JK_Rejestry.Rejestr_Odczytaj("SMTP_Wylaczone"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Sends_mail_with_attachments_by_SMTP()
         Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "smtp_" & Guid.NewGuid().ToString("N"))
         Dim Pdf As String = Katalog & "_faktura.pdf", Txt As String = Katalog & "_opis.txt"

@@ -102,6 +102,16 @@ Public Class UtilitiesTests
     End Sub
 
     <Fact>
+    Public Sub Settings_backup_file_escapes_backslashes()
+        Using R As New Rejestr_Testu
+            R.Ustaw("Ścieżka startowa grupy do wysyłki (np. GRUPA GŁÓWNA\Rośliny\Kwiaty)", "GRUPA GŁÓWNA\Rośliny")
+            Dim Plik As String = JK_Rejestry.Rejestr_Eksportuj_Do_Pliku_TMP()
+            Assert.Contains("""Ścieżka startowa grupy do wysyłki (np. GRUPA GŁÓWNA\\Rośliny\\Kwiaty)"" = ""GRUPA GŁÓWNA\\Rośliny""", File.ReadAllText(Plik))
+            File.Delete(Plik)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Memory_reducer_runs_where_Windows_API_is_missing()
         ' SetProcessWorkingSetSize (kernel32) is not there under Mono; the call is kept and caught.
         JK_Reduktor_Pamieci.JK_Redukuj_Pamiec()
