@@ -28,7 +28,7 @@ Public Module JK_Split_String_With_Quotes_Module
                 ' "b,c"}.
                 MyReader.HasFieldsEnclosedInQuotes = True
 
-                textfields = MyReader.ReadFields()
+                textfields = If(MyReader.ReadFields(), textfields)
                 ' Each line overwrites the previous fields, so only the last line is returned:
                 ' "a,b" then "c" on a new line gives {"c"}.
                 While Not MyReader.EndOfData()
