@@ -345,7 +345,7 @@ Partial Public Class JK_Struktury
         Public Function OddajPodmiot_by_Kod(_Kod As String) As Podmiot
             OddajPodmiot_by_Kod = New Podmiot
             Try
-                Dim AA As Podmiot = Array.Find(Podmioty, Function(s As Podmiot) s.Nazwa1 = _Kod)
+                Dim AA As Podmiot = Array.Find(Podmioty, Function(s As Podmiot) s.Kod = _Kod)
                 OddajPodmiot_by_Kod = AA
             Catch ex As Exception
                 Module_JK_Funkcje.oo()
