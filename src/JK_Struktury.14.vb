@@ -310,6 +310,7 @@ Partial Public Class JK_Struktury
 
                 Next
             End If
+            Return -1
         End Function
 
         Public Function Oddaj_DokumentID_By_NrPelny(NrDokumentu As String) As Integer
@@ -326,6 +327,7 @@ Partial Public Class JK_Struktury
 
                 Next
             End If
+            Return -1
         End Function
 
     End Structure
@@ -436,6 +438,7 @@ Partial Public Class JK_Struktury
 
                 Next
             End If
+            Return -1
         End Function
 
         Public Function JPK_Kod_Odszukaj_By_Kod(_Kod As String) As Integer
@@ -509,6 +512,7 @@ Partial Public Class JK_Struktury
 
                 Next
             End If
+            Return -1
         End Function
 
         ''' <summary>

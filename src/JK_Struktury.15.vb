@@ -160,13 +160,11 @@ Partial Public Class JK_Struktury
             End Sub
 
             ''' <summary>
-            ''' Metoda zwraca dla podanego GUID index elementu w tablicy Wymiary - jeżeli brak Guid parametr --> funkcja zwróci '0'
+            ''' Metoda zwraca dla podanego GUID index elementu w tablicy Wymiary - jeżeli brak Guid parametr --> funkcja zwróci '-1'
             ''' </summary>
             ''' <param name="Guid">Szukany GUID wymiaru w tablicy: Wymiary</param>
             Public Function Oddaj_Wymiar_By_Guid(Guid As Guid) As Integer
-                ' When the GUID is not found, or Wymiary is Nothing, the function ends without a
-                ' Return and gives the Integer default 0. That is the same value as a match at
-                ' index 0, so check Wymiary(result).Guid before trusting the index.
+                ' When the GUID is not found, or Wymiary is Nothing, -1 is returned.
                 If Not IsNothing(Wymiary) AndAlso Not IsNothing(Guid) Then
                     For i = 0 To Wymiary.Count - 1
                         If Wymiary(i).Guid = Guid Then
@@ -174,6 +172,7 @@ Partial Public Class JK_Struktury
                         End If
                     Next
                 End If
+                Return -1
             End Function
 
 #End Region
@@ -200,12 +199,11 @@ Partial Public Class JK_Struktury
         End Sub
 
         ''' <summary>
-        ''' Metoda zwraca dla podanego GUID index elementu w tablicy Atrybuty - jeżeli brak Guid parametr --> funkcja zwróci '0'
+        ''' Metoda zwraca dla podanego GUID index elementu w tablicy Atrybuty - jeżeli brak Guid parametr --> funkcja zwróci '-1'
         ''' </summary>
         ''' <param name="Guid">Szukany GUID atrybutu w tablicy: "Atrybuty"</param>
         Public Function Oddaj_Atrybut_By_Guid(Guid As Guid) As Integer
-            ' Same rule as Oddaj_Wymiar_By_Guid: no match returns 0, which cannot be told apart
-            ' from index 0.
+            ' Same rule as Oddaj_Wymiar_By_Guid: no match returns -1.
             If Not IsNothing(Atrybuty) AndAlso Not IsNothing(Guid) Then
                 For i = 0 To Atrybuty.Length - 1
                     If Atrybuty(i).Guid = Guid Then
@@ -213,6 +211,7 @@ Partial Public Class JK_Struktury
                     End If
                 Next
             End If
+            Return -1
         End Function
 
 #End Region
@@ -245,11 +244,11 @@ Partial Public Class JK_Struktury
         End Sub
 
         ''' <summary>
-        ''' Metoda zwraca dla podanego GUID index elementu w tablicy KwotyDodatkowe - jeżeli brak Guid parametr --> funkcja zwróci '0'
+        ''' Metoda zwraca dla podanego GUID index elementu w tablicy KwotyDodatkowe - jeżeli brak Guid parametr --> funkcja zwróci '-1'
         ''' </summary>
         ''' <param name="Guid">Szukany GUID kwoty dodatkowej w tablicy: "KwotyDodatkowe"</param>
         Public Function Oddaj_KwotaDodatkowa_By_Guid(Guid As Guid) As Integer
-            ' No match, or KwotyDodatkowe of Nothing, returns 0, the same as a match at index 0.
+            ' No match, or KwotyDodatkowe of Nothing, returns -1.
             If Not IsNothing(KwotyDodatkowe) AndAlso Not IsNothing(Guid) Then
                 For i = 0 To KwotyDodatkowe.Length - 1
                     If KwotyDodatkowe(i).GUID = Guid Then
@@ -257,6 +256,7 @@ Partial Public Class JK_Struktury
                     End If
                 Next
             End If
+            Return -1
         End Function
 
 #End Region

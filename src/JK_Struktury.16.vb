@@ -381,10 +381,10 @@ Partial Public Class JK_Struktury
 
         ''' <summary>
         ''' Returns the index of the attribute with this Guid. A miss, or Atrybuty being Nothing,
-        ''' also returns 0, the same as a match in the first slot.
+        ''' returns -1.
         ''' </summary>
         Public Function Oddaj_Atrybut_By_Guid(Guid As Guid) As Integer
-            Dim atr_i As Integer
+            Dim atr_i As Integer = -1
 
             If Not IsNothing(Me.Atrybuty) AndAlso Not IsNothing(Guid) Then
                 For i = 0 To Me.Atrybuty.Length - 1
