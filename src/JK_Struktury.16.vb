@@ -219,17 +219,17 @@ Partial Public Class JK_Struktury
 
         Public Function OddajTowar_EAN(TowarEAN As String) As Towar_Class
             Dim Towar As Towar_Class = Nothing
-            ' When Towary is Nothing, this leaves it holding one default element, so a later
-            ' DodajTowar appends after that entry.
+            ' When Towary is Nothing, the default Towar_Class is returned and Towary is left as
+            ' Nothing.
             If IsNothing(Me.Towary) Then
-                ReDim Me.Towary(0)
+                Return Towar
 
             End If
 
             ' When nothing matches, Array.Find returns a default Towar_Class with every field zero
             ' or Nothing, never Nothing itself, so callers must test a field of the result. Both
             ' sides are trimmed and upper-cased before comparing.
-            Dim i = Array.Find(Me.Towary, Function(s) s.EAN.Trim.ToUpper = TowarEAN.Trim.ToUpper)
+            Dim i = Array.Find(Me.Towary, Function(s) Not IsNothing(s.EAN) AndAlso s.EAN.Trim.ToUpper = TowarEAN.Trim.ToUpper)
 
             Towar = i
 
@@ -238,11 +238,11 @@ Partial Public Class JK_Struktury
         Public Function OddajTowar_KOD(TowarKod As String) As Towar_Class
             Dim Towar As Towar_Class = Nothing
             If IsNothing(Me.Towary) Then
-                ReDim Me.Towary(0)
+                Return Towar
 
             End If
 
-            Dim i = Array.Find(Me.Towary, Function(s) s.KodTowaru.Trim.ToUpper = TowarKod.Trim.ToUpper)
+            Dim i = Array.Find(Me.Towary, Function(s) Not IsNothing(s.KodTowaru) AndAlso s.KodTowaru.Trim.ToUpper = TowarKod.Trim.ToUpper)
 
             Towar = i
 
@@ -252,7 +252,7 @@ Partial Public Class JK_Struktury
         Public Function OddajTowar_ID(TowarID As Integer) As Towar_Class
             Dim Towar As Towar_Class = Nothing
             If IsNothing(Me.Towary) Then
-                ReDim Me.Towary(0)
+                Return Towar
 
             End If
 
@@ -267,7 +267,7 @@ Partial Public Class JK_Struktury
         Public Function OddajTowar_GUID(GUID As Guid) As Towar_Class
             Dim Towar As Towar_Class = Nothing
             If IsNothing(Me.Towary) Then
-                ReDim Me.Towary(0)
+                Return Towar
 
             End If
 
@@ -282,7 +282,7 @@ Partial Public Class JK_Struktury
         Public Function OddajTowar_AutoIncrement_ID(AutoIncrement_ID As Integer) As Towar_Class
             Dim Towar As Towar_Class = Nothing
             If IsNothing(Me.Towary) Then
-                ReDim Me.Towary(0)
+                Return Towar
 
             End If
 

@@ -39,6 +39,9 @@ Public Class ModeleTests
     <Fact>
     Public Sub Products_are_numbered_and_found_by_code_EAN_and_number_and_duplicates_are_told()
         Dim towary As New JK_Struktury.Towary_Class
+        ' A look-up in an empty list finds nothing and adds nothing.
+        Assert.Null(towary.OddajTowar_EAN("5901234123457").KodTowaru)
+        Assert.Null(towary.Towary)
         Dim t1 As New JK_Struktury.Towary_Class.Towar_Class(True) With {.KodTowaru = "ŚRUBA-6", .EAN = "5901234123457", .TowarID = 11}
         Dim t2 As New JK_Struktury.Towary_Class.Towar_Class(True) With {.KodTowaru = "NAKRĘTKA", .NrKatalogowy = "N-6", .TowarID = 12}
         Assert.True(towary.CzyTowarUnikalny(t1))
@@ -54,6 +57,10 @@ Public Class ModeleTests
         ' The same code, EAN or catalogue number (any case) makes a product not unique.
         Assert.False(towary.CzyTowarUnikalny(New JK_Struktury.Towary_Class.Towar_Class(True) With {.KodTowaru = "inny", .NrKatalogowy = "n-6"}))
         Assert.True(towary.CzyTowarUnikalny(New JK_Struktury.Towary_Class.Towar_Class(True) With {.KodTowaru = "INNY"}))
+
+        ' A product without an EAN is passed over by the EAN look-up.
+        towary.DodajTowar(New JK_Struktury.Towary_Class.Towar_Class With {.KodTowaru = "PODKŁADKA"})
+        Assert.Null(towary.OddajTowar_EAN("5900000000000").KodTowaru)
     End Sub
 
     <Fact>
