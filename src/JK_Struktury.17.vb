@@ -23,11 +23,11 @@ Partial Public Class JK_Struktury
             End Try
         End Sub
         ''' <summary>
-        ''' Returns the index of the first matching address. It also returns 0 when Adresy is
+        ''' Returns the index of the first matching address. It returns -1 when Adresy is
         ''' Nothing or no Guid matches.
         ''' </summary>
         Public Function Oddaj_Adres_By_Guid(Guid As System.Guid) As Integer
-            Dim _Indeks As Integer
+            Dim _Indeks As Integer = -1
             If Not IsNothing(Adresy) AndAlso Not IsNothing(Guid) Then
                 For i As Integer = 0 To Adresy.Length - 1
                     If Adresy(i).Guid = Guid Then

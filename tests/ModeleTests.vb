@@ -93,6 +93,7 @@ Public Class ModeleTests
         Dim podstawowy = adresy.OddajAdres(JK_Struktury.Adresy_Class.Adres._TypAdresu.Podstawowy)
         Assert.Equal("Warszawa", podstawowy.Miasto)
         Assert.Equal(1, adresy.Oddaj_Adres_By_Guid(adresy.Adresy(1).Guid))
+        Assert.Equal(-1, adresy.Oddaj_Adres_By_Guid(Guid.NewGuid()))
         Assert.Equal("Polska, 00-001, Warszawa, Prosta, 5, 2", podstawowy.Adres_Pelny(", "))
         Assert.Equal("Kraków", adresy.Adresy(0).Adres_Pelny())
     End Sub
