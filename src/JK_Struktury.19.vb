@@ -37,10 +37,9 @@ Partial Public Class JK_Struktury
                             ' of the root, so it is at least 1 whenever the inner loop runs.
                             wszystko = element.ChildNodes.Count
 
-                            ' Each child is cast to XmlElement, so a comment or processing
-                            ' instruction among the records throws InvalidCastException and ends
-                            ' in the decoding-error message.
-                            For Each ch As Xml.XmlElement In element
+                            ' Each child is read as an XmlNode, so a comment or processing
+                            ' instruction among the records matches no name and is skipped.
+                            For Each ch As Xml.XmlNode In element
                                 ' Names are compared by local name, upper-cased like the case
                                 ' labels, so namespace prefixes and letter case do not matter.
                                 Select Case ch.LocalName.ToUpper

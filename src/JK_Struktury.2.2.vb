@@ -120,9 +120,9 @@ Partial Public Class JK_Struktury
                     For Each Level_1 As Object In _XML_dokument
                         'Przejdź do wierzchołków pierwszego poziomu.
                         If TypeOf (Level_1) Is Xml.XmlElement Then
-                            ' Every child is cast to XmlElement, so a comment or text node here
-                            ' throws and yields the decoding error.
-                            For Each Level_2_element As XmlElement In Level_1
+                            ' Every child is read as an XmlNode, so a comment or text node here
+                            ' matches no name and is skipped.
+                            For Each Level_2_element As XmlNode In Level_1
                                 If Level_2_element.Name.ToUpper = (przedrostek_tns & "Naglowek").ToUpper Then
                                     For Each Level_3_element As XmlElement In Level_2_element
                                         Select Case Level_3_element.Name.ToUpper

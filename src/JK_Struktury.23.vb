@@ -29,10 +29,10 @@ Partial Public Class JK_Struktury
                     ' top-level comments or processing instructions are skipped.
                     For Each nod As Object In dok
                         If TypeOf nod Is XmlElement Then
-                            ' Each child of the root is cast to XmlElement. A comment or text node
-                            ' directly under the root throws InvalidCastException, which the inner
-                            ' Catch reports as a decoding error.
-                            For Each kon As XmlElement In nod
+                            ' Each child of the root is read as an XmlNode. A comment or text node
+                            ' directly under the root matches none of the names below and is
+                            ' skipped.
+                            For Each kon As XmlNode In nod
                                 ' Name is the qualified name, so przedrostek_tns must equal the
                                 ' document's literal prefix plus the colon (for example "tns:"),
                                 ' or be empty for unprefixed elements. Upper-casing both sides
@@ -185,7 +185,7 @@ Partial Public Class JK_Struktury
                 Try
                     For Each nod As Object In dok
                         If TypeOf nod Is XmlElement Then
-                            For Each kon As XmlElement In nod
+                            For Each kon As XmlNode In nod
                                 If kon.Name.ToUpper = (przedrostek_tns & "Naglowek").ToUpper Then
                                     For Each det As XmlElement In kon
                                         Select Case det.Name.ToUpper

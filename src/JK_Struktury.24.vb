@@ -50,10 +50,9 @@ Partial Public Class JK_Struktury
 
                         If (TypeOf ctnode Is System.Xml.XmlElement) Then
 
-                            ' Every child of the root is cast to XmlElement. A comment or other
-                            ' non-element child throws here, and the inner Catch reports it as a
-                            ' decoding error.
-                            For Each node_maingt As XmlElement In ctnode
+                            ' Every child of the root is read as an XmlNode. A comment or other
+                            ' non-element child matches none of the names below and is skipped.
+                            For Each node_maingt As XmlNode In ctnode
 
                                 ' XmlNode.Name includes the prefix, so przedrostek_tns must be
                                 ' written as in the file, colon included, or left empty for

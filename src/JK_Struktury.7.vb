@@ -34,9 +34,9 @@ Partial Public Class JK_Struktury
                 Try
                     For Each Dane In sXMLD
                         If TypeOf Dane Is Xml.XmlElement Then
-                            ' Each child is cast to XmlElement. A comment or other non-element
-                            ' child of the root fails the cast and ends in the decode error below.
-                            For Each x As Xml.XmlElement In Dane
+                            ' Each child is read as an XmlNode. A comment or other non-element
+                            ' child of the root matches no name and is skipped.
+                            For Each x As Xml.XmlNode In Dane
                                 If x.Name.ToUpper = (przedrostek_tns & "Naglowek").ToUpper Then
                                     For Each xn As Xml.XmlElement In x
                                         Select Case xn.Name.ToUpper
@@ -125,7 +125,7 @@ Partial Public Class JK_Struktury
                             ' Only a root named prefix plus "JPK" is read. Any other root still
                             ' returns "OK" with all fields empty.
                             If Dane.Name.ToUpper = (przedrostek_tns & "JPK").ToUpper Then
-                                For Each x As Xml.XmlElement In Dane
+                                For Each x As Xml.XmlNode In Dane
                                     Select Case x.Name.ToUpper
                                         Case (przedrostek_tns & "Naglowek").ToUpper
                                             For Each xn As Xml.XmlElement In x

@@ -259,6 +259,17 @@ Public Class JPKTests
         Assert.Equal(10.0, w.K_10_Zakup_Towarow)
     End Sub
 
+    <Theory>
+    <InlineData("1")>
+    <InlineData("2")>
+    <InlineData("3")>
+    Public Sub JPK_PKPIR_with_comments_under_the_root_is_read(wariant As String)
+        Dim pk As New JK_Struktury.JK_JPK_PkPiR_Class
+        Dim xml As String = Dok_PKPIR(wariant, "<!-- wiersze -->").Replace("<tns:JPK " & NS & ">", "<tns:JPK " & NS & "><!-- eksport -->")
+        Assert.Equal("OK v0" & wariant, pk.Wczytaj_JPK_PkPiR(xml, "tns", "etd"))
+        Sprawdz_Naglowek_PKPIR(pk, wariant)
+    End Sub
+
     <Fact>
     Public Sub JPK_PKPIR_of_an_unknown_variant_is_not_recognised()
         Dim pk As New JK_Struktury.JK_JPK_PkPiR_Class
