@@ -45,7 +45,7 @@ Partial Public Class JK_Struktury
                         Case "KOR_ROZ"
                             Return "Tak"
                         Case Else
-                            Return "VAT"
+                            Return ""
                     End Select
 
                 End Get

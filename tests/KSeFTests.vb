@@ -40,6 +40,8 @@ Public Class KSeFTests
 
         Assert.Equal("Faktura korygująca", fa.Typ_Faktury)
         Assert.Equal("Tak", fa.Czy_Korygujaca)
+        ' Without a type code the answer is left blank.
+        Assert.Equal("", New Faktura().Czy_Korygujaca)
         Dim nbsp As Char = ChrW(160)
         Assert.Equal(("Firma Testowa" & vbNewLine & "NIP: PL 5260250274").Replace(" "c, nbsp), fa.Podmiot1_Podglad)
 
