@@ -95,7 +95,7 @@ Partial Public Class JK_Struktury
 
         Public Function Oddaj_Dokument_v01_By_GUID(ByVal GUID As Guid) As Dokument_v01_Class
             Oddaj_Dokument_v01_By_GUID = Nothing
-            If IsNothing(Dokumenty_v01) Then ReDim Preserve Dokumenty_v01(0)
+            If IsNothing(Dokumenty_v01) Then Return Nothing
             For Each X In Dokumenty_v01
                 If X.GUID = GUID Then
                     Return X
@@ -147,9 +147,9 @@ Partial Public Class JK_Struktury
                     ' included.
                     For Each e In doc
                         If TypeOf (e) Is XmlElement Then
-                            For Each er As XmlElement In CType(e, IEnumerable)
+                            For Each er As XmlNode In CType(e, IEnumerable)
                                 If er.Name.ToUpper = (przedrostek_tns & "Naglowek").ToUpper Then
-                                    For Each ret As XmlElement In er
+                                    For Each ret As XmlNode In er
                                         Select Case ret.Name.ToUpper
                                             Case (przedrostek_tns & "KodFormularza").ToUpper
                                                 ' GetNamedItem returns Nothing when kodSystemowy is

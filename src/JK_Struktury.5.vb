@@ -61,11 +61,10 @@ Partial Public Class JK_Struktury
                                 ' dekodowania", and the document is then never added.
                                 Try
 
-                                    ' The loop variable is typed as XmlElement, so each child is
-                                    ' cast. A comment or processing instruction among the children
-                                    ' raises InvalidCastException, which ends the read with an
-                                    ' error.
-                                    For Each xTag1_Nag As System.Xml.XmlElement In xNode
+                                    ' Each child is read as an XmlNode. A comment or processing
+                                    ' instruction among the children matches none of the names
+                                    ' below and is skipped.
+                                    For Each xTag1_Nag As System.Xml.XmlNode In xNode
                                         Select Case xTag1_Nag.Name.ToUpper
 
                                             Case (przedrostek_tns & "Naglowek").ToUpper

@@ -321,6 +321,30 @@ Public Class JPKTests
         Assert.Equal("2 - Nie", p.E_32)
     End Sub
 
+    <Fact>
+    Public Sub JPK_ST_KR_with_a_comment_under_the_root_is_read()
+        Dim st As New JK_Struktury.Plik_JPK_ST_KR_Class
+        Assert.Equal("OK", st.Wczytaj_JPK_ST_KR(
+            "<tns:JPK " & NS & "><!-- eksport -->" &
+            "<tns:Naglowek><tns:KodFormularza kodSystemowy=""JPK_ST_KR (1)"">JPK_ST_KR</tns:KodFormularza><tns:WariantFormularza>1</tns:WariantFormularza></tns:Naglowek>" &
+            "<tns:ST_KR><tns:E_1>ST/1</tns:E_1></tns:ST_KR></tns:JPK>", "tns", "etd"))
+        Assert.Equal("ST/1", Assert.Single(Assert.Single(st.Dokumenty_v01).Pozycje).E_1)
+    End Sub
+
+    <Fact>
+    Public Sub Look_ups_in_empty_JPK_files_find_nothing_and_add_nothing()
+        Dim mag As New JK_Struktury.Plik_JPK_MAG_Class
+        Assert.Empty(mag.Pozycje_v01(Guid.NewGuid))
+        Assert.Equal(Guid.Empty, mag.Oddaj_Dokument_v01_By_GUID(Guid.NewGuid).GUID)
+        Assert.Equal(0, mag.Lenght_Dokumenty())
+        Dim st As New JK_Struktury.Plik_JPK_ST_KR_Class
+        st.Oddaj_Dokument_v01_By_GUID(Guid.NewGuid)
+        Assert.Equal(0, st.Lenght_Dokumenty())
+        Dim dok As New JK_Struktury.Plik_JPK_ST_KR_Class.Dokument_v01_Class
+        dok.Oddaj_Pozycje_v01_By_GUID(Guid.NewGuid)
+        Assert.Null(dok.Pozycje)
+    End Sub
+
 #End Region
 
 #Region "JPK_MAG"
