@@ -219,12 +219,12 @@ Partial Public Class JK_Struktury
         End Function
 
         ''' <summary>
-        ''' If the array does not exist yet, this creates a one-element array holding an empty
-        ''' document, so a lookup on an empty collection makes Lenght return 1 afterwards.
+        ''' If the array does not exist yet, the empty default document is returned and the array
+        ''' is left as Nothing.
         ''' </summary>
         Public Function Oddaj_Dokument_By_GUID(GUID As Guid) As Dokument_HA_Czynsze_Class
             If IsNothing(Dokumenty_HA_Czynsze) Then
-                ReDim Preserve Dokumenty_HA_Czynsze(0)
+                Return Nothing
             End If
             ' When no GUID matches, Array.Find returns the default structure, whose GUID is
             ' Guid.Empty. Callers detect "not found" by checking that.

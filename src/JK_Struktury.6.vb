@@ -51,9 +51,9 @@ Partial Public Class JK_Struktury
                 ' When no position matches, a default-valued structure is returned, never Nothing,
                 ' because a Structure cannot be Nothing.
                 Dim _Odpowied As New Pozycja_ST_KR_Class
-                ' On a document with no positions this leaves Pozycje holding one default element.
-                ' A later AddNew_Pozycja then appends at index 1, not 0.
-                If IsNothing(Pozycje) Then ReDim Preserve Pozycje(0)
+                ' On a document with no positions the default-valued structure is returned and
+                ' Pozycje is left as Nothing.
+                If IsNothing(Pozycje) Then Return _Odpowied
 
                 ' The first match wins. Positions with duplicate GUIDs after it are never
                 ' returned.
@@ -298,9 +298,9 @@ Partial Public Class JK_Struktury
             ' The result is a copy of the stored document. Edits to it, including adding
             ' positions, stay in the copy.
             Dim _Odpowied As New Dokument_v01_Class
-            ' On an empty file this leaves Dokumenty_v01 holding one default element, so
-            ' Lenght_Dokumenty returns 1 afterwards instead of 0.
-            If IsNothing(Dokumenty_v01) Then ReDim Preserve Dokumenty_v01(0)
+            ' On an empty file the default-valued document is returned and Dokumenty_v01 is
+            ' left as Nothing.
+            If IsNothing(Dokumenty_v01) Then Return _Odpowied
 
             ' The first document with a matching GUID is returned.
             For Each _Dokument_v01 In Dokumenty_v01
@@ -320,7 +320,7 @@ Partial Public Class JK_Struktury
         Default Public ReadOnly Property Pozycje_v01(ByVal Parent_GUID As Guid?) As Dokument_v01_Class.Pozycja_Class()
             Get
                 Dim _Odpowied As New List(Of Dokument_v01_Class.Pozycja_Class)
-                If Not IsNothing(Parent_GUID) Then
+                If Not IsNothing(Parent_GUID) AndAlso Not IsNothing(Dokumenty_v01) Then
                     For Each _dokument In Dokumenty_v01
                         If Not IsNothing(_dokument.Pozycje) Then
                             For Each _Pozycja In _dokument.Pozycje

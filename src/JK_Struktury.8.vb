@@ -109,10 +109,9 @@ Partial Public Class JK_Struktury
         Public Function Oddaj_Wyciagi_per_Nazwa_Bazy_CDN(Nazwa_Bazy_CDN As String) As JK_MT940_Wyciagi
             Dim _Wyciagi As JK_MT940_Wyciagi = Nothing
 
-            ' An empty set is given one default statement here, and this changes this instance,
-            ' not only the result.
+            ' An empty set gives the empty result and is left unchanged.
             If IsNothing(Wyciagi) Then
-                ReDim Wyciagi(0)
+                Return _Wyciagi
             End If
 
             For Each wyciag In Wyciagi

@@ -99,6 +99,8 @@ Public Class DokumentyTests
         Assert.Equal("GTU_12;TP;", fa.JPK_Kod_Oddaj_Kody(";"))
 
         Dim lista As New Czynsze
+        ' A look-up in the empty list adds no empty document.
+        lista.Oddaj_Dokument_By_GUID(Guid.NewGuid)
         lista.AddNew(fa)
         Assert.Equal(1, lista.Lenght())
     End Sub

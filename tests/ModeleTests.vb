@@ -113,6 +113,7 @@ Public Class ModeleTests
     <Fact>
     Public Sub MT940_statements_sum_income_and_outgoings_and_are_found_by_number_and_database()
         Dim wyciagi As New MT940.JK_MT940_Wyciagi
+        Assert.Null(wyciagi.Oddaj_Wyciagi_per_Nazwa_Bazy_CDN("FIRMA1").Wyciagi)
         Dim w As New MT940.JK_MT940_Wyciag With {.Nazwa_Bazy_CDN = "Firma1", .Numer_Wyciągu = "WB/1/2024", .Data_Wyciagu = New Date(2024, 1, 31), .Saldo_Otwarcia = 1000}
         Dim p As New MT940.JK_MT940_Pozycja
         p.Dodaj_Element_Pozycji(New MT940.JK_MT940_Pozycja_Element With {.Kierunek = MT940.JK_MT940_Pozycja_Element.Kierunek_Kwoty.Przychod, .Kwota = 250.5, .Opis_Tranzakcji = "Zapłata za FS/1/2024"})
