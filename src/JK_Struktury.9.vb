@@ -221,7 +221,7 @@ Partial Public Class JK_Struktury
                     If IsNothing(_Profil) Then _Profil = "Podstawowy"
                     If IsNothing(_Uwagi) Then _Uwagi = ""
 
-                    If IsNothing(_Typ) Then _Typ = MyApp_CFG_Parametry_Enum_Typ.Tekst
+                    If _Typ = MyApp_CFG_Parametry_Enum_Typ.Brak_Elementow Then _Typ = MyApp_CFG_Parametry_Enum_Typ.Tekst
                     If IsNothing(_ListaWartosci) Then _ListaWartosci = ""
 
 
@@ -245,7 +245,7 @@ Partial Public Class JK_Struktury
         Private Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Pole_Where As String
 
         ''' <summary>
-        ''' Tworzy opcje w rejestrze:<br/> - "Zapisz Potwierdzenie Poprawnego Importu", <br/> - "Nazwa tabeli ze statusem importu (np. CDN.TraNag)", <br/> - "Nazwa pola ze statusem importu (pole typu Boolean / Bit (1/0))", <br/> - "Nazwa pola z Numerem Pełnym Dokumentu do odszukania rekordu dla aktualizacji statusu (np. Trn_NumerPelny)" <br/><br/> 
+        ''' Tworzy opcje w rejestrze:<br/> - "Zapisz Potwierdzenie Poprawnego Importu", <br/> - "Nazwa tabeli ze statusem importu (np. CDN.TraNag)", <br/> - "Nazwa pola ze statusem importu (pole typu Boolean / Bit (1/0)) (np. In_Optima)", <br/> - "Nazwa pola z Numerem Pełnym Dokumentu do odszukania rekordu dla aktualizacji statusu (np. Trn_NumerPelny)" <br/><br/> 
         ''' Sprawdza czy jest tabela, jeśli nie, to ją tworzy wg poniższej struktury: <br/><br/>
         ''' CREATE TABLE [dbo].[JK_PPID]( <br/>
         ''' [JK_PPID_ID] [int] IDENTITY(1,1) NOT NULL, <br/>
@@ -288,7 +288,7 @@ Partial Public Class JK_Struktury
                 Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Czy_Zapisywac_Potwierdzenie = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Zapisz Potwierdzenie Poprawnego Importu", "Nie").ToString.Trim.ToUpper <> "NIE"
                 Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Czy_Zapisywac_Potwierdzenie_Gdzie = JK_Rejestry.Rejestr_Odczytaj("Zapisz Potwierdzenie Poprawnego Importu", False).ToString.Trim
                 Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Tabela = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Nazwa tabeli ze statusem importu (np. CDN.TraNag)", "CDN.TraNag")
-                Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Pole_Update = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Nazwa pola ze statusem importu (pole typu Boolean / Bit (1/0))", "In_Optima")
+                Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Pole_Update = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Nazwa pola ze statusem importu (pole typu Boolean / Bit (1/0)) (np. In_Optima)", "In_Optima")
                 Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Pole_Where = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Nazwa pola z Numerem Pełnym Dokumentu do odszukania rekordu dla aktualizacji statusu (np. Trn_NumerPelny)", "Trn_NumerPelny")
             End If
 
