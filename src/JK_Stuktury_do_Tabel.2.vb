@@ -228,9 +228,10 @@ Public Module JK_Stuktury_do_Tabel
 
             Next
 
-            ' Marks the rows of these two tables as Unchanged, so GetChanges on them returns no
+            ' Marks the rows of these three tables as Unchanged, so GetChanges on them returns no
             ' pending inserts.
             dt_Adresy.AcceptChanges()
+            dt_Atrybuty.AcceptChanges()
             dt_Podmioty.AcceptChanges()
 
             ' Visibility is restored here because Return leaves before the line after End Try.

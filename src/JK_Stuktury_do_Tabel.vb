@@ -204,6 +204,7 @@ Public Module JK_Stuktury_do_Tabel
             ' This marks the rows as Unchanged, so GetChanges on these tables finds no pending
             ' additions.
             _DT_Podmioty_Adresy.AcceptChanges()
+            _DT_Podmioty_Atrybuty.AcceptChanges()
             _DT_Podmioty.AcceptChanges()
 
             ' On success the visibility is restored here and the method returns at the line after
