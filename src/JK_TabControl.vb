@@ -109,6 +109,7 @@ Public Class JK_TabControl
         Controls.Add(_Panel)
 
         Me.Refresh()
+        Return JK_TabControl_TabPages.Count - 1
     End Function
 
     Private Sub JK_TabControl_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
@@ -133,7 +134,7 @@ Public Class JK_TabControl
         If IsNothing(JK_TabControl_Page_Border_Color) = False Then
             Dim _Kolor As Color = JK_TabControl_Page_Border_Color
             Dim _Width As Integer = JK_TabControl_Border_Width
-            ControlPaint.DrawBorder(e.Graphics, New Rectangle(e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height), _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid)
+            ControlPaint.DrawBorder(e.Graphics, DirectCast(sender, Panel).ClientRectangle, _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid)
         End If
 
     End Sub
@@ -167,9 +168,7 @@ Public Class JK_TabControl
         If IsNothing(JK_TabControl_Page_Border_Color) = False Then
             Dim _Kolor As Color = JK_TabControl_Page_Border_Color
             Dim _Width As Integer = JK_TabControl_Border_Width
-            ' The border follows e.ClipRectangle, the repainted area, which can be smaller than
-            ' the button.
-            ControlPaint.DrawBorder(e.Graphics, New Rectangle(e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height), _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid)
+            ControlPaint.DrawBorder(e.Graphics, DirectCast(sender, RadioButton).ClientRectangle, _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid, _Kolor, _Width, ButtonBorderStyle.Solid)
         End If
 
     End Sub

@@ -101,13 +101,19 @@ Public Class KontrolkiTests
     <Fact>
     Public Sub JK_TabControl_shows_the_clicked_page_and_moves_off_a_page_being_hidden()
         Dim t = Pokaz(New JK_TabControl With {.Dock = DockStyle.Fill})
-        t.JK_TabControl_Page_Add("Druga")
-        t.JK_TabControl_Page_Add("Trzecia")
+        Assert.Equal(1, t.JK_TabControl_Page_Add("Druga"))
+        Assert.Equal(2, t.JK_TabControl_Page_Add("Trzecia"))
         Assert.Equal(3, t.JK_TabControl_TabPages.Count)
         Dim druga = t.JK_TabControl_TabPages(1)
         druga.RadioButton.PerformClick()
         Assert.True(druga.Panel.Visible)
         Assert.False(t.JK_TabControl_TabPages(0).Panel.Visible)
+        ' A repaint of part of the page draws the border on the page's edge only.
+        Using bmp As New Bitmap(druga.Panel.Width, druga.Panel.Height), g = Graphics.FromImage(bmp)
+            t.GetType().GetMethod("Panel_Paint", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(t, {druga.Panel, New PaintEventArgs(g, New Rectangle(50, 50, 20, 20))})
+            Assert.NotEqual(Color.Blue.ToArgb, bmp.GetPixel(50, 60).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(0, 60).ToArgb)
+        End Using
         t.JK_TabControl_Page_Visibled(1, False)
         Assert.False(druga.RadioButton.Visible)
         Assert.False(druga.RadioButton.Checked)
