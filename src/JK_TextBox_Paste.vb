@@ -18,8 +18,9 @@ Public Class JK_TextBox_Paste
 
             Case WM_PASTE
 
+                Dim _Wklejono As Boolean = False
                 Try
-                    MsgBox("&H302 'WM_PASTE")
+                    System.Diagnostics.Debug.WriteLine("&H302 'WM_PASTE")
 
                     'Dane z cbSystem
                     Try
@@ -42,6 +43,7 @@ Public Class JK_TextBox_Paste
                         _parent.TextBox_Godzina.Text = Format(JK_DT.Hour, "00")
 
                         _parent.TextBox_Minuta.Text = Format(JK_DT.Minute, "00")
+                        _Wklejono = True
                     Catch ex As Exception
                         Module_JK_Funkcje.oo()
                     End Try
@@ -50,6 +52,8 @@ Public Class JK_TextBox_Paste
                     oo()
                 End Try
                 m.Result = New IntPtr(1)
+                ' Only a pasted date replaces the default paste; other text is pasted as usual.
+                If _Wklejono Then Return
 
         End Select
 
