@@ -248,8 +248,8 @@ Public Class JK_TreeNode
             For Each p As Node_Class In pChild.ChildNodes
                 If Not p.Visible Then
                     p.Visible = True
-                    p.Node_Expand = True
-                    Ustaw_Image(pChild)
+                    p.Node_Expand = False
+                    Ustaw_Image(p)
                 End If
             Next
         End If
@@ -257,6 +257,9 @@ Public Class JK_TreeNode
     Public Sub Node_ClearAll()
         Fl1.SuspendLayout()
         _Node = New Node_Class
+        For i As Integer = Fl1.Controls.Count - 1 To 0 Step -1
+            Fl1.Controls(i).Dispose()
+        Next
 
         Fl1.ResumeLayout(True)
     End Sub
@@ -277,7 +280,7 @@ Public Class JK_TreeNode
     Public Sub Node_Zwin(Optional pChild As Node_Class = Nothing)
         If IsNothing(pChild) Then pChild = _Node
         If pChild.Visible Then pChild.Visible = False
-        If CInt(pChild.Node_Poziom) > 1 Then pChild.Node_Expand = False
+        If pChild.Node_Poziom Then pChild.Node_Expand = False
         Ustaw_Image(pChild)
         If Not IsNothing(pChild.ChildNodes) Then
             For Each p As Node_Class In pChild.ChildNodes
@@ -397,10 +400,10 @@ Public Class JK_TreeNode
         pN_Ikona.Height = pN1.Height
         pN1.Controls.Add(pN_Ikona)
 
-        ' Clicking or double-clicking the icon toggles the parent label. It raises
+        ' Clicking the icon toggles the parent label; a double-click toggles it once. It raises
         ' Node_DoubleClick, not Node_Click, and does not change the selection.
         AddHandler pN_Ikona.Click, Sub(sender, e) pN1_MouseDoubleClick(sender.parent, e)
-        AddHandler pN_Ikona.MouseDoubleClick, Sub(sender, e) pN1_MouseDoubleClick(sender.parent, e)
+        AddHandler pN_Ikona.MouseDoubleClick, Sub(sender, e) RaiseEvent Node_DoubleClick(sender.parent, e)
 
         ' Every label starts hidden, top-level labels included. Labels appear only when an expand
         ' call reaches them.
@@ -491,7 +494,7 @@ Public Class JK_TreeNode
     End Sub
 
     Private Sub JK_TreeNode_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        RaiseEvent Node_KeyDown(sender, e)
+        RaiseEvent Node_KeyDown(Node_GetSelected(), e)
 
     End Sub
 End Class

@@ -277,6 +277,51 @@ Public Class KontrolkiTests
     End Sub
 
     <Fact>
+    Public Sub JK_TreeNode_opens_each_level_on_the_first_double_click_and_sends_keys_with_the_selected_node()
+        ' Left unshown: under Mono the panel's first paint fails (see the test above).
+        Using t As New JK_TreeNode
+            Dim korzen As New JK_Struktury.Help_TreeNode_Class With {.Name = "root"}
+            Dim faktura As New JK_Struktury.Help_TreeNode_Class With {.Name = "Faktura", .Poziom = 0}
+            Dim nabywca As New JK_Struktury.Help_TreeNode_Class With {.Name = "Nabywca", .Poziom = 1}
+            nabywca.Nodes.Add(New JK_Struktury.Help_TreeNode_Class With {.Name = "NIP", .Poziom = 2})
+            faktura.Nodes.Add(nabywca)
+            korzen.Nodes.Add(faktura)
+            t.Wypelnij(korzen)
+            Dim wezel = t.Node_GetNode(0), dziecko = t.Node_GetNode(1), wnuk = t.Node_GetNode(2)
+            Dim dwuklik = Sub(n As JK_TreeNode.Node_Class) GridTests.Zdarzenie(n, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 30, 5, 0))
+
+            t.Node_RozwinAll()
+            dwuklik(wezel)
+            Assert.True(dziecko.Visible)
+            dwuklik(dziecko)
+            Assert.True(wnuk.Visible)
+            ' Closing and reopening the top level leaves the child closed: one double-click opens it.
+            dwuklik(wezel) : dwuklik(wezel)
+            dwuklik(dziecko)
+            Assert.True(wnuk.Visible)
+
+            ' A double-click on the child's icon closes it once.
+            Dim ikona As Control = dziecko.Controls(0)
+            GridTests.Zdarzenie(ikona, "OnClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+            GridTests.Zdarzenie(ikona, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
+            Assert.False(wnuk.Visible)
+
+            Dim wcisniety As JK_TreeNode.Node_Class = Nothing
+            AddHandler t.Node_KeyDown, Sub(n, e) wcisniety = n
+            GridTests.Zdarzenie(dziecko, "OnClick", EventArgs.Empty)
+            GridTests.Zdarzenie(t, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Assert.Same(dziecko, wcisniety)
+
+            ' A new fill after clearing holds only the new labels.
+            t.Node_ClearAll()
+            korzen = New JK_Struktury.Help_TreeNode_Class With {.Name = "root"}
+            korzen.Nodes.Add(New JK_Struktury.Help_TreeNode_Class With {.Name = "Zamówienie", .Poziom = 0})
+            t.Wypelnij(korzen)
+            Assert.Contains("Zamówienie", t.Node_GetNode(0).Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub JK_Spliter_puts_back_the_saved_splitter_and_saves_a_moved_one()
         Try
             Dim s As New SplitContainer With {.Name = "SC_Test", .Dock = DockStyle.Fill, .Orientation = Orientation.Vertical}
