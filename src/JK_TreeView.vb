@@ -231,6 +231,7 @@ Public Module JK_TreeView
             ' level. The status column feeds both the status and the colour, and a DBNull in any
             ' converted column throws.
             JK_TreeView_Dodaj_TreeNode(False, _TreeView, CType(_Row.Item(_pole_Parent_ID), Integer), CType(_Row.Item(_pole_ID), Integer), CType(_Row.Item(_pole_Tekst), String), CType(_Row.Item(_pole_Status), _TN_Status), CType(_Row.Item(_pole_Status), _Tlo), CType(_Ikona, _TN_Image))
+            Liczba_wpisow += 1
 
         Next
 

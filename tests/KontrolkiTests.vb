@@ -245,7 +245,7 @@ Public Class KontrolkiTests
         dt.Rows.Add(1, 2, 0, "Plik 1", "OK")
         dt.Rows.Add(1, 3, 0, "Plik 2", "Uwaga")
         dt.Rows.Add(3, 4, 0, "Błąd w pozycji", "Piorun")
-        JK_TreeView.JK_TreeView_Wczytaj_From_DataTable(tv, dt)
+        Assert.Equal(4, JK_TreeView.JK_TreeView_Wczytaj_From_DataTable(tv, dt))
         Assert.Equal(1, tv.Nodes.Count)
         Assert.EndsWith("Import", tv.Nodes(0).Text)
         Assert.Equal(2, tv.Nodes(0).Nodes.Count)
