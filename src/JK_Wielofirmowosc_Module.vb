@@ -239,20 +239,34 @@ Public Module JK_Wielofirmowosc_Module
         End Try
 
     End Sub
+    ''' <summary>
+    ''' True while a failed switch puts the list back on the company still connected.
+    ''' </summary>
+    Private Wielofirmowosc_Cofanie_Wyboru As Boolean = False
     Private Sub ComboBox_Bazy_Wielofirmowosc_SelectedIndexChanged(ByVal _ComboBox_Bazy_Wielofirmowosc As System.Windows.Forms.ComboBox, ByVal e As System.EventArgs)
+        If Wielofirmowosc_Cofanie_Wyboru Then Exit Sub
         Try
             If _ComboBox_Bazy_Wielofirmowosc.SelectedIndex > -1 Then
                 ' The database name comes from the Value of the selected DictionaryEntry, and the
                 ' credentials come from the shared server settings.
                 Dim Connection_StringBuild As String = "Data Source=" & _Serwer & ";Initial Catalog=" & _ComboBox_Bazy_Wielofirmowosc.SelectedItem.value + ";" + IIf(_Serwer_Integrated_Security, "Integrated Security=True", "user id=" & _Serwer_User & ";password=" & _Serwer_Haslo).ToString
+                Dim Connection_Baza_Nowa As New SqlConnection(Connection_StringBuild)
+                Try
+                    Connection_Baza_Nowa.Open()
+                Catch ex As Exception
+                    ' The previous connection stays, so the list shows its company again.
+                    Wielofirmowosc_Cofanie_Wyboru = True
+                    If _ComboBox_Bazy_Wielofirmowosc.FindStringExact(__OPT_Aktualna_Baza_Akronim) > -1 Then _ComboBox_Bazy_Wielofirmowosc.SelectedIndex = _ComboBox_Bazy_Wielofirmowosc.FindStringExact(__OPT_Aktualna_Baza_Akronim)
+                    Wielofirmowosc_Cofanie_Wyboru = False
+                    Throw
+                End Try
                 Try
                     ' Errors while closing are ignored, so a missing or broken previous connection
                     ' does not stop the switch.
                     Connection_Baza.Close()
                 Catch ex As Exception
                 End Try
-                Connection_Baza = New SqlConnection(Connection_StringBuild)
-                Connection_Baza.Open()
+                Connection_Baza = Connection_Baza_Nowa
                 ' Later queries run through this shared command, so it is rebound to the new
                 ' connection. Its timeout is 15 seconds.
                 Tabela_WykonajPolecenie_Baza_Command = New SqlCommand()
@@ -307,15 +321,24 @@ Public Module JK_Wielofirmowosc_Module
     ''' This mirrors the plain-combo handler for the tool strip list, so keep both in step.
     ''' </summary>
     Private Sub ComboBox_Bazy_Wielofirmowosc_SelectedIndexChanged_TSCB_Wielofirmowosc(ByVal _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc As System.Windows.Forms.ToolStripComboBox, ByVal e As System.EventArgs)
+        If Wielofirmowosc_Cofanie_Wyboru Then Exit Sub
         Try
             If _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.SelectedIndex > -1 Then
                 Dim Connection_StringBuild As String = "Data Source=" & _Serwer & ";Initial Catalog=" & _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.SelectedItem.value + ";" + IIf(_Serwer_Integrated_Security, "Integrated Security=True", "user id=" & _Serwer_User & ";password=" & _Serwer_Haslo).ToString
+                Dim Connection_Baza_Nowa As New SqlConnection(Connection_StringBuild)
+                Try
+                    Connection_Baza_Nowa.Open()
+                Catch ex As Exception
+                    Wielofirmowosc_Cofanie_Wyboru = True
+                    If _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.FindStringExact(__OPT_Aktualna_Baza_Akronim) > -1 Then _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.SelectedIndex = _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.FindStringExact(__OPT_Aktualna_Baza_Akronim)
+                    Wielofirmowosc_Cofanie_Wyboru = False
+                    Throw
+                End Try
                 Try
                     Connection_Baza.Close()
                 Catch ex As Exception
                 End Try
-                Connection_Baza = New SqlConnection(Connection_StringBuild)
-                Connection_Baza.Open()
+                Connection_Baza = Connection_Baza_Nowa
                 Tabela_WykonajPolecenie_Baza_Command = New SqlCommand()
                 Tabela_WykonajPolecenie_Baza_Command.Connection = Connection_Baza
                 Tabela_WykonajPolecenie_Baza_Command.CommandTimeout = 15

@@ -89,6 +89,19 @@ Public Class TabeleTests
     End Sub
 
     <Fact>
+    Public Sub Nieudane_otwarcie_bazy_innej_firmy_zostawia_polaczenie_i_wybor_poprzedniej()
+        Using Rejestr = Klucz_Rejestru.Zachowaj(), Okno = Otworz_Liste_Firm()
+            Dim Polaczenie = Module_JK_Tabele.Connection_Baza
+            ' A company whose database is no longer on the server.
+            Okno.ComboBox_Bazy_Wielofirmowosc.Items.Add(New DictionaryEntry("FIRMA_USUNIETA", "CDN_Firma_Usunieta"))
+            Okno.ComboBox_Bazy_Wielofirmowosc.SelectedIndex = 1
+            Assert.Same(Polaczenie, Module_JK_Tabele.Connection_Baza)
+            Assert.Equal(ConnectionState.Open, Polaczenie.State)
+            Assert.Equal(SqlSerwer.Akronim, Okno.ComboBox_Bazy_Wielofirmowosc.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Ustawienie_zapisane_w_JK_CFG_odczytuje_sie_dla_wybranej_firmy()
         Using Rejestr = Klucz_Rejestru.Zachowaj(), Okno = Otworz_Liste_Firm()
             Module_JK_Tabele.Tabela_WykonajPolecenie("DELETE FROM dbo.JK_CFG WHERE CFG_Parametr LIKE N'TabeleTests%'", True)
