@@ -472,7 +472,8 @@ Public Module Module_JK_Funkcje
         Catch ex As Exception
             '*******************************************************
             JK_Ping = -1
-
+        Finally
+            tc.Close()
         End Try
 
     End Function
@@ -577,6 +578,7 @@ Public Module Module_JK_Funkcje
 
     Private __Co_Powiedziec As Object
     Private BW As New System.ComponentModel.BackgroundWorker
+    Private BW_Handler_Dodany As Boolean = False
     Public Sub JK_Powiedz_Co(ByVal _Co_Powiedziec As Object, ByVal _Czekac As Boolean)
         '********************************************************
         JK_Czy_Demo_DLL("JK_Powiedz_Co")
@@ -587,7 +589,10 @@ Public Module Module_JK_Funkcje
             '********************************************************
         Else
             '********************************************************
-            AddHandler BW.DoWork, AddressOf BW_DoWork
+            If Not BW_Handler_Dodany Then
+                AddHandler BW.DoWork, AddressOf BW_DoWork
+                BW_Handler_Dodany = True
+            End If
             BW.WorkerReportsProgress = True
             BW.WorkerSupportsCancellation = True
             __Co_Powiedziec = _Co_Powiedziec
@@ -604,12 +609,12 @@ Public Module Module_JK_Funkcje
 
         Try
             '********************************************************
-            _eMail = _eMail.Replace(",", ", ").Replace(";", "; ")
+            _eMail = If(_eMail, "").Replace(",", ", ").Replace(";", "; ")
             Dim res As New System.Net.Mail.MailAddress(_eMail)
             '********************************************************
             Return True
             '********************************************************
-        Catch frmEx As FormatException
+        Catch frmEx As Exception When TypeOf frmEx Is FormatException OrElse TypeOf frmEx Is ArgumentException
             '********************************************************
             If Czy_Pokazac_Komunikat Then
                 JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga, "", "||Podany adres (adresy) nie jest poprawnym adresem poczty!||" & _eMail, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, True, -1, DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
@@ -982,7 +987,7 @@ Public Module Module_JK_Funkcje
         Dim Zmiana_Kodowania As Object
         Zmiana_Kodowania = System.Text.Encoding.Convert(System.Text.Encoding.UTF8, System.Text.Encoding.Default, System.Text.Encoding.UTF8.GetBytes(tekst_UTF8))
 
-        Return System.Text.Encoding.UTF8.GetString(Zmiana_Kodowania)
+        Return System.Text.Encoding.Default.GetString(Zmiana_Kodowania)
     End Function
     Public Function JK_Konwertuj_Tekst_WIN_UTF8(tekst_WIN As String) As String
         Dim utf = New System.Text.UTF8Encoding(True)

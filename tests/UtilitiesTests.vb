@@ -102,6 +102,11 @@ Public Class UtilitiesTests
     End Sub
 
     <Fact>
+    Public Sub An_empty_mail_address_is_not_valid()
+        Assert.False(Module_JK_Funkcje.JK_Poczta_Sprawdz_eMail(""))
+    End Sub
+
+    <Fact>
     Public Sub Settings_backup_file_escapes_backslashes()
         Using R As New Rejestr_Testu
             R.Ustaw("Ścieżka startowa grupy do wysyłki (np. GRUPA GŁÓWNA\Rośliny\Kwiaty)", "GRUPA GŁÓWNA\Rośliny")
