@@ -89,6 +89,7 @@ Public Module Module_JK_JPK_VAT3
             ' The timestamp in the name has one-second resolution. A second export in the same
             ' second overwrites the file, since append is False.
             Dim swEtykieta As IO.TextWriter = New IO.StreamWriter((JK_LastChar(FolderBrowserDialog1.SelectedPath, "\") & "Plik [" & IIf(_Czy_Sprzedaz, "SPRZEDAZ", "ZAKUP") & "] " & _nazwa_Pliku & " eksport dnia " & Format(Now, "yyy-MM-dd HH-mm-ss") & ".xml").ToString, False, Encoding1)
+            Try
 
             swEtykieta.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
             swEtykieta.WriteLine("<tns:JPK xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xmlns:tns=""http://jpk.mf.gov.pl/wzor/2017/11/13/1113/"" xmlns:etd=""http://crd.gov.pl/xml/schematy/dziedzinowe/mf/2016/01/25/eD/DefinicjeTypy/"">")
@@ -109,9 +110,9 @@ Public Module Module_JK_JPK_VAT3
             Dim numer_wiersza As Integer = 0
             Dim Suma_PodatekNalezny As Double = 0
 
-            ' If no entry was ever added, the array is Nothing and this loop throws
-            ' NullReferenceException.
-            For Each pozycja As JK_JPK_VAT3.JK_JPK_VAT3_Pozycja In _JPK_VAT3.JK_JPK_VAT3_Pozycje
+            ' If no entry was ever added, the array is Nothing and an empty array is iterated
+            ' instead.
+            For Each pozycja As JK_JPK_VAT3.JK_JPK_VAT3_Pozycja In If(_JPK_VAT3.JK_JPK_VAT3_Pozycje, New JK_JPK_VAT3.JK_JPK_VAT3_Pozycja() {})
 
                 If pozycja.Czy_Sprzedaz Then
 
@@ -179,7 +180,7 @@ Public Module Module_JK_JPK_VAT3
             Dim numer_wiersza_zakupy As Integer = 0
             Dim Suma_PodatekNalezny_zakupy As Double = 0
 
-            For Each pozycja As JK_JPK_VAT3.JK_JPK_VAT3_Pozycja In _JPK_VAT3.JK_JPK_VAT3_Pozycje
+            For Each pozycja As JK_JPK_VAT3.JK_JPK_VAT3_Pozycja In If(_JPK_VAT3.JK_JPK_VAT3_Pozycje, New JK_JPK_VAT3.JK_JPK_VAT3_Pozycja() {})
 
                 If Not pozycja.Czy_Sprzedaz Then
 
@@ -229,10 +230,12 @@ Public Module Module_JK_JPK_VAT3
 
             swEtykieta.WriteLine("</tns:JPK>")
             swEtykieta.Flush()
+            Finally
             swEtykieta.Close()
 
             JK_Progres_Ukryj(JK_Progress)
             _Forma.Enabled = True
+            End Try
 
             JK_Komunikat(_Tlo.Zielony, _Ikona.ICO_Informacja, "", "||Zakończono eksport dokumentów.||Dokument JPK_VAT zapisano w " & JK_LastChar(FolderBrowserDialog1.SelectedPath, "\"), "", _Button_Ikona.ICO_OK, "", _Button_Ikona.ICO_Brak, True, -1, DialogResult.OK, -1, "", _Button_Ikona.ICO_Brak, Nothing)
 
@@ -263,10 +266,10 @@ Public Module Module_JK_JPK_VAT3
         Dim nazwa_Sprzedawcy As String = ""
 
         Try
-            ' This reads the seller name from the second row (index 1). With fewer than two rows,
+            ' This reads the seller name from the first row (index 0). With no rows,
             ' or an unknown column, the exception is caught and the argument text itself becomes
             ' the name.
-            nazwa_Sprzedawcy = _DataTable.Rows(1).Item(_Pole_NazwaSprzedawcy)
+            nazwa_Sprzedawcy = _DataTable.Rows(0).Item(_Pole_NazwaSprzedawcy)
         Catch ex As Exception
             nazwa_Sprzedawcy = _Pole_NazwaSprzedawcy
         End Try
@@ -285,6 +288,7 @@ Public Module Module_JK_JPK_VAT3
             ' Only sales rows are written by this method, so the file name has no SPRZEDAZ/ZAKUP
             ' tag.
             Dim swEtykieta As IO.TextWriter = New IO.StreamWriter((JK_LastChar(FolderBrowserDialog1.SelectedPath, "\") & "Plik " & _pierwotna_nazwa_Pliku & " eksport dnia " & Format(Now, "yyy-MM-dd HH-mm-ss") & ".xml").ToString, False, Encoding1)
+            Try
 
             swEtykieta.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
             swEtykieta.WriteLine("<tns:JPK xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xmlns:tns=""http://jpk.mf.gov.pl/wzor/2017/11/13/1113/"" xmlns:etd=""http://crd.gov.pl/xml/schematy/dziedzinowe/mf/2016/01/25/eD/DefinicjeTypy/"">")
@@ -299,7 +303,7 @@ Public Module Module_JK_JPK_VAT3
             swEtykieta.WriteLine("</tns:Naglowek>")
             swEtykieta.WriteLine("<tns:Podmiot1>")
             swEtykieta.WriteLine("<tns:NIP>" & JK_NIP_usun_znaki(_Licencja_NIP.ToString) & "</tns:NIP>")
-            swEtykieta.WriteLine("<tns:PelnaNazwa>" & nazwa_Sprzedawcy.Trim & "</tns:PelnaNazwa>")
+            swEtykieta.WriteLine("<tns:PelnaNazwa>" & nazwa_Sprzedawcy.Trim.Replace("&", "&amp;").Replace("<", "&lt;") & "</tns:PelnaNazwa>")
             swEtykieta.WriteLine("</tns:Podmiot1>")
 
             Dim numer_wiersza As Integer = 0
@@ -346,7 +350,7 @@ Public Module Module_JK_JPK_VAT3
                                 If _Pole_NIP.Trim <> "" And _Pole_NIP.Trim.ToUpper <> "brak".ToUpper Then
                                     ' The decision on "brak" uses the stripped NIP, but the value
                                     ' written is only trimmed, as stored.
-                                    swEtykieta.WriteLine("<tns:NrKontrahenta>" & IIf(JK_NIP_usun_znaki(id_row.Item(_Pole_NIP) & "").Trim = "", "brak", id_row.Item(_Pole_NIP).Trim) & "</tns:NrKontrahenta>")
+                                    swEtykieta.WriteLine("<tns:NrKontrahenta>" & IIf(JK_NIP_usun_znaki(id_row.Item(_Pole_NIP) & "").Trim = "", "brak", CStr(id_row.Item(_Pole_NIP) & "").Trim) & "</tns:NrKontrahenta>")
                                 Else
                                     swEtykieta.WriteLine("<tns:NrKontrahenta>brak</tns:NrKontrahenta>")
                                 End If
@@ -357,15 +361,15 @@ Public Module Module_JK_JPK_VAT3
                                 If _Pole_Nazwa.Trim <> "" Then nabywcanazwa = CStr(id_row.Item(_Pole_Nazwa) & "").ToString.Trim
                                 If _Pole_Imie.Trim <> "" Then nabywcanazwa = nabywcanazwa & IIf(nabywcanazwa.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Imie) & "").ToString.Trim
                                 If _Pole_Nazwisko.Trim <> "" Then nabywcanazwa = nabywcanazwa & IIf(nabywcanazwa.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Nazwisko) & "").ToString.Trim
-                                ' Apart from &, the text is written as-is. The XML stays
-                                ' well-formed only if the value has no "<".
-                                swEtykieta.WriteLine("<tns:NazwaKontrahenta>" & nabywcanazwa.Replace("\N", "").Replace("&", " ").Trim & "</tns:NazwaKontrahenta>")
+                                ' Ampersands become spaces and "<" is escaped, so the XML stays
+                                ' well-formed.
+                                swEtykieta.WriteLine("<tns:NazwaKontrahenta>" & nabywcanazwa.Replace("\N", "").Replace("&", " ").Replace("<", "&lt;").Trim & "</tns:NazwaKontrahenta>")
                                 Dim nabywcaadres As String = ""
                                 If _Pole_Miasto.Trim <> "" Then nabywcaadres = CStr(id_row.Item(_Pole_Miasto) & "").ToString.Trim
                                 If _Pole_Adres1.Trim <> "" Then nabywcaadres = nabywcaadres & IIf(nabywcaadres.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Adres1) & "").ToString.Trim
                                 If _Pole_Adres2.Trim <> "" Then nabywcaadres = nabywcaadres & IIf(nabywcaadres.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Adres2) & "").ToString.Trim
-                                swEtykieta.WriteLine("<tns:AdresKontrahenta>" & nabywcaadres.Replace("&", " ").Trim & "</tns:AdresKontrahenta>")
-                                swEtykieta.WriteLine("<tns:DowodSprzedazy>" & id_row.Item(_Pole_NrDokumentu) & "</tns:DowodSprzedazy>")
+                                swEtykieta.WriteLine("<tns:AdresKontrahenta>" & nabywcaadres.Replace("&", " ").Replace("<", "&lt;").Trim & "</tns:AdresKontrahenta>")
+                                swEtykieta.WriteLine("<tns:DowodSprzedazy>" & CStr(id_row.Item(_Pole_NrDokumentu) & "").Replace("&", "&amp;").Replace("<", "&lt;") & "</tns:DowodSprzedazy>")
                                 ' The table has one date column, so issue date and sale date are
                                 ' the same.
                                 swEtykieta.WriteLine("<tns:DataWystawienia>" & Format(data_sprzedazy, "yyyy-MM-dd") & "</tns:DataWystawienia>")
@@ -441,10 +445,12 @@ Public Module Module_JK_JPK_VAT3
 
             swEtykieta.WriteLine("</tns:JPK>")
             swEtykieta.Flush()
+            Finally
             swEtykieta.Close()
 
             JK_Progres_Ukryj(JK_Progress)
             _Forma.Enabled = True
+            End Try
 
             JK_Komunikat(_Tlo.Zielony, _Ikona.ICO_Informacja, "", "||Zakończono eksport dokumentów.||Dokumenty zapisano w " & JK_LastChar(FolderBrowserDialog1.SelectedPath, "\"), "", _Button_Ikona.ICO_OK, "", _Button_Ikona.ICO_Brak, True, -1, DialogResult.OK, -1, "", _Button_Ikona.ICO_Brak, Nothing)
 

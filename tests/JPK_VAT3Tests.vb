@@ -126,4 +126,25 @@ Public Class JPK_VAT3Tests
         Assert.Equal("25.53", ctrl.Element(tns + "PodatekNalezny").Value)
     End Sub
 
+    <Fact>
+    Public Sub JPK_VAT3_from_a_one_row_table_keeps_the_seller_name_and_writes_a_receipt_without_NIP()
+        Dim t As New DataTable
+        For Each kolumna In {"Sprzedawca", "Nr", "Data", "Netto", "Vat", "NIP"}
+            t.Columns.Add(kolumna, GetType(String))
+        Next
+        t.Rows.Add("Kowalski & Syn", "PAR/1/2024", "16.01.2024", "100.00", "23.00", DBNull.Value)
+
+        Dim xml As XDocument = Eksportuj(Sub(f) JK_JPK_VAT3_Zapisz_PLIK_Jedna_Stawka_VAT(False, f, "2024-01-01", "2024-01-31", "styczeń", t, "Sprzedawca", "Nr", "Data", "Netto", "Vat", "NIP"))
+
+        Assert.Equal("Kowalski & Syn", xml.Root.Element(tns + "Podmiot1").Element(tns + "PelnaNazwa").Value)
+        Assert.Equal("brak", Assert.Single(xml.Root.Elements(tns + "SprzedazWiersz")).Element(tns + "NrKontrahenta").Value)
+    End Sub
+
+    <Fact>
+    Public Sub JPK_VAT3_with_no_positions_writes_a_file_without_rows()
+        Dim xml As XDocument = Eksportuj(Sub(f) JK_JPK_VAT3_Zapisz_PLIK_Wiele_Stawek_VAT(f, True, "2024-01-01", "2024-01-31", "styczeń", New JK_JPK_VAT3))
+        Assert.Empty(xml.Root.Elements(tns + "SprzedazWiersz"))
+        Assert.Empty(xml.Root.Elements(tns + "ZakupWiersz"))
+    End Sub
+
 End Class
