@@ -243,10 +243,10 @@ Partial Public Class JK_Struktury
         End Sub
 
         ''' <summary>
-        ''' Unlike the collection's Lenght there is no Nothing check, so this needs at least one
-        ''' Dodaj_Pozycje call first.
+        ''' Like the collection's Lenght, a statement with no entries reports 0.
         ''' </summary>
         Public Function Lenght() As Integer
+            If IsNothing(Pozycje) Then Return 0
             Return Pozycje.Length
         End Function
 

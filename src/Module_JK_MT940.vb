@@ -52,17 +52,17 @@ Public Module Module_JK_MT940
         End Function
 
         Public Function Wyciagi_Length() As Integer
-            ' Throws when no statement has been added yet. Wyciagi_Pozycje_Length returns 0 in
+            ' Returns 0 when no statement has been added yet, as Wyciagi_Pozycje_Length does in
             ' that case.
-            Return Wyciagi.Length
+            Return If(IsNothing(Wyciagi), 0, Wyciagi.Length)
         End Function
 
         Public Function Wyciagi_Pozycje_Length() As Integer
             If Not IsNothing(Wyciagi) Then
                 Dim _Ilosc_Znakow As Integer = 0
                 For Each _Wyciag In Wyciagi
-                    ' Every statement must have at least one entry, because Pozycje_Wyciagu_Length
-                    ' throws on an unset array.
+                    ' A statement with no entries adds 0, because Pozycje_Wyciagu_Length
+                    ' returns 0 for an unset array.
                     _Ilosc_Znakow += _Wyciag.Pozycje_Wyciagu_Length
                 Next
                 Return _Ilosc_Znakow
@@ -116,7 +116,7 @@ Public Module Module_JK_MT940
             End Function
 
             Public Function Pozycje_Wyciagu_Length() As Integer
-                Return Pozycje_Wyciagu.Length
+                Return If(IsNothing(Pozycje_Wyciagu), 0, Pozycje_Wyciagu.Length)
             End Function
 
             Public Structure JK_MT940_Pozycja_Wyciagu
@@ -174,7 +174,7 @@ Public Module Module_JK_MT940
                 End Function
 
                 Public Function Opisy_Pozycji_Length() As Integer
-                    Return Opisy_Pozycji.Length
+                    Return If(IsNothing(Opisy_Pozycji), 0, Opisy_Pozycji.Length)
                 End Function
             End Structure
         End Structure
