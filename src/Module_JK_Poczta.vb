@@ -67,9 +67,9 @@ Public Module Module_JK_Poczta
             '---------------------------
             '---------------------------
             Process.Start("mailto:" & JK_Poczta_Adres_Do.Trim & "?" &
-                          IIf(JK_Poczta_Temat.Trim <> "", "subject=" & JK_Poczta_Temat, "") &
+                          IIf(JK_Poczta_Temat.Trim <> "", "subject=" & JK_Poczta_Koduj(JK_Poczta_Temat), "") &
                           IIf(JK_Poczta_Temat.Trim <> "", "&", "") &
-                          "body=" & JK_Poczta_Tresc & JK_Poczta_Stopka_NIP & JK_Poczta_Stopka_OPT)
+                          "body=" & JK_Poczta_Koduj(JK_Poczta_Tresc & JK_Poczta_Stopka_NIP & JK_Poczta_Stopka_OPT))
             _Bledy_Ostatni_Komunikat = ""
         Catch ex As Exception
             _Bledy_Obsluga_Komunikatow_Catch("#CBłąd! Brak dostępu do domyślnego programu pocztowego!||", ex, _Tlo.Czerwony, _Ikona.ICO_Uwaga)
@@ -97,7 +97,7 @@ Public Module Module_JK_Poczta
                 Return True
             End If
             Try
-                Dim SMTPMail As New MailMessage 'Utworzenie nowej wiadomosci
+                Using SMTPMail As New MailMessage 'Utworzenie nowej wiadomosci
                 If _Od.Trim = "" Then
                     SMTPMail.From = New System.Net.Mail.MailAddress(Rejestr_Odczytaj("SMTP_eMail", False))  'Dodanie nadawcy
                 Else
@@ -163,7 +163,7 @@ Public Module Module_JK_Poczta
                 str = Mid(str, 11)
                 str = Mid(str, 1, str.Length - 8)
                 ' The port is read as text and converted implicitly. A non-numeric value throws.
-                Dim client As New System.Net.Mail.SmtpClient(Rejestr_Odczytaj("SMTP_Host", False), Rejestr_Odczytaj("SMTP_port", False))    'Podanie hosta do klienta SMTP
+                Using client As New System.Net.Mail.SmtpClient(Rejestr_Odczytaj("SMTP_Host", False), Rejestr_Odczytaj("SMTP_port", False))    'Podanie hosta do klienta SMTP
                 client.TargetName = Rejestr_Odczytaj("Service Provider Name (SPN)", False)
                 ' Only "TAK" in any letter case enables the option. Any other value disables it.
                 client.UseDefaultCredentials = IIf(Rejestr_Odczytaj("SMTP_uwierzytelnienia_klienta", False).ToString.ToUpper = "TAK", True, False)
@@ -175,6 +175,8 @@ Public Module Module_JK_Poczta
                 client.Send(SMTPMail)  'Wysłanie maila
                 _Bledy_Ostatni_Komunikat = ""
                 Return True
+                End Using
+                End Using
             Catch ex As Exception
                 _Bledy_Obsluga_Komunikatow_Catch("#CBłąd (JK_Wyslij_PoczteSMTP)! ", ex, _Tlo.Czerwony, _Ikona.ICO_Uwaga)
                 Return False
@@ -191,7 +193,7 @@ Public Module Module_JK_Poczta
     ''' </summary>
     Private Function jK_Wyslij_PoczteSMTP_GarlaTo(_Do As String, _Temat As String, _Wiadomosc As String, _Convert_RTF2Html As Boolean, _Is_HTML As Boolean, Optional _Lista_Zalacznikow As ArrayList = Nothing) As Boolean
         Try
-            Dim SMTPMail As New MailMessage 'Utworzenie nowej wiadomosci
+            Using SMTPMail As New MailMessage 'Utworzenie nowej wiadomosci
             If _Do.Trim.Length > 0 Then
                 Dim _lista As String() = _Do.Split(";")
                 For Each item As String In _lista
@@ -220,7 +222,7 @@ Public Module Module_JK_Poczta
             End If
             ' Set for HTML bodies too, unlike the configured path.
             SMTPMail.BodyEncoding = System.Text.Encoding.GetEncoding("iso-8859-2") 'Kodowanie dla znaków polskich
-            Dim client As New System.Net.Mail.SmtpClient(JK_Poczta_Adres_Domeny, "587") 'Podanie hosta do klienta SMTP
+            Using client As New System.Net.Mail.SmtpClient(JK_Poczta_Adres_Domeny, "587") 'Podanie hosta do klienta SMTP
             client.TargetName = "SMTPSVC/" & JK_Poczta_Adres_Domeny
             client.UseDefaultCredentials = True
             client.Credentials = New System.Net.NetworkCredential(JK_Poczta_Adres_Serwisu, "SMTP_PASSWORD_PLACEHOLDER")
@@ -231,10 +233,16 @@ Public Module Module_JK_Poczta
             client.Send(SMTPMail)  'Wysłanie maila
             _Bledy_Ostatni_Komunikat = ""
             Return True
+            End Using
+            End Using
         Catch ex As Exception
             _Bledy_Obsluga_Komunikatow_Catch("#CBłąd (jK_Wyslij_PoczteSMTP_GarlaTo)! ", ex, _Tlo.Czerwony, _Ikona.ICO_Uwaga)
             Return False
         End Try
+    End Function
+
+    Private Function JK_Poczta_Koduj(_Tekst As String) As String
+        Return (_Tekst & "").Replace("&", "%26").Replace("#", "%23").Replace("?", "%3F").Replace(vbCr, "%0D").Replace(vbLf, "%0A")
     End Function
 
 End Module
