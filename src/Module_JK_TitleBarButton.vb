@@ -28,6 +28,10 @@ Public Module Module_JK_TitleBarButton
     Private Function GetWindowDC(ByVal hWnd As IntPtr) As IntPtr
     End Function
 
+    <DllImport("user32.dll", EntryPoint:="ReleaseDC")>
+    Private Function ReleaseDC(ByVal hWnd As IntPtr, ByVal hDC As IntPtr) As Integer
+    End Function
+
     Public Sub JK_TitleBarButton_DrawButton(ByRef _JK_Title_Button As JK_Title_Button)
         ' Find the rectangle of each button.
         _JK_Title_Button.TitleBarButtonRectangle.Y = 6
@@ -46,7 +50,8 @@ Public Module Module_JK_TitleBarButton
         Dim rGraf As Graphics
         ' The whole-window DC puts the origin at the window's corner, the same origin that
         ' JK_TitleBarButton_GetNonClientPoint returns.
-        rGraf = Graphics.FromHdc(GetWindowDC(_JK_Title_Button._Wolajacy.Handle))
+        Dim hdc As IntPtr = GetWindowDC(_JK_Title_Button._Wolajacy.Handle)
+        rGraf = Graphics.FromHdc(hdc)
 
         ' Make a StringFormat object to center the text.
         Dim sf As New StringFormat()
@@ -70,6 +75,7 @@ Public Module Module_JK_TitleBarButton
 
         ' Dispose objects.
         rGraf.Dispose()
+        ReleaseDC(_JK_Title_Button._Wolajacy.Handle, hdc)
         sf.Dispose()
     End Sub
 
@@ -81,7 +87,7 @@ Public Module Module_JK_TitleBarButton
     Public Function JK_TitleBarButton_GetNonClientPoint(ByVal lParam As Int32, _Wolajacy As Form) As Point
         ' Make a point from lParam converted from screen
         ' to client coordinates.
-        Dim pnt As New Point(lParam And 32767, lParam >> 16)
+        Dim pnt As New Point((lParam << 16) >> 16, lParam >> 16)
         ' This subtracts the form's screen position. For example, the cursor at (900,110) on a
         ' form at (100,100) gives (800,10).
         pnt = pnt - _Wolajacy.Location

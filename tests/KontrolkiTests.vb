@@ -348,11 +348,14 @@ Public Class KontrolkiTests
         _Okno.Location = New Point(100, 50)
         Dim b As New Module_JK_TitleBarButton.JK_Title_Button With {._Wolajacy = _Okno, .TitleBarButtonRectangle = New Rectangle(300, 6, 21, 21)}
         Dim klik = Function(x As Integer, y As Integer) As Boolean
-                       Dim m = Message.Create(_Okno.Handle, Module_JK_TitleBarButton.WM_NCLBUTTONDOWN, IntPtr.Zero, New IntPtr((y << 16) Or x))
+                       Dim m = Message.Create(_Okno.Handle, Module_JK_TitleBarButton.WM_NCLBUTTONDOWN, IntPtr.Zero, New IntPtr((y << 16) Or (x And &HFFFF)))
                        Return Module_JK_TitleBarButton.JK_TitleBarButton_Button_Click(b, m)
                    End Function
         Assert.True(klik(100 + 310, 50 + 15))
         Assert.False(klik(100 + 290, 50 + 15))
+        ' On a screen left of the main one the message carries a negative X.
+        _Okno.Location = New Point(-400, 50)
+        Assert.True(klik(-400 + 310, 50 + 15))
     End Sub
 
 End Class
