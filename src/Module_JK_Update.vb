@@ -371,6 +371,12 @@ Public Module Module_JK_Update
             End If
             If Not IsNothing(_Wolajacy) Then _Wolajacy.Enabled = True
         Catch ex As Exception
+            If _Tryb_Cichy = False Then
+                _Status.Form_Status_Dodaj_Opis_wew(ex.Message, False, JK_Form_Status.Form_Status_Dodaj_Opis_Kolory.Bialy)
+                _Status.TSL_StatusBledow.Text = ""
+                _Status.TSB_Ok.Enabled = True
+            End If
+            If Not IsNothing(_Wolajacy) Then _Wolajacy.Enabled = True
         End Try
     End Sub
     Private Sub WebClient3_DownloadFileCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)

@@ -126,6 +126,27 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub A_version_file_that_cannot_be_compared_is_reported()
+        Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
+        Dim Przycisk As New Button
+        Using S As Serwer = Serwer_Aktualizacji(Katalog, "3.0"), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
+            R.Ustaw("Serwer_WWW1", S.Adres & "Aplikacje/")
+            R.Ustaw("Serwer_WWW2", S.Adres & "Wspolny/")
+            Dim Kontekst As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+            Module_JK_Update.JK_Update_Start(False, Przycisk)
+            ' "3.0" has two parts, not four: the check fails, and the window lets the user close it.
+            Dim Status As JK_Form_Status = Czekaj(Function() Application.OpenForms.OfType(Of JK_Form_Status).FirstOrDefault(Function(f) f.TSB_Ok.Enabled))
+            Threading.SynchronizationContext.SetSynchronizationContext(Kontekst)
+            Assert.NotNull(Status)
+            Assert.True(Przycisk.Enabled)
+            Assert.False(Status.TSB_Piorun.Available)
+            Status.Close()
+        End Using
+        IO.Directory.Delete(Katalog, True)
+    End Sub
+
+    <Fact>
     Public Sub Update_server_without_the_version_file_is_reported()
         Dim Katalog As String = IO.Path.Combine(IO.Path.GetTempPath(), "aktualizacje_" & Guid.NewGuid().ToString("N"))
         Using S As Serwer = Serwer.FTP(Katalog), R As New Rejestr_Testu, Demo = Okna_Wczytane.Zamykaj_Okno_Demo(), Limit = Okna.Bezpiecznik()
