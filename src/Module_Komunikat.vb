@@ -177,7 +177,11 @@ Module Module_Komunikat
                     '--------------------------------------------------------------------------------
                     ' Jeżeli czas wyświetlania <>0 to zwracamy wybór użytkownika
                     '--------------------------------------------------------------------------------
-                    Return wiadomosc_.ShowDialog()
+                    Try
+                        Return wiadomosc_.ShowDialog()
+                    Finally
+                        wiadomosc_.Dispose()
+                    End Try
                 End If
             End If
 
