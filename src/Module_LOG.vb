@@ -41,6 +41,11 @@ Public Module Module_LOG
                 If JK_Rejestry.Rejestr_Czy_jest("Ścieżka do programu", False) Then LOG_Ustaw_Sciezke_Do_Pliku(JK_Rejestry.Rejestr_Odczytaj("Ścieżka do programu", False).ToString.Trim)
             End If
             Log_Sciezka = CStr(JK_Rejestry.Rejestr_Odczytaj("Ścieżka do plików LOG", False).Trim.ToUpper)
+            If Not System.IO.Directory.Exists(JK_LastChar(Log_Sciezka, "\")) Then Exit Sub
+            ' The chosen folder becomes the cached path; the open file is closed so the next line goes there.
+            LOG_Zamknij_Plik()
+            writeFileLOG = Nothing
+            writeFileLOG_Path_Old = Log_Sciezka
         End If
         ' The file name carries the date, so after midnight the file is missing and a new one is
         ' opened.

@@ -123,4 +123,23 @@ Public Class UtilitiesTests
         JK_Reduktor_Pamieci.JK_Redukuj_Pamiec_COM(Nothing)
     End Sub
 
+    <Fact>
+    Public Sub Log_call_with_a_missing_folder_and_the_folder_dialog_cancelled_does_not_fail()
+        Dim Pole As Reflection.FieldInfo = GetType(Module_LOG).GetField("writeFileLOG_Path_Old", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim Bylo As Object = Pole.GetValue(Nothing)
+        Dim Brak As String = Path.Combine(Path.GetTempPath(), "LOG_" & Guid.NewGuid().ToString("N"))
+        Using R As New Rejestr_Testu, Limit = Okna.Bezpiecznik()
+            R.Ustaw("Ścieżka do plików LOG", Brak)
+            R.Usun("Ścieżka do programu")
+            Pole.SetValue(Nothing, "")
+            ' The user cancels the dialog that asks for the log folder.
+            Okna_Wczytane.Gdy_Wczytane(Of Form)(Sub(f) f.Close(), Jakie:=Function(f) f.GetType().Name = "DialogForm")
+            Try
+                Assert.Null(Record.Exception(Sub() Module_LOG.LOG_Zapisz_do_LOGu("Błąd! (test)")))
+            Finally
+                Pole.SetValue(Nothing, Bylo)
+            End Try
+        End Using
+    End Sub
+
 End Class
