@@ -243,6 +243,20 @@ Public Module JK_Wielofirmowosc_Module
     ''' True while a failed switch puts the list back on the company still connected.
     ''' </summary>
     Private Wielofirmowosc_Cofanie_Wyboru As Boolean = False
+    ''' <summary>
+    ''' Opens the chosen company's connection. When it cannot be opened, the previous connection
+    ''' stays, so the list shows its company again, and the error is passed on.
+    ''' </summary>
+    Private Sub Wielofirmowosc_Otworz_Baze(ByVal _Polaczenie As SqlConnection, ByVal _ComboBox As System.Windows.Forms.ComboBox)
+        Try
+            _Polaczenie.Open()
+        Catch ex As Exception
+            Wielofirmowosc_Cofanie_Wyboru = True
+            If _ComboBox.FindStringExact(__OPT_Aktualna_Baza_Akronim) > -1 Then _ComboBox.SelectedIndex = _ComboBox.FindStringExact(__OPT_Aktualna_Baza_Akronim)
+            Wielofirmowosc_Cofanie_Wyboru = False
+            Throw
+        End Try
+    End Sub
     Private Sub ComboBox_Bazy_Wielofirmowosc_SelectedIndexChanged(ByVal _ComboBox_Bazy_Wielofirmowosc As System.Windows.Forms.ComboBox, ByVal e As System.EventArgs)
         If Wielofirmowosc_Cofanie_Wyboru Then Exit Sub
         Try
@@ -251,15 +265,7 @@ Public Module JK_Wielofirmowosc_Module
                 ' credentials come from the shared server settings.
                 Dim Connection_StringBuild As String = "Data Source=" & _Serwer & ";Initial Catalog=" & _ComboBox_Bazy_Wielofirmowosc.SelectedItem.value + ";" + IIf(_Serwer_Integrated_Security, "Integrated Security=True", "user id=" & _Serwer_User & ";password=" & _Serwer_Haslo).ToString
                 Dim Connection_Baza_Nowa As New SqlConnection(Connection_StringBuild)
-                Try
-                    Connection_Baza_Nowa.Open()
-                Catch ex As Exception
-                    ' The previous connection stays, so the list shows its company again.
-                    Wielofirmowosc_Cofanie_Wyboru = True
-                    If _ComboBox_Bazy_Wielofirmowosc.FindStringExact(__OPT_Aktualna_Baza_Akronim) > -1 Then _ComboBox_Bazy_Wielofirmowosc.SelectedIndex = _ComboBox_Bazy_Wielofirmowosc.FindStringExact(__OPT_Aktualna_Baza_Akronim)
-                    Wielofirmowosc_Cofanie_Wyboru = False
-                    Throw
-                End Try
+                Wielofirmowosc_Otworz_Baze(Connection_Baza_Nowa, _ComboBox_Bazy_Wielofirmowosc)
                 Try
                     ' Errors while closing are ignored, so a missing or broken previous connection
                     ' does not stop the switch.
@@ -326,14 +332,7 @@ Public Module JK_Wielofirmowosc_Module
             If _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.SelectedIndex > -1 Then
                 Dim Connection_StringBuild As String = "Data Source=" & _Serwer & ";Initial Catalog=" & _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.SelectedItem.value + ";" + IIf(_Serwer_Integrated_Security, "Integrated Security=True", "user id=" & _Serwer_User & ";password=" & _Serwer_Haslo).ToString
                 Dim Connection_Baza_Nowa As New SqlConnection(Connection_StringBuild)
-                Try
-                    Connection_Baza_Nowa.Open()
-                Catch ex As Exception
-                    Wielofirmowosc_Cofanie_Wyboru = True
-                    If _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.FindStringExact(__OPT_Aktualna_Baza_Akronim) > -1 Then _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.SelectedIndex = _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.FindStringExact(__OPT_Aktualna_Baza_Akronim)
-                    Wielofirmowosc_Cofanie_Wyboru = False
-                    Throw
-                End Try
+                Wielofirmowosc_Otworz_Baze(Connection_Baza_Nowa, _ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox)
                 Try
                     Connection_Baza.Close()
                 Catch ex As Exception
