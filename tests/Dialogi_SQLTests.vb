@@ -239,6 +239,11 @@ Public Class Dialogi_SQLTests
         End Try
     End Sub
 
+    ''' <summary>Makes the first visible cell of row i the grid's current cell, as the user's click does.</summary>
+    Private Shared Sub Wybierz(g As DataGridView, i As Integer)
+        g.CurrentCell = g.Rows(i).Cells.Cast(Of DataGridViewCell)().First(Function(c) c.Visible)
+    End Sub
+
     ''' <summary>
     ''' The mapping window: the user maps two pairs and saves, then removes one and saves again
     ''' (the save first deletes the set's stored pairs through a join); the removed pair stays removed.
@@ -247,7 +252,6 @@ Public Class Dialogi_SQLTests
     Public Sub Mapowanie_slim_usunieta_para_nie_wraca_po_zapisie()
         Dim Symbol As String = "Test_" & Guid.NewGuid.ToString("N")
         Dim Komunikaty As New List(Of String)
-        Dim Wybierz = Sub(g As DataGridView, i As Integer) g.CurrentCell = g.Rows(i).Cells.Cast(Of DataGridViewCell)().First(Function(c) c.Visible)
         Using Limit = Okna.Bezpiecznik(),
               K = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f)
                                                                    Komunikaty.Add(f.Label1.Text)
@@ -283,7 +287,6 @@ Public Class Dialogi_SQLTests
     Public Sub Mapowanie_slim_zapisuje_pod_aplikacja_wolajacego()
         Dim Symbol As String = "Test_" & Guid.NewGuid.ToString("N")
         Dim Po_Zapisie As Integer = -1
-        Dim Wybierz = Sub(g As DataGridView, i As Integer) g.CurrentCell = g.Rows(i).Cells.Cast(Of DataGridViewCell)().First(Function(c) c.Visible)
         Using Limit = Okna.Bezpiecznik(),
               K = Okna.Zawsze_Gdy_Otwarte(Of JK_Form_Komunikat)(Sub(f) SqlSerwer.Zamknij_Komunikat(f, ""))
             Using f As New JK_Form_Mapowanie_slim With {.Mapowania_Symbol = Symbol, .Mapowania_Format = "CSV", .Mapowania_Aplikacja = "Import_Testowy",
