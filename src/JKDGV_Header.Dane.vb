@@ -6,8 +6,8 @@ Partial Public Class JKDGV_Class
 
         ''' <summary>
         ''' Ładuje do publicznego źródła danych po jednym wierszu na element przekazanego obiektu
-        ''' (tablicy lub listy struktur JK_Struktury). Przeniesione z JKDGV_Class.10.2.vb, który
-        ''' zostaje poza budową.
+        ''' (tablicy lub listy struktur JK_Struktury). Przeniesione z
+        ''' JKDGV_Class.Header_Ustaw_kolumnyDGV.2.vb, który zostaje poza budową.
         ''' </summary>
         Private Sub Ustaw_kolumnyDGV(ByRef Obiekt As Object, ByVal _nazwa_Tabeli As String, ByRef Obiekt_Wypelniony_Danymi As Object)
             'Stworzenie tabeli i zaladowanie do JKDGV
