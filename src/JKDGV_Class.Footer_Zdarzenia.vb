@@ -190,8 +190,7 @@ Partial Public Class JKDGV_Class
                 MyBase.OnColumnAdded(e)
 
             Else
-                Dim pomForm As Form = Me.FindForm
-                If Not IsNothing(pomForm) Then
+                If Not IsNothing(Me.FindForm) Then
                     Me.Columns.Remove(e.Column)
                 End If
             End If
@@ -206,8 +205,7 @@ Partial Public Class JKDGV_Class
             If Not Me.JKDGV_Footer__killRemoveColumns Then
                 MyBase.OnColumnRemoved(e)
             Else
-                Dim pomform As Form = Me.FindForm
-                If Not IsNothing(pomform) Then
+                If Not IsNothing(Me.FindForm) Then
                     ' The removed column's own index is gone; a footer column stands at its parent
                     ' column's index. The add lock is lifted, or OnColumnAdded removes it again.
                     Dim pomKolumna As DataGridViewColumn = Me.JKDGV_Footer__parentDGV.Columns(e.Column.Name.Replace("_JKDGV_Footer", ""))
