@@ -99,8 +99,7 @@ Partial Public Class JKDGV_Class
             Dim _nazwa_kolumny As String = JKDGV_Header__parentDGV.Name
             If JKDGV_Header__parentDGV.ColumnCount > 0 Then
                 For i As Integer = 0 To JKDGV_Header__parentDGV.Columns.Count - 1
-                    Dim _nowa_kolumna As DataGridViewColumn = JKDGV_Header__parentDGV.Columns(i)
-                    JKDGV_Header_SetColumns(_nowa_kolumna.Name)
+                    JKDGV_Header_SetColumns(JKDGV_Header__parentDGV.Columns(i).Name)
                 Next
             End If
 
@@ -189,10 +188,9 @@ Partial Public Class JKDGV_Class
                             newCol.Frozen = i.Frozen
                         End If
                         newCol.DefaultCellStyle.ApplyStyle(newCol.DefaultCellStyle)
-                        Dim kk As Kolumny_Class.Kolumna_Class = JKDGV_Header__Kolumny.Oddaj_Kolumne(i.Name)
                         ' A column blocked from display stays hidden even when the parent column
                         ' is visible.
-                        If kk.DGV_Zablokuj_Pokazanie_Kolumny = True Then newCol.Visible = False Else newCol.Visible = i.Visible
+                        If JKDGV_Header__Kolumny.Oddaj_Kolumne(i.Name).DGV_Zablokuj_Pokazanie_Kolumny = True Then newCol.Visible = False Else newCol.Visible = i.Visible
                         Me.Columns.Add(newCol)
                         newCol.FillWeight = i.FillWeight
                         'Dodaję jeden wiersz aby wypełnić dodane kolumny
@@ -206,12 +204,10 @@ Partial Public Class JKDGV_Class
                         ' while the default below holds an enum value and a Boolean.
                         If IsNothing(_wartosc_Rejestru) = False AndAlso _wartosc_Rejestru.ToString.Trim <> "" Then
                             Dim rejestr() As String = _wartosc_Rejestru.ToString.Split(",")
-                            Dim kk2() As String = {rejestr(0), rejestr(1), Nothing}
-                            Me.Rows(0).Cells(newCol.Index).Tag = kk2
+                            Me.Rows(0).Cells(newCol.Index).Tag = New String() {rejestr(0), rejestr(1), Nothing}
                         Else
                             '0 - SOLLAZO rodzji Filtrowania , 1 - bool - Ignor_Spacje, 2 - Object
-                            Dim kkk1 As Object() = {JK_Hydra.Rodzaj_Filtrowania.Zawiera, False, Nothing}
-                            Me.Rows(0).Cells(newCol.Index).Tag = kkk1
+                            Me.Rows(0).Cells(newCol.Index).Tag = New Object() {JK_Hydra.Rodzaj_Filtrowania.Zawiera, False, Nothing}
 
                         End If
 
@@ -347,8 +343,7 @@ Partial Public Class JKDGV_Class
             ' Hidden columns are counted as well, and the row header width is added when it is
             ' shown.
             For i As Integer = 0 To JKDGV_Header__parentDGV.Columns.Count - 1
-                Dim ss As DataGridViewColumn = JKDGV_Header__parentDGV.Columns(i)
-                szerokoscKolumn = szerokoscKolumn + ss.Width
+                szerokoscKolumn = szerokoscKolumn + JKDGV_Header__parentDGV.Columns(i).Width
             Next
             If JKDGV_Header__parentDGV.RowHeadersVisible = True Then
                 szerokoscKolumn = szerokoscKolumn + JKDGV_Header__parentDGV.RowHeadersWidth
@@ -393,9 +388,7 @@ Partial Public Class JKDGV_Class
                 ' A cell without a Tag gets the same default as JKDGV_Header_SetColumns: mode
                 ' Zawiera, flag False, and no value.
                 If IsNothing(sender.Rows(0).Cells(e.ColumnIndex).Tag) = True Then
-                    Dim _Hydra_Rodzaj_Filtrowania As JK_Hydra.Rodzaj_Filtrowania = JK_Hydra.Rodzaj_Filtrowania.Zawiera
-                    Dim kkk As Object() = {_Hydra_Rodzaj_Filtrowania, False, Nothing}
-                    sender.Rows(0).Cells(e.ColumnIndex).Tag = kkk
+                    sender.Rows(0).Cells(e.ColumnIndex).Tag = New Object() {JK_Hydra.Rodzaj_Filtrowania.Zawiera, False, Nothing}
                 End If
                 Dim _Icon As Icon
                 'Tagiem powinn być ROdzaj filtrowania
