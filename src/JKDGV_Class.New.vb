@@ -179,13 +179,9 @@ Partial Public Class JKDGV_Class
                 ' The passed object must be an array, since only its element type is used. For a
                 ' non-array type GetElementType returns Nothing and CreateInstance throws. The
                 ' element type needs a public parameterless constructor.
-                Dim t1 = _Przekazany_Obiekt_Struktury.GetType
-                Dim t2 = t1.GetElementType
-
                 ' This empty instance acts only as a template for the columns. It is never added
                 ' as a row.
-                Dim _PozycjeWlasne = Activator.CreateInstance(t2)
-                Call Ustaw_Kolumny_ZrodloDanych_i_DGV(Lista_Kolumn, _PozycjeWlasne, "Pozycje_Obiekt_Wlasny")
+                Call Ustaw_Kolumny_ZrodloDanych_i_DGV(Lista_Kolumn, Activator.CreateInstance(_Przekazany_Obiekt_Struktury.GetType.GetElementType), "Pozycje_Obiekt_Wlasny")
                 oo()
 
             Case DataSource_Type_Enum.JK_Struktury_JPK_MAG_Dokumenty
