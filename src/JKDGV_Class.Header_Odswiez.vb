@@ -140,9 +140,7 @@ Partial Public Class JKDGV_Class
 
                     Case DataSource_Type_Enum.JK_Struktury_Pozycje_Obiekt_Wlasny_Class
 
-                        Dim JK_Struktury_Pozycje_Obiekt_Wlasny_ As JK_Struktury.Pozycje_Obiekt_Wlasny_Class = New JK_Struktury.Pozycje_Obiekt_Wlasny_Class
-
-                        Ustaw_kolumnyDGV(JK_Struktury_Pozycje_Obiekt_Wlasny_, "Pozycje_Obiekt_Wlasny", JKDGV_Header__Przekazany_Obiekt)
+                        Ustaw_kolumnyDGV(New JK_Struktury.Pozycje_Obiekt_Wlasny_Class, "Pozycje_Obiekt_Wlasny", JKDGV_Header__Przekazany_Obiekt)
                         ' Each structure case lays out columns and empties the local table. The
                         ' rows are then filled from the public table by the filter below, the same
                         ' as for the other sources.
@@ -214,16 +212,12 @@ Partial Public Class JKDGV_Class
                         JKDGV_Header__LokalneZrodloDanych.Rows.Clear()
 
                     Case DataSource_Type_Enum.JK_Struktury_Dokumenty_KSeF
-                        Dim JK_Struktury_KSeF As JK_Struktury.JK_Dokumenty_KSeF_Class.Faktura_KSeF_Class = New JK_Struktury.JK_Dokumenty_KSeF_Class.Faktura_KSeF_Class
-
-                        Ustaw_kolumnyDGV(JK_Struktury_KSeF, "DokumentyKSeF", JKDGV_Header__Przekazany_Obiekt)
+                        Ustaw_kolumnyDGV(New JK_Struktury.JK_Dokumenty_KSeF_Class.Faktura_KSeF_Class, "DokumentyKSeF", JKDGV_Header__Przekazany_Obiekt)
                         JKDGV_Header__LokalneZrodloDanych.Rows.Clear()
 
                     Case DataSource_Type_Enum.JK_Struktury_Dokumenty_KSeF_Pozycje
 
-                        Dim JK_Struktury_faWiersz As JK_Struktury.JK_Dokumenty_KSeF_Class.Faktura_KSeF_Class.FaWiersz_Class = New JK_Struktury.JK_Dokumenty_KSeF_Class.Faktura_KSeF_Class.FaWiersz_Class
-
-                        Ustaw_kolumnyDGV(JK_Struktury_faWiersz, "DokumentyKSeF_Pozycje", JKDGV_Header__Przekazany_Obiekt)
+                        Ustaw_kolumnyDGV(New JK_Struktury.JK_Dokumenty_KSeF_Class.Faktura_KSeF_Class.FaWiersz_Class, "DokumentyKSeF_Pozycje", JKDGV_Header__Przekazany_Obiekt)
                         JKDGV_Header__LokalneZrodloDanych.Rows.Clear()
 
                     Case DataSource_Type_Enum.JK_Struktury_Towary
