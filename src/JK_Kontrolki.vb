@@ -132,21 +132,17 @@ Partial Public Class JKDGV_Class
         ''' <summary>Funkcja odszukuje nazwę kolumny SQLDataColumn w oparciu o alias kolumny w dostępnej kolekcji "Kolumny"</summary>
         ''' <param name="_DataName">Ta zmienna to alias kolumny SQLDataColumn</param>
         Private Function Kolumna_Oddaj_DataColumnName_by_DataName(_DataName As String) As String
-            Dim _kol As String = Nothing
-
             ' Matching ignores surrounding spaces and case, and commas are removed from the stored
             ' alias only: a stored " Kwota, " matches "kwota". The stored alias is returned as it
             ' stands, with its spacing, case and commas. The alias must be present in Kolumny,
             ' because Find returns Nothing when no entry matches.
-            _kol = JKDGV_Header__Kolumny.Kolumny.Find(Function(p)
+            Return JKDGV_Header__Kolumny.Kolumny.Find(Function(p)
                                                           '' jeżeli nazwa minie się z zakładaną, to zwracam False
                                                           If p.SQL_DataColumn_Alias.Trim.Replace(",", "").ToUpper <> _DataName.Trim.ToUpper Then
                                                               Return False
                                                           End If
                                                           Return True
                                                       End Function).SQL_DataColumn_Alias
-
-            Return _kol
         End Function
 
         Private Sub JKDGV_Header_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles JKDGV_Header__parentDGV.PreviewKeyDown
@@ -330,8 +326,7 @@ Public Class JK_DGV_NUD_Column
             ' Written to CellTemplate so rows created later inherit it. Cells already in the grid
             ' keep their earlier value.
             _Minimum = value
-            Dim dgvDTP2Cell As JK_DGV_NUD_Cell = CType(MyBase.CellTemplate, JK_DGV_NUD_Cell)
-            dgvDTP2Cell.Minimum = value
+            CType(MyBase.CellTemplate, JK_DGV_NUD_Cell).Minimum = value
         End Set
     End Property
 
@@ -343,8 +338,7 @@ Public Class JK_DGV_NUD_Column
         Set(value As Integer)
             ' As with Minimum, this reaches new cells only.
             _Maximum = value
-            Dim dgvDTP2Cell As JK_DGV_NUD_Cell = CType(MyBase.CellTemplate, JK_DGV_NUD_Cell)
-            dgvDTP2Cell.Maximum = value
+            CType(MyBase.CellTemplate, JK_DGV_NUD_Cell).Maximum = value
         End Set
     End Property
 
@@ -356,8 +350,7 @@ Public Class JK_DGV_NUD_Column
         Set(value As Integer)
             ' As with Minimum, this reaches new cells only.
             _DecimalPlaces = value
-            Dim dgvDTP2Cell As JK_DGV_NUD_Cell = CType(MyBase.CellTemplate, JK_DGV_NUD_Cell)
-            dgvDTP2Cell.DecimalPlaces = value
+            CType(MyBase.CellTemplate, JK_DGV_NUD_Cell).DecimalPlaces = value
         End Set
     End Property
 
@@ -446,9 +439,8 @@ Public Class JK_DGV_NUD_Cell
         Dim dateTagCell = CType(DataGridView.EditingControl, JK_DGV_NUD_Cell_EditingControl)
         dateTagCell.EditMode = True
 
-        Dim pom_tekst As String = initialFormattedValue.ToString.Trim
         ' A blank cell starts editing at 0.
-        If pom_tekst = "" Then
+        If initialFormattedValue.ToString.Trim = "" Then
             initialFormattedValue = 0
         End If
 
