@@ -300,9 +300,7 @@ Partial Public Class JKDGV_Class
         ' The stored filter has the form "~Alias1~Alias2", so splitting it gives an empty first
         ' element. FindStringExact matches display text, so only items whose shown name equals the
         ' stored text are checked here.
-        Dim Tablica As String() = Filtruj_TextBox_Filtr.Trim.Split(CChar("~"))
-
-        For Each item In Tablica
+        For Each item In Filtruj_TextBox_Filtr.Trim.Split(CChar("~"))
           Dim Index As Integer = Okno_CheckBox_Filtr.CheckedListBox.FindStringExact(item)
           If Index > -1 Then
             Okno_CheckBox_Filtr.CheckedListBox.SetItemChecked(Index, True)
@@ -360,9 +358,7 @@ Partial Public Class JKDGV_Class
       Okno_CheckBox_Filtr.CheckedListBox.Sorted = True
 
       If Filtruj_TextBox_Filtr.Trim <> "" Then
-        Dim Tablica As String() = Filtruj_TextBox_Filtr.Trim.Split(CChar("~"))
-
-        For Each item In Tablica
+        For Each item In Filtruj_TextBox_Filtr.Trim.Split(CChar("~"))
           Dim Index As Integer = Okno_CheckBox_Filtr.CheckedListBox.FindStringExact(item)
           If Index > -1 Then
             Okno_CheckBox_Filtr.CheckedListBox.SetItemChecked(Index, True)
@@ -401,9 +397,7 @@ Partial Public Class JKDGV_Class
     Dim Rezultat As New List(Of Object)
     ' The DataSource must be a DataTable. Checked state is read from its Column_CheckBox column,
     ' not from _zaznaczone_Wiersze.
-    Dim ht As DataTable = CType(_LocalDGV.DataSource, DataTable)
-
-    For Each dr As DataRow In ht.Rows
+    For Each dr As DataRow In CType(_LocalDGV.DataSource, DataTable).Rows
       If dr.Item("Column_CheckBox") = True Then
         Rezultat.Add(dr.Item(Koluma_Alias))
       End If
