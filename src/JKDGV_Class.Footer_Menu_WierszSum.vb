@@ -228,8 +228,7 @@ Partial Public Class JKDGV_Class
 
                 ' The footer column index is used to index the parent's columns. This relies on
                 ' footer columns mirroring the parent columns in the same order.
-                Dim paramObjType As Type = paramDT.Columns(Me.JKDGV_Footer__parentDGV.Columns(pIndeksy_Kolumn_Wierszy(2)).DataPropertyName).DataType
-                Dim optObjTypeName As String = paramObjType.Name
+                Dim optObjTypeName As String = paramDT.Columns(Me.JKDGV_Footer__parentDGV.Columns(pIndeksy_Kolumn_Wierszy(2)).DataPropertyName).DataType.Name
 
                 ' Items with CheckOnClick keep their state from the last time the menu opened. All
                 ' mode items are cleared here, and only the one stored in the cell's Tag is
