@@ -78,8 +78,7 @@ Partial Public Class JKDGV_Class
                             If TypeOf sender.Rows(RowIndex).Cells(ColumnIndex) Is JK_DGV_ComboBox_Cell Then
                                 ' TryCast gives Nothing for any other editor type, so the next
                                 ' line fails into the Catch and the search is skipped.
-                                Dim LJK_DGV_ComboBox_Cell_EditingControl As JK_DGV_ComboBox_Cell_EditingControl = TryCast(e.Control, JK_DGV_ComboBox_Cell_EditingControl)
-                                Value2 = LJK_DGV_ComboBox_Cell_EditingControl.ComboBox.Text
+                                Value2 = TryCast(e.Control, JK_DGV_ComboBox_Cell_EditingControl).ComboBox.Text
                             Else
                                 Value2 = CType(sender.currentcell, DataGridViewTextBoxCell).FormattedValue
                             End If
