@@ -436,8 +436,8 @@ Public Class JK_DGV_NUD_Cell
         MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
         ' The grid shares one editing control among cells of the same EditType, so every setting
         ' below is reassigned on each edit.
-        Dim dateTagCell = CType(DataGridView.EditingControl, JK_DGV_NUD_Cell_EditingControl)
-        dateTagCell.EditMode = True
+        Dim ctl = CType(DataGridView.EditingControl, JK_DGV_NUD_Cell_EditingControl)
+        ctl.EditMode = True
 
         ' A blank cell starts editing at 0.
         If initialFormattedValue.ToString.Trim = "" Then
@@ -446,14 +446,14 @@ Public Class JK_DGV_NUD_Cell
 
         ' Limits go in before Value so the value meets this cell's range, not the range left from
         ' the previous edit.
-        dateTagCell.Minimum = Minimum
-        dateTagCell.Maximum = Maximum
-        dateTagCell.DecimalPlaces = DecimalPlaces
+        ctl.Minimum = Minimum
+        ctl.Maximum = Maximum
+        ctl.DecimalPlaces = DecimalPlaces
 
         ' Spaces are dropped and a dot is turned into a comma before CDbl, which parses with the
         ' current culture. For example, "1 234.5" becomes "1234,5", read as 1234.5 where the comma
         ' is the decimal separator.
-        dateTagCell.Value = CDbl(initialFormattedValue.ToString.Replace(" ", "").Replace(".", ","))
+        ctl.Value = CDbl(initialFormattedValue.ToString.Replace(" ", "").Replace(".", ","))
 
     End Sub
 
