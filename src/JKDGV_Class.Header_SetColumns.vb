@@ -178,8 +178,8 @@ Partial Public Class JKDGV_Class
                             newCol.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                             newCol.Width = i.Width
                             If JKDGV_Header__Kolumny.ContainsKey(i.Name.ToUpper) = True Then
-                                Dim kkk As Kolumny_Class.Kolumna_Class = JKDGV_Header__Kolumny.Oddaj_Kolumne(i.Name.ToUpper)
-                                If IsNothing(kkk.DGV_ColumnHeaderText) = False Then newCol.HeaderText = kkk.DGV_ColumnHeaderText Else newCol.HeaderText = i.HeaderText
+                                Dim Kolumna As Kolumny_Class.Kolumna_Class = JKDGV_Header__Kolumny.Oddaj_Kolumne(i.Name.ToUpper)
+                                If IsNothing(Kolumna.DGV_ColumnHeaderText) = False Then newCol.HeaderText = Kolumna.DGV_ColumnHeaderText Else newCol.HeaderText = i.HeaderText
                             Else
                                 newCol.HeaderText = i.HeaderText
                             End If
@@ -367,19 +367,19 @@ Partial Public Class JKDGV_Class
             If RowIndex = -1 AndAlso JKDGV_Header__Pokaz_Column_CheckBox = True AndAlso e.ColumnIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" Then
                 'Nagłówek
                 'pobieram rectangla
-                Dim ss As Rectangle = e.CellBounds
+                Dim prostokat As Rectangle = e.CellBounds
                 ' Buttons are placed inside the checkbox header cell with a small margin. This
                 ' repeats on every paint, so they follow scrolling and resizing.
-                Me.Controls("DGV_Filtruj").Top = ss.Top + 2
-                Me.Controls("DGV_Filtruj").Left = ss.Left + 1
-                Me.Controls("DGV_Filtruj").Height = ss.Height - 3
-                Me.Controls("DGV_Filtruj").Width = ss.Width - 2
+                Me.Controls("DGV_Filtruj").Top = prostokat.Top + 2
+                Me.Controls("DGV_Filtruj").Left = prostokat.Left + 1
+                Me.Controls("DGV_Filtruj").Height = prostokat.Height - 3
+                Me.Controls("DGV_Filtruj").Width = prostokat.Width - 2
             ElseIf e.RowIndex = 0 AndAlso JKDGV_Header__Pokaz_Column_CheckBox = True AndAlso e.ColumnIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = "Column_CheckBox_JKDGV_Header" Then
-                Dim ss As Rectangle = e.CellBounds
-                Me.Controls("DGV_WyczyscAllFiltr").Top = ss.Top
-                Me.Controls("DGV_WyczyscAllFiltr").Left = ss.Left + 1
-                Me.Controls("DGV_WyczyscAllFiltr").Height = ss.Height - 1
-                Me.Controls("DGV_WyczyscAllFiltr").Width = ss.Width - 2
+                Dim prostokat As Rectangle = e.CellBounds
+                Me.Controls("DGV_WyczyscAllFiltr").Top = prostokat.Top
+                Me.Controls("DGV_WyczyscAllFiltr").Left = prostokat.Left + 1
+                Me.Controls("DGV_WyczyscAllFiltr").Height = prostokat.Height - 1
+                Me.Controls("DGV_WyczyscAllFiltr").Width = prostokat.Width - 2
             ElseIf e.RowIndex = 0 AndAlso e.ColumnIndex > -1 AndAlso ((JKDGV_Header__Pokaz_Column_CheckBox = False) Or (JKDGV_Header__Pokaz_Column_CheckBox = True AndAlso sender.Columns(e.ColumnIndex).Name <> "Column_CheckBox_JKDGV_Header")) Then
                 'Nurek
                 e.PaintBackground(e.ClipBounds, True)
@@ -419,9 +419,9 @@ Partial Public Class JKDGV_Class
                     Case JK_Hydra.Rodzaj_Filtrowania.FiltrowanieKolorami
                         _Icon = JKDGV_Header_pom_Icon_FiltrowanieKolorami
                         For mm As Integer = 0 To Header_TSMI_FiltrowanieKolorami.DropDownItems.Count - 1
-                            Dim oo As ToolStripMenuItem = Header_TSMI_FiltrowanieKolorami.DropDownItems(mm)
-                            If oo.Checked = True Then
-                                _Icon = JK_Funkcje_Graficzne.BitmapToIcon(oo.Image, False, Nothing)
+                            Dim pMenuItem As ToolStripMenuItem = Header_TSMI_FiltrowanieKolorami.DropDownItems(mm)
+                            If pMenuItem.Checked = True Then
+                                _Icon = JK_Funkcje_Graficzne.BitmapToIcon(pMenuItem.Image, False, Nothing)
                                 JKDGV_Header_pom_Icon_FiltrowanieKolorami = _Icon
                                 Exit For
                             End If
@@ -437,10 +437,10 @@ Partial Public Class JKDGV_Class
                 'koniec przegonki z ikonami
                 If TypeOf Me.JKDGV_Header__parentDGV.Columns(e.ColumnIndex).CellTemplate Is JK_DGV_SubDGV_Cell Then
                     For i As Integer = 0 To Me.JKDGV_Header__parentDGV.Rows.Count - 1
-                        Dim ww As DataGridViewRow = Me.JKDGV_Header__parentDGV.Rows(i)
-                        If ww.Displayed = True Then
-                            Dim cc() As Control = Me.JKDGV_Header__parentDGV.Controls.Find("SubDGV_" & ww.Index & "_" & e.ColumnIndex, True)
-                            If cc.Length > 0 Then cc(0).Left = e.CellBounds.X
+                        Dim _Wiersz As DataGridViewRow = Me.JKDGV_Header__parentDGV.Rows(i)
+                        If _Wiersz.Displayed = True Then
+                            Dim _DGV_Control_SubDGV() As Control = Me.JKDGV_Header__parentDGV.Controls.Find("SubDGV_" & _Wiersz.Index & "_" & e.ColumnIndex, True)
+                            If _DGV_Control_SubDGV.Length > 0 Then _DGV_Control_SubDGV(0).Left = e.CellBounds.X
                         End If
                     Next
                 End If
