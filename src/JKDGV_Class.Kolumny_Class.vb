@@ -442,14 +442,14 @@ Partial Public Class JKDGV_Class
                         ' The saved choice is read only for visible columns, under a name of the
                         ' form Form.Grid.WierszSum.FooterColumn, e.g.
                         ' "Form1.dgv1.WierszSum.Cena_JKDGV_Footer".
-                        Dim checkcolumn_rob_pap = JK_Rejestry.Rejestr_OdczytajPath("Ustawienia DGV", JKDGV_Footer__parentDGV.TopLevelControl.Name & "." & JKDGV_Footer__parentDGV.Name & ".WierszSum" & "." & Nowa_Kolumna_JKDGV_Footer.Name, False)
-                        If Not IsNothing(checkcolumn_rob_pap) AndAlso checkcolumn_rob_pap.ToString.Trim <> "" Then
+                        Dim _wartosc_Rejestru = JK_Rejestry.Rejestr_OdczytajPath("Ustawienia DGV", JKDGV_Footer__parentDGV.TopLevelControl.Name & "." & JKDGV_Footer__parentDGV.Name & ".WierszSum" & "." & Nowa_Kolumna_JKDGV_Footer.Name, False)
+                        If Not IsNothing(_wartosc_Rejestru) AndAlso _wartosc_Rejestru.ToString.Trim <> "" Then
 
                             ' The footer cell's Tag is always an array: the first item is the
                             ' summing kind and the second a flag. When loaded from settings the
                             ' items are strings.
-                            Me.Rows(0).Cells(Nowa_Kolumna_JKDGV_Footer.Index).Tag = checkcolumn_rob_pap.ToString.Split(","c)
-                            If checkcolumn_rob_pap.ToString.Split(","c)(0) = JK_Hydra.Rodzaj_Sumowania.Brak Then
+                            Me.Rows(0).Cells(Nowa_Kolumna_JKDGV_Footer.Index).Tag = _wartosc_Rejestru.ToString.Split(","c)
+                            If _wartosc_Rejestru.ToString.Split(","c)(0) = JK_Hydra.Rodzaj_Sumowania.Brak Then
 
                             Else
                                 ' JKDGV_Footer__columnsToSum must already be created. The column
