@@ -243,7 +243,7 @@ Class JK_DGV_CheckBox_Text_Cell
         paintParts = DataGridViewPaintParts.Background Or DataGridViewPaintParts.Border Or DataGridViewPaintParts.Focus Or DataGridViewPaintParts.SelectionBackground
         ' Content foreground is left out here, so the base class does not draw its own check glyph
         ' under the image drawn below.
-        MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, CType(value, Object), CType(formattedValue, Object), errorText, cellStyle, advancedBorderStyle, paintParts)
+        MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts)
 
         '---Najpierw rysuję CheckBox - zależnie od tego czy jest prawda czy fałsz---
         Dim rtCB As Rectangle = cellBounds
