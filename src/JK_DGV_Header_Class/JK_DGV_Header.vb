@@ -780,25 +780,25 @@ Namespace JK_DGV_Header_Class
                 ' The mode Tag is matched against the numeric codes 0 to 9. Any other value shows
                 ' the Zawiera icon.
                 Select Case (sender.Rows(0).Cells(e.ColumnIndex).Tag & "").ToString
-                    Case 2
+                    Case JK_Hydra.Rodzaj_Filtrowania.Rowne
                         gIcon = Drawing.Icon.FromHandle(My.Resources.RownaSie_16x16.GetHicon)
-                    Case 3
+                    Case JK_Hydra.Rodzaj_Filtrowania.NieRowne
                         gIcon = Drawing.Icon.FromHandle(My.Resources.NieRowne_16x16.GetHicon)
-                    Case 4
+                    Case JK_Hydra.Rodzaj_Filtrowania.JestWieksze
                         gIcon = Drawing.Icon.FromHandle(My.Resources.WiekszeRowne_16x16.GetHicon)
-                    Case 5
+                    Case JK_Hydra.Rodzaj_Filtrowania.JestMniejsze
                         gIcon = Drawing.Icon.FromHandle(My.Resources.MniejszeRowne_16x16.GetHicon)
-                    Case 6
+                    Case JK_Hydra.Rodzaj_Filtrowania.Puste
                         gIcon = Drawing.Icon.FromHandle(My.Resources.Litera_P_16x16.GetHicon)
-                    Case 7
+                    Case JK_Hydra.Rodzaj_Filtrowania.NiePuste
                         gIcon = Drawing.Icon.FromHandle(My.Resources.Litera_nieP_16x16.GetHicon)
-                    Case 0
+                    Case JK_Hydra.Rodzaj_Filtrowania.Zawiera
                         gIcon = Drawing.Icon.FromHandle(My.Resources.Zawiera_16x16.GetHicon)
-                    Case 1
+                    Case JK_Hydra.Rodzaj_Filtrowania.NieZawiera
                         gIcon = Drawing.Icon.FromHandle(My.Resources.NieZawiera_16x16.GetHicon)
-                    Case 8
+                    Case JK_Hydra.Rodzaj_Filtrowania.ZaczynaSieOd
                         gIcon = Drawing.Icon.FromHandle(My.Resources.ZaczynaSieOd_16x16.GetHicon)
-                    Case 9
+                    Case JK_Hydra.Rodzaj_Filtrowania.KonczySieNa
                         gIcon = Drawing.Icon.FromHandle(My.Resources.KonczySieNa_16x16.GetHicon)
                     Case Else
                         gIcon = Drawing.Icon.FromHandle(My.Resources.Zawiera_16x16.GetHicon)
