@@ -12,8 +12,7 @@ Public Class JK_DGV_HTML_Cell
         _InitializeComponent = False
     End Sub
     Public Overrides Function Clone() As Object
-        Dim dataGridViewCell As JK_DGV_HTML_Cell = CType(MyBase.Clone(), JK_DGV_HTML_Cell)
-        Return dataGridViewCell
+        Return CType(MyBase.Clone(), JK_DGV_HTML_Cell)
     End Function
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
         MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
