@@ -266,8 +266,7 @@ Public Class JK_DGV_CheckBoxList_Cell
         End If
 
         Dim ccwidths = cellValueBounds
-        Dim iconBounds As Rectangle = New Rectangle(ccwidths.Right - 4 - errorIconWidth, ccwidths.Y + 1, errorIconWidth, errorIconHeight)
-        Return iconBounds
+        Return New Rectangle(ccwidths.Right - 4 - errorIconWidth, ccwidths.Y + 1, errorIconWidth, errorIconHeight)
 
     End Function
 
