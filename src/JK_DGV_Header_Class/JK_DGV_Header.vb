@@ -663,12 +663,10 @@ Namespace JK_DGV_Header_Class
         ''' </summary>
         Default Public Property ColumnToSum(ByVal columnIndex As Integer) As Boolean
             Get
-                Dim columnName As String = _parentDGV.Columns.Item(columnIndex).Name
-                Return Me.ColumnToSum(columnName)
+                Return Me.ColumnToSum(_parentDGV.Columns.Item(columnIndex).Name)
             End Get
             Set(ByVal value As Boolean)
-                Dim columnName As String = _parentDGV.Columns.Item(columnIndex).Name
-                Me.ColumnToSum(columnName) = value
+                Me.ColumnToSum(_parentDGV.Columns.Item(columnIndex).Name) = value
             End Set
         End Property
 
@@ -686,8 +684,7 @@ Namespace JK_DGV_Header_Class
 
         Public ReadOnly Property Value(ByVal columnIndex As Integer) As Double
             Get
-                Dim columnName As String = _parentDGV.Columns.Item(columnIndex).Name
-                Return Me.Value(columnName)
+                Return Me.Value(_parentDGV.Columns.Item(columnIndex).Name)
             End Get
         End Property
 
