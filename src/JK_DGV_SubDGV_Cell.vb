@@ -210,8 +210,7 @@ Friend Class JK_DGV_SubDGV_Cell
     ''' A single click makes this the current cell and starts editing without selecting its content.
     ''' </summary>
     Protected Overrides Sub OnClick(e As System.Windows.Forms.DataGridViewCellEventArgs)
-        Dim cellPath As DataGridViewCell = Me.DataGridView.Rows(e.RowIndex).Cells(e.ColumnIndex)
-        Me.DataGridView.CurrentCell = cellPath
+        Me.DataGridView.CurrentCell = Me.DataGridView.Rows(e.RowIndex).Cells(e.ColumnIndex)
         Me.DataGridView.BeginEdit(False)
     End Sub
     ''' <summary>
