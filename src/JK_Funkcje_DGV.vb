@@ -24,8 +24,7 @@ Public Module JK_Funkcje_DGV
                         ' Appending "" turns Nothing or DBNull into an empty string.
                         ' Clipboard.SetText rejects an empty string, and the Catch below absorbs
                         ' that.
-                        Dim _Tekst As String = (_DGV_Cell.Value & "").ToString
-                        Clipboard.SetText(_Tekst)
+                        Clipboard.SetText((_DGV_Cell.Value & "").ToString)
                     End If
 
                 Case JK_Funkcje_DGV_CtrlC_Typ.Image
@@ -33,8 +32,7 @@ Public Module JK_Funkcje_DGV
                     If (IsNothing(_DGV_Cell) = False) Then
                         ' The cast throws if FormattedValue is not an Image. The Catch below
                         ' absorbs that, and the clipboard is left unchanged.
-                        Dim _Obraz As Image = CType(_DGV_Cell.FormattedValue, Image)
-                        Clipboard.SetImage(_Obraz)
+                        Clipboard.SetImage(CType(_DGV_Cell.FormattedValue, Image))
                     End If
 
             End Select
