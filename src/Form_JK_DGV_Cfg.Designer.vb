@@ -77,8 +77,8 @@ Partial Class Form_JK_DGV_Cfg
         Me.Button_Opcje_Zapisz_Kolor = New System.Windows.Forms.Button()
         Me.CheckBox_Podkreslenie = New System.Windows.Forms.CheckBox()
         Me.CheckBox_Kursywa = New System.Windows.Forms.CheckBox()
-        Me.Button5 = New System.Windows.Forms.Button()
-        Me.Button4 = New System.Windows.Forms.Button()
+        Me.Button_KolorTla = New System.Windows.Forms.Button()
+        Me.Button_KolorLiter = New System.Windows.Forms.Button()
         Me.CheckBox_Przekreslenie = New System.Windows.Forms.CheckBox()
         Me.CheckBox_Pogrubienie = New System.Windows.Forms.CheckBox()
         Me.TextBox_Zawartosc_Koloru = New System.Windows.Forms.TextBox()
@@ -676,8 +676,8 @@ Partial Class Form_JK_DGV_Cfg
         Me.GroupBox5.Controls.Add(Me.Button_Opcje_Zapisz_Kolor)
         Me.GroupBox5.Controls.Add(Me.CheckBox_Podkreslenie)
         Me.GroupBox5.Controls.Add(Me.CheckBox_Kursywa)
-        Me.GroupBox5.Controls.Add(Me.Button5)
-        Me.GroupBox5.Controls.Add(Me.Button4)
+        Me.GroupBox5.Controls.Add(Me.Button_KolorTla)
+        Me.GroupBox5.Controls.Add(Me.Button_KolorLiter)
         Me.GroupBox5.Controls.Add(Me.CheckBox_Przekreslenie)
         Me.GroupBox5.Controls.Add(Me.CheckBox_Pogrubienie)
         Me.GroupBox5.Controls.Add(Me.TextBox_Zawartosc_Koloru)
@@ -730,24 +730,24 @@ Partial Class Form_JK_DGV_Cfg
         Me.CheckBox_Kursywa.Text = "Kursywa"
         Me.CheckBox_Kursywa.UseVisualStyleBackColor = True
         '
-        'Button5
+        'Button_KolorTla
         '
-        Me.Button5.Location = New System.Drawing.Point(122, 195)
-        Me.Button5.Name = "Button5"
-        Me.Button5.Size = New System.Drawing.Size(110, 23)
-        Me.Button5.TabIndex = 145
-        Me.Button5.Text = "Kolor tla"
-        Me.Button5.UseVisualStyleBackColor = True
+        Me.Button_KolorTla.Location = New System.Drawing.Point(122, 195)
+        Me.Button_KolorTla.Name = "Button_KolorTla"
+        Me.Button_KolorTla.Size = New System.Drawing.Size(110, 23)
+        Me.Button_KolorTla.TabIndex = 145
+        Me.Button_KolorTla.Text = "Kolor tla"
+        Me.Button_KolorTla.UseVisualStyleBackColor = True
         '
-        'Button4
+        'Button_KolorLiter
         '
-        Me.Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
-        Me.Button4.Location = New System.Drawing.Point(7, 195)
-        Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(110, 23)
-        Me.Button4.TabIndex = 144
-        Me.Button4.Text = "Kolor liter"
-        Me.Button4.UseVisualStyleBackColor = True
+        Me.Button_KolorLiter.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        Me.Button_KolorLiter.Location = New System.Drawing.Point(7, 195)
+        Me.Button_KolorLiter.Name = "Button_KolorLiter"
+        Me.Button_KolorLiter.Size = New System.Drawing.Size(110, 23)
+        Me.Button_KolorLiter.TabIndex = 144
+        Me.Button_KolorLiter.Text = "Kolor liter"
+        Me.Button_KolorLiter.UseVisualStyleBackColor = True
         '
         'CheckBox_Przekreslenie
         '
@@ -1106,7 +1106,7 @@ Partial Class Form_JK_DGV_Cfg
     Public WithEvents Label_Dzialanie_Edytuj As System.Windows.Forms.Label
     Public WithEvents Button_Dzialanie_Edytuj As System.Windows.Forms.Button
     Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
-    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button_KolorLiter As System.Windows.Forms.Button
     Friend WithEvents CheckBox_Przekreslenie As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox_Pogrubienie As System.Windows.Forms.CheckBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
@@ -1116,7 +1116,7 @@ Partial Class Form_JK_DGV_Cfg
     Public WithEvents Button_Usun_Kolor As System.Windows.Forms.Button
     Public WithEvents Button_Dodaj_Kolor As System.Windows.Forms.Button
     Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
-    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Button_KolorTla As System.Windows.Forms.Button
     Friend WithEvents CheckBox_Podkreslenie As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox_Kursywa As System.Windows.Forms.CheckBox
     Friend WithEvents GroupBox6 As GroupBox

@@ -229,20 +229,20 @@ Public Class Form_JK_DGV_Cfg
     End Sub
 
     ''' <summary>
-    ''' Button4 and Button5 together form the preview of a colouring rule. Each colour pick is
-    ''' applied to both so they never differ, and Button4's colours are the ones stored.
+    ''' Button_KolorLiter and Button_KolorTla together form the preview of a colouring rule. Each colour pick is
+    ''' applied to both so they never differ, and Button_KolorLiter's colours are the ones stored.
     ''' </summary>
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
+    Private Sub Button_KolorLiter_Click(sender As Object, e As EventArgs) Handles Button_KolorLiter.Click
         If ColorDialog1.ShowDialog() = DialogResult.OK Then
-            Button4.ForeColor = ColorDialog1.Color
-            Button5.ForeColor = ColorDialog1.Color
+            Button_KolorLiter.ForeColor = ColorDialog1.Color
+            Button_KolorTla.ForeColor = ColorDialog1.Color
         End If
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
+    Private Sub Button_KolorTla_Click(sender As Object, e As EventArgs) Handles Button_KolorTla.Click
         If ColorDialog1.ShowDialog() = DialogResult.OK Then
-            Button4.BackColor = ColorDialog1.Color
-            Button5.BackColor = ColorDialog1.Color
+            Button_KolorLiter.BackColor = ColorDialog1.Color
+            Button_KolorTla.BackColor = ColorDialog1.Color
         End If
     End Sub
 
@@ -254,8 +254,8 @@ Public Class Form_JK_DGV_Cfg
                       IIf(CheckBox_Pogrubienie.Checked, System.Drawing.FontStyle.Bold, 0) Or
                       IIf(CheckBox_Kursywa.Checked, System.Drawing.FontStyle.Italic, 0) Or
                       IIf(CheckBox_Przekreslenie.Checked, System.Drawing.FontStyle.Strikeout, 0)
-        Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
-        Button5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button_KolorLiter.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button_KolorTla.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
     End Sub
 
     Private Sub CheckBox_Pogrubienie_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Pogrubienie.CheckedChanged
@@ -264,8 +264,8 @@ Public Class Form_JK_DGV_Cfg
                       IIf(CheckBox_Pogrubienie.Checked, System.Drawing.FontStyle.Bold, 0) Or
                       IIf(CheckBox_Kursywa.Checked, System.Drawing.FontStyle.Italic, 0) Or
                       IIf(CheckBox_Przekreslenie.Checked, System.Drawing.FontStyle.Strikeout, 0)
-        Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
-        Button5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button_KolorLiter.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button_KolorTla.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
 
     End Sub
 
@@ -275,8 +275,8 @@ Public Class Form_JK_DGV_Cfg
                       IIf(CheckBox_Pogrubienie.Checked, System.Drawing.FontStyle.Bold, 0) Or
                       IIf(CheckBox_Kursywa.Checked, System.Drawing.FontStyle.Italic, 0) Or
                       IIf(CheckBox_Przekreslenie.Checked, System.Drawing.FontStyle.Strikeout, 0)
-        Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
-        Button5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button_KolorLiter.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button_KolorTla.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
     End Sub
 
     Private Sub CheckBox_Przekreslenie_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Przekreslenie.CheckedChanged
@@ -285,8 +285,8 @@ Public Class Form_JK_DGV_Cfg
                       IIf(CheckBox_Pogrubienie.Checked, System.Drawing.FontStyle.Bold, 0) Or
                       IIf(CheckBox_Kursywa.Checked, System.Drawing.FontStyle.Italic, 0) Or
                       IIf(CheckBox_Przekreslenie.Checked, System.Drawing.FontStyle.Strikeout, 0)
-        Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
-        Button5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button_KolorLiter.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
+        Button_KolorTla.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
     End Sub
 
     ''' <summary>
@@ -304,8 +304,8 @@ Public Class Form_JK_DGV_Cfg
         Dim kolor As New ListViewItem
         kolor.Text = "Przykladowy tekst"
         kolor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5, MyFontStyle)
-        kolor.ForeColor = Button4.ForeColor
-        kolor.BackColor = Button4.BackColor
+        kolor.ForeColor = Button_KolorLiter.ForeColor
+        kolor.BackColor = Button_KolorLiter.BackColor
         ' ToArgb gives a signed Int32, so opaque colours are negative. White is -1 and Black is
         ' -16777216. FromArgb turns these back into the same colour.
         kolor.Tag = New Object() {TextBox_Zawartosc_Koloru.Text,
@@ -313,11 +313,11 @@ Public Class Form_JK_DGV_Cfg
                                   IIf(CheckBox_Pogrubienie.Checked, 1, 0),
                                   IIf(CheckBox_Kursywa.Checked, 1, 0),
                                   IIf(CheckBox_Przekreslenie.Checked, 1, 0),
-                                  Button4.ForeColor.ToArgb,
-                                  Button4.BackColor.ToArgb}
+                                  Button_KolorLiter.ForeColor.ToArgb,
+                                  Button_KolorLiter.BackColor.ToArgb}
         ListView_Lista_Kolorow.Items.Add(kolor)
 
-        ' Only the condition and styles are reset. The colours stay on Button4 and Button5, so the
+        ' Only the condition and styles are reset. The colours stay on Button_KolorLiter and Button_KolorTla, so the
         ' next rule starts from them. Clearing the text also disables the add button through
         ' TextChanged.
         TextBox_Zawartosc_Koloru.Text = ""
@@ -335,10 +335,10 @@ Public Class Form_JK_DGV_Cfg
                                                                     IIf(CheckBox_Pogrubienie.Checked, 1, 0),
                                                                     IIf(CheckBox_Kursywa.Checked, 1, 0),
                                                                     IIf(CheckBox_Przekreslenie.Checked, 1, 0),
-                                                                    Button4.ForeColor.ToArgb,
-                                                                    Button4.BackColor.ToArgb}
-        ListView_Lista_Kolorow.SelectedItems(0).ForeColor = Button4.ForeColor
-        ListView_Lista_Kolorow.SelectedItems(0).BackColor = Button4.BackColor
+                                                                    Button_KolorLiter.ForeColor.ToArgb,
+                                                                    Button_KolorLiter.BackColor.ToArgb}
+        ListView_Lista_Kolorow.SelectedItems(0).ForeColor = Button_KolorLiter.ForeColor
+        ListView_Lista_Kolorow.SelectedItems(0).BackColor = Button_KolorLiter.BackColor
         Dim MyFontStyle As New System.Drawing.FontStyle
         MyFontStyle = IIf(CheckBox_Podkreslenie.Checked, System.Drawing.FontStyle.Underline, 0) Or
                       IIf(CheckBox_Pogrubienie.Checked, System.Drawing.FontStyle.Bold, 0) Or
@@ -369,11 +369,11 @@ Public Class Form_JK_DGV_Cfg
             CheckBox_Kursywa.Checked = IIf(ListView_Lista_Kolorow.SelectedItems(0).Tag(3) = "1", True, False)
             CheckBox_Przekreslenie.Checked = IIf(ListView_Lista_Kolorow.SelectedItems(0).Tag(4) = "1", True, False)
 
-            Button4.ForeColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(5)))
-            Button4.BackColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(6)))
+            Button_KolorLiter.ForeColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(5)))
+            Button_KolorLiter.BackColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(6)))
 
-            Button5.ForeColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(5)))
-            Button5.BackColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(6)))
+            Button_KolorTla.ForeColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(5)))
+            Button_KolorTla.BackColor = System.Drawing.Color.FromArgb(CInt(ListView_Lista_Kolorow.SelectedItems(0).Tag(6)))
 
             Button_Usun_Kolor.Enabled = True
             Button_Opcje_Zapisz_Kolor.Enabled = True
@@ -384,10 +384,10 @@ Public Class Form_JK_DGV_Cfg
             CheckBox_Kursywa.Checked = False
             CheckBox_Przekreslenie.Checked = False
             ' With no selection, the preview falls back to black text on white.
-            Button4.ForeColor = System.Drawing.Color.Black
-            Button4.BackColor = System.Drawing.Color.White
-            Button5.ForeColor = System.Drawing.Color.Black
-            Button5.BackColor = System.Drawing.Color.White
+            Button_KolorLiter.ForeColor = System.Drawing.Color.Black
+            Button_KolorLiter.BackColor = System.Drawing.Color.White
+            Button_KolorTla.ForeColor = System.Drawing.Color.Black
+            Button_KolorTla.BackColor = System.Drawing.Color.White
 
             Button_Dodaj_Kolor.Enabled = False
             Button_Usun_Kolor.Enabled = False
