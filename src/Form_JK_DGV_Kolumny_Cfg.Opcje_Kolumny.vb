@@ -152,14 +152,14 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
     ''' Both preview buttons always carry the same fore and back colour, and later code reads both
     ''' colours from Button_KolorLiter alone.
     ''' </summary>
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button_KolorLiter.Click
+    Private Sub Button_KolorLiter_Click(sender As Object, e As EventArgs) Handles Button_KolorLiter.Click
         If ColorDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             Button_KolorLiter.ForeColor = ColorDialog1.Color
             Button_KolorTla.ForeColor = ColorDialog1.Color
         End If
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button_KolorTla.Click
+    Private Sub Button_KolorTla_Click(sender As Object, e As EventArgs) Handles Button_KolorTla.Click
         If ColorDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             Button_KolorLiter.BackColor = ColorDialog1.Color
             Button_KolorTla.BackColor = ColorDialog1.Color
