@@ -152,11 +152,11 @@ Friend Class JK_DGV_CheckBoxList_Cell_EditingControl
                 ' The header control is found by the name grid name + "JKDGV_Header", searching
                 ' nested controls, and the first match is used. With no match the row height is
                 ' left as enlarged.
-                Dim StderrBuffer = dataGridViewControl.Controls.Find(dataGridViewControl.Name & "JKDGV_Header", True)
+                Dim con1 = dataGridViewControl.Controls.Find(dataGridViewControl.Name & "JKDGV_Header", True)
 
-                If StderrBuffer.Length > 0 Then
+                If con1.Length > 0 Then
                     Dim aaa As JKDGV_Class.JKDGV_Header
-                    aaa = StderrBuffer(0)
+                    aaa = con1(0)
 
                     '"Auto Dopasuj wysokość wierszy"
                     If aaa.Header_TSMI_AutomatycznaWysokoscWierszy.Checked = True Then
@@ -198,11 +198,11 @@ Friend Class JK_DGV_CheckBoxList_Cell_EditingControl
         End Get
         Set(ByVal value As Object)
             'Ma rzeźbić jako string.
-            Dim STDERR_Buffer As String()
+            Dim t As String()
             ' Entries are split on ";", empty ones are dropped and each is trimmed. "A; B;;C"
             ' gives A, B, C, which the getter returns as "A;B;C".
-            STDERR_Buffer = value.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
-            Me.AktualneZaznaczone_ByDisplajText = STDERR_Buffer.Select(Function(s) s.Trim()).ToList()
+            t = value.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
+            Me.AktualneZaznaczone_ByDisplajText = t.Select(Function(s) s.Trim()).ToList()
         End Set
     End Property
     Protected Friend Property EditingControlRowIndex() As Integer Implements IDataGridViewEditingControl.EditingControlRowIndex

@@ -165,11 +165,11 @@ Friend Class JK_DGV_ComboBox_Cell_EditingControl
             Try
                 ' The header is looked up by the name grid name + "JKDGV_Header" in nested
                 ' controls, and the first match is used. Without a match the row stays enlarged.
-                Dim StderrBuffer = dataGridViewControl.Controls.Find(dataGridViewControl.Name & "JKDGV_Header", True)
+                Dim con1 = dataGridViewControl.Controls.Find(dataGridViewControl.Name & "JKDGV_Header", True)
 
-                If StderrBuffer.Length > 0 Then
+                If con1.Length > 0 Then
                     Dim aaa As JKDGV_Class.JKDGV_Header
-                    aaa = StderrBuffer(0)
+                    aaa = con1(0)
 
                     '"Auto Dopasuj wysokość wierszy"
                     If aaa.Header_TSMI_AutomatycznaWysokoscWierszy.Checked = True Then
