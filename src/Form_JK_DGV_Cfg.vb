@@ -66,13 +66,13 @@ Public Class Form_JK_DGV_Cfg
                 Wiersz.Cells("DGV_Jezyk_Opcje_Wartosc").Value = ""
             Next
 
-            Dim test As New ArrayList
+            Dim pPodpisy As New ArrayList
             ' Tag(0) must be an enumerable of indexable pairs, where it(0) is the language
             ' description and it(1) is the caption.
-            test = ListView_Lista_Opcji.SelectedItems(0).Tag(0)
+            pPodpisy = ListView_Lista_Opcji.SelectedItems(0).Tag(0)
 
             For Each Wiersz As System.Windows.Forms.DataGridViewRow In DGV_Jezyk_Opcje.Rows
-                For Each it In test
+                For Each it In pPodpisy
                     ' Pairs are matched on the language description shown in the grid, not on the
                     ' hidden language code. The first matching pair wins.
                     If it(0) = Wiersz.Cells("DGV_Jezyk_Opcje_Opis").Value Then
