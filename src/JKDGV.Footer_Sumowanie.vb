@@ -129,15 +129,15 @@ Partial Public Class JKDGV
                         suma = Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value
                     End If
 
-                    Dim Impulsy As Double
+                    Dim vals As Double
                     For Each r As DataGridViewRow In Me.JKDGV_Footer__parentDGV.Rows
                         If IsDBNull(r.Cells(col_Name).Value) OrElse IsNothing(r.Cells(col_Name).Value) Then
-                            Impulsy = 0.0
+                            vals = 0.0
                         Else
-                            Impulsy = CDbl(r.Cells(col_Name).Value)
+                            vals = CDbl(r.Cells(col_Name).Value)
                         End If
                         If Me.JKDGV_Footer__TSMI_WierszSum_Zaznaczone_Checked = False Then
-                            If (suma > Impulsy) Then suma = Impulsy
+                            If (suma > vals) Then suma = vals
                         Else
                             Dim a_Select As Boolean = False
                             If IsDBNull(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value) Then
@@ -145,7 +145,7 @@ Partial Public Class JKDGV
                             Else
                                 a_Select = CBool(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value)
                             End If
-                            If a_Select = True AndAlso (IsNothing(suma) OrElse suma > Impulsy) Then suma = Impulsy
+                            If a_Select = True AndAlso (IsNothing(suma) OrElse suma > vals) Then suma = vals
                         End If
                     Next
                 End If
@@ -153,15 +153,15 @@ Partial Public Class JKDGV
 
             ElseIf (dataType = "Int32" Or dataType = "Decimal" Or dataType = "Integer" Or dataType = "Double") And rodzaj_sumowania = JK_Hydra.Rodzaj_Sumowania.Maksimum Then
 
-                Dim Impulsy As Double
+                Dim vals As Double
                 For Each r As DataGridViewRow In Me.JKDGV_Footer__parentDGV.Rows
                     If IsDBNull(r.Cells(col_Name).Value) OrElse IsNothing(r.Cells(col_Name).Value) Then
-                        Impulsy = 0.0
+                        vals = 0.0
                     Else
-                        Impulsy = CDbl(r.Cells(col_Name).Value)
+                        vals = CDbl(r.Cells(col_Name).Value)
                     End If
                     If Me.JKDGV_Footer__TSMI_WierszSum_Zaznaczone_Checked = False Then
-                        If (IsNothing(suma) OrElse suma < Impulsy) Then suma = Impulsy
+                        If (IsNothing(suma) OrElse suma < vals) Then suma = vals
                     Else
                         Dim a_Select As Boolean = False
                         If IsDBNull(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value) Then
@@ -169,7 +169,7 @@ Partial Public Class JKDGV
                         Else
                             a_Select = CBool(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value)
                         End If
-                        If a_Select = True AndAlso (IsNothing(suma) OrElse suma < Impulsy) Then suma = Impulsy
+                        If a_Select = True AndAlso (IsNothing(suma) OrElse suma < vals) Then suma = vals
                     End If
                 Next
 
@@ -186,15 +186,15 @@ Partial Public Class JKDGV
                         suma = Me.JKDGV_Footer__parentDGV.Rows(0).Cells(col_Name).Value
                     End If
 
-                    Dim Impulsy As String
+                    Dim vals As String
                     For Each r As DataGridViewRow In Me.JKDGV_Footer__parentDGV.Rows
                         If IsDBNull(r.Cells(col_Name).Value) OrElse IsNothing(r.Cells(col_Name).Value) Then
-                            Impulsy = ""
+                            vals = ""
                         Else
-                            Impulsy = r.Cells(col_Name).Value
+                            vals = r.Cells(col_Name).Value
                         End If
                         If Me.JKDGV_Footer__TSMI_WierszSum_Zaznaczone_Checked = False Then
-                            If (suma > Impulsy) Then suma = Impulsy
+                            If (suma > vals) Then suma = vals
                         Else
                             Dim a_Select As Boolean = False
                             If IsDBNull(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value) Then
@@ -202,7 +202,7 @@ Partial Public Class JKDGV
                             Else
                                 a_Select = CBool(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value)
                             End If
-                            If a_Select = True AndAlso (IsNothing(suma) OrElse suma > Impulsy) Then suma = Impulsy
+                            If a_Select = True AndAlso (IsNothing(suma) OrElse suma > vals) Then suma = vals
                         End If
                     Next
                 End If
@@ -212,15 +212,15 @@ Partial Public Class JKDGV
                 ' Starting from an empty string, any non-empty value replaces it. Null cells
                 ' compare as empty strings.
                 suma = ""
-                Dim Impulsy As String
+                Dim vals As String
                 For Each r As DataGridViewRow In Me.JKDGV_Footer__parentDGV.Rows
                     If IsDBNull(r.Cells(col_Name).Value) OrElse IsNothing(r.Cells(col_Name).Value) Then
-                        Impulsy = ""
+                        vals = ""
                     Else
-                        Impulsy = r.Cells(col_Name).Value
+                        vals = r.Cells(col_Name).Value
                     End If
                     If Me.JKDGV_Footer__TSMI_WierszSum_Zaznaczone_Checked = False Then
-                        If (suma < Impulsy) Then suma = Impulsy
+                        If (suma < vals) Then suma = vals
                     Else
                         Dim a_Select As Boolean = False
                         If IsDBNull(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value) Then
@@ -228,7 +228,7 @@ Partial Public Class JKDGV
                         Else
                             a_Select = CBool(r.Cells(JKDGV_Footer__Pokaz_Column_CheckBox_ColumnName).Value)
                         End If
-                        If a_Select = True AndAlso (suma < Impulsy) Then suma = Impulsy
+                        If a_Select = True AndAlso (suma < vals) Then suma = vals
                     End If
                 Next
             ElseIf rodzaj_sumowania = JK_Hydra.Rodzaj_Sumowania.Licznik Then
