@@ -243,7 +243,7 @@ Namespace JK_DGV_Column_CheckBox_Text_Namespace
             ' Label_Text is used only while the cell has no grid or its row is outside the
             ' DefaultView. Otherwise it is replaced by
             ' that row's value from the Label_Text_DataPropertyName column.
-            Dim value__1 As String = Label_Text
+            Dim CB_Label_Text As String = Label_Text
             Dim pDataGridViewColumn_Index_DataProperty As Integer
             If Not IsNothing(DataGridView) AndAlso rowIndex < CType(DataGridView.DataSource, DataTable).DefaultView.Count Then
                 ' The grid row index is used as a position in the table's DefaultView, so grid
@@ -251,7 +251,7 @@ Namespace JK_DGV_Column_CheckBox_Text_Namespace
                 ' unknown name, so Label_Text_DataPropertyName must name an existing column of the
                 ' DataTable that is the DataSource.
                 pDataGridViewColumn_Index_DataProperty = CType(DataGridView.DataSource, DataTable).DefaultView.Table.Columns(Me.Label_Text_DataPropertyName).Ordinal
-                value__1 = Label_Value_Text(CType(DataGridView.DataSource, DataTable).DefaultView(rowIndex).Row.ItemArray(pDataGridViewColumn_Index_DataProperty))
+                CB_Label_Text = Label_Value_Text(CType(DataGridView.DataSource, DataTable).DefaultView(rowIndex).Row.ItemArray(pDataGridViewColumn_Index_DataProperty))
             End If
 
 
@@ -291,7 +291,7 @@ Namespace JK_DGV_Column_CheckBox_Text_Namespace
 
             ' The label uses the grid's Font and the cell style's ForeColor.
             Using pBrush As New SolidBrush(cellStyle.ForeColor)
-                graphics.DrawString(value__1, Me.DataGridView.Font, pBrush,
+                graphics.DrawString(CB_Label_Text, Me.DataGridView.Font, pBrush,
                     textArea, pStringForamt)
             End Using
             pStringForamt.Dispose()
