@@ -358,16 +358,16 @@ Public Module Module_JK_JPK_VAT3
                                 ' skipped. For example, no company, first "X" and last "Y" gives
                                 ' "X Y".
                                 Dim nabywcanazwa As String = ""
-                                If _Pole_Nazwa.Trim <> "" Then nabywcanazwa = CStr(id_row.Item(_Pole_Nazwa) & "").ToString.Trim
-                                If _Pole_Imie.Trim <> "" Then nabywcanazwa = nabywcanazwa & IIf(nabywcanazwa.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Imie) & "").ToString.Trim
-                                If _Pole_Nazwisko.Trim <> "" Then nabywcanazwa = nabywcanazwa & IIf(nabywcanazwa.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Nazwisko) & "").ToString.Trim
+                                If _Pole_Nazwa.Trim <> "" Then nabywcanazwa = CStr(id_row.Item(_Pole_Nazwa) & "").Trim
+                                If _Pole_Imie.Trim <> "" Then nabywcanazwa = nabywcanazwa & IIf(nabywcanazwa.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Imie) & "").Trim
+                                If _Pole_Nazwisko.Trim <> "" Then nabywcanazwa = nabywcanazwa & IIf(nabywcanazwa.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Nazwisko) & "").Trim
                                 ' Ampersands become spaces and "<" is escaped, so the XML stays
                                 ' well-formed.
                                 swEtykieta.WriteLine("<tns:NazwaKontrahenta>" & nabywcanazwa.Replace("\N", "").Replace("&", " ").Replace("<", "&lt;").Trim & "</tns:NazwaKontrahenta>")
                                 Dim nabywcaadres As String = ""
-                                If _Pole_Miasto.Trim <> "" Then nabywcaadres = CStr(id_row.Item(_Pole_Miasto) & "").ToString.Trim
-                                If _Pole_Adres1.Trim <> "" Then nabywcaadres = nabywcaadres & IIf(nabywcaadres.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Adres1) & "").ToString.Trim
-                                If _Pole_Adres2.Trim <> "" Then nabywcaadres = nabywcaadres & IIf(nabywcaadres.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Adres2) & "").ToString.Trim
+                                If _Pole_Miasto.Trim <> "" Then nabywcaadres = CStr(id_row.Item(_Pole_Miasto) & "").Trim
+                                If _Pole_Adres1.Trim <> "" Then nabywcaadres = nabywcaadres & IIf(nabywcaadres.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Adres1) & "").Trim
+                                If _Pole_Adres2.Trim <> "" Then nabywcaadres = nabywcaadres & IIf(nabywcaadres.Trim <> "", " ", "") & CStr(id_row.Item(_Pole_Adres2) & "").Trim
                                 swEtykieta.WriteLine("<tns:AdresKontrahenta>" & nabywcaadres.Replace("&", " ").Replace("<", "&lt;").Trim & "</tns:AdresKontrahenta>")
                                 swEtykieta.WriteLine("<tns:DowodSprzedazy>" & CStr(id_row.Item(_Pole_NrDokumentu) & "").Replace("&", "&amp;").Replace("<", "&lt;") & "</tns:DowodSprzedazy>")
                                 ' The table has one date column, so issue date and sale date are
@@ -381,7 +381,7 @@ Public Module Module_JK_JPK_VAT3
                                     ' The rate column holds a fraction, and an empty value counts
                                     ' as 0. For example, "0.23" becomes "0,23", then 0.23*100 =
                                     ' 23.000000000000004, and CInt gives 23.
-                                    vat = CInt(CDbl(IIf(CStr(id_row.Item(_Pole_stVAT) & "").ToString.Replace(".", ",").Trim = "", 0, CStr(id_row.Item(_Pole_stVAT) & "").ToString.Replace(".", ","))) * 100)
+                                    vat = CInt(CDbl(IIf(CStr(id_row.Item(_Pole_stVAT) & "").Replace(".", ",").Trim = "", 0, CStr(id_row.Item(_Pole_stVAT) & "").Replace(".", ","))) * 100)
                                 Else
 
                                     ' As read here, netto holds the Vat column and brutto the
