@@ -190,8 +190,7 @@ Partial Public Class JK_Struktury
         ''' empty default document. The array must already exist, since Array.Find rejects Nothing.
         ''' </summary>
         Public Function Oddaj_Dokument_By_NumerPelny(_NumerPelny As String) As Dokument_HA_Czynsze_Class
-            Dim Dokument As Dokument_HA_Czynsze_Class = Array.Find(Dokumenty_HA_Czynsze, Function(x) x.NumerPelny = _NumerPelny)
-            Return Dokument
+            Return Array.Find(Dokumenty_HA_Czynsze, Function(x) x.NumerPelny = _NumerPelny)
         End Function
 
         ''' <summary>
@@ -228,8 +227,7 @@ Partial Public Class JK_Struktury
             End If
             ' When no GUID matches, Array.Find returns the default structure, whose GUID is
             ' Guid.Empty. Callers detect "not found" by checking that.
-            Dim Dokument As Dokument_HA_Czynsze_Class = Array.Find(Dokumenty_HA_Czynsze, Function(x) x.GUID = GUID)
-            Return Dokument
+            Return Array.Find(Dokumenty_HA_Czynsze, Function(x) x.GUID = GUID)
         End Function
 
         ''' <summary>
