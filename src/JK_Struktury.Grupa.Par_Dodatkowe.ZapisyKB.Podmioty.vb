@@ -334,8 +334,7 @@ Partial Public Class JK_Struktury
                 ' Podmioty. When nothing matches, it returns an all-default Podmiot with KntID 0.
                 ' When Podmioty is Nothing, the exception is caught and the empty Podmiot from
                 ' above is returned.
-                Dim AA As Podmiot = Array.Find(Podmioty, Function(s As Podmiot) s.KntID = _KntID)
-                OddajPodmiot = AA
+                OddajPodmiot = Array.Find(Podmioty, Function(s As Podmiot) s.KntID = _KntID)
             Catch ex As Exception
                 Module_JK_Funkcje.oo()
             End Try
@@ -345,8 +344,7 @@ Partial Public Class JK_Struktury
         Public Function OddajPodmiot_by_Kod(_Kod As String) As Podmiot
             OddajPodmiot_by_Kod = New Podmiot
             Try
-                Dim AA As Podmiot = Array.Find(Podmioty, Function(s As Podmiot) s.Kod = _Kod)
-                OddajPodmiot_by_Kod = AA
+                OddajPodmiot_by_Kod = Array.Find(Podmioty, Function(s As Podmiot) s.Kod = _Kod)
             Catch ex As Exception
                 Module_JK_Funkcje.oo()
             End Try
@@ -357,8 +355,7 @@ Partial Public Class JK_Struktury
             OddajPodmiot_by_Nazwa1 = New Podmiot
             Try
                 ' Exact, case-sensitive match; the first match wins.
-                Dim AA As Podmiot = Array.Find(Podmioty, Function(s As Podmiot) s.Nazwa1 = _Nazwa1)
-                OddajPodmiot_by_Nazwa1 = AA
+                OddajPodmiot_by_Nazwa1 = Array.Find(Podmioty, Function(s As Podmiot) s.Nazwa1 = _Nazwa1)
             Catch ex As Exception
                 Module_JK_Funkcje.oo()
             End Try
@@ -557,8 +554,7 @@ Partial Public Class JK_Struktury
             Oddaj_Dokument_By_NumerPelny = New Dokument_HA_Class
             ' Trimmed, case-insensitive match; the first match wins. When nothing matches, the
             ' result is the type's default value. When Dokumenty_HA is Nothing, this throws.
-            Dim AA As Dokument_HA_Class = Me.Dokumenty_HA.Find(Function(p As Dokument_HA_Class) p.NumerPelny.Trim.ToUpper = _NumerPelny.Trim.ToUpper)
-            Oddaj_Dokument_By_NumerPelny = AA
+            Oddaj_Dokument_By_NumerPelny = Me.Dokumenty_HA.Find(Function(p As Dokument_HA_Class) p.NumerPelny.Trim.ToUpper = _NumerPelny.Trim.ToUpper)
         End Function
 
         Public Function Oddaj_ID_Dokumentu_By_NumerPelny(_NumerPelny As String) As Integer
@@ -580,8 +576,7 @@ Partial Public Class JK_Struktury
             If IsNothing(Me.Dokumenty_HA) Then
                 Me.Dokumenty_HA = New List(Of Dokument_HA_Class)
             End If
-            Dim AA As Dokument_HA_Class = Me.Dokumenty_HA.Find(Function(p As Dokument_HA_Class) p.GUID = GUID)
-            Oddaj_Dokument_By_GUID = AA
+            Oddaj_Dokument_By_GUID = Me.Dokumenty_HA.Find(Function(p As Dokument_HA_Class) p.GUID = GUID)
         End Function
     End Structure
 
