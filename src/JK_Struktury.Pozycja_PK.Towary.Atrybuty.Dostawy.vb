@@ -229,9 +229,7 @@ Partial Public Class JK_Struktury
             ' When nothing matches, Array.Find returns a default Towar_Class with every field zero
             ' or Nothing, never Nothing itself, so callers must test a field of the result. Both
             ' sides are trimmed and upper-cased before comparing.
-            Dim i = Array.Find(Me.Towary, Function(s) Not IsNothing(s.EAN) AndAlso s.EAN.Trim.ToUpper = TowarEAN.Trim.ToUpper)
-
-            Towar = i
+            Towar = Array.Find(Me.Towary, Function(s) Not IsNothing(s.EAN) AndAlso s.EAN.Trim.ToUpper = TowarEAN.Trim.ToUpper)
 
             Return Towar
         End Function
@@ -242,9 +240,7 @@ Partial Public Class JK_Struktury
 
             End If
 
-            Dim i = Array.Find(Me.Towary, Function(s) Not IsNothing(s.KodTowaru) AndAlso s.KodTowaru.Trim.ToUpper = TowarKod.Trim.ToUpper)
-
-            Towar = i
+            Towar = Array.Find(Me.Towary, Function(s) Not IsNothing(s.KodTowaru) AndAlso s.KodTowaru.Trim.ToUpper = TowarKod.Trim.ToUpper)
 
             Return Towar
         End Function
@@ -256,9 +252,7 @@ Partial Public Class JK_Struktury
 
             End If
 
-            Dim i = Array.Find(Me.Towary, Function(s) s.TowarID = TowarID)
-
-            Towar = i
+            Towar = Array.Find(Me.Towary, Function(s) s.TowarID = TowarID)
 
             Return Towar
         End Function
@@ -271,9 +265,7 @@ Partial Public Class JK_Struktury
 
             End If
 
-            Dim i = Array.Find(Me.Towary, Function(s) s.GUID = GUID)
-
-            Towar = i
+            Towar = Array.Find(Me.Towary, Function(s) s.GUID = GUID)
 
             Return Towar
         End Function
@@ -286,9 +278,7 @@ Partial Public Class JK_Struktury
 
             End If
 
-            Dim i = Array.Find(Me.Towary, Function(s) s.AutoIncrement_ID = AutoIncrement_ID)
-
-            Towar = i
+            Towar = Array.Find(Me.Towary, Function(s) s.AutoIncrement_ID = AutoIncrement_ID)
 
             Return Towar
         End Function
@@ -405,9 +395,7 @@ Partial Public Class JK_Struktury
 
             ' Atrybuty is not initialised here, and Array.Find throws ArgumentNullException when
             ' it is Nothing. A miss returns a default Atrybut.
-            Dim i = Array.Find(Me.Atrybuty, Function(s) s.Kod.Trim.ToUpper = Kod.Trim.ToUpper)
-
-            Atrybut = i
+            Atrybut = Array.Find(Me.Atrybuty, Function(s) s.Kod.Trim.ToUpper = Kod.Trim.ToUpper)
 
             Return Atrybut
         End Function
@@ -416,9 +404,7 @@ Partial Public Class JK_Struktury
 
             ' Same precondition as OddajAtrybut_KOD: Atrybuty must not be Nothing, and a miss
             ' returns a default Atrybut.
-            Dim i = Array.Find(Me.Atrybuty, Function(s) s.ID = ID)
-
-            Atrybut = i
+            Atrybut = Array.Find(Me.Atrybuty, Function(s) s.ID = ID)
 
             Return Atrybut
         End Function
