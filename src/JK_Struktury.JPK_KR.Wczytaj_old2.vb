@@ -332,9 +332,7 @@ Partial Public Class JK_Struktury
 
             Catch ex1 As Exception
 
-                Dim ex As Exception = ex1
-
-                Return "Błąd struktury XML => " & ex.Message
+                Return "Błąd struktury XML => " & ex1.Message
 
             End Try
         End Function
