@@ -334,8 +334,7 @@ Public Module JK_KSeF_Module
 
         Dim Str1 As String = ""
 
-        Dim fileEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(65001)
-        Dim TextReader As New StreamReader(_Schema_File, fileEncoding)
+        Dim TextReader As New StreamReader(_Schema_File, System.Text.Encoding.GetEncoding(65001))
 
         Str1 = TextReader.ReadToEnd()
         Call TextReader.Close()
