@@ -59,9 +59,9 @@ Partial Public Class JK_Struktury
                     ' Any value other than 1 or 2 shows "???", including the -1 returned when the
                     ' mode cannot be determined.
                     Select Case Tryb_NettoBrutto
-                        Case 1
+                        Case Dokument_Typ_NB_Enum.Liczony_Od_Netto
                             Return "Netto"
-                        Case 2
+                        Case Dokument_Typ_NB_Enum.Liczony_Od_Brutto
                             Return "Brutto"
                         Case Else
                             Return "???"
@@ -107,13 +107,13 @@ Partial Public Class JK_Struktury
                             ' cent. For example, price 10.00 with quantity 3 and value 30.00 gives
                             ' a difference of 0, which returns 1.
                             If n > 0 AndAlso Math.Abs(calc_n - vn) < 0.001D Then
-                                Return 1
+                                Return Dokument_Typ_NB_Enum.Liczony_Od_Netto
                             ElseIf b > 0 AndAlso Math.Abs(calc_b - vb) < 0.001D Then
-                                Return 2
+                                Return Dokument_Typ_NB_Enum.Liczony_Od_Brutto
                             ElseIf vn > 0 Or n > 0 Then
-                                Return 1
+                                Return Dokument_Typ_NB_Enum.Liczony_Od_Netto
                             ElseIf vb > 0 Or b > 0 Then
-                                Return 2
+                                Return Dokument_Typ_NB_Enum.Liczony_Od_Brutto
                             Else
                                 Return -1
                             End If
