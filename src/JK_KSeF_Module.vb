@@ -197,15 +197,15 @@ Public Module JK_KSeF_Module
     ''' named type into the full schema. The result always comes back as Nothing; entries go into
     ''' node.ChildNodes.
     ''' </summary>
-    Private Function f1(ByVal node As JK_xxxx_Class, _
+    Private Function f1(ByVal node As JK_Schema_Node_Class, _
                         ByVal tnode As XmlNode, _
-                        ByRef dok_caly As String) As JK_xxxx_Class
+                        ByRef dok_caly As String) As JK_Schema_Node_Class
 
 
         Dim dok As String = ""
 
 
-        Dim node2 As JK_xxxx_Class = node
+        Dim node2 As JK_Schema_Node_Class = node
         '
         If tnode.NodeType <> XmlNodeType.Document And _
             (tnode.Name = "element" Or tnode.Name = "attribute") Then
@@ -233,7 +233,7 @@ Public Module JK_KSeF_Module
                 '
             End If
             '
-            Dim nodex As New JK_xxxx_Class
+            Dim nodex As New JK_Schema_Node_Class
             With nodex
                 ' Paths join names with "\". The root path is Nothing, so top-level paths start
                 ' with "\", e.g. "\Faktura".
@@ -289,18 +289,18 @@ Public Module JK_KSeF_Module
     ''' which lookups by path search for.
     ''' </summary>
     Private Function JK_TreeView_Wczytaj_From_DGV_ToolTipText_Schema1(ByRef _Help_TreeNode As JK_Struktury.Help_TreeNode_Class,
-                                                                      ByVal _JK_xxxx_Class As JK_xxxx_Class) As Integer
+                                                                      ByVal _JK_Schema_Node_Class As JK_Schema_Node_Class) As Integer
 
         With _Help_TreeNode
             Dim Help_TreeNode_nowy As New JK_Struktury.Help_TreeNode_Class
             Help_TreeNode_nowy.Poziom = IIf(IsNothing(_Help_TreeNode.Poziom), 0, _Help_TreeNode.Poziom) + 1
-            Help_TreeNode_nowy.Name = _JK_xxxx_Class.path
-            Help_TreeNode_nowy.Text = _JK_xxxx_Class.nazwa
-            Help_TreeNode_nowy.Opis = _JK_xxxx_Class.opis
-            Help_TreeNode_nowy.ToolTipText = _JK_xxxx_Class.opis
+            Help_TreeNode_nowy.Name = _JK_Schema_Node_Class.path
+            Help_TreeNode_nowy.Text = _JK_Schema_Node_Class.nazwa
+            Help_TreeNode_nowy.Opis = _JK_Schema_Node_Class.opis
+            Help_TreeNode_nowy.ToolTipText = _JK_Schema_Node_Class.opis
             Dim Help_TreeNode As JK_Struktury.Help_TreeNode_Class = Help_TreeNode_nowy
             .Nodes.Add(Help_TreeNode)
-            For Each x As JK_xxxx_Class In _JK_xxxx_Class.ChildNodes
+            For Each x As JK_Schema_Node_Class In _JK_Schema_Node_Class.ChildNodes
                 Call JK_TreeView_Wczytaj_From_DGV_ToolTipText_Schema1(Help_TreeNode, x)
             Next
         End With
@@ -308,7 +308,7 @@ Public Module JK_KSeF_Module
     End Function
 
     Private Sub JK_TreeView_Wczytaj_From_DGV_ToolTipText_Schema(ByRef _Help_TreeNode As JK_Struktury.Help_TreeNode_Class,
-                                                                ByVal _JK_xxxx_Class As JK_xxxx_Class)
+                                                                ByVal _JK_Schema_Node_Class As JK_Schema_Node_Class)
         '
 
         Call JK_Czy_Demo_DLL("JK_TreeView_Wczytaj")
@@ -317,7 +317,7 @@ Public Module JK_KSeF_Module
         With _Help_TreeNode
             ' Existing children are cleared first, so a reload does not duplicate entries.
             .Nodes.Clear()
-            For Each x As JK_xxxx_Class In _JK_xxxx_Class.ChildNodes
+            For Each x As JK_Schema_Node_Class In _JK_Schema_Node_Class.ChildNodes
                 Call JK_TreeView_Wczytaj_From_DGV_ToolTipText_Schema1(_Help_TreeNode, x)
             Next
         End With
@@ -361,14 +361,14 @@ Public Module JK_KSeF_Module
             '
 
             '
-            Dim JK_xxxx_Class As New JK_xxxx_Class
-            With JK_xxxx_Class
+            Dim JK_Schema_Node_Class As New JK_Schema_Node_Class
+            With JK_Schema_Node_Class
                 .Poziom = 0
                 .opis = "Dodatkowe opisy pół pliku KSeF"
                 .nazwa = "JK_KSeF_Schema"
             End With
             '
-            Call f1(JK_xxxx_Class, dok, xxx)
+            Call f1(JK_Schema_Node_Class, dok, xxx)
             '
             Call JK_Reduktor_Pamieci.JK_Redukuj_Pamiec()
             '
@@ -379,7 +379,7 @@ Public Module JK_KSeF_Module
 
             ' -------------------------=
             Dim Help_TreeNode As New JK_Struktury.Help_TreeNode_Class
-            Call JK_TreeView_Wczytaj_From_DGV_ToolTipText_Schema(Help_TreeNode, JK_xxxx_Class)
+            Call JK_TreeView_Wczytaj_From_DGV_ToolTipText_Schema(Help_TreeNode, JK_Schema_Node_Class)
             DGV_ToolTipText_Schema.Nodes.Add(Help_TreeNode)
             ' -------------------------=
 
@@ -396,7 +396,7 @@ Public Module JK_KSeF_Module
 
     End Sub
     '
-    Public Class JK_xxxx_Class
+    Public Class JK_Schema_Node_Class
         ''' <summary>
         ''' Intermediate tree built from the schema; ChildNodes holds the nested fields.
         ''' </summary>
@@ -405,7 +405,7 @@ Public Module JK_KSeF_Module
         Public nazwa As String 'name
         Public opis As String
         Public definicja As String
-        Public ChildNodes As New List(Of JK_xxxx_Class)
+        Public ChildNodes As New List(Of JK_Schema_Node_Class)
     End Class
     '
 
