@@ -197,7 +197,7 @@ Public Module JK_KSeF_Module
     ''' named type into the full schema. The result always comes back as Nothing; entries go into
     ''' node.ChildNodes.
     ''' </summary>
-    Private Function f1(ByVal node As JK_Schema_Node_Class, _
+    Private Function Wczytaj_Elementy_Schema(ByVal node As JK_Schema_Node_Class, _
                         ByVal tnode As XmlNode, _
                         ByRef dok_caly As String) As JK_Schema_Node_Class
 
@@ -265,7 +265,7 @@ Public Module JK_KSeF_Module
 
         '
         For Each ElementNode As XmlNode In tnode.ChildNodes
-            Call f1(node2, ElementNode, dok_caly)
+            Call Wczytaj_Elementy_Schema(node2, ElementNode, dok_caly)
         Next
         '
 
@@ -273,7 +273,7 @@ Public Module JK_KSeF_Module
             Dim dok2x As New XmlDocument
             dok2x.LoadXml(dok)
             For Each ElementNode As XmlNode In dok2x.ChildNodes
-                Call f1(node2, ElementNode, dok_caly)
+                Call Wczytaj_Elementy_Schema(node2, ElementNode, dok_caly)
             Next
             dok2x = Nothing
             '
@@ -368,7 +368,7 @@ Public Module JK_KSeF_Module
                 .nazwa = "JK_KSeF_Schema"
             End With
             '
-            Call f1(JK_Schema_Node_Class, dok, xxx)
+            Call Wczytaj_Elementy_Schema(JK_Schema_Node_Class, dok, xxx)
             '
             Call JK_Reduktor_Pamieci.JK_Redukuj_Pamiec()
             '
