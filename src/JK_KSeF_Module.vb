@@ -347,9 +347,9 @@ Public Module JK_KSeF_Module
             Str1 = Str1.Replace("xsd:", "")
             ' "xsd:" is stripped so tag names compare as plain "element", "attribute" and
             ' "documentation".
-            Dim xxx As String = Str1
+            Dim dok_caly As String = Str1
             ' The whole schema is kept in dokXML_caly for type lookups by name.
-            dokXML_caly.LoadXml(xxx)
+            dokXML_caly.LoadXml(dok_caly)
             '
             Str1 = Mid(Str1, InStr(Str1, "<element name=""Faktura"">"))
             ' The text from the Faktura element becomes a standalone document by dropping the
@@ -368,7 +368,7 @@ Public Module JK_KSeF_Module
                 .nazwa = "JK_KSeF_Schema"
             End With
             '
-            Call Wczytaj_Elementy_Schema(JK_Schema_Node_Class, dok, xxx)
+            Call Wczytaj_Elementy_Schema(JK_Schema_Node_Class, dok, dok_caly)
             '
             Call JK_Reduktor_Pamieci.JK_Redukuj_Pamiec()
             '
