@@ -1382,18 +1382,18 @@ Partial Public Class JK_Struktury
                 ' any change to the definition of Z_1 or CRC_Nag depends on this order. On a
                 ' database where the table does not exist yet, OBJECT_ID returns NULL. Both EXISTS
                 ' tests are then false and the batch does nothing.
-                Dim ppp As String = ""
-                ppp &= "If EXISTS(SELECT 1 From sys.indexes Where name = 'JK_JPK_KR_PD_ZK_NrZapisu' And object_id = OBJECT_ID('[dbo].[JK_JPK_KR_PD_ZK]')) " & vbNewLine
-                ppp &= " BEGIN " & vbNewLine
-                ppp &= "    DROP Index [JK_JPK_KR_PD_ZK_NrZapisu] ON [dbo].[JK_JPK_KR_PD_ZK]; " & vbNewLine
-                ppp &= " End " & vbNewLine
-                ppp &= "If EXISTS(SELECT 1 From sys.indexes Where name = 'JK_JPK_KR_PD_ZK_CRC_Nag' And object_id = OBJECT_ID('[dbo].[JK_JPK_KR_PD_ZK]')) " & vbNewLine
-                ppp &= " BEGIN " & vbNewLine
-                ppp &= "    DROP Index [JK_JPK_KR_PD_ZK_CRC_Nag] ON [dbo].[JK_JPK_KR_PD_ZK]; " & vbNewLine
-                ppp &= " End " & vbNewLine
+                Dim Polecenie As String = ""
+                Polecenie &= "If EXISTS(SELECT 1 From sys.indexes Where name = 'JK_JPK_KR_PD_ZK_NrZapisu' And object_id = OBJECT_ID('[dbo].[JK_JPK_KR_PD_ZK]')) " & vbNewLine
+                Polecenie &= " BEGIN " & vbNewLine
+                Polecenie &= "    DROP Index [JK_JPK_KR_PD_ZK_NrZapisu] ON [dbo].[JK_JPK_KR_PD_ZK]; " & vbNewLine
+                Polecenie &= " End " & vbNewLine
+                Polecenie &= "If EXISTS(SELECT 1 From sys.indexes Where name = 'JK_JPK_KR_PD_ZK_CRC_Nag' And object_id = OBJECT_ID('[dbo].[JK_JPK_KR_PD_ZK]')) " & vbNewLine
+                Polecenie &= " BEGIN " & vbNewLine
+                Polecenie &= "    DROP Index [JK_JPK_KR_PD_ZK_CRC_Nag] ON [dbo].[JK_JPK_KR_PD_ZK]; " & vbNewLine
+                Polecenie &= " End " & vbNewLine
                 ' Both IF blocks run in one batch and test independently, so a missing index does
                 ' not keep the other from being dropped.
-                Tabela_WykonajPolecenie(ppp, False, 0)
+                Tabela_WykonajPolecenie(Polecenie, False, 0)
 
                 ' A failure here ends the Sub after the two indexes above were dropped. They stay
                 ' absent until the next call, which finds the flag still at Nie and rebuilds them.
@@ -1425,33 +1425,33 @@ Partial Public Class JK_Struktury
                 ' In the rebuild, each index is dropped again right before it is created. This
                 ' gives the same result whether or not the earlier drop ran, so the batch can also
                 ' run on its own.
-                ppp = ""
-                ppp &= "If EXISTS(SELECT 1 From sys.indexes Where name = 'JK_JPK_KR_PD_ZK_NrZapisu' And object_id = OBJECT_ID('[dbo].[JK_JPK_KR_PD_ZK]')) " & vbNewLine
-                ppp &= " BEGIN " & vbNewLine
-                ppp &= "    DROP Index [JK_JPK_KR_PD_ZK_NrZapisu] ON [dbo].[JK_JPK_KR_PD_ZK]; " & vbNewLine
-                ppp &= " End " & vbNewLine
+                Polecenie = ""
+                Polecenie &= "If EXISTS(SELECT 1 From sys.indexes Where name = 'JK_JPK_KR_PD_ZK_NrZapisu' And object_id = OBJECT_ID('[dbo].[JK_JPK_KR_PD_ZK]')) " & vbNewLine
+                Polecenie &= " BEGIN " & vbNewLine
+                Polecenie &= "    DROP Index [JK_JPK_KR_PD_ZK_NrZapisu] ON [dbo].[JK_JPK_KR_PD_ZK]; " & vbNewLine
+                Polecenie &= " End " & vbNewLine
                 ' ANSI_PADDING is switched on right before each CREATE INDEX in this batch.
-                ppp &= " SET ANSI_PADDING ON " & vbNewLine
-                ppp &= " CREATE NONCLUSTERED INDEX [JK_JPK_KR_PD_ZK_NrZapisu] ON [dbo].[JK_JPK_KR_PD_ZK] " & vbNewLine
+                Polecenie &= " SET ANSI_PADDING ON " & vbNewLine
+                Polecenie &= " CREATE NONCLUSTERED INDEX [JK_JPK_KR_PD_ZK_NrZapisu] ON [dbo].[JK_JPK_KR_PD_ZK] " & vbNewLine
                 ' This single-column index on Z_1 serves lookups by that value. It is not unique,
                 ' so repeated Z_1 values are accepted.
-                ppp &= " (	[Z_1] Asc )  " & vbNewLine
+                Polecenie &= " (	[Z_1] Asc )  " & vbNewLine
                 ' As with the dictionary index, OPTIMIZE_FOR_SEQUENTIAL_KEY needs a server that
                 ' knows the option.
-                ppp &= " With ( PAD_INDEX = OFF, STATISTICS_NORECOMPUTE = OFF, SORT_IN_TEMPDB = OFF, DROP_EXISTING = OFF, ONLINE = OFF, ALLOW_ROW_LOCKS = ON, ALLOW_PAGE_LOCKS = ON, OPTIMIZE_FOR_SEQUENTIAL_KEY = OFF ) On [PRIMARY]; " & vbNewLine
-                ppp &= vbNewLine
-                ppp &= "If EXISTS(SELECT 1 From sys.indexes Where name = 'JK_JPK_KR_PD_ZK_CRC_Nag' And object_id = OBJECT_ID('[dbo].[JK_JPK_KR_PD_ZK]')) " & vbNewLine
-                ppp &= " BEGIN " & vbNewLine
-                ppp &= "    DROP Index [JK_JPK_KR_PD_ZK_CRC_Nag] ON [dbo].[JK_JPK_KR_PD_ZK]; " & vbNewLine
-                ppp &= " End " & vbNewLine
-                ppp &= " SET ANSI_PADDING ON " & vbNewLine
-                ppp &= " CREATE NONCLUSTERED INDEX [JK_JPK_KR_PD_ZK_CRC_Nag] ON [dbo].[JK_JPK_KR_PD_ZK] " & vbNewLine
+                Polecenie &= " With ( PAD_INDEX = OFF, STATISTICS_NORECOMPUTE = OFF, SORT_IN_TEMPDB = OFF, DROP_EXISTING = OFF, ONLINE = OFF, ALLOW_ROW_LOCKS = ON, ALLOW_PAGE_LOCKS = ON, OPTIMIZE_FOR_SEQUENTIAL_KEY = OFF ) On [PRIMARY]; " & vbNewLine
+                Polecenie &= vbNewLine
+                Polecenie &= "If EXISTS(SELECT 1 From sys.indexes Where name = 'JK_JPK_KR_PD_ZK_CRC_Nag' And object_id = OBJECT_ID('[dbo].[JK_JPK_KR_PD_ZK]')) " & vbNewLine
+                Polecenie &= " BEGIN " & vbNewLine
+                Polecenie &= "    DROP Index [JK_JPK_KR_PD_ZK_CRC_Nag] ON [dbo].[JK_JPK_KR_PD_ZK]; " & vbNewLine
+                Polecenie &= " End " & vbNewLine
+                Polecenie &= " SET ANSI_PADDING ON " & vbNewLine
+                Polecenie &= " CREATE NONCLUSTERED INDEX [JK_JPK_KR_PD_ZK_CRC_Nag] ON [dbo].[JK_JPK_KR_PD_ZK] " & vbNewLine
                 ' This index on CRC_Nag serves lookups by that value. It is not unique, so many
                 ' rows may share one CRC_Nag.
-                ppp &= " (	[CRC_Nag] Asc )  " & vbNewLine
-                ppp &= " With ( PAD_INDEX = OFF, STATISTICS_NORECOMPUTE = OFF, SORT_IN_TEMPDB = OFF, DROP_EXISTING = OFF, ONLINE = OFF, ALLOW_ROW_LOCKS = ON, ALLOW_PAGE_LOCKS = ON, OPTIMIZE_FOR_SEQUENTIAL_KEY = OFF ) On [PRIMARY]; " & vbNewLine
+                Polecenie &= " (	[CRC_Nag] Asc )  " & vbNewLine
+                Polecenie &= " With ( PAD_INDEX = OFF, STATISTICS_NORECOMPUTE = OFF, SORT_IN_TEMPDB = OFF, DROP_EXISTING = OFF, ONLINE = OFF, ALLOW_ROW_LOCKS = ON, ALLOW_PAGE_LOCKS = ON, OPTIMIZE_FOR_SEQUENTIAL_KEY = OFF ) On [PRIMARY]; " & vbNewLine
                 ' Both drop-and-create pairs go to the server as a single batch.
-                Tabela_WykonajPolecenie(ppp, False, 0)
+                Tabela_WykonajPolecenie(Polecenie, False, 0)
 
                 ' From here on, this step, with its delete and index rebuild, is skipped for this
                 ' database and program version.
