@@ -298,10 +298,9 @@ Public Module JK_KSeF_Module
             Help_TreeNode_nowy.Text = _JK_Schema_Node_Class.nazwa
             Help_TreeNode_nowy.Opis = _JK_Schema_Node_Class.opis
             Help_TreeNode_nowy.ToolTipText = _JK_Schema_Node_Class.opis
-            Dim Help_TreeNode As JK_Struktury.Help_TreeNode_Class = Help_TreeNode_nowy
-            .Nodes.Add(Help_TreeNode)
+            .Nodes.Add(Help_TreeNode_nowy)
             For Each x As JK_Schema_Node_Class In _JK_Schema_Node_Class.ChildNodes
-                Call JK_TreeView_Wczytaj_From_DGV_ToolTipText_Schema1(Help_TreeNode, x)
+                Call JK_TreeView_Wczytaj_From_DGV_ToolTipText_Schema1(Help_TreeNode_nowy, x)
             Next
         End With
 
