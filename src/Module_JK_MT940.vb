@@ -59,13 +59,13 @@ Public Module Module_JK_MT940
 
         Public Function Wyciagi_Pozycje_Length() As Integer
             If Not IsNothing(Wyciagi) Then
-                Dim _Ilosc_Znakow As Integer = 0
+                Dim _Ilosc_Pozycji As Integer = 0
                 For Each _Wyciag In Wyciagi
                     ' A statement with no entries adds 0, because Pozycje_Wyciagu_Length
                     ' returns 0 for an unset array.
-                    _Ilosc_Znakow += _Wyciag.Pozycje_Wyciagu_Length
+                    _Ilosc_Pozycji += _Wyciag.Pozycje_Wyciagu_Length
                 Next
-                Return _Ilosc_Znakow
+                Return _Ilosc_Pozycji
             Else
                 Return 0
             End If
