@@ -18,7 +18,6 @@ Partial Public Class JK_Struktury
     ''' property with the same name both appear.
     ''' </summary>
     Public Function Oddaj_Pola_Struktury(ByVal struktura As Object) As List(Of Parametry_Struktury)
-        Dim zwrot As List(Of Parametry_Struktury) = Nothing
         Dim List As New List(Of Parametry_Struktury)
         Dim Pola As System.Reflection.FieldInfo() = struktura.GetType().GetFields()
 
@@ -79,8 +78,7 @@ Partial Public Class JK_Struktury
             List.Add(parametr)
         Next
 
-        zwrot = List
-        Return zwrot
+        Return List
 
     End Function
     ''' <summary>
