@@ -39,11 +39,9 @@ Partial Public Class JK_Struktury
             Return _Indeks
         End Function
         Public Function OddajAdres(TypAdresu As Adres._TypAdresu) As Adres
-            Dim _Adres As Adres = Nothing
             ' Array.Find throws ArgumentNullException when Adresy is Nothing. When no address has
             ' this type, it returns a default Adres with Nothing strings and an empty Guid.
-            _Adres = Array.Find(Adresy, Function(s As Adres) s.TypAdresu = TypAdresu)
-            Return _Adres
+            Return Array.Find(Adresy, Function(s As Adres) s.TypAdresu = TypAdresu)
         End Function
         Public Structure Adres
             Public Guid As System.Guid
