@@ -18,7 +18,7 @@ Partial Public Module JK_Module_Optima
 
         ' All lookups run in this new session from the login. The passed _JK_OPT_Sesja is only
         ' handed on to JK_OPT_Dodaj_KNT.
-        Dim _Kontrahent_Nowy_Nr_Opt As Object = _JK_OPT_Login.CreateSession
+        Dim _Sesja_Wyszukiwania As Object = _JK_OPT_Login.CreateSession
 
         ' Spaces and hyphens are removed and single quotes are doubled so the value can sit inside
         ' a quoted filter literal. For example, "123-456-78 90" becomes "1234567890". This form is
@@ -38,7 +38,7 @@ Partial Public Module JK_Module_Optima
                 ' The code filter uses the raw search value with only its quotes doubled and its
                 ' ends trimmed, so hyphens and inner spaces are kept here. The Knt_Kod <> '' part
                 ' stops an empty search value from matching partners that have no code.
-                _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
+                _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
                 ' This line runs only when Item did not throw, so the message always means a
                 ' match.
                 Form_Status_Dodaj_Opis("Znalazłem kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
@@ -55,7 +55,7 @@ Partial Public Module JK_Module_Optima
 
                     Form_Status_Dodaj_Opis("Szukam kontrahenta po Knt_NipPelny: " & _Szukana_Wartosc, False, "", False, False)
                     ' Knt_NipPelny is tried first, then Knt_Nip with the same normalized value.
-                    _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_NipPelny <> '' and Knt_NipPelny = '" & _Nowy_Kontrahent_NIP & "' ")
+                    _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_NipPelny <> '' and Knt_NipPelny = '" & _Nowy_Kontrahent_NIP & "' ")
                     Form_Status_Dodaj_Opis("Znalazłem kontrahenta po Knt_NipPelny: " & _Szukana_Wartosc, False, "", False, False)
 
                 Catch ex2 As Exception
@@ -63,7 +63,7 @@ Partial Public Module JK_Module_Optima
                     Try
 
                         Form_Status_Dodaj_Opis("Szukam kontrahenta po Knt_Nip: " & _Szukana_Wartosc, False, "", False, False)
-                        _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_Nip = '" & _Nowy_Kontrahent_NIP & "' ")
+                        _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_Nip = '" & _Nowy_Kontrahent_NIP & "' ")
                         Form_Status_Dodaj_Opis("Znalazłem kontrahenta po Knt_Nip: " & _Szukana_Wartosc, False, "", False, False)
 
                     Catch ex3 As Exception
@@ -77,7 +77,7 @@ Partial Public Module JK_Module_Optima
                             Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
                             ' The fallback is the record with Knt_KntID = 1, which the messages
                             ' call Nieokreślony.
-                            _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                            _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
                         ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
 
@@ -94,7 +94,7 @@ Partial Public Module JK_Module_Optima
 
                                 Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", False, "", False, False)
                                 Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
-                                _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                                _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
                             End If
 
@@ -120,7 +120,7 @@ Partial Public Module JK_Module_Optima
             Try
 
                 Form_Status_Dodaj_Opis("Szukam kontrahenta po Knt_NipPelny: " & _Szukana_Wartosc, False, "", False, False)
-                _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_NipPelny <> '' and Knt_NipPelny = '" & _Nowy_Kontrahent_NIP & "' ")
+                _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_NipPelny <> '' and Knt_NipPelny = '" & _Nowy_Kontrahent_NIP & "' ")
                 Form_Status_Dodaj_Opis("Znalazłem kontrahenta po Knt_NipPelny: " & _Szukana_Wartosc, False, "", False, False)
 
             Catch ex2 As Exception
@@ -128,7 +128,7 @@ Partial Public Module JK_Module_Optima
                 Try
 
                     Form_Status_Dodaj_Opis("Szukam kontrahenta po Knt_Nip: " & _Szukana_Wartosc, False, "", False, False)
-                    _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_Nip = '" & _Nowy_Kontrahent_NIP & "' ")
+                    _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_Nip = '" & _Nowy_Kontrahent_NIP & "' ")
                     Form_Status_Dodaj_Opis("Znalazłem kontrahenta po Knt_Nip: " & _Szukana_Wartosc, False, "", False, False)
 
                 Catch ex3 As Exception
@@ -142,7 +142,7 @@ Partial Public Module JK_Module_Optima
                     Try
 
                         Form_Status_Dodaj_Opis("Szukam kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
-                        _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
+                        _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
                         Form_Status_Dodaj_Opis("Znalazłem kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
 
                     Catch ex4 As Exception
@@ -151,7 +151,7 @@ Partial Public Module JK_Module_Optima
 
                             Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                             Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
-                            _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                            _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
                         ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
 
@@ -168,7 +168,7 @@ Partial Public Module JK_Module_Optima
 
                                 Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                                 Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
-                                _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                                _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
                             End If
 
@@ -192,7 +192,7 @@ Partial Public Module JK_Module_Optima
             Try
 
                 Form_Status_Dodaj_Opis("Szukam kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
-                _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
+                _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
                 Form_Status_Dodaj_Opis("Znalazłem kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
 
             Catch ex1 As Exception
@@ -201,7 +201,7 @@ Partial Public Module JK_Module_Optima
 
                     Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                     Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
-                    _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                    _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
                 ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
 
@@ -215,7 +215,7 @@ Partial Public Module JK_Module_Optima
 
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
-                        _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                        _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
                     End If
 
@@ -235,7 +235,7 @@ Partial Public Module JK_Module_Optima
             Try
 
                 Form_Status_Dodaj_Opis("Szukam kontrahenta po Knt_NipPelny: " & _Szukana_Wartosc, False, "", False, False)
-                _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_NipPelny <> '' and Knt_NipPelny = '" & _Nowy_Kontrahent_NIP & "' ")
+                _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_NipPelny <> '' and Knt_NipPelny = '" & _Nowy_Kontrahent_NIP & "' ")
                 Form_Status_Dodaj_Opis("Znalazłem kontrahenta po Knt_NipPelny: " & _Szukana_Wartosc, False, "", False, False)
 
             Catch ex2 As Exception
@@ -243,7 +243,7 @@ Partial Public Module JK_Module_Optima
                 Try
 
                     Form_Status_Dodaj_Opis("Szukam kontrahenta po Knt_Nip: " & _Szukana_Wartosc, False, "", False, False)
-                    _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_Nip = '" & _Nowy_Kontrahent_NIP & "' ")
+                    _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_Nip = '" & _Nowy_Kontrahent_NIP & "' ")
                     Form_Status_Dodaj_Opis("Znalazłem kontrahenta po Knt_Nip: " & _Szukana_Wartosc, False, "", False, False)
 
                 Catch ex3 As Exception
@@ -252,7 +252,7 @@ Partial Public Module JK_Module_Optima
 
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
-                        _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                        _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
                     ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
 
@@ -266,7 +266,7 @@ Partial Public Module JK_Module_Optima
 
                             Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", False, "", False, False)
                             Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
-                            _Nowy_Kontrahent = _Kontrahent_Nowy_Nr_Opt.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                            _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
                         End If
 

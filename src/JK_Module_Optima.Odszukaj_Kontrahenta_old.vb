@@ -17,7 +17,7 @@ Partial Public Module JK_Module_Optima
 
         ' All lookups run in this session, created from the login object. _JK_OPT_Sesja is only
         ' handed on to JK_OPT_Dodaj_KNT when a partner is added.
-        Dim _JK_Komorka As Object = _JK_OPT_Login.CreateSession
+        Dim _Sesja_Wyszukiwania As Object = _JK_OPT_Login.CreateSession
 
         ' This normalized form is used only for NIP lookups. Code lookups use _Szukana_Wartosc
         ' with only the outer spaces trimmed, so inner spaces and dashes still count.
@@ -36,7 +36,7 @@ Partial Public Module JK_Module_Optima
                 ' Item throws when no record matches, and the Catch below treats that as "not
                 ' found". Any other failure of this call also ends up in the fallback, not with
                 ' the caller.
-                JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
+                JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
                 ' The "found" line is logged only after Item returns, so it always means a real
                 ' match. It never means the fallback was used.
                 Form_Status_Dodaj_Opis("Znalazłem kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
@@ -51,7 +51,7 @@ Partial Public Module JK_Module_Optima
                     ' The country filter is added only when a country was detected. Without one, a
                     ' bare number matches a partner with any Knt_NipKraj. The Knt_NIP <> '' guard
                     ' stops an empty number from matching partners that have no NIP.
-                    JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_NIP = '" & Nip_eu.Replace("'", "''") & "' " & IIf(Kraj_eu.Trim <> "", " and Knt_NipKraj = '" & Kraj_eu.Replace("'", "''") & "' ", ""))
+                    JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_NIP = '" & Nip_eu.Replace("'", "''") & "' " & IIf(Kraj_eu.Trim <> "", " and Knt_NipKraj = '" & Kraj_eu.Replace("'", "''") & "' ", ""))
                     Form_Status_Dodaj_Opis("Znalazłem kontrahenta po NIP-ie: " & _Szukana_Wartosc, False, "", False, False)
                 Catch exx As Exception
                     If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
@@ -59,7 +59,7 @@ Partial Public Module JK_Module_Optima
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
                         ' Record ID 1 is taken as the undefined partner. This lookup sits inside
                         ' the Catch, so if it fails the exception goes to the caller.
-                        JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                        JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                     ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
                         ' After a NIP miss, adding depends on the NIP taken from the search value.
                         ' After a code miss it depends on _Podmiot.Kod instead. In both cases the
@@ -72,7 +72,7 @@ Partial Public Module JK_Module_Optima
                         Else
                             Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", False, "", False, False)
                             Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
-                            JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                            JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                         End If
                     ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
                         ' This action adds a partner with no check on NIP or code. If the add
@@ -91,7 +91,7 @@ Partial Public Module JK_Module_Optima
             ' NIP first, then code, with the same fallbacks as the code-first order.
             Try
                 Form_Status_Dodaj_Opis("Szukam kontrahenta po NIP-ie: " & _Szukana_Wartosc, False, "", False, False)
-                JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_NIP = '" & Nip_eu.Replace("'", "''") & "' " & IIf(Kraj_eu.Trim <> "", " and Knt_NipKraj = '" & Kraj_eu.Replace("'", "''") & "' ", ""))
+                JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_NIP = '" & Nip_eu.Replace("'", "''") & "' " & IIf(Kraj_eu.Trim <> "", " and Knt_NipKraj = '" & Kraj_eu.Replace("'", "''") & "' ", ""))
                 Form_Status_Dodaj_Opis("Znalazłem kontrahenta po NIP-ie: " & _Szukana_Wartosc, False, "", False, False)
             Catch ex As Exception
                 Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, szukam po Kodzie...", False, "", False, False)
@@ -99,13 +99,13 @@ Partial Public Module JK_Module_Optima
 
                 Try
                     Form_Status_Dodaj_Opis("Szukam kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
-                    JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
+                    JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
                     Form_Status_Dodaj_Opis("Znalazłem kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
                 Catch exx As Exception
                     If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
-                        JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                        JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                     ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
                         ' _Podmiot.Kod must not be Nothing here. Otherwise .Trim throws inside the
                         ' Catch and the exception escapes.
@@ -117,7 +117,7 @@ Partial Public Module JK_Module_Optima
                         Else
                             Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                             Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
-                            JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                            JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                         End If
                     ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
                         JK_OPT_Odszukaj_Kontrahenta_old = JK_OPT_Dodaj_KNT(_JK_OPT_Login, _JK_OPT_Sesja, _Podmiot,
@@ -133,13 +133,13 @@ Partial Public Module JK_Module_Optima
             ' Code only. A miss goes straight to the fallback action, with no NIP attempt.
             Try
                 Form_Status_Dodaj_Opis("Szukam kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
-                JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
+                JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
                 Form_Status_Dodaj_Opis("Znalazłem kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
             Catch ex As Exception
                 If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
                     Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                     Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
-                    JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                    JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                 ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
                     If _Podmiot.Kod.Trim <> "" Then
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, dodam nowego...", False, "", False, False)
@@ -149,7 +149,7 @@ Partial Public Module JK_Module_Optima
                     Else
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
-                        JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                        JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                     End If
                 ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
                     JK_OPT_Odszukaj_Kontrahenta_old = JK_OPT_Dodaj_KNT(_JK_OPT_Login, _JK_OPT_Sesja, _Podmiot,
@@ -164,13 +164,13 @@ Partial Public Module JK_Module_Optima
             ' Any search mode not listed above ends here: NIP only, with no code attempt.
             Try
                 Form_Status_Dodaj_Opis("Szukam kontrahenta po NIP-ie: " & _Szukana_Wartosc, False, "", False, False)
-                JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_NIP = '" & Nip_eu.Replace("'", "''") & "' " & IIf(Kraj_eu.Trim <> "", " and Knt_NipKraj = '" & Kraj_eu.Replace("'", "''") & "' ", ""))
+                JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_NIP = '" & Nip_eu.Replace("'", "''") & "' " & IIf(Kraj_eu.Trim <> "", " and Knt_NipKraj = '" & Kraj_eu.Replace("'", "''") & "' ", ""))
                 Form_Status_Dodaj_Opis("Znalazłem kontrahenta po NIP-ie: " & _Szukana_Wartosc, False, "", False, False)
             Catch ex As Exception
                 If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
                     Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", False, "", False, False)
                     Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
-                    JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                    JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                 ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
                     If Nip_eu.Trim <> "" Then
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, dodam nowego...", False, "", False, False)
@@ -180,7 +180,7 @@ Partial Public Module JK_Module_Optima
                     Else
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
-                        JK_OPT_Odszukaj_Kontrahenta_old = _JK_Komorka.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
+                        JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                     End If
                 ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
                     JK_OPT_Odszukaj_Kontrahenta_old = JK_OPT_Dodaj_KNT(_JK_OPT_Login, _JK_OPT_Sesja, _Podmiot,
