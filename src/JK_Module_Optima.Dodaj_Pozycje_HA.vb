@@ -12,7 +12,7 @@ Partial Public Module JK_Module_Optima
         ' False, so the call returns False.
         Dim _CzyJestTON As Boolean = False
         ' One products collection serves every lookup in the loop.
-        Dim _Towar_Towar As Object = _JK_OPT_Sesja.CreateObject("CDN.Towary")
+        Dim _Towary As Object = _JK_OPT_Sesja.CreateObject("CDN.Towary")
         Try
             '.............................................................................................
             'SPR: czy dokument jest w Buforze
@@ -38,15 +38,15 @@ Partial Public Module JK_Module_Optima
                     ' The search tries the code first, then TwrID, then EAN. Item raises when no
                     ' row matches, which moves the search on to the next key. Single quotes are
                     ' doubled so the value stays one literal inside the filter.
-                    _Znalazlem_Towar = _Towar_Towar.Item("Twr_Kod = '" & Replace(towar.KodTowaru, "'", "''") & "'")
+                    _Znalazlem_Towar = _Towary.Item("Twr_Kod = '" & Replace(towar.KodTowaru, "'", "''") & "'")
                 Catch ex As Exception
                     'PO ID:
                     Try
-                        _Znalazlem_Towar = _Towar_Towar.Item("Twr_TwrID = " & towar.TwrID)
+                        _Znalazlem_Towar = _Towary.Item("Twr_TwrID = " & towar.TwrID)
                     Catch ex3 As Exception
                         'PO EAN
                         Try
-                            _Znalazlem_Towar = _Towar_Towar.Item("Twr_EAN = '" & Replace(towar.EAN, "'", "''") & "'")
+                            _Znalazlem_Towar = _Towary.Item("Twr_EAN = '" & Replace(towar.EAN, "'", "''") & "'")
                             towar.TwrID = _Znalazlem_Towar.ID
                         Catch ex4 As Exception
                             Module_Form_Status.Form_Status_Dodaj_Opis("#C     nie znalazłem towaru: " & towar.KodTowaru &

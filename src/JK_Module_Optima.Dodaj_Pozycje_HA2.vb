@@ -46,7 +46,7 @@ Partial Public Module JK_Module_Optima
         Dim _Fun_Wykonano_Dodanie_Pozycji As Boolean = False
         ' This call sits outside the Try, so a failure here is not caught by this function's
         ' handler.
-        Dim _Fun_Arkusz = _JK_OPT_Sesja.CreateObject("CDN.Towary")
+        Dim _Fun_Towary = _JK_OPT_Sesja.CreateObject("CDN.Towary")
 
         Try
             'sprawdzam czy dokument jest w buforze
@@ -64,12 +64,12 @@ Partial Public Module JK_Module_Optima
                         ' The lookup only checks that the product exists; a failed lookup throws.
                         ' Apostrophes are doubled so the code stays one literal, e.g. O'Neil
                         ' becomes 'O''Neil'. A Nothing code becomes an empty string.
-                        Dim _Fun_ObiektTowaru = _Fun_Arkusz.Item("Twr_Kod = '" & (_Pozycja.KodTowaru & "").Replace("'", "''") & "'")
+                        Dim _Fun_ObiektTowaru = _Fun_Towary.Item("Twr_Kod = '" & (_Pozycja.KodTowaru & "").Replace("'", "''") & "'")
                     Catch ex As Exception
                         ' valrelio nie znam to probowalem znalezc po ID, ale nie zawsze to chodzi...
                         Try
                             ' This ID lookup runs only when the lookup by code threw.
-                            Dim _Fun_ObiektTowaru = _Fun_Arkusz.Item("Twr_TwrID = " & CStr(_Pozycja.TwrID))
+                            Dim _Fun_ObiektTowaru = _Fun_Towary.Item("Twr_TwrID = " & CStr(_Pozycja.TwrID))
                         Catch ex_2 As Exception
                             Form_Status_Dodaj_Opis("#C     nie znalazłem towaru: " & _Pozycja.KodTowaru & " ; Przerywam import dokumentu!")
                             TSL_Status_Ustaw_IkoneTekst(Forma_Wolajaca, Uwaga_24x24, "Nie znalazłem towaru: " & _Pozycja.KodTowaru & vbCrLf & "Przerywam import dokumentu!")
