@@ -10,7 +10,7 @@ Partial Public Module JK_Module_Optima
         ' This is set to True at the start of each item and to False only when a product is not
         ' found. The result is True only if every item was added. An empty _Pozycje leaves it
         ' False, so the call returns False.
-        Dim _CzyJestTON As Boolean = False
+        Dim _CzyJestTowar As Boolean = False
         ' One products collection serves every lookup in the loop.
         Dim _Towary As Object = _JK_OPT_Sesja.CreateObject("CDN.Towary")
         Try
@@ -31,7 +31,7 @@ Partial Public Module JK_Module_Optima
                 Module_Form_Status.Form_Status_Dodaj_Opis_Debug("#S     szukam towar: " & towar.KodTowaru)
                 TSL_Status_Ustaw_IkoneTekst(Forma_Wolajaca, My.Resources.ICO_Szukaj_Formatka_16x16x32bit, "szukam towar: " & towar.KodTowaru)
                 '....................................................................................................................
-                _CzyJestTON = True
+                _CzyJestTowar = True
                 Dim _Znalazlem_Towar As Object = Nothing
                 'PO KODZIE:
                 Try
@@ -56,14 +56,14 @@ Partial Public Module JK_Module_Optima
                             ' The first product that no key finds stops the whole import. Lines
                             ' added for earlier products stay on the document, and the call
                             ' returns False.
-                            _CzyJestTON = False
+                            _CzyJestTowar = False
                             Exit For
                         End Try
                     End Try
                 End Try
                 '....................................................................................................................
                 ':::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::
-                If _CzyJestTON = True Then
+                If _CzyJestTowar = True Then
                     '....................................................................................................................
                     TSL_Status_Ustaw_IkoneTekst(Forma_Wolajaca, My.Resources.STOPY_16x16, "dodaję pozycję dokumentu...")
                     _Pozycja_Optima = _Pozycje_Optima.AddNew        'Przechodze na nowa linie
@@ -181,7 +181,7 @@ Partial Public Module JK_Module_Optima
                     '.................................................................................................................
                 End If
             Next
-            Return _CzyJestTON
+            Return _CzyJestTowar
         Catch ex As Exception
             ' Any error in the loop also returns False. Lines added before the error remain on the
             ' document.
