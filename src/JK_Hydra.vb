@@ -239,8 +239,7 @@ Public Module JK_Hydra
                     ' Bitmaps are converted to Icon so every list entry has the same Ikona type.
                     If entry.Value.[GetType]() Is GetType(Bitmap) Then
                         Dim bmp As Bitmap = CType(entry.Value, Bitmap)
-                        Dim icon1 As Icon = Icon.FromHandle(bmp.GetHicon())
-                        JK_Grid_Typ_Kolumny_IconsList.Add(New JK_Grid_Typ_Kolumny_IconList1 With {.Ikona = CType(icon1, Icon), .Ikona_Name = CStr(entry.Key)})
+                        JK_Grid_Typ_Kolumny_IconsList.Add(New JK_Grid_Typ_Kolumny_IconList1 With {.Ikona = Icon.FromHandle(bmp.GetHicon()), .Ikona_Name = CStr(entry.Key)})
                     End If
                 End If
             Next
