@@ -71,10 +71,7 @@ Partial Public Module JK_Module_Optima
 
                     End Try
 
-                    Dim Pozycja_moja As Boolean = czy_produkt_znaleziony
-
-
-                    If Pozycja_moja = True Then
+                    If czy_produkt_znaleziony = True Then
 
 
                         Form_Pusta_Module.TSL_Status_Ustaw_IkoneTekst(Forma_Wolajaca, My.Resources.STOPY_16x16, "dodaję pozycję dokumentu...", False, False)
