@@ -61,45 +61,45 @@ Partial Public Module JK_Module_Optima
         ' Kod is never used.
         If _Podmiot.Nip.Trim <> "" Or _Podmiot.Kod.ToString.Trim <> "" Then
 
-            Dim insp As Object = Nothing
+            Dim Sesja_Dodawania As Object = Nothing
             Try
 
                 ' Work happens in a new session made from the login, not in _JK_OPT_Sesja. Nothing
-                ' is written until insp.Save.
-                insp = _JK_OPT_Login.CreateSession
-                Dim knt As Object = insp.CreateObject("CDN.Kontrahenci")
+                ' is written until Sesja_Dodawania.Save.
+                Sesja_Dodawania = _JK_OPT_Login.CreateSession
+                Dim knt As Object = Sesja_Dodawania.CreateObject("CDN.Kontrahenci")
 
-                Dim ty As Object = Type.GetType("CDNHeal.Kontrahent")
-                ty = knt.AddNew ' Dodawanie nowego kontrahenta
-                ty.Nazwa1 = _Podmiot.Nazwa1.ToString.Trim
-                ty.Nazwa2 = _Podmiot.Nazwa2.ToString.Trim
-                ty.Nazwa3 = _Podmiot.Nazwa3.ToString.Trim
+                Dim Nowy_Kontrahent As Object = Type.GetType("CDNHeal.Kontrahent")
+                Nowy_Kontrahent = knt.AddNew ' Dodawanie nowego kontrahenta
+                Nowy_Kontrahent.Nazwa1 = _Podmiot.Nazwa1.ToString.Trim
+                Nowy_Kontrahent.Nazwa2 = _Podmiot.Nazwa2.ToString.Trim
+                Nowy_Kontrahent.Nazwa3 = _Podmiot.Nazwa3.ToString.Trim
 
-                ty.Adres.Ulica = _Podmiot.Adres.Ulica.ToString.Trim
-                ty.Adres.NrDomu = _Podmiot.Adres.NrDomu.ToString.Trim
-                ty.Adres.NrLokalu = _Podmiot.Adres.NrLokalu.ToString.Trim
-                ty.Adres.KodPocztowyZKreska = _Podmiot.Adres.KodPocztowy.ToString.Trim
-                ty.Adres.Miasto = _Podmiot.Adres.Miasto.ToString.Trim
-                ty.Adres.Kraj = _Podmiot.Adres.Kraj.ToString.Trim
-                ty.Adres.Dodatkowe = _Podmiot.Adres.AdresDodatkowy.ToString.Trim
-                ty.Telefon = _Podmiot.Adres.Telefon.ToString.Trim
-                ty.Email = _Podmiot.Adres.Email.ToString.Trim
+                Nowy_Kontrahent.Adres.Ulica = _Podmiot.Adres.Ulica.ToString.Trim
+                Nowy_Kontrahent.Adres.NrDomu = _Podmiot.Adres.NrDomu.ToString.Trim
+                Nowy_Kontrahent.Adres.NrLokalu = _Podmiot.Adres.NrLokalu.ToString.Trim
+                Nowy_Kontrahent.Adres.KodPocztowyZKreska = _Podmiot.Adres.KodPocztowy.ToString.Trim
+                Nowy_Kontrahent.Adres.Miasto = _Podmiot.Adres.Miasto.ToString.Trim
+                Nowy_Kontrahent.Adres.Kraj = _Podmiot.Adres.Kraj.ToString.Trim
+                Nowy_Kontrahent.Adres.Dodatkowe = _Podmiot.Adres.AdresDodatkowy.ToString.Trim
+                Nowy_Kontrahent.Telefon = _Podmiot.Adres.Telefon.ToString.Trim
+                Nowy_Kontrahent.Email = _Podmiot.Adres.Email.ToString.Trim
 
-                ty.Export = Ustal_Eksport(_Podmiot)
+                Nowy_Kontrahent.Export = Ustal_Eksport(_Podmiot)
 
                 If _Podmiot.Nip.Trim <> "" Then
 
                     ' Only a NIP that SprawdzNIP accepts (result 1) is stored. A rejected NIP is
                     ' appended to Nazwa3 so the number is kept on the record.
-                    Dim t As Object = ty.NumerNIP.SprawdzNIP(_Podmiot.Nip_Kraj, _Podmiot.Nip)
+                    Dim t As Object = Nowy_Kontrahent.NumerNIP.SprawdzNIP(_Podmiot.Nip_Kraj, _Podmiot.Nip)
                     If t = 1 Then
-                        ty.NumerNIP.NIPKraj = _Podmiot.Nip_Kraj
-                        ty.NumerNIP.NipE = _Podmiot.Nip
-                        ty.Finalny = 0
+                        Nowy_Kontrahent.NumerNIP.NIPKraj = _Podmiot.Nip_Kraj
+                        Nowy_Kontrahent.NumerNIP.NipE = _Podmiot.Nip
+                        Nowy_Kontrahent.Finalny = 0
                     Else
                         Form_Status_Dodaj_Opis("#PBłędny NIP (" + _Podmiot.Nip_Kraj.Trim + _Podmiot.Nip.Trim + ") - pomijam go i dopisuję do nazwy kontrhenta.", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Błędny NIP (" + _Podmiot.Nip_Kraj.Trim + _Podmiot.Nip.Trim + ") - pomijam go i dopisuję do nazwy kontrhenta.", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
-                        ty.Nazwa3 = ty.Nazwa3 & " NIP:" & (_Podmiot.Nip_Kraj + _Podmiot.Nip).ToString.Trim
+                        Nowy_Kontrahent.Nazwa3 = Nowy_Kontrahent.Nazwa3 & " NIP:" & (_Podmiot.Nip_Kraj + _Podmiot.Nip).ToString.Trim
                     End If
 
 
@@ -108,19 +108,19 @@ Partial Public Module JK_Module_Optima
 
                 ' Runs after the NIP step. A country already set from a valid NIP is kept, and a
                 ' blank one is filled from KrajISO, including on the caller's _Podmiot.
-                If ty.KrajISO.Trim <> "" And ty.NumerNIP.NIPKraj.ToString.Trim = "" Then
-                    _Podmiot.Nip_Kraj = ty.KrajISO
-                    ty.NumerNIP.NIPKraj = ty.KrajISO
+                If Nowy_Kontrahent.KrajISO.Trim <> "" And Nowy_Kontrahent.NumerNIP.NIPKraj.ToString.Trim = "" Then
+                    _Podmiot.Nip_Kraj = Nowy_Kontrahent.KrajISO
+                    Nowy_Kontrahent.NumerNIP.NIPKraj = Nowy_Kontrahent.KrajISO
                 End If
 
                 ' Akronim comes from Kod when the flag asks for it, otherwise from Nip_Pelny. Any
                 ' non-blank NIP is used here, even one rejected above.
                 If Jako_Akronim_Uzyj_PodmiotKod Then
                     If _Podmiot.Kod?.ToString.Trim <> "" Then
-                        ty.Akronim = _Podmiot.Kod
+                        Nowy_Kontrahent.Akronim = _Podmiot.Kod
                     Else
                         If _Podmiot.Nip.Trim <> "" Then
-                            ty.Akronim = _Podmiot.Nip_Pelny.Trim
+                            Nowy_Kontrahent.Akronim = _Podmiot.Nip_Pelny.Trim
                         Else
                             ' With no Kod and no NIP, Akronim stays unset, only a warning is
                             ' logged, and the save below still runs.
@@ -132,7 +132,7 @@ Partial Public Module JK_Module_Optima
 
                 Else
                     If _Podmiot.Nip.Trim <> "" Then
-                        ty.Akronim = _Podmiot.Nip_Pelny.Trim
+                        Nowy_Kontrahent.Akronim = _Podmiot.Nip_Pelny.Trim
                     Else
                         Form_Status_Dodaj_Opis("#PBłąd dodawania kontrahenta (błędny NIP oraz brak Kodu): " + IIf(_Podmiot.Nazwa.Trim = "", _Podmiot.Nazwa1.Trim, _Podmiot.Nazwa.Trim) & "|Użyję kontrahenta: !NIEOKREŚLONY!", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Błąd dodawania kontrahenta (błędny NIP oraz brak Kodu): " + IIf(_Podmiot.Nazwa.Trim = "", _Podmiot.Nazwa1.Trim, _Podmiot.Nazwa.Trim) & "|Użyję kontrahenta: !NIEOKREŚLONY!", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
@@ -144,7 +144,7 @@ Partial Public Module JK_Module_Optima
                 ' Dodanie numeru konta bankowego
                 If _Podmiot.Adres.KontoBankowe.Trim <> "" Then
 
-                    Dim SchemaPlatnosci As Object = ty.SchematyPlatnosci
+                    Dim SchemaPlatnosci As Object = Nowy_Kontrahent.SchematyPlatnosci
                     Dim ksb As Object
                     Try
                         ' The account number is cleaned before the lookup, e.g. "12 3456-7801 ..."
@@ -153,11 +153,11 @@ Partial Public Module JK_Module_Optima
                         ' adds a new one.
                         ksb = SchemaPlatnosci.Item(" SPL_RachunekNr0 = '" & _Podmiot.Adres.KontoBankowe.Trim.Replace(" ", "").Replace("-", "").Replace("'", "''") & "' ")
                     Catch ex As Exception
-                        ksb = ty.SchematyPlatnosci.AddNew
+                        ksb = Nowy_Kontrahent.SchematyPlatnosci.AddNew
                         ' The bank acronym is characters 3 to 10 of the cleaned number (Mid is
                         ' 1-based), e.g. "1234567801..." gives "34567801". An exception here is
                         ' outside any inner handler, so the whole add fails.
-                        ksb.Bank = insp.CreateObject("CDN.Banki").item(" BNa_Akronim = '" & Mid(_Podmiot.Adres.KontoBankowe.Trim.Replace(" ", "").Replace("-", ""), 3, 8).Replace("'", "''") & "' ")
+                        ksb.Bank = Sesja_Dodawania.CreateObject("CDN.Banki").item(" BNa_Akronim = '" & Mid(_Podmiot.Adres.KontoBankowe.Trim.Replace(" ", "").Replace("-", ""), 3, 8).Replace("'", "''") & "' ")
                         ksb.RachunekNr = _Podmiot.Adres.KontoBankowe.Trim.Replace(" ", "").Replace("-", "")
                     End Try
 
@@ -171,8 +171,8 @@ Partial Public Module JK_Module_Optima
                             ' Only definitions with DeA_Typ = 2 are matched. A Nothing Kod becomes
                             ' "". A failure logs and skips just this attribute, and the loop and
                             ' the save go on.
-                            Dim _Atrybut_Proto As Object = insp.CreateObject("CDN.DefAtrybuty").Item(" DeA_Typ = 2 and Dea_Kod = '" + If(_Atrybut.Kod, "").Replace("'", "''") + "'")
-                            Dim o As Object = ty.Atrybuty.AddNew
+                            Dim _Atrybut_Proto As Object = Sesja_Dodawania.CreateObject("CDN.DefAtrybuty").Item(" DeA_Typ = 2 and Dea_Kod = '" + If(_Atrybut.Kod, "").Replace("'", "''") + "'")
+                            Dim o As Object = Nowy_Kontrahent.Atrybuty.AddNew
                             o.DeAID = _Atrybut_Proto.ID
                             o.Kod = _Atrybut.Kod
                             o.Wartosc = _Atrybut.Wartosc
@@ -185,16 +185,16 @@ Partial Public Module JK_Module_Optima
                 End If
 
 
-                ' Everything set on ty is saved here in one step. An exception before this line
+                ' Everything set on Nowy_Kontrahent is saved here in one step. An exception before this line
                 ' leaves nothing saved.
-                insp.Save()
+                Sesja_Dodawania.Save()
 
-                Form_Status_Dodaj_Opis("#PDodano kontrahenta: " + IIf(_Podmiot.Nazwa.Trim = "", _Podmiot.Nazwa1.Trim, _Podmiot.Nazwa.Trim) + " , Kod: " + ty.Akronim, False, "", False, False)
-                Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Dodano kontrahenta: " + IIf(_Podmiot.Nazwa.Trim = "", _Podmiot.Nazwa1.Trim, _Podmiot.Nazwa.Trim) + " , Kod: " + ty.Akronim, JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.OK, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
+                Form_Status_Dodaj_Opis("#PDodano kontrahenta: " + IIf(_Podmiot.Nazwa.Trim = "", _Podmiot.Nazwa1.Trim, _Podmiot.Nazwa.Trim) + " , Kod: " + Nowy_Kontrahent.Akronim, False, "", False, False)
+                Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Dodano kontrahenta: " + IIf(_Podmiot.Nazwa.Trim = "", _Podmiot.Nazwa1.Trim, _Podmiot.Nazwa.Trim) + " , Kod: " + Nowy_Kontrahent.Akronim, JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.OK, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
 
                 ' The saved record is read again by ID in the caller's session, so the returned
-                ' object belongs to _JK_OPT_Sesja, not to insp.
-                _Odp = _JK_OPT_Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_KntID = " & ty.id & " ")
+                ' object belongs to _JK_OPT_Sesja, not to Sesja_Dodawania.
+                _Odp = _JK_OPT_Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_KntID = " & Nowy_Kontrahent.id & " ")
 
             Catch ex As Exception
                 ' Any failure above ends here with _Odp still Nothing.
@@ -212,7 +212,7 @@ Partial Public Module JK_Module_Optima
                     JK_Stop("BEZ Użyj nieokreślonego")
                 End If
             Finally
-                If insp IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(insp) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(insp)
+                If Sesja_Dodawania IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(Sesja_Dodawania) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(Sesja_Dodawania)
             End Try
         Else
             ' Neither NIP nor Kod was given, so no COM object is created and Nothing is returned.
