@@ -66,9 +66,9 @@ Partial Public Module JK_Module_Optima
                     ' The NIP check runs through the record with Knt_KntID = 1. Only a result of 1
                     ' lets the partner be found or created; any other result falls back to the
                     ' unspecified partner.
-                    Dim Duplikat = Kontrahenci.Item(" Knt_Kntid = 1 ").NumerNIP.SprawdzNIP(_Podmiot.Nip_Kraj, _Podmiot.Nip)
+                    Dim Wynik_Sprawdzenia_NIP = Kontrahenci.Item(" Knt_Kntid = 1 ").NumerNIP.SprawdzNIP(_Podmiot.Nip_Kraj, _Podmiot.Nip)
 
-                    Select Case Duplikat
+                    Select Case Wynik_Sprawdzenia_NIP
                         Case 1
                             ' The match is on Knt_Nip alone, not the country code. Quotes are
                             ' doubled so the NIP can sit inside the SQL literal.
