@@ -113,10 +113,10 @@ Partial Public Module JK_Module_Optima
                 Dim Juz_zaliczki As Double = 0
                 For Each x As DataRow In lista_zaliczek.Rows
                     Juz_zaliczki += x("trv_nettowal") + x("trv_vatwal")
-                    Dim ttt = Tabela_Select("trn_Bufor, trn_NumerPelny", "cdn.tranag", " trn_trnid = " & x("trn_trnid"), "", False, 0)
-                    If ttt.Rows.Count > 0 Then
-                        If ttt.Rows(0)("trn_Bufor") = 1 Then
-                            Return New Wynik With {.za = "#CDokument " & ttt.Rows(0)("trn_NumerPelny") & " jest w buforze! Dodanie kolejnej zaliczki jest niemożliwe!", .new_ID = -1}
+                    Dim Tabela_Zaliczki = Tabela_Select("trn_Bufor, trn_NumerPelny", "cdn.tranag", " trn_trnid = " & x("trn_trnid"), "", False, 0)
+                    If Tabela_Zaliczki.Rows.Count > 0 Then
+                        If Tabela_Zaliczki.Rows(0)("trn_Bufor") = 1 Then
+                            Return New Wynik With {.za = "#CDokument " & Tabela_Zaliczki.Rows(0)("trn_NumerPelny") & " jest w buforze! Dodanie kolejnej zaliczki jest niemożliwe!", .new_ID = -1}
                         End If
                     End If
                 Next
