@@ -81,14 +81,12 @@ Partial Public Module JK_Module_Optima
                     ' When no new ID comes back, it is read from the last relation to a document
                     ' of the target type.
                     If NEW_ID_Dokumentu = 0 Then
-                        Dim Relacje As Object = Dokument.Relacje
-                        Dim rs As Object = Relacje.Recordset
+                        Dim rs As Object = Dokument.Relacje.Recordset
                         rs.Filter = " trr_trnid = " & Dokument.ID & " and trr_fatyp = " & _NEW_TrN_TypDokumentu
                         rs.MoveLast()
-                        Dim tab = rs.GetRows
                         ' GetRows returns fields by rows and starts at the current record, so
                         ' after MoveLast, (4, 0) is field 4 of the last relation.
-                        NEW_ID_Dokumentu = DirectCast(CType(tab, Object(,))(4, 0), Integer)
+                        NEW_ID_Dokumentu = DirectCast(CType(rs.GetRows, Object(,))(4, 0), Integer)
                     End If
 
                     Return New Wynik With {.za = "Przekształcono dokument poprawnie.", .new_ID = NEW_ID_Dokumentu}
