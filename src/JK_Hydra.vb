@@ -52,8 +52,8 @@ Public Module JK_Hydra
         ' Update first. A zero result is taken to mean no row matched the four key columns, and
         ' only then is a row inserted. Pro_Value must not be Nothing, because .Replace is called
         ' on the instance.
-        Dim LL As Integer = Tabela_WykonajPolecenie("UPDATE JK_H_Pro set JK_H_Pro_Value = N'" & Pro_Value.Replace("'", "''") & "' WHERE (JK_H_Pro_Aplikacja = N'" & Replace(Aplikacja, "'", "''") & "') and (JK_H_Pro_Formatka = N'" & Replace(Formatka, "'", "''") & "') and (JK_H_Pro_Grid_Nazwa = N'" & Replace(Element, "'", "''") & "') and (JK_H_Pro_Name = N'" & Replace(Pro_Name, "'", "''") & "') ", _Czy_Konfiguracja)
-        If LL = 0 Then
+        Dim Zmienione_Wiersze As Integer = Tabela_WykonajPolecenie("UPDATE JK_H_Pro set JK_H_Pro_Value = N'" & Pro_Value.Replace("'", "''") & "' WHERE (JK_H_Pro_Aplikacja = N'" & Replace(Aplikacja, "'", "''") & "') and (JK_H_Pro_Formatka = N'" & Replace(Formatka, "'", "''") & "') and (JK_H_Pro_Grid_Nazwa = N'" & Replace(Element, "'", "''") & "') and (JK_H_Pro_Name = N'" & Replace(Pro_Name, "'", "''") & "') ", _Czy_Konfiguracja)
+        If Zmienione_Wiersze = 0 Then
             ' Passes the same _Czy_Konfiguracja as the update, so both statements target the same
             ' database. Single quotes are doubled so the values stay inside their T-SQL literals.
             Tabela_WykonajPolecenie("INSERT INTO JK_H_Pro (JK_H_Pro_Aplikacja, JK_H_Pro_Formatka, JK_H_Pro_Grid_Nazwa, JK_H_Pro_Name, JK_H_Pro_Value) VALUES (N'" & Replace(Aplikacja, "'", "''") & "', N'" & Replace(Formatka, "'", "''") & "',N'" & Replace(Element, "'", "''") & "', N'" & Replace(Pro_Name, "'", "''") & "', N'" & Pro_Value.Replace("'", "''") & "')", _Czy_Konfiguracja)
