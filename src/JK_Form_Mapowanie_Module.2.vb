@@ -139,7 +139,7 @@ Public Module JK_Form_Mapowanie_Module
 
             Dim czy_jest = Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)
 
-            If CBool(czy_jest) Then
+            If czy_jest Then
 
                 Dim dt_JK_Mapowania As DataTable
                 If _Odwrotne_Mapowanie Then
@@ -255,7 +255,7 @@ Public Module JK_Form_Mapowanie_Module
 
                 ' The lookup starts over only when the dialog has created the mapping table;
                 ' otherwise the default FPL, or the input when the default is blank, is returned.
-                If CBool(Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)) Then
+                If Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF) Then
                     Return Oddaj_Mapowanie_Formy_Platnosci(_FPL, _Domyslna_FPL, "Mapowanie form platności <Kasa^gotówka#Bank^przelew>", "Kasa^gotówka#Bank^przelew", _Odwrotne_Mapowanie)
                 End If
                 If _Domyslna_FPL.Trim <> "" Then Return _Domyslna_FPL.ToUpper
@@ -307,7 +307,7 @@ Public Module JK_Form_Mapowanie_Module
 
         Dim czy_jest = Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)
 
-        If CBool(czy_jest) Then
+        If czy_jest Then
 
             Dim dt_JK_Mapowania As DataTable
             If _Odwrotne_Mapowanie Then
@@ -511,7 +511,7 @@ Public Module JK_Form_Mapowanie_Module
             ' The lookup starts over with the literal registry name and default, as in the table
             ' branch, only when the dialog has created the mapping table; otherwise the fallback
             ' unit is returned.
-            If CBool(Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)) Then
+            If Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF) Then
                 Return Oddaj_Mapowanie_JM(_JM, _JM_valrelio_nie_znalazlem, "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", "PCE^SZT#L^LITR#L.^LITR", _Odwrotne_Mapowanie)
             End If
             Return _JM_valrelio_nie_znalazlem
