@@ -137,9 +137,7 @@ Public Module JK_Form_Mapowanie_Module
         ' dialog are never involved.
         If JK_Stop("Oddaj_Mapowanie_Formy_Platnosci ok - nowa funkcjonalnosc !!!") Then
 
-            Dim czy_jest = Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)
-
-            If czy_jest Then
+            If Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF) Then
 
                 Dim dt_JK_Mapowania As DataTable
                 If _Odwrotne_Mapowanie Then
@@ -305,9 +303,7 @@ Public Module JK_Form_Mapowanie_Module
         _JM = _JM.ToUpper
         _JM_valrelio_nie_znalazlem = _JM_valrelio_nie_znalazlem.ToUpper
 
-        Dim czy_jest = Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)
-
-        If czy_jest Then
+        If Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF) Then
 
             Dim dt_JK_Mapowania As DataTable
             If _Odwrotne_Mapowanie Then
