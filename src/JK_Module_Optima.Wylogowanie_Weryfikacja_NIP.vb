@@ -102,7 +102,7 @@ Partial Public Module JK_Module_Optima
         ' A blank country means a Polish number, checked by checksum only.
         If kodKraju.Trim() <> "" Then
 
-            Dim wzorcePlikow As New Dictionary(Of String, String) From {
+            Dim wzorceNIP As New Dictionary(Of String, String) From {
                 {"AT", "^U\d{8}$"}, {"BE", "^[01]\d{9}$"}, {"BG", "^\d{9,10}$"}, {"HR", "^\d{11}$"},
                 {"CY", "^\d{8}[A-Z]$"}, {"CZ", "^\d{8,10}$"}, {"DK", "^\d{8}$"}, {"EE", "^\d{9}$"},
                 {"FI", "^\d{8}$"}, {"FR", "^[A-Z0-9]{2}\d{9}$"}, {"GR", "^\d{9}$"}, {"ES", "^[A-Z0-9]\d{7}[A-Z0-9]$"},
@@ -115,8 +115,8 @@ Partial Public Module JK_Module_Optima
             ' EL is the EU VAT prefix for Greece.
             If kodKraju = "EL" Then kodKraju = "GR"
 
-            If wzorcePlikow.ContainsKey(kodKraju) Then
-                If Not Text.RegularExpressions.Regex.IsMatch(nip, wzorcePlikow(kodKraju)) Then
+            If wzorceNIP.ContainsKey(kodKraju) Then
+                If Not Text.RegularExpressions.Regex.IsMatch(nip, wzorceNIP(kodKraju)) Then
                     Return False
                 End If
 
