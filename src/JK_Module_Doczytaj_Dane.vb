@@ -95,11 +95,11 @@ Public Class JK_Module_Doczytaj_Dane_Class
                                                                         End Sub))
 
                 Dim Licznik As Integer = 0
-                Dim _Daty As New DataTable
+                Dim _Dane As New DataTable
                 ' Example with Where "Aktywny=1", key "ID" and last key 120: the condition becomes
                 ' "Aktywny=1 and (ID>120)", sorted by ID, at most 50 rows. Without ascending key
                 ' order a batch could skip rows.
-                _Daty = Module_JK_Tabele.Tabela_Select(" top(50) " _
+                _Dane = Module_JK_Tabele.Tabela_Select(" top(50) " _
                                                         & _Zapytanie_SQL_Select, _Zapytanie_SQL_From,
                                                         _Zapytanie_SQL_Where + IIf(_Zapytanie_SQL_Where <> "", " and ", "") _
                                                           & "(" _
@@ -107,11 +107,11 @@ Public Class JK_Module_Doczytaj_Dane_Class
                                                           & _Ostatnie_ID & ")" _
                                                          , _JK_Grid_Kolumna_Index_DataProperty _
                                                         , False, 0)
-                For Licznik = 0 To _Daty.Rows.Count - 1
+                For Licznik = 0 To _Dane.Rows.Count - 1
 
                     ' Rows.Add with an ItemArray fills by position, so the query's column order
                     ' must match the bound table's columns.
-                    _Wolajacy.Invoke(New System.Windows.Forms.MethodInvoker(Sub() _Wolajacy.DataSource.Rows.Add(_Daty.Rows(Licznik).ItemArray)))
+                    _Wolajacy.Invoke(New System.Windows.Forms.MethodInvoker(Sub() _Wolajacy.DataSource.Rows.Add(_Dane.Rows(Licznik).ItemArray)))
                     ' With 10 ms per row plus 50 ms per pass, a full batch of 50 rows takes at
                     ' least 550 ms.
                     System.Threading.Thread.Sleep(10)
@@ -168,15 +168,15 @@ Public Module JK_Module_Doczytaj_Dane
                 _Ostatnie_ID = 0
             End If
             Dim Licznik As Integer = 0
-            Dim _Daty As New DataTable
+            Dim _Dane As New DataTable
             ' -1 loads everything matching the Where text, with no top and no key filter.
             If _ile = -1 Then
-                _Daty = Module_JK_Tabele.Tabela_Select(Zapytanie_SQL_Select, Zapytanie_SQL_From,
+                _Dane = Module_JK_Tabele.Tabela_Select(Zapytanie_SQL_Select, Zapytanie_SQL_From,
                                                             Zapytanie_SQL_Where,
                                                              Pole_ID _
                                                                 , _Uzyj_Bazy_Konfiguracji, 0)
             Else
-                _Daty = Module_JK_Tabele.Tabela_Select(" top(" & _ile & ") " _
+                _Dane = Module_JK_Tabele.Tabela_Select(" top(" & _ile & ") " _
                                                             & Zapytanie_SQL_Select, Zapytanie_SQL_From,
                                                             Zapytanie_SQL_Where + IIf(Zapytanie_SQL_Where <> "", " and ", "") _
                                                               & "(" _
@@ -202,13 +202,13 @@ Public Module JK_Module_Doczytaj_Dane
             ' any constraint violation surfaces.
             Tabela_Danych.BeginLoadData()
             Dim dr As DataRow
-            For Licznik = 0 To _Daty.Rows.Count - 1
+            For Licznik = 0 To _Dane.Rows.Count - 1
                 dr = Tabela_Danych.NewRow()
                 ' Values are copied by name. Every column of Tabela_Danych must exist in the
                 ' result, and extra result columns are ignored.
                 For Each kol As DataColumn In Tabela_Danych.Columns
 
-                    dr(kol.ColumnName) = _Daty.Rows(Licznik).Item(kol.ColumnName)
+                    dr(kol.ColumnName) = _Dane.Rows(Licznik).Item(kol.ColumnName)
 
                 Next ' For Each kol As DataColumn In Tabela_Danych.Columns
 
@@ -246,15 +246,15 @@ Public Module JK_Module_Doczytaj_Dane
                 _Ostatnie_ID = 0
             End If
             Dim Licznik As Integer = 0
-            Dim _Daty As New DataTable
+            Dim _Dane As New DataTable
             If _ile = -1 Then
-                _Daty = Tabela_WykonajPolecenie_ExecuteReader(Zapytanie_SQL _
+                _Dane = Tabela_WykonajPolecenie_ExecuteReader(Zapytanie_SQL _
                                                                   , _Uzyj_Bazy_Konfiguracji, 0)
             Else
                 ' The key condition is appended straight after Zapytanie_SQL with no separator, so
                 ' the text must end where a condition can follow. With -1 the text is passed
                 ' unchanged.
-                _Daty = Tabela_WykonajPolecenie_ExecuteReader(" top(" & _ile & ") " _
+                _Dane = Tabela_WykonajPolecenie_ExecuteReader(" top(" & _ile & ") " _
                                                                   & Zapytanie_SQL & "(" _
                                                                   & Pole_ID & ">" _
                                                                   & _Ostatnie_ID & ")" _
@@ -262,11 +262,11 @@ Public Module JK_Module_Doczytaj_Dane
 
             End If
             Dim dr As DataRow
-            For Licznik = 0 To _Daty.Rows.Count - 1
+            For Licznik = 0 To _Dane.Rows.Count - 1
                 dr = Tabela_Danych.NewRow()
                 For Each kol As DataColumn In Tabela_Danych.Columns
 
-                    dr(kol.ColumnName) = _Daty.Rows(Licznik).Item(kol.ColumnName)
+                    dr(kol.ColumnName) = _Dane.Rows(Licznik).Item(kol.ColumnName)
 
                 Next ' For Each kol As DataColumn In Tabela_Danych.Columns
                 Tabela_Danych.Rows.Add(dr)
