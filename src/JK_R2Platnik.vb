@@ -43,10 +43,8 @@ Public Module JK_R2Platnik
 
                 ' Matches Dekrety at any depth. Each child is one document and each grandchild one
                 ' of its fields.
-                Dim _XmlElement As XmlNodeList = _PK_Plik_DAT_Document.GetElementsByTagName("Dekrety")
-
-                For Each nodeList As XmlElement In _XmlElement
-                    For Each _PK_Dokument_Plik_DAT As XmlElement In nodeList.ChildNodes
+                For Each _Dekrety As XmlElement In _PK_Plik_DAT_Document.GetElementsByTagName("Dekrety")
+                    For Each _PK_Dokument_Plik_DAT As XmlElement In _Dekrety.ChildNodes
 
 
                         Dim _Dokument_PK As New JK_Struktury.Dokumenty_PK.Dokument_PK
