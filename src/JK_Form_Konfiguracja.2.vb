@@ -644,16 +644,16 @@ Public Class JK_Form_Konfiguracja
 
     Private Sub TextBox_Powiadomienia_LostFocus(sender As Object, e As EventArgs) Handles TextBox_Powiadomienia.LostFocus
         Try
-            Dim AA As String = TextBox_Powiadomienia.Text.Trim.Replace(" ", ";").Replace(",", "; ").Replace(vbCrLf, "; ").Replace(vbCr, "; ").Replace(vbLf, "; ")
-            Dim Tbl() As String = AA.Split(";")
-            AA = ""
+            Dim Tekst As String = TextBox_Powiadomienia.Text.Trim.Replace(" ", ";").Replace(",", "; ").Replace(vbCrLf, "; ").Replace(vbCr, "; ").Replace(vbLf, "; ")
+            Dim Tbl() As String = Tekst.Split(";")
+            Tekst = ""
 
             For Each _Item As String In Tbl
                 If _Item.Trim <> "" Then
-                    AA &= IIf(AA.Trim <> "", "; ", "") & _Item.Trim
+                    Tekst &= IIf(Tekst.Trim <> "", "; ", "") & _Item.Trim
                 End If
             Next
-            TextBox_Powiadomienia.Text = AA
+            TextBox_Powiadomienia.Text = Tekst
             Try
                 ' Same rule as save: every address in the joined text must parse. The outer Try
                 ' discards any other exception.
@@ -726,8 +726,8 @@ Public Class JK_Form_Konfiguracja
                 ' Ip stops at the first case-insensitive match. With no match it equals the
                 ' length, and the first allowed value is used instead. Example: with allowed
                 ' values {"Tak","Nie"}, "nie" gives 1 and "x" gives 0.
-                For Each AAjx As String In DirectCast(Wartosc_Check, String())
-                    If AAjx.Trim.ToUpper = Wartosc_Cell.ToString.Trim.ToUpper Then
+                For Each Wartosc As String In DirectCast(Wartosc_Check, String())
+                    If Wartosc.Trim.ToUpper = Wartosc_Cell.ToString.Trim.ToUpper Then
                         Exit For
                     End If
                     Ip += 1
@@ -752,12 +752,12 @@ Public Class JK_Form_Konfiguracja
 
                     ' Allowed values may be plain strings or {value, name} arrays. Any other
                     ' element is skipped.
-                    For Each AAjx In Wartosc_Check
+                    For Each Wartosc In Wartosc_Check
                         Dim In_Item As Integer
-                        If TypeOf AAjx Is String Then
-                            In_Item = Check_Box_List.Item_Add(New ListItem With {.Value = AAjx, .Name = AAjx}, ListaWartosci.Contains(AAjx.ToString.ToUpper.Trim))
-                        ElseIf TypeOf AAjx Is Array Then
-                            In_Item = Check_Box_List.Item_Add(New ListItem With {.Value = AAjx(0), .Name = AAjx(1)}, ListaWartosci.Contains(AAjx(0).ToString.ToUpper.Trim))
+                        If TypeOf Wartosc Is String Then
+                            In_Item = Check_Box_List.Item_Add(New ListItem With {.Value = Wartosc, .Name = Wartosc}, ListaWartosci.Contains(Wartosc.ToString.ToUpper.Trim))
+                        ElseIf TypeOf Wartosc Is Array Then
+                            In_Item = Check_Box_List.Item_Add(New ListItem With {.Value = Wartosc(0), .Name = Wartosc(1)}, ListaWartosci.Contains(Wartosc(0).ToString.ToUpper.Trim))
                         Else
 
                         End If
