@@ -3,15 +3,15 @@ Public Class JK_Form_Zegar
     Public Event ValueChanged(ByVal e As EventArgs)
     Public Event DateChanged(ByVal e As EventArgs)
 
-    Public Sub DateChanged11(ByVal e As EventArgs)
+    Public Sub OnDateChanged(ByVal e As EventArgs)
         RaiseEvent DateChanged(e)
     End Sub
 
     Private czy_ValueChange As Boolean = False
-    Private WithEvents pppDate As New DateTimePicker With {.Format = DateTimePickerFormat.Custom, .CustomFormat = "yyyy-MM-dd HH:mm:ss",
+    Private WithEvents DateTimePicker_Value As New DateTimePicker With {.Format = DateTimePickerFormat.Custom, .CustomFormat = "yyyy-MM-dd HH:mm:ss",
                                                             .MinDate = CDate("1800-01-01 00:00:00"),
                                                             .MaxDate = CDate("3000-12-31 23:59:59")}
-    Private Sub pppDate_ValueChanged(sender As Object, e As EventArgs) Handles pppDate.ValueChanged
+    Private Sub DateTimePicker_Value_ValueChanged(sender As Object, e As EventArgs) Handles DateTimePicker_Value.ValueChanged
         RaiseEvent DateChanged(e)
         RaiseEvent ValueChanged(e)
     End Sub
@@ -29,13 +29,13 @@ Public Class JK_Form_Zegar
             If czy_ValueChange Then Return
             czy_ValueChange = True
             _Value = value
-            ' Years below 1800 are moved to 1 January 1800, keeping the time, because pppDate
+            ' Years below 1800 are moved to 1 January 1800, keeping the time, because DateTimePicker_Value
             ' rejects values under its MinDate. Example: the default 0001-01-01 14:30 becomes
             ' 1800-01-01 14:30.
             If _Value.Year < 1800 Then _Value = New Date(1800, 1, 1, value.Hour, value.Minute, value.Second)
-            ' DateChanged and ValueChanged come from pppDate, so they are raised only when the
+            ' DateChanged and ValueChanged come from DateTimePicker_Value, so they are raised only when the
             ' assigned value differs from the one it holds.
-            pppDate.Value = _Value
+            DateTimePicker_Value.Value = _Value
             TextBox_Godzina.Text = Format(_Value.Hour, "00")
             TextBox_Godzina.Select(0, 0)
             TextBox_Minuta.Text = Format(_Value.Minute, "00")
