@@ -95,7 +95,7 @@ Public Class JK_Form_Logowanie
     End Sub
 
     Private Sub TextBox_Haslo_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox_Haslo.KeyPress
-        If e.KeyChar = Chr(13) Or e.KeyChar = vbCr Then Button_OK_Click(sender, e)
+        If e.KeyChar = vbCr Then Button_OK_Click(sender, e)
     End Sub
 
     Private Sub TextBox_Haslo_TextChanged(sender As Object, e As EventArgs) Handles TextBox_Haslo.TextChanged

@@ -193,7 +193,7 @@ Public Class JK_Form_Logowanie_Kafelki
 
     Private Sub TextBox_Haslo_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox_Haslo.KeyPress
         ' Enter in the password box submits like the OK button.
-        If e.KeyChar = Chr(13) Or e.KeyChar = vbCr Then
+        If e.KeyChar = vbCr Then
             Button_OK_Click(sender, e)
         End If
     End Sub
