@@ -1,13 +1,13 @@
 Public Class JK_Form_AutorMini
     '
-    Private Sub JK_Form_Autor_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
+    Private Sub JK_Form_AutorMini_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
         Handles Me.KeyDown
         ' KeyPreview is on, so these keys close the window even while a link label has focus.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Return Or e.KeyCode = Keys.Escape Then
             Me.Close()
         End If
     End Sub
-    Private Sub Form_Autor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub JK_Form_AutorMini_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = JK_Form_Autor_Text
         '
         Using domyslnyLogo As Image = My.Resources.JK_soft

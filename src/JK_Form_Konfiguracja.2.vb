@@ -20,7 +20,7 @@ Public Class JK_Form_Konfiguracja
     ''' element returned by the application-wide lookup, then to a fixed default. Tabs other than
     ''' "Serwer" are removed here and added back one at a time by Dalej.
     ''' </summary>
-    Private Sub Form_Log_Serwer_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub JK_Form_Konfiguracja_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.Icon = JK_Ikona_Programu
         TSSL_Autor.Image = JK_Ikona_Programu.ToBitmap
         SS_Dolny.Visible = False

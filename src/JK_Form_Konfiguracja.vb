@@ -22,7 +22,7 @@ Public Class JK_Form_Konfiguracja
     ''' applications' stored values and then to fixed defaults. Without SQL, the server page is
     ''' dropped.
     ''' </summary>
-    Private Sub Form_Log_Serwer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub JK_Form_Konfiguracja_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = JK_Module1.JK_Ikona_Programu
         TSSL_Autor.Image = JK_Module1.JK_Ikona_Programu.ToBitmap
         TSSL_ZaplacZaAplikacje.Visible = False

@@ -52,7 +52,7 @@ Public Class JK_Form_ListBox
 
     End Sub
 
-    Private Sub JK_Form_CheckedListBox_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub JK_Form_ListBox_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         If Form_Text.Trim <> "" Then
             SS_Gorny.Items("TSS_Form_Text").Text = Form_Text
@@ -68,13 +68,13 @@ Public Class JK_Form_ListBox
     End Sub
 
 
-    Private Sub ListBox1_KeyDown(sender As Object, e As KeyEventArgs) Handles ListBox.KeyDown
+    Private Sub ListBox_KeyDown(sender As Object, e As KeyEventArgs) Handles ListBox.KeyDown
         If e.KeyCode = Keys.Escape Then
             Me.Close()
         End If
 
     End Sub
-    Private Sub ListBox1_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles ListBox.MouseDoubleClick
+    Private Sub ListBox_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles ListBox.MouseDoubleClick
 
         ' Double-clicking empty space with nothing selected does not close the dialog.
         If ListBox.SelectedIndex > -1 Then
@@ -82,7 +82,7 @@ Public Class JK_Form_ListBox
         End If
     End Sub
 
-    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox.SelectedIndexChanged
+    Private Sub ListBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox.SelectedIndexChanged
         ' The designer starts Button_OK disabled; like the double click, it needs a selected item.
         Button_OK.Enabled = ListBox.SelectedIndex > -1
     End Sub

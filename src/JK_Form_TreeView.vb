@@ -12,7 +12,7 @@ Public Class JK_Form_TreeView
         Dim _ID As Integer
     End Structure
     '
-    Private Sub JK_Form_CheckedListBox_FormClosing(ByVal sender As Object,
+    Private Sub JK_Form_TreeView_FormClosing(ByVal sender As Object,
                                                   ByVal e As System.Windows.Forms.FormClosingEventArgs) _
                                                   Handles Me.FormClosing
     End Sub

@@ -18,7 +18,7 @@ Public Class JK_Form_WprowadzMemo
         Me.Refresh()
     End Sub
 
-    Private Sub JK_Form_Wprowadz_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub JK_Form_WprowadzMemo_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         Rejestr_Zapisz("JK_Form_Wprowadz_Position", Me.Left & "," & Me.Top, False)
     End Sub
 

@@ -13,7 +13,7 @@ Public Class JK_Form_Wprowadz_Data
     End Sub
 
 
-    Private Sub JK_Form_Wprowadz_Liczba_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub JK_Form_Wprowadz_Data_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' Runs on every close, OK or Cancel, under the key Load reads.
         Rejestr_Zapisz("JK_Form_Wprowadz_Data", Me.Left & "," & Me.Top, False)
     End Sub

@@ -24,7 +24,7 @@ Public Class JK_Form_Wprowadz_Lista
         Me.Height = 169
         Me.Refresh()
     End Sub
-    Private Sub JK_Form_Wprowadz_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub JK_Form_Wprowadz_Lista_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Rejestr_Zapisz("JK_Form_Wprowadz_Lista", Me.Left & "," & Me.Top, False)
     End Sub
 
