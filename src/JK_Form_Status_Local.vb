@@ -1024,32 +1024,32 @@ Public Class JK_Form_Status_Local
 
         ' Nodes.Find matches Name, which holds the ID, across all levels. The first match is used.
         If znalezione.Length > 0 Then
-            Dim noweWezel As TreeNode = znalezione(0)
+            Dim wezelDoAktualizacji As TreeNode = znalezione(0)
 
             ' Zachowanie znacznika czasu z tekstu węzła
             Dim stareNaglowkiKomunikatu As String = ""
             ' Any text starting with "[" and containing "]" counts as prefixed. The prefix runs up
             ' to "]" plus one more character, e.g. "[yyyy-MM-dd HH:mm:ss] Copy" keeps "[yyyy-MM-dd
             ' HH:mm:ss] ".
-            If noweWezel.Text.StartsWith("[") AndAlso noweWezel.Text.Contains("]") Then
-                stareNaglowkiKomunikatu = noweWezel.Text.Substring(0, noweWezel.Text.IndexOf("]") + 2)
+            If wezelDoAktualizacji.Text.StartsWith("[") AndAlso wezelDoAktualizacji.Text.Contains("]") Then
+                stareNaglowkiKomunikatu = wezelDoAktualizacji.Text.Substring(0, wezelDoAktualizacji.Text.IndexOf("]") + 2)
             Else
                 stareNaglowkiKomunikatu = $"[{czasAktualizacji}] "
             End If
 
-            noweWezel.Text = stareNaglowkiKomunikatu & nowyKomunikat
-            noweWezel.Tag = nowyStatus
+            wezelDoAktualizacji.Text = stareNaglowkiKomunikatu & nowyKomunikat
+            wezelDoAktualizacji.Tag = nowyStatus
             Dim idx As Integer = PobierzIndeksIkony(nowyStatus)
-            noweWezel.ImageIndex = idx
-            noweWezel.SelectedImageIndex = idx
+            wezelDoAktualizacji.ImageIndex = idx
+            wezelDoAktualizacji.SelectedImageIndex = idx
 
-            UstawKolorWezla(noweWezel, nowyStatus)
-            PropagujStatusWGorePnia(noweWezel)
+            UstawKolorWezla(wezelDoAktualizacji, nowyStatus)
+            PropagujStatusWGorePnia(wezelDoAktualizacji)
 
             ' The header is the group the node stands in (its parent's text without the time
             ' prefix), so a reload puts the updated entry back into that group.
-            If noweWezel.Parent IsNot Nothing Then
-                historiaPoprzednika = noweWezel.Parent.Text
+            If wezelDoAktualizacji.Parent IsNot Nothing Then
+                historiaPoprzednika = wezelDoAktualizacji.Parent.Text
                 If historiaPoprzednika.StartsWith("[") AndAlso historiaPoprzednika.Contains("]") Then historiaPoprzednika = historiaPoprzednika.Substring(historiaPoprzednika.IndexOf("]") + 2)
             End If
         End If
