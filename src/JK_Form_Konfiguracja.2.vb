@@ -59,15 +59,15 @@ Public Class JK_Form_Konfiguracja
 
             Dim Connect_Str As String = ""
             Dim _Sql_Connection_Path As String = ""
-            Dim _Serwer_Rodzaj_NT As String = ""
-            Dim _Serwer_Nazwa_Komputera_Bez_Instancji As String = ""
+            Dim _Baza_Konfiguracji As String = ""
+            Dim _Serwer_Komputer_Instancja As String = ""
             Dim _Serwer_NT As Boolean = False
 
             If JK_Rejestry.Rejestr_Czy_jest_FullPath(True, "Software\CDN\CDN Opt!ma\CDN Opt!ma\Login", "KonfigConnectStr") Then
                 Connect_Str = JK_Rejestry.Rejestr_Odczytaj_FullPath(Microsoft.Win32.RegistryHive.CurrentUser, "Software\CDN\CDN Opt!ma\CDN Opt!ma\Login", "KonfigConnectStr").ToString.Trim
                 _Sql_Connection_Path = Mid(Connect_Str, InStr(Connect_Str, ",") + 1)
                 _Sql_Connection_Path = Mid(_Sql_Connection_Path, 1, InStr(_Sql_Connection_Path, ",") - 1)
-                _Serwer_Nazwa_Komputera_Bez_Instancji = _Sql_Connection_Path.Replace("\\", "\")
+                _Serwer_Komputer_Instancja = _Sql_Connection_Path.Replace("\\", "\")
 
                 If InStr(Connect_Str, ",NT=1") > 0 Then
                     _Serwer_NT = True
@@ -77,7 +77,7 @@ Public Class JK_Form_Konfiguracja
                 ' "abc". It becomes the fallback for TextBox_Baza_KNF.
                 _Sql_Connection_Path = Mid(Connect_Str, InStr(Connect_Str, ":") + 1)
                 _Sql_Connection_Path = Mid(_Sql_Connection_Path, 1, InStr(_Sql_Connection_Path, ",") - 1)
-                _Serwer_Rodzaj_NT = _Sql_Connection_Path
+                _Baza_Konfiguracji = _Sql_Connection_Path
             End If
 
             If JK_Rejestry.Rejestr_Czy_jest("Serwer_Komputer", False) Then
@@ -91,7 +91,7 @@ Public Class JK_Form_Konfiguracja
                     End If
                 End If
             Else
-                TextBox_Serwer.Text = _Serwer_Nazwa_Komputera_Bez_Instancji
+                TextBox_Serwer.Text = _Serwer_Komputer_Instancja
             End If
 
             If JK_Rejestry.Rejestr_Czy_jest("Serwer_Integrated_Security", False) Then
@@ -267,7 +267,7 @@ Public Class JK_Form_Konfiguracja
                     Else
                         ' Falls back to the field after the colon in the Login connect string. If
                         ' the lookup throws, the designer default is used.
-                        TextBox_Baza_KNF.Text = _Serwer_Rodzaj_NT
+                        TextBox_Baza_KNF.Text = _Baza_Konfiguracji
                     End If
                 Catch ex As Exception
                     TextBox_Baza_KNF.Text = "CDN_KNF_Konfiguracja"

@@ -50,30 +50,30 @@ Public Class JK_Form_Konfiguracja
             End If
         End If
         If Module_JK_Tabele._Czy_Jest_SQL Then 'Jezeli jest MSSQL
-            Dim ticket As String = ""
+            Dim Connect_Str As String = ""
             Dim TraceSQL_Serwer As String = ""
-            Dim TraceSQL_Baza As String = ""
-            Dim TraceSQL_Konfig As String = ""
+            Dim Serwer_Komputer_Instancja As String = ""
+            Dim Baza_Konfiguracji As String = ""
             Dim IntegratedSecurity As Boolean = False
             If JK_Rejestry.Rejestr_Czy_jest_FullPath(True, "Software\CDN\CDN Opt!ma\CDN Opt!ma\Login", "KonfigConnectStr") Then
-                ticket = JK_Rejestry.Rejestr_Odczytaj_FullPath(Microsoft.Win32.RegistryHive.CurrentUser, "Software\CDN\CDN Opt!ma\CDN Opt!ma\Login", "KonfigConnectStr").ToString.Trim
+                Connect_Str = JK_Rejestry.Rejestr_Odczytaj_FullPath(Microsoft.Win32.RegistryHive.CurrentUser, "Software\CDN\CDN Opt!ma\CDN Opt!ma\Login", "KonfigConnectStr").ToString.Trim
                 ' Takes the text between the first and second comma as the server, and the next
                 ' step reduces doubled backslashes to one. Example: "x,SRV\\INST,y" gives
                 ' "SRV\INST". A second comma must follow, since Mid rejects the length -1 that an
                 ' InStr result of 0 would give.
-                TraceSQL_Serwer = Mid(ticket, InStr(ticket, ",", CompareMethod.Binary) + 1) 'Odcięcie do pierwszego przecinka
+                TraceSQL_Serwer = Mid(Connect_Str, InStr(Connect_Str, ",", CompareMethod.Binary) + 1) 'Odcięcie do pierwszego przecinka
                 TraceSQL_Serwer = Mid(TraceSQL_Serwer, 1, InStr(TraceSQL_Serwer, ",", CompareMethod.Binary) - 1) 'Pobranie serwera
-                TraceSQL_Baza = TraceSQL_Serwer.Replace("\\", "\")
-                If InStr(ticket, ",NT=1", CompareMethod.Binary) > 0 Then
+                Serwer_Komputer_Instancja = TraceSQL_Serwer.Replace("\\", "\")
+                If InStr(Connect_Str, ",NT=1", CompareMethod.Binary) > 0 Then
                     IntegratedSecurity = True
                 End If
                 'Pobranie konfiguracji
-                TraceSQL_Serwer = Mid(ticket, InStr(ticket, ":", CompareMethod.Binary) + 1) 'Odcięcie do pierwszego dwukropka
+                TraceSQL_Serwer = Mid(Connect_Str, InStr(Connect_Str, ":", CompareMethod.Binary) + 1) 'Odcięcie do pierwszego dwukropka
                 ' After the cut at the first colon, keeps the text up to the next comma as the
                 ' configuration database. Example: "a:KONF,b" gives "KONF". A comma must follow
                 ' here too.
                 TraceSQL_Serwer = Mid(TraceSQL_Serwer, 1, InStr(TraceSQL_Serwer, ",", CompareMethod.Binary) - 1) 'Pobranie konfiguracji
-                TraceSQL_Konfig = TraceSQL_Serwer
+                Baza_Konfiguracji = TraceSQL_Serwer
             End If
             If JK_Rejestry.Rejestr_Czy_jest("Serwer_Komputer", False) Then
                 TextBox_Serwer.Text = JK_Rejestry.Rejestr_Odczytaj("Serwer_Komputer", False)
@@ -83,7 +83,7 @@ Public Class JK_Form_Konfiguracja
                     If JK_Rejestry.Rejestr_Czy_jest("Serwer_Instancja", False) Then TextBox_Serwer.Text &= "\" & JK_Rejestry.Rejestr_Odczytaj("Serwer_Instancja", False)
                 End If
             Else
-                TextBox_Serwer.Text = TraceSQL_Baza
+                TextBox_Serwer.Text = Serwer_Komputer_Instancja
             End If
             If JK_Rejestry.Rejestr_Czy_jest("Serwer_Integrated_Security", False) Then
                 If JK_Rejestry.Rejestr_Odczytaj("Serwer_Integrated_Security", False) = "True" Then
@@ -104,8 +104,8 @@ Public Class JK_Form_Konfiguracja
                 TextBox_Nakladka_Operator.Text = JK_Rejestry.Rejestr_Odczytaj("Nakladka_Operator", False)
             Else
                 If JK_Rejestry.Rejestr_Czy_jest_FullPath(True, "Software\CDN\CDN Opt!ma\CDN Opt!ma\Login", "Operator") Then
-                    ticket = JK_Rejestry.Rejestr_Odczytaj_FullPath(Microsoft.Win32.RegistryHive.CurrentUser, "Software\CDN\CDN Opt!ma\CDN Opt!ma\Login", "Operator").ToString.Trim
-                    TextBox_Nakladka_Operator.Text = ticket
+                    Connect_Str = JK_Rejestry.Rejestr_Odczytaj_FullPath(Microsoft.Win32.RegistryHive.CurrentUser, "Software\CDN\CDN Opt!ma\CDN Opt!ma\Login", "Operator").ToString.Trim
+                    TextBox_Nakladka_Operator.Text = Connect_Str
                 End If
             End If
 
@@ -242,7 +242,7 @@ Public Class JK_Form_Konfiguracja
                     Else
                         ' Falls back to the configuration database parsed from the login value,
                         ' which is empty when that value was absent.
-                        TextBox_Baza_KNF.Text = TraceSQL_Konfig
+                        TextBox_Baza_KNF.Text = Baza_Konfiguracji
                     End If
                 Catch ex As Exception
                     ' Any failure of the search leaves the fixed default name.
