@@ -53,16 +53,16 @@ Public Class JK_Form_Logowanie_Kafelki
             FlowLayoutPanel1.Controls.Add(Kafelek)
         Next
 
-        Dim Zmienna As String = Rejestr_Odczytaj("Jezyk_Interfejsu", False).ToString.Trim
+        Dim Jezyk As String = Rejestr_Odczytaj("Jezyk_Interfejsu", False).ToString.Trim
         ' Empty, PL or any unknown code keeps the Polish designer labels.
-        If Zmienna = "" Or Zmienna = "PL" Then
-        ElseIf Zmienna = "DE" Then
+        If Jezyk = "" Or Jezyk = "PL" Then
+        ElseIf Jezyk = "DE" Then
             Label_Group.Text = "Login"
             Label_Haslo.Text = "Kennwort :"
-        ElseIf Zmienna = "US" Then
+        ElseIf Jezyk = "US" Then
             Label_Group.Text = "Login"
             Label_Haslo.Text = "Password :"
-        ElseIf Zmienna = "RU" Then
+        ElseIf Jezyk = "RU" Then
             Label_Group.Text = "Войти"
             Label_Haslo.Text = "пароль :"
         End If
@@ -74,22 +74,22 @@ Public Class JK_Form_Logowanie_Kafelki
         ' Checked state.
         For Each item As Control In FlowLayoutPanel1.Controls
             If TypeOf sender Is RadioButton Then
-                Dim Button1 As RadioButton = item
-                If Button1.Checked = True Then
+                Dim Kafelek As RadioButton = item
+                If Kafelek.Checked = True Then
                     Me.Wybrany_Operator = sender.text
 
 
 
-                    Button1.BackgroundImage = My.Resources.Resources.Pomaranczowy
-                    Button1.FlatAppearance.BorderSize = 2
-                    Button1.FlatAppearance.BorderColor = Color.Red
-                    Button1.Image = My.Resources.Resources.OK_16x16
-                    Button1.ImageAlign = ContentAlignment.TopRight
+                    Kafelek.BackgroundImage = My.Resources.Resources.Pomaranczowy
+                    Kafelek.FlatAppearance.BorderSize = 2
+                    Kafelek.FlatAppearance.BorderColor = Color.Red
+                    Kafelek.Image = My.Resources.Resources.OK_16x16
+                    Kafelek.ImageAlign = ContentAlignment.TopRight
                 Else
-                    Button1.BackgroundImage = My.Resources.Resources.Zielony
-                    Button1.Image = Nothing
-                    Button1.FlatAppearance.BorderSize = 0
-                    Button1.FlatAppearance.BorderColor = Color.Red
+                    Kafelek.BackgroundImage = My.Resources.Resources.Zielony
+                    Kafelek.Image = Nothing
+                    Kafelek.FlatAppearance.BorderSize = 0
+                    Kafelek.FlatAppearance.BorderColor = Color.Red
 
                 End If
             End If
