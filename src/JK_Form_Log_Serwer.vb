@@ -667,11 +667,10 @@ Public Class JK_Form_Log_Serwer
 
     ''' <summary>
     ''' Adds an entry to DGV_Par_Dodatkowe_Old only when no entry has the same name, compared
-    ''' trimmed and ignoring case. Despite its name, Czy_Jest_juz_w_Tablicy is True when the name
-    ''' was not found. _Tag carries the allowed values separated by ";".
+    ''' trimmed and ignoring case. _Tag carries the allowed values separated by ";".
     ''' </summary>
     Private Sub DGV_Par_Dodatkowe_Dodaj_Valrelio_Nie_Ma(ByVal _Nazwa As String, ByVal _Wartosc As String, ByVal _Grupowanie As String, Optional ByVal _Tag As String = Nothing)
-        Dim Czy_Jest_juz_w_Tablicy As Boolean = True
+        Dim Czy_Brak_w_Tablicy As Boolean = True
 
         If IsNothing(DGV_Par_Dodatkowe_Old) = True Then
             DGV_Par_Dodatkowe_Old = New System.Collections.ArrayList
@@ -679,12 +678,12 @@ Public Class JK_Form_Log_Serwer
             Dim S As Object
             For Each S In DGV_Par_Dodatkowe_Old
                 If S(0).ToString.Trim.ToUpper = _Nazwa.ToString.Trim.ToUpper Then
-                    Czy_Jest_juz_w_Tablicy = False
+                    Czy_Brak_w_Tablicy = False
                     Exit For
                 End If
             Next
         End If
-        If Czy_Jest_juz_w_Tablicy Then
+        If Czy_Brak_w_Tablicy Then
             DGV_Par_Dodatkowe_Old.Add({_Nazwa, _Wartosc, _Grupowanie, _Tag})
         End If
     End Sub
