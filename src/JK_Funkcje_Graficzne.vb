@@ -853,8 +853,7 @@ Public Module JK_Funkcje_Graficzne
         _image.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
         ' Rewound so the caller reads from the first byte. JPEG encoding is lossy.
         ms.Seek(0, SeekOrigin.Begin)
-        Dim result As Stream = ms
-        Return result
+        Return ms
     End Function
     Public Structure JK_Img_Struc
 
