@@ -170,8 +170,7 @@ Public Module JK_EAN
     ' Procedura wyliczania sumy kontrolnej na podstawie listy przesunięć.
     '
     Private Sub GenerateCheckSum(Dig As Integer)
-        Dim N As Integer = Dig
-        Select Case N
+        Select Case Dig
             Case "0" : BINVAL = "11011001100"
             Case "1" : BINVAL = "11001101100"
             Case "2" : BINVAL = "11001100110"
