@@ -135,8 +135,7 @@ Public Module JK_Wczytaj_Pliki
                                         ' Without headers, the column count comes from the first
                                         ' line, which is then stored as the first data row.
                                         ' Columns are named col#001, col#002 and so on.
-                                        Dim dd As Integer = _lines.Length
-                                        For _i As Integer = 1 To dd
+                                        For _i As Integer = 1 To _lines.Length
                                             Dim col As DataColumn = New DataColumn("col#" & Format(_i, "000"), GetType(String))
                                             DTAB.Columns.Add(col)
                                         Next
@@ -144,8 +143,7 @@ Public Module JK_Wczytaj_Pliki
                                         'wstawienie pierwszego wiersza
                                         Dim _Dr As DataRow = DTAB.NewRow
 
-                                        Dim dw As Integer = _lines.Length
-                                        For _i As Integer = 1 To dw
+                                        For _i As Integer = 1 To _lines.Length
                                             _Dr("col#" & Format(_i, "000")) = _lines(_i - 1)
                                         Next
 
@@ -287,8 +285,7 @@ Public Module JK_Wczytaj_Pliki
                                 Else
                                     ' Without headers, the first line sets the column count and
                                     ' also becomes the first data row.
-                                    Dim dd As Integer = _lines.Length
-                                    For _i As Integer = 1 To dd
+                                    For _i As Integer = 1 To _lines.Length
                                         Dim col As DataColumn = New DataColumn("col#" & Format(_i, "000"), GetType(String))
                                         DTAB.Columns.Add(col)
                                     Next
@@ -296,8 +293,7 @@ Public Module JK_Wczytaj_Pliki
                                     'wstawienie pierwszego wiersza
                                     Dim _Dr As DataRow = DTAB.NewRow
 
-                                    Dim dw As Integer = _lines.Length
-                                    For _i As Integer = 1 To dw
+                                    For _i As Integer = 1 To _lines.Length
                                         _Dr("col#" & Format(_i, "000")) = _lines(_i - 1)
                                     Next
 
