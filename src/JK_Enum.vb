@@ -7,9 +7,9 @@ Public Module JK_ENUM
     ''' <remarks></remarks>
     Public Function JK_Enum_GetName(_EnumID As Object) As String
         Dim _NazwaEnum As String = ""
-        For Each foo As Object In System.Enum.GetValues(_EnumID.GetType)
-            If _EnumID = CInt(foo) Then
-                _NazwaEnum = foo.ToString
+        For Each _Wartosc As Object In System.Enum.GetValues(_EnumID.GetType)
+            If _EnumID = CInt(_Wartosc) Then
+                _NazwaEnum = _Wartosc.ToString
                 Exit For
             End If
         Next
@@ -19,8 +19,8 @@ Public Module JK_ENUM
 
     Public Function JK_Enum_GetOpis(_EnumID As Object) As String
         Dim _NazwaEnum As String = ""
-        For Each foo As Object In System.Enum.GetValues(_EnumID.GetType)
-            If _EnumID = CInt(foo) Then
+        For Each _Wartosc As Object In System.Enum.GetValues(_EnumID.GetType)
+            If _EnumID = CInt(_Wartosc) Then
 
                 ' The field is looked up by the argument's own name, so the description comes from
                 ' the member that ToString picks.
@@ -40,7 +40,7 @@ Public Module JK_ENUM
                 If _EnumOpis <> "" Then
                     _NazwaEnum = _EnumOpis
                 Else
-                    _NazwaEnum = foo.ToString
+                    _NazwaEnum = _Wartosc.ToString
                 End If
 
                 Exit For
