@@ -56,9 +56,7 @@ Public Module JK_ENUM
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function JK_Enum_GetNames(_Enum As [Enum]) As List(Of String)
-        Dim _NazwyENUM As String()
-        _NazwyENUM = [Enum].GetNames(_Enum.GetType)
-        Return _NazwyENUM.ToList
+        Return [Enum].GetNames(_Enum.GetType).ToList
     End Function
     ''' <summary>
     ''' Pobiera nazwy i wartości Enum-ów w Dictionary - Klucz=nazwa Enuma , Wartość=Numer Enuma
