@@ -35,13 +35,13 @@ Public Class JK_RichTextBox5
             If Me.Multiline Then
                 ' A horizontal bar is only added when word wrap is off. Bit 16 marks the forced
                 ' scroll bar values, which keep the bar shown but disabled.
-                If ((ScrollBars And 1) = 1) AndAlso Not WordWrap Then
+                If ((ScrollBars And RichTextBoxScrollBars.Horizontal) = RichTextBoxScrollBars.Horizontal) AndAlso Not WordWrap Then
                     cp.Style = cp.Style Or &H100000
                     If (ScrollBars And 16) = 16 Then
                         cp.Style = cp.Style Or &H2000
                     End If
                 End If
-                If ((ScrollBars And 2) = 2) Then
+                If ((ScrollBars And RichTextBoxScrollBars.Vertical) = RichTextBoxScrollBars.Vertical) Then
                     cp.Style = cp.Style Or &H200000
                     If (ScrollBars And 16) = 16 Then
                         cp.Style = cp.Style Or &H2000
