@@ -130,17 +130,17 @@ Public Module JK_Funkcje_Graficzne
             ElseIf TypeOf Control_i Is CheckBox Then
                 ' Checkboxes and buttons are forced to flat style with a one-pixel border so the
                 ' background image shows without a 3D frame.
-                Dim rb As CheckBox = Control_i
-                rb.FlatStyle = FlatStyle.Flat
-                rb.FlatAppearance.BorderColor = Color.FromArgb(192, 192, 255)
-                rb.FlatAppearance.BorderSize = 1
+                Dim chb As CheckBox = Control_i
+                chb.FlatStyle = FlatStyle.Flat
+                chb.FlatAppearance.BorderColor = Color.FromArgb(192, 192, 255)
+                chb.FlatAppearance.BorderSize = 1
                 AddHandler Control_i.MouseEnter, AddressOf JK_MouseEnter
                 AddHandler Control_i.MouseLeave, AddressOf JK_MouseLeave
             ElseIf TypeOf Control_i Is Button Then
-                Dim rb As Button = Control_i
-                rb.FlatStyle = FlatStyle.Flat
-                rb.FlatAppearance.BorderColor = Color.FromArgb(192, 192, 255)
-                rb.FlatAppearance.BorderSize = 1
+                Dim btn As Button = Control_i
+                btn.FlatStyle = FlatStyle.Flat
+                btn.FlatAppearance.BorderColor = Color.FromArgb(192, 192, 255)
+                btn.FlatAppearance.BorderSize = 1
                 AddHandler Control_i.MouseEnter, AddressOf JK_MouseEnter
                 AddHandler Control_i.MouseLeave, AddressOf JK_MouseLeave
             End If
