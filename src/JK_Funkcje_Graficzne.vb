@@ -277,8 +277,8 @@ Public Module JK_Funkcje_Graficzne
                                     Exit For
                                 End If
                             ElseIf TypeOf k Is JK_ComboBox_Item_From_Array_Class Then
-                                Dim ABB As JK_ComboBox_Item_From_Array_Class = k
-                                If ABB.Description.ToString.ToUpper = sender.Text.ToUpper Then
+                                Dim Element As JK_ComboBox_Item_From_Array_Class = k
+                                If Element.Description.ToString.ToUpper = sender.Text.ToUpper Then
                                     sender.BackColor = Color.White
                                     Exit For
                                 End If
@@ -312,8 +312,8 @@ Public Module JK_Funkcje_Graficzne
                                     Exit For
                                 End If
                             ElseIf TypeOf k Is JK_ComboBox_Item_From_Array_Class Then
-                                Dim ABB As JK_ComboBox_Item_From_Array_Class = k
-                                If ABB.Description.ToString.ToUpper = sender.Text.ToUpper Then
+                                Dim Element As JK_ComboBox_Item_From_Array_Class = k
+                                If Element.Description.ToString.ToUpper = sender.Text.ToUpper Then
                                     sender.BackColor = Color.White
                                     Exit For
                                 End If
@@ -348,8 +348,8 @@ Public Module JK_Funkcje_Graficzne
                                     Exit For
                                 End If
                             ElseIf TypeOf k Is JK_ComboBox_Item_From_Array_Class Then
-                                Dim ABB As JK_ComboBox_Item_From_Array_Class = k
-                                If ABB.Description.ToString.ToUpper = sender.Text.ToUpper Then
+                                Dim Element As JK_ComboBox_Item_From_Array_Class = k
+                                If Element.Description.ToString.ToUpper = sender.Text.ToUpper Then
                                     sender.BackColor = Color.White
                                     Exit For
                                 End If
