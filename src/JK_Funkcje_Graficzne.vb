@@ -373,8 +373,7 @@ Public Module JK_Funkcje_Graficzne
     Private Sub JK_ComboBox_DrawItem(sender As ComboBox, e As DrawItemEventArgs)
 
 
-        Dim index As Integer = e.Index
-        If index < 0 Then Exit Sub 'can happen with the current implementation.
+        If e.Index < 0 Then Exit Sub 'can happen with the current implementation.
         Dim rect As RectangleF = e.Bounds
         Dim t As String
         If Not sender.Enabled Then
