@@ -909,11 +909,11 @@ Public Module JK_Funkcje_Graficzne
                 oo()
             End Try
 
-            Dim dgvType As Type = _Formant.[GetType]()
+            Dim formantType As Type = _Formant.[GetType]()
             ' Control.DoubleBuffered is protected, so the late-bound set above usually fails and
             ' reflection sets it instead. If no such property is found, pi is Nothing and the
             ' outer catch handles it.
-            Dim pi As Reflection.PropertyInfo = dgvType.GetProperty("DoubleBuffered", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Dim pi As Reflection.PropertyInfo = formantType.GetProperty("DoubleBuffered", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
             pi.SetValue(_Formant, True, Nothing)
         Catch ex As Exception
             oo()
