@@ -383,9 +383,7 @@ Public Class JK_TreeNode
         Fl1.Controls.Add(pN1)
         ' This first height comes from TextRenderer. Paint measures again with
         ' Graphics.MeasureString, so the height can change on the first repaint.
-        Dim p3 = TextRenderer.MeasureText(pN1.Text, pN1.Font, New Size(Fl1.Width + margin, Integer.MaxValue))
-
-        pN1.Height = p3.Height + 20
+        pN1.Height = TextRenderer.MeasureText(pN1.Text, pN1.Font, New Size(Fl1.Width + margin, Integer.MaxValue)).Height + 20
 
 
         Dim pN_Ikona As New PictureBox
