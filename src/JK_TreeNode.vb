@@ -361,7 +361,7 @@ Public Class JK_TreeNode
         AddHandler pN1.Paint, Sub(sender, e) pN1_Paint(pN1, "#" & IIf(pN.Name.Trim <> "", pN.Name & vbNewLine, "") & IIf(IsNothing(pN.Opis), "brak opisu", pN.Opis) & "#", e, margin, Fl1.Width)
         AddHandler pN1.Click, AddressOf pN1_Click
         AddHandler pN1.MouseDoubleClick, AddressOf pN1_MouseDoubleClick
-        AddHandler pN1.KeyDown, AddressOf pN1_PreviewKeyDown
+        AddHandler pN1.KeyDown, AddressOf pN1_KeyDown
 
         pN1.AutoSize = False
         ' The counter suffix keeps names distinct even for duplicate entry names. Selection and
@@ -485,7 +485,7 @@ Public Class JK_TreeNode
 
         RaiseEvent Node_DoubleClick(sender, e)
     End Sub
-    Private Sub pN1_PreviewKeyDown(sender As Node_Class, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub pN1_KeyDown(sender As Node_Class, e As System.Windows.Forms.KeyEventArgs)
         oo()
         RaiseEvent Node_KeyDown(sender, e)
 
