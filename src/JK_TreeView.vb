@@ -230,7 +230,7 @@ Public Module JK_TreeView
             ' Rows must come parent first. A child read before its parent falls back to the root
             ' level. The status column feeds both the status and the colour, and a DBNull in any
             ' converted column throws.
-            JK_TreeView_Dodaj_TreeNode(False, _TreeView, CType(_Row.Item(_pole_Parent_ID), Integer), CType(_Row.Item(_pole_ID), Integer), CType(_Row.Item(_pole_Tekst), String), CType(_Row.Item(_pole_Status), _TN_Status), CType(_Row.Item(_pole_Status), _Tlo), CType(_Ikona, _TN_Image))
+            JK_TreeView_Dodaj_TreeNode(False, _TreeView, CType(_Row.Item(_pole_Parent_ID), Integer), CType(_Row.Item(_pole_ID), Integer), CType(_Row.Item(_pole_Tekst), String), CType(_Row.Item(_pole_Status), _TN_Status), CType(_Row.Item(_pole_Status), _Tlo), _Ikona)
             Liczba_wpisow += 1
 
         Next
