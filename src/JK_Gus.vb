@@ -127,8 +127,7 @@ Public Module JK_Gus
                 Dim temp As String = Mid(_Dane, StartPosition + ("<" & _Co & ">").Length).Trim
                 ' If the closing tag is missing, InStr gives 0 and Mid gets length -1, which
                 ' throws.
-                temp = Mid(temp, 1, InStr(temp, "</" & _Co & ">") - 1).Trim
-                Return temp
+                Return Mid(temp, 1, InStr(temp, "</" & _Co & ">") - 1).Trim
             Else
                 Return ""
             End If
