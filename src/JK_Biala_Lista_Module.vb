@@ -193,10 +193,7 @@ Public Module JK_Biala_Lista_Module
             If _Poz > 0 Then
                 Dim _Odp As String = Mid(_Dane, _Poz + ("<" & _Co & ">").Length).Trim
 
-                _Odp = Mid(_Odp, 1, InStr(_Odp, "</" & _Co & ">") - 1).Trim
-
-
-                Return _Odp
+                Return Mid(_Odp, 1, InStr(_Odp, "</" & _Co & ">") - 1).Trim
             Else
                 Return ""
             End If
