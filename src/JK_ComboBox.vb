@@ -6,7 +6,7 @@
 Public Class JK_ComboBox
     Public Event ValueChanged(ByVal e As EventArgs)
     Public Event SelectedItemChanged(ByVal e As EventArgs)
-    Public Sub SelectedIndexChanged11(ByVal e As EventArgs)
+    Public Sub OnSelectedItemChanged(ByVal e As EventArgs)
         RaiseEvent SelectedItemChanged(e)
     End Sub
     Public Property Czy_ReadOnly As Boolean

@@ -195,7 +195,7 @@ Class JK_DGV_ComboBox_Cell_EditingControl
         valueIsChanged = True
         ' Marking the cell dirty makes the grid commit the value when the edit ends.
         Me.EditingControlDataGridView.NotifyCurrentCellDirty(True)
-        SelectedIndexChanged11(e)
+        OnSelectedItemChanged(e)
         ' The caret goes to the end of the text with no selection, so typing continues to append.
         ComboBox.Select(ComboBox.Text.Length, 0)
     End Sub

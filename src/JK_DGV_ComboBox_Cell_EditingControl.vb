@@ -310,7 +310,7 @@ Friend Class JK_DGV_ComboBox_Cell_EditingControl
 
         ' Metoda przed deklaracja w Control
         ' Zdarzenie SelectedValueChanged w tym komponencie
-        Me.SelectedIndexChanged11(e)
+        Me.OnSelectedItemChanged(e)
     End Sub
 
     Private Sub JK_DGV_ComboBox_Cell_EditingControl_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
