@@ -252,7 +252,7 @@ Friend Class JK_DGV_CheckBoxList_Cell_EditingControl
     Protected Friend Sub JK_DGV_CheckBoxList_Cell_OnValueChanged1(ByVal sender As Object, ByVal e As EventArgs)
         valueIsChanged = True
         EditingControlDataGridView.NotifyCurrentCellDirty(True)
-        SelectedIndexChanged11(e)
+        OnSelectedItemCheck(e)
     End Sub
 
     Private Sub JK_DGV_CheckBoxList_Cell_EditingControl_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles Me.KeyPress

@@ -2,7 +2,7 @@ Public Class JK_CheckBoxList
     Public Event ValueChanged(ByVal e As EventArgs) '<-- Dla user control jest inaczej niż dla developerów! Nie muszę konczyć budowy takiego kontrolera, dziadwy zbuduje mi ten kod!
     Public Event SelectedItemCheck(ByVal e As EventArgs) '<-- Dla user control jest inaczej niż dla developerów! Nie muszę konczyć budowy takiego kontrolera, dziadwy zbuduje mi ten kod!
     Public Event LostFocus_CheckBoxList(sender As Object, e As EventArgs)
-    Public Sub SelectedIndexChanged11(ByVal e As EventArgs)
+    Public Sub OnSelectedItemCheck(ByVal e As EventArgs)
         RaiseEvent SelectedItemCheck(e)
     End Sub
     Public Property Czy_ReadOnly As Boolean

@@ -175,7 +175,7 @@ Friend Class JK_DGV_CheckBoxList_Cell_EditingControl
     Protected Friend Sub JK_DGV_CheckBoxList_Cell_OnValueChanged1(ByVal sender As Object, ByVal e As EventArgs)
         valueIsChanged = True
         Me.EditingControlDataGridView.NotifyCurrentCellDirty(True)
-        Me.SelectedIndexChanged11(e)
+        Me.OnSelectedItemCheck(e)
     End Sub
     Private Sub JK_DGV_CheckBoxList_Cell_EditingControl_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
     End Sub

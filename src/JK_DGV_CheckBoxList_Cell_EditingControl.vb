@@ -232,7 +232,7 @@ Friend Class JK_DGV_CheckBoxList_Cell_EditingControl
         ' when the edit ends.
         Me.EditingControlDataGridView.NotifyCurrentCellDirty(True)
 
-        Me.SelectedIndexChanged11(e)
+        Me.OnSelectedItemCheck(e)
     End Sub
 
     Private Sub JK_DGV_CheckBoxList_Cell_EditingControl_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
