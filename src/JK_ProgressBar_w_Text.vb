@@ -50,8 +50,7 @@ Public Class JK_ProgressBar_w_Text
             e.Graphics.FillRectangle(Brushes.GreenYellow, recta)
         End If
         If Value = MaxValue Then
-            Dim recta As Rectangle = e.ClipRectangle
-            e.Graphics.FillRectangle(Brushes.GreenYellow, recta)
+            e.Graphics.FillRectangle(Brushes.GreenYellow, e.ClipRectangle)
         End If
         ' Text is drawn only when Height is at least 7.
         If (Me.Height \ 7) * 4 > 1 Then
