@@ -9,9 +9,7 @@ Public Module JK_Drukuj
     Public Sub Drukuj_Plik_With_Dialog(_Sciezka_Do_Pliku As String, _Nazwa_Pliku As String)
 
         Using printDialog = New PrintDialog()
-            Dim result = printDialog.ShowDialog()
-
-            If result = DialogResult.OK Then
+            If printDialog.ShowDialog() = DialogResult.OK Then
 
                 Dim startInfo = New ProcessStartInfo(JK_LastChar(_Sciezka_Do_Pliku, "\") & _Nazwa_Pliku)
                 ' The printer name is quoted so a name containing spaces reaches the application
