@@ -20,14 +20,14 @@ Public Module JK_Reduktor_Pamieci
 
     Public Sub JK_Redukuj_Pamiec()
         Try
-            Using MainWindowHandle As Process = Process.GetCurrentProcess()
+            Using Proces As Process = Process.GetCurrentProcess()
                 GC.Collect()
                 GC.WaitForPendingFinalizers()
                 ' The second collection reclaims objects whose finalizers ran after the first one.
                 GC.Collect()
                 GC.WaitForPendingFinalizers()
                 ' Passing -1 for both sizes asks Windows to trim the working set as far as possible.
-                SetProcessWorkingSetSize(MainWindowHandle.Handle, New IntPtr(-1), New IntPtr(-1))
+                SetProcessWorkingSetSize(Proces.Handle, New IntPtr(-1), New IntPtr(-1))
             End Using
 
         Catch ex As Exception
@@ -41,16 +41,16 @@ Public Module JK_Reduktor_Pamieci
         Try
             Dim processes() As System.Diagnostics.Process = Process.GetProcesses
             Try
-                For Each MainWindowHandle As Process In processes
+                For Each Proces As Process In processes
                     ' Matching ignores case and surrounding spaces, and every matching process is
                     ' trimmed.
-                    If MainWindowHandle.ProcessName.Trim.ToUpper = Nazwa_Aplikacji.Trim.ToUpper Then
+                    If Proces.ProcessName.Trim.ToUpper = Nazwa_Aplikacji.Trim.ToUpper Then
                         GC.Collect()
                         GC.WaitForPendingFinalizers()
-                        SetProcessWorkingSetSize(MainWindowHandle.Handle, New IntPtr(-1), New IntPtr(-1))
+                        SetProcessWorkingSetSize(Proces.Handle, New IntPtr(-1), New IntPtr(-1))
 
                     End If
-                Next MainWindowHandle
+                Next Proces
             Finally
                 For Each p As Process In processes
                     p.Dispose()
