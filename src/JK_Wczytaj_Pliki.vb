@@ -440,7 +440,7 @@ Public Module JK_Wczytaj_Pliki
 
         Dim _JK_Progres As New JK_Progress
 
-        Dim Data_wystawienia As String = ""
+        Dim _Magazyn_Zrodlowy As String = ""
 
         If OFD.ShowDialog = DialogResult.OK Then
 
@@ -513,7 +513,7 @@ Public Module JK_Wczytaj_Pliki
                     ' its first comma-separated record. On any failure the value stays empty. It
                     ' is passed on as _Magazyn_Z and becomes Magazyn_Zrodlowy of every decoded
                     ' document.
-                    Data_wystawienia = "[" & line.Split(",")(11).Replace("""", "") & "] " & line.Split(",")(12).Replace("""", "")
+                    _Magazyn_Zrodlowy = "[" & line.Split(",")(11).Replace("""", "") & "] " & line.Split(",")(12).Replace("""", "")
                 Catch ex As Exception
                     oo()
                 End Try
@@ -661,7 +661,7 @@ Public Module JK_Wczytaj_Pliki
 
 
                     Case Else
-                        _ArrayList.Add(New Object() {"Dokumenty", Dekoduj_Dane_EPP_Dokumenty_EDK(tbl_Faktury, typ_pliku_EPP, Data_wystawienia, _Rejestry_Przychodowe_Kasowe)})
+                        _ArrayList.Add(New Object() {"Dokumenty", Dekoduj_Dane_EPP_Dokumenty_EDK(tbl_Faktury, typ_pliku_EPP, _Magazyn_Zrodlowy, _Rejestry_Przychodowe_Kasowe)})
 
 
                 End Select
