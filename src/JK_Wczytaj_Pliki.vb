@@ -649,9 +649,7 @@ Public Module JK_Wczytaj_Pliki
 
                         ' _Form is late-bound and must expose ComboBox_Rejestr; a SelectedValue of
                         ' 1 sets the bank flag.
-                        Dim _Dokumenty_EDK_KB As Object = New Object() {"Dokumenty", Dekoduj_Dane_EPP_KB(tbl_Faktury, IIf(_Form.ComboBox_Rejestr.SelectedValue = 1, True, False), typ_pliku_EPP, _Rejestry_Przychodowe_Kasowe)}
-
-                        _ArrayList.Add(_Dokumenty_EDK_KB)
+                        _ArrayList.Add(New Object() {"Dokumenty", Dekoduj_Dane_EPP_KB(tbl_Faktury, IIf(_Form.ComboBox_Rejestr.SelectedValue = 1, True, False), typ_pliku_EPP, _Rejestry_Przychodowe_Kasowe)})
                         oo()
 
                     Case JK_Struktury._Rodzaje_Dokumentow.Handlowe
