@@ -128,8 +128,7 @@ Public Module JK_Module1
         JK_Logo_Autora = _JK_Logo_Autora
         JK_Ikona_Programu = _JK_Ikona_Programu
         _Form.Icon = _JK_Ikona_Programu
-        Dim t As System.Reflection.FieldInfo = _Form.GetType().GetField("NotifyIcon1", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
-        If t IsNot Nothing OrElse _Form.GetType().GetProperty("NotifyIcon1", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance) IsNot Nothing Then
+        If _Form.GetType().GetField("NotifyIcon1", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance) IsNot Nothing OrElse _Form.GetType().GetProperty("NotifyIcon1", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance) IsNot Nothing Then
             ' The reflection check above lets forms without a NotifyIcon1 field or property skip this.
             ' TSMI_WWW below has no such check, so the form must have it.
             _Form.NotifyIcon1.Icon = _JK_Ikona_Programu
