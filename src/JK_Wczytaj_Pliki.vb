@@ -524,7 +524,7 @@ Public Module JK_Wczytaj_Pliki
                 'odczyt 2 linii pliku prawdopodobnie typ pliku, wersja i data podziałmiędzy poszczególnymi danymi jest "_|"
                 line = SR.ReadLine
                 Dim typ_pliku_EPP As String()
-                Dim s As String() = line.ToString.Split(",")
+                Dim s As String() = line.Split(",")
                 ' In the decoders, element 0 is matched against producer names and element 1
                 ' against format versions. A second line with fewer than 4 fields throws and
                 ' aborts the whole import.
@@ -540,16 +540,16 @@ Public Module JK_Wczytaj_Pliki
                     Else
                         If line = "[NAGLOWEK]" Then
                             line = SR.ReadLine
-                            Dim _tmp_Nag As String() = line.ToString.Split(",")
-                            line = line.ToString.Replace(","",""", """,""")
+                            Dim _tmp_Nag As String() = line.Split(",")
+                            line = line.Replace(","",""", """,""")
                             ' Commas next to a quote become '#', so splitting on '#' cuts only at
                             ' field boundaries, and a comma still left inside a quoted piece
                             ' becomes a space. Example: "KP","A, B",5 splits into "KP" / "A, B" /
                             ' 5, and the rebuilt line is KP,A  B,5, with the quotes stripped. This
                             ' keeps field positions fixed for the plain Split(",") in the
                             ' decoders.
-                            line = line.ToString.Replace(""",", """#").Replace(",""", "#""")
-                            Dim nag As String() = line.ToString.Split("#")
+                            line = line.Replace(""",", """#").Replace(",""", "#""")
+                            Dim nag As String() = line.Split("#")
                             line = ""
                             For Each nag_sz As String In nag
                                 If InStr(nag_sz, """") > 0 And InStr(nag_sz, ",") > 0 Then
@@ -560,7 +560,7 @@ Public Module JK_Wczytaj_Pliki
                                 ' field.
                                 line &= nag_sz & ","
                             Next
-                            line = line.ToString.Replace("""", "")
+                            line = line.Replace("""", "")
 
 
                             tbl_Faktury.Add(New Object() {line, New ArrayList})
