@@ -546,7 +546,7 @@ Public Class JK_Wydruki_Class_XXXX
                 Return _Blad
             End Try
 
-            Dim PelnaSciezka As String = (Folder & Nazwa_Pliku).ToString.Replace("/", "_")
+            Dim PelnaSciezka As String = (Folder & Nazwa_Pliku).Replace("/", "_")
 
             If InStrRev(PelnaSciezka, ".") > 0 Then
 
@@ -558,8 +558,8 @@ Public Class JK_Wydruki_Class_XXXX
 
             End If
 
-            _Pliki_Wynikowe.Add(PelnaSciezka.ToString.Replace("/", "_"))
-            xlWydruk.PlikDocelowy = PelnaSciezka.ToString.Replace("/", "_")
+            _Pliki_Wynikowe.Add(PelnaSciezka.Replace("/", "_"))
+            xlWydruk.PlikDocelowy = PelnaSciezka.Replace("/", "_")
 
             xlWydruk.Wykonaj(xlDict)
 
