@@ -780,13 +780,13 @@ Public Module JK_Wczytaj_Pliki
                         _Dokument.Podmiot.Adres.Miasto = tf(14)
                         _Dokument.Podmiot.Adres.Ulica = tf(16)
 
-                        _Dokument.NrDokumentu = tf(0).ToString.Trim & " " & tf(6).ToString.Trim
+                        _Dokument.NrDokumentu = tf(0).Trim & " " & tf(6).Trim
 
                         _Dokument.Magazyn_Zrodlowy = _Magazyn_Z
-                        _Dokument.Magazyn_Docelowy = tf(10).ToString.Trim
+                        _Dokument.Magazyn_Docelowy = tf(10).Trim
 
                         ' Symbols absent from the income list go to the cost register.
-                        If _Przychodowe.IndexOf(tf(0).ToString.Trim) = -1 Then
+                        If _Przychodowe.IndexOf(tf(0).Trim) = -1 Then
                             _Dokument.TypRejestru = JK_Struktury.Dokumenty_EDK_Class.Dokument_EDK_Class._TypRejestru.Koszty
                             _Dokument.Rejestr = "KOSZTY"
                         Else
@@ -798,9 +798,9 @@ Public Module JK_Wczytaj_Pliki
                             ' 0000-00-00, e.g. 12345678 gives 1234-56-78, and a shorter number is
                             ' padded with leading zeros. On failure the error is logged, the dates
                             ' stay unset and the entry is still added.
-                            _Dokument.DataZapisu = Format(CInt(Mid(tf(22).ToString.Trim, 1, 8)), "0000-00-00")
-                            _Dokument.DataOperacji = Format(CInt(Mid(tf(22).ToString.Trim, 1, 8)), "0000-00-00")
-                            _Dokument.DataWystawienia = Format(CInt(Mid(tf(21).ToString.Trim, 1, 8)), "0000-00-00")
+                            _Dokument.DataZapisu = Format(CInt(Mid(tf(22).Trim, 1, 8)), "0000-00-00")
+                            _Dokument.DataOperacji = Format(CInt(Mid(tf(22).Trim, 1, 8)), "0000-00-00")
+                            _Dokument.DataWystawienia = Format(CInt(Mid(tf(21).Trim, 1, 8)), "0000-00-00")
 
                         Catch ex As Exception
                             Form_Status_Dodaj_Opis("#CBłąd daty! => " & _Nodoc(0).ToString, False, "", False, False)
@@ -812,7 +812,7 @@ Public Module JK_Wczytaj_Pliki
                             _Dokument.FormaPlatnosci = JK_OPT_Sesja.CreateObject("CDN.FormyPlatnosci").Item("FPl_Nazwa='gotówka'")
                         End If
                         ' A '.' decimal point becomes ',', e.g. 123.45 gives 123,45.
-                        _Dokument.Kwota = tf(30).ToString.Trim.Replace(".", ",")
+                        _Dokument.Kwota = tf(30).Trim.Replace(".", ",")
 
                         'Dodanie 1 wpisu 
                         _Dokumenty_EDK.AddNew(_Dokument)
@@ -930,11 +930,11 @@ Public Module JK_Wczytaj_Pliki
                             _ZapisKB.Podmiot.Adres.Miasto = tf(9)
                             _ZapisKB.Podmiot.Adres.Ulica = tf(11)
 
-                            _ZapisKB.NumerObcy = tf(3).ToString.Trim
+                            _ZapisKB.NumerObcy = tf(3).Trim
 
 
                             ' Symbols absent from the income list become outgoing entries.
-                            If _Przychodowe.IndexOf(tf(0).ToString.Trim) = -1 Then
+                            If _Przychodowe.IndexOf(tf(0).Trim) = -1 Then
                                 _ZapisKB.Kierunek = JK_Struktury.ZapisyKB_Class.ZapisKB._Kierunek.Rozchod
                             Else
                                 _ZapisKB.Kierunek = JK_Struktury.ZapisyKB_Class.ZapisKB._Kierunek.Przychod
@@ -943,7 +943,7 @@ Public Module JK_Wczytaj_Pliki
                                 ' Same date rule as for documents: 12345678 gives 1234-56-78. On
                                 ' failure the error is logged, the date stays unset and the entry
                                 ' is still added.
-                                _ZapisKB.DataDok = Format(CInt(Mid(tf(4).ToString.Trim, 1, 8)), "0000-00-00")
+                                _ZapisKB.DataDok = Format(CInt(Mid(tf(4).Trim, 1, 8)), "0000-00-00")
                             Catch ex As Exception
                                 Form_Status_Dodaj_Opis("#CBłąd daty! => " & _Nodoc(0).ToString, False, "", False, False)
                             End Try
@@ -963,8 +963,8 @@ Public Module JK_Wczytaj_Pliki
                             _ZapisKB.Waluta = tf(46)
                             ' The amount and the system amount are the same value; no currency
                             ' conversion is done here.
-                            _ZapisKB.Kwota = tf(42).ToString.Trim.Replace(".", ",")
-                            _ZapisKB.KwotaSys = tf(42).ToString.Trim.Replace(".", ",")
+                            _ZapisKB.Kwota = tf(42).Trim.Replace(".", ",")
+                            _ZapisKB.KwotaSys = tf(42).Trim.Replace(".", ",")
 
 
                             _ZapisKB.Kategoria = tf(34)
