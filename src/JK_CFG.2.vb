@@ -365,7 +365,7 @@ Public Module JK_CFG
         ' holds only spaces, and only if the trimmed default differs from it. For example, stored
         ' "" with default "5" saves and returns "5". Stored "" with default "" or " " writes
         ' nothing and returns "".
-        If Wynik_Wartosc.Trim = "" And (Wynik_Wartosc & "").ToString.Trim <> _Dopisz_Wartosc_Valrelio_Nie_Ma.Trim Then
+        If Wynik_Wartosc.Trim = "" And (Wynik_Wartosc & "").Trim <> _Dopisz_Wartosc_Valrelio_Nie_Ma.Trim Then
 
             JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Valrelio_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, Nothing, _Profil, Nothing, _Typ, Nothing, Nothing)
             Wynik_Wartosc = _Dopisz_Wartosc_Valrelio_Nie_Ma
