@@ -287,7 +287,7 @@ Public Module JK_EAN
             I += EAN128_FontSize
         Next
         Dim Rctngl = New Rectangle(1, 1, I, EAN128_Length)
-        Dim BMPp = New Bitmap(I, Convert.ToInt32(EAN128_Length))
+        Dim BMPp = New Bitmap(I, EAN128_Length)
         Dim X = 0
         Dim Y = 0
         Dim Z = New Pen(Color.Black)
