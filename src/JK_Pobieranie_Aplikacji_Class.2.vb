@@ -33,7 +33,7 @@ Public Class JK_Pobieranie_Aplikacji_Class
                 _WebClient_Pobieranie_Nowej_Wersji_Aplikacji = New WebClient
                 _Blad_Pobierania = Nothing
                 _Pobieranie_Zakonczone = False
-                _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri(JK_LastChar(("" & JK_Rejestry.Rejestr_Odczytaj("Serwer_WWW1", False)).Trim, "/") & "Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(Download_Folder, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z").ToString)
+                _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri(JK_LastChar(("" & JK_Rejestry.Rejestr_Odczytaj("Serwer_WWW1", False)).Trim, "/") & "Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(Download_Folder, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"))
                 While _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.IsBusy OrElse Not _Pobieranie_Zakonczone
                     System.Threading.Thread.Sleep(10)
                     Application.DoEvents()
@@ -48,7 +48,7 @@ Public Class JK_Pobieranie_Aplikacji_Class
                     _WebClient_Pobieranie_Nowej_Wersji_Aplikacji = New WebClient
                     _Blad_Pobierania = Nothing
                     _Pobieranie_Zakonczone = False
-                    _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri("https://mirror1.example/Aplikacje_GarlaTo/Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(Download_Folder, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z").ToString)
+                    _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri("https://mirror1.example/Aplikacje_GarlaTo/Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(Download_Folder, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"))
                     While _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.IsBusy OrElse Not _Pobieranie_Zakonczone
                         System.Threading.Thread.Sleep(10)
                         Application.DoEvents()
@@ -63,7 +63,7 @@ Public Class JK_Pobieranie_Aplikacji_Class
                         _WebClient_Pobieranie_Nowej_Wersji_Aplikacji = New WebClient
                         _Blad_Pobierania = Nothing
                         _Pobieranie_Zakonczone = False
-                        _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri("https://mirror2.example/Aplikacje_GarlaTo/Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(Download_Folder, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z").ToString)
+                        _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri("https://mirror2.example/Aplikacje_GarlaTo/Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(Download_Folder, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"))
                         While _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.IsBusy OrElse Not _Pobieranie_Zakonczone
                             System.Threading.Thread.Sleep(10)
                             Application.DoEvents()
@@ -82,7 +82,7 @@ Public Class JK_Pobieranie_Aplikacji_Class
             If Powiodlo_Sie Then
                 _JK_Wait.Ukryj()
                 Application.DoEvents()
-                Return (JK_LastChar(Download_Folder, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z").ToString()
+                Return (JK_LastChar(Download_Folder, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z")
             Else
                 _JK_Wait.Ukryj()
                 Application.DoEvents()
