@@ -1307,7 +1307,7 @@ Public Module JK_FTP
         Dim _Adres_FTP_Uzytkownika As String = JK_LastChar(Rejestr_Odczytaj_DopiszValrelioNieMa("Adres FTP", "xxx").ToString.Trim, "/")
         Dim _Login_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszValrelioNieMa("Użytkownik FTP", "xxx").ToString.Trim
         Dim _Haslo_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszValrelioNieMa("Hasło FTP", "xxx").ToString.Trim
-        Dim _FTP_Active As Boolean = IIf(Rejestr_Odczytaj_DopiszValrelioNieMa("FTP active <Tak/Nie>", "Nie").ToString.Trim.ToUpper = "TAK", False, True)
+        Dim _FTP_Passive As Boolean = IIf(Rejestr_Odczytaj_DopiszValrelioNieMa("FTP active <Tak/Nie>", "Nie").ToString.Trim.ToUpper = "TAK", False, True)
         Dim _FTP_Timeout As Integer = Rejestr_Odczytaj_DopiszValrelioNieMa("FTP Timeout (ms)", "1000").ToString.Trim
 
 
@@ -1338,7 +1338,7 @@ Public Module JK_FTP
                     ftp.Method = System.Net.WebRequestMethods.Ftp.UploadFile    'komenda wysyłana do serwera
                     ftp.Timeout = _FTP_Timeout
                     ftp.Proxy = Nothing
-                    ftp.UsePassive = _FTP_Active
+                    ftp.UsePassive = _FTP_Passive
                     Dim buforek() As Byte = System.IO.File.ReadAllBytes(_Folder_Zrodlowy & _Plik_Zrodlo)  'wczytanie pliku do tablicy bajtów
                     Dim strm As IO.Stream = ftp.GetRequestStream()  'pobranie strumienia żądania
                     strm.Write(buforek, 0, buforek.Length)          'zapisanie pliku do strumienia żądania
@@ -1409,7 +1409,7 @@ Public Module JK_FTP
         Dim _Adres_FTP_Uzytkownika As String = JK_LastChar(Rejestr_Odczytaj_DopiszValrelioNieMa("Adres FTP", "xxx").ToString.Trim, "/")
         Dim _Login_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszValrelioNieMa("Użytkownik FTP", "xxx").ToString.Trim
         Dim _Haslo_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszValrelioNieMa("Hasło FTP", "xxx").ToString.Trim
-        Dim _FTP_Active As Boolean = IIf(Rejestr_Odczytaj_DopiszValrelioNieMa("FTP active <Tak/Nie>", "Nie").ToString.Trim.ToUpper = "TAK", False, True)
+        Dim _FTP_Passive As Boolean = IIf(Rejestr_Odczytaj_DopiszValrelioNieMa("FTP active <Tak/Nie>", "Nie").ToString.Trim.ToUpper = "TAK", False, True)
 
 
         'Parametr 1
@@ -1438,7 +1438,7 @@ Public Module JK_FTP
                     ftp.Method = System.Net.WebRequestMethods.Ftp.UploadFile    'komenda wysyłana do serwera
                     ftp.Timeout = 10000
                     ftp.Proxy = Nothing
-                    ftp.UsePassive = _FTP_Active
+                    ftp.UsePassive = _FTP_Passive
                     Dim buforek() As Byte = System.IO.File.ReadAllBytes(_Folder_Zrodlowy & _Plik_Zrodlo)  'wczytanie pliku do tablicy bajtów
                     Dim strm As IO.Stream = ftp.GetRequestStream()  'pobranie strumienia żądania
                     strm.Write(buforek, 0, buforek.Length)          'zapisanie pliku do strumienia żądania
