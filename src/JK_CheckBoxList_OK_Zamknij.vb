@@ -134,12 +134,12 @@ Public Class JK_CheckBoxList_OK_Zamknij
 
   Private Sub zapisz()
     JK_Stop("Zapisz")
-    Dim _Dane_Tekst_String_Builder As String = ""
+    Dim _Dane_Tekst As String = ""
 
     For Each _Item_temp As Object In CheckedListBox.Items
       Dim _Item As New _Item_Class With {._Items = _Item_temp, ._Checked = CheckedListBox.CheckedItems.Contains(_Item_temp)}
 
-      _Dane_Tekst_String_Builder = _Dane_Tekst_String_Builder & "~" & _Item._Items & _Item._Checked
+      _Dane_Tekst = _Dane_Tekst & "~" & _Item._Items & _Item._Checked
     Next
 
     oo()
