@@ -278,7 +278,7 @@ Public Module JK_Funkcje_Graficzne
                                 End If
                             ElseIf TypeOf k Is JK_ComboBox_Item_From_Array_Class Then
                                 Dim Element As JK_ComboBox_Item_From_Array_Class = k
-                                If Element.Description.ToString.ToUpper = sender.Text.ToUpper Then
+                                If Element.Description.ToUpper = sender.Text.ToUpper Then
                                     sender.BackColor = Color.White
                                     Exit For
                                 End If
@@ -313,7 +313,7 @@ Public Module JK_Funkcje_Graficzne
                                 End If
                             ElseIf TypeOf k Is JK_ComboBox_Item_From_Array_Class Then
                                 Dim Element As JK_ComboBox_Item_From_Array_Class = k
-                                If Element.Description.ToString.ToUpper = sender.Text.ToUpper Then
+                                If Element.Description.ToUpper = sender.Text.ToUpper Then
                                     sender.BackColor = Color.White
                                     Exit For
                                 End If
@@ -349,7 +349,7 @@ Public Module JK_Funkcje_Graficzne
                                 End If
                             ElseIf TypeOf k Is JK_ComboBox_Item_From_Array_Class Then
                                 Dim Element As JK_ComboBox_Item_From_Array_Class = k
-                                If Element.Description.ToString.ToUpper = sender.Text.ToUpper Then
+                                If Element.Description.ToUpper = sender.Text.ToUpper Then
                                     sender.BackColor = Color.White
                                     Exit For
                                 End If
