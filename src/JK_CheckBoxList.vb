@@ -127,7 +127,7 @@ Public Class JK_CheckBoxList
         JK_Funkcje_Graficzne.JK_Dodaj_Handler_Kolorowanie_ComboBox(CheckedListBox)
         _InitializeComponent = False
     End Sub
-    Private Sub ComboBox_LostFocus(sender As Object, e As EventArgs) Handles CheckedListBox.LostFocus
+    Private Sub CheckedListBox_LostFocus(sender As Object, e As EventArgs) Handles CheckedListBox.LostFocus
         ' The selection lists are rebuilt only here, as new list instances, so between focus
         ' losses the getters return what was last assigned.
         _AktualneZaznaczone_ByDisplajText = New List(Of String)
