@@ -91,12 +91,12 @@ Public Module JK_Funkcje_Graficzne
         Return result
     End Function
 
-    Public Function JK_Image_To_Byte(_pp As Image) As Byte()
+    Public Function JK_Image_To_Byte(_Image As Image) As Byte()
 
         Try
             Dim ms As New MemoryStream()
 
-            _pp.Save(ms, Imaging.ImageFormat.Icon)
+            _Image.Save(ms, Imaging.ImageFormat.Icon)
             JK_Image_To_Byte = ms.ToArray
         Catch ex As Exception
             oo()
