@@ -1074,8 +1074,7 @@ Public Module JK_Rejestry
                 End If
             Loop
         End If
-        sciezka = JK_LastChar(sciezka, "\")
-        Return sciezka
+        Return JK_LastChar(sciezka, "\")
     End Function
 
     Public Sub Rejestr_Dopisz_PATH()
