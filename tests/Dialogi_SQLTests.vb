@@ -2,10 +2,10 @@ Imports System.Data.SqlClient
 Imports FenmeRia
 
 ''' <summary>
-''' The dialogs of issue 3 whose jobs go through SQL Server: the checklist and the photo
+''' The dialogs whose jobs go through SQL Server: the checklist and the photo
 ''' compression settings kept in JK_CFG, the VAT import window with its list of companies from
 ''' Optima's CDN.Bazy, the status windows writing to JK_STAT and JK_StatusTree, and the mapping
-''' window's saving (issue 13).
+''' window's saving.
 ''' </summary>
 <Collection("SQL")>
 Public Class Dialogi_SQLTests

@@ -1,7 +1,7 @@
 Imports FenmeRia
 
 ''' <summary>
-''' The grid jobs that read through SQL (issue 6): the grid bound to a query in the company
+''' The grid jobs that read through SQL: the grid bound to a query in the company
 ''' database, the sub-grid column that reads its rows by SQL, and the panel of an item's images
 ''' that Optima keeps in its tables (CDN.DaneBinarne, CDN.TwrAtrybuty).
 ''' </summary>

@@ -1,7 +1,7 @@
 Imports FenmeRia
 
 ''' <summary>
-''' Behind the start (issue 4): the operator's login on the tiles and on the list
+''' Behind the start: the operator's login on the tiles and on the list
 ''' (JK_Logowanie_Do_App), the password change and the settings windows of the main window.
 ''' </summary>
 <Collection("SQL")>

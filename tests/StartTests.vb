@@ -2,7 +2,7 @@ Imports FenmeRia
 Imports Microsoft.Win32
 
 ''' <summary>
-''' The program's start (issue 4): the main window Form_Glowna with Ustal_Connection, the
+''' The program's start: the main window Form_Glowna with Ustal_Connection, the
 ''' registration gate, the SQL settings of JK_Form_Konfiguracja and the operator's login.
 ''' </summary>
 <Collection("SQL")>

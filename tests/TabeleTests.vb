@@ -2,7 +2,7 @@ Imports FenmeRia
 Imports Microsoft.Win32
 
 ''' <summary>
-''' The program's data behind the start (issues 4 and 5): choosing the company database
+''' The program's data behind the start: choosing the company database
 ''' (JK_Wielofirmowosc_Module over CDN.Bazy), settings in JK_CFG, and the upgrade of the mapping
 ''' tables (JK_Mapowanie_Sprawdz_Tabele with the Tabela_*_Dodaj_Valrelio_Nie_Ma functions).
 ''' </summary>
