@@ -237,7 +237,7 @@ Public Class JPKTests
             "<tns:K_16A>Badania</tns:K_16A><tns:K_16B>99.90</tns:K_16B><tns:K_17>uwaga</tns:K_17></tns:PKPIRWiersz>"), "tns", "etd"))
         Sprawdz_Naglowek_PKPIR(pk, "2")
         Dim spis = Assert.Single(pk.PKPIR_Spisy_v02)
-        Assert.Equal(5000.0, CDbl(spis.P_5B_Kwota))
+        Assert.Equal(5000.0, spis.P_5B_Kwota)
         Dim w = Assert.Single(pk.PKPIRWiersze_v02)
         Assert.Equal(99.9, w.K_16B_Koszty_Badawcze_Kwota)
         Assert.Equal("uwaga", w.K_17_Uwagi)
