@@ -1206,9 +1206,9 @@ Public Module Module_JK_Funkcje
             Dim jednosci As Integer
             '*******************************************************************
             '*******************************************************************
-            setki = CInt(p_Num \ 100)
-            dziesiatki = CInt((p_Num - 100 * setki) \ 10)
-            jednosci = CInt(p_Num - 100 * setki - 10 * dziesiatki)
+            setki = p_Num \ 100
+            dziesiatki = (p_Num - 100 * setki) \ 10
+            jednosci = p_Num - 100 * setki - 10 * dziesiatki
             '*******************************************************************
             Select Case setki
                 Case 9
@@ -1332,9 +1332,9 @@ Public Module Module_JK_Funkcje
             Dim jednosci As Integer
             '*******************************************************************
             '*******************************************************************
-            setki = CInt(p_Num \ 100)
-            dziesiatki = CInt((p_Num - 100 * setki) \ 10)
-            jednosci = CInt(p_Num - 100 * setki - 10 * dziesiatki)
+            setki = p_Num \ 100
+            dziesiatki = (p_Num - 100 * setki) \ 10
+            jednosci = p_Num - 100 * setki - 10 * dziesiatki
             '*******************************************************************
             Select Case setki
                 Case 9
