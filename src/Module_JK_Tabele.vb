@@ -972,8 +972,7 @@ Optional ByVal _proba_Nr As Integer = 0) As Integer
         If _Nazwa_Bazy_SQL.Trim <> "" Then
             NazwaBazySQL = "[" & _Nazwa_Bazy_SQL & "]."
         End If
-        Dim _Tabela As DataTable = Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_Nakladki]') AND type in (N'U')", "", False)
-        If _Tabela.Rows.Count = 0 Then
+        If Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_Nakladki]') AND type in (N'U')", "", False).Rows.Count = 0 Then
             Dim Sql As String = ""
             Sql = Sql & "SET ANSI_NULLS ON" & vbCrLf
             Sql = Sql & "SET QUOTED_IDENTIFIER ON" & vbCrLf
@@ -1228,8 +1227,7 @@ Koniec_Tabela:
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Zakończono aktualizację tabeli JK_Operatorzy.", False)
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_Zamknij_Okno()
         Else
-            Dim _Admin_Tabela As DataTable = Tabela_Select("Operator", "JK_Operatorzy", "Aplikacja = '" & My.Application.Info.AssemblyName & "' and Operator = 'Admin' ", "", False)
-            If _Admin_Tabela.Rows.Count = 0 Then
+            If Tabela_Select("Operator", "JK_Operatorzy", "Aplikacja = '" & My.Application.Info.AssemblyName & "' and Operator = 'Admin' ", "", False).Rows.Count = 0 Then
                 Tabela_Insert("JK_Operatorzy", "Aplikacja, Operator, Haslo, ParamT_1", "'" & My.Application.Info.AssemblyName & "','Admin','" & Module_JK_Funkcje.JK_Kr("admin", True, "") & "', 'Tak'", "ID", "ID", False)
             End If
 
@@ -1239,8 +1237,7 @@ Koniec_Tabela:
     End Sub
 
     Public Sub Sprawdz_Tabele(ByVal _Nazwa_Pliku_SQL As String, ByVal _Nazwa_Tabeli As String, ByVal _Czy_Konfiguracja As Boolean)
-        Dim Tabela As DataTable = Tabela_Select("*", "sys.objects", "object_id = OBJECT_ID(N'[dbo].[" & _Nazwa_Tabeli & "]') AND type in (N'U')", "", _Czy_Konfiguracja)
-        If Tabela.Rows.Count = 0 Then
+        If Tabela_Select("*", "sys.objects", "object_id = OBJECT_ID(N'[dbo].[" & _Nazwa_Tabeli & "]') AND type in (N'U')", "", _Czy_Konfiguracja).Rows.Count = 0 Then
             Dim objReader As New System.IO.StreamReader(Module_JK_Funkcje.JK_LastChar(My.Application.Info.DirectoryPath, "\") & _Nazwa_Pliku_SQL)
             Dim Sql As String = ""
             Sql = objReader.ReadToEnd()
@@ -1308,8 +1305,7 @@ Koniec:
             Exit Function
         End If
 
-        Dim _Tabela As DataTable = Tabela_Select("*", "INFORMATION_SCHEMA.COLUMNS", "(TABLE_NAME = N'" & _Nazwa_Tabeli & "') AND (TABLE_CATALOG = N'" & _Nazwa_Bazy & "') AND (TABLE_SCHEMA = N'" & _SCHEMA & "')", "", _Nazwa_Bazy = _Serwer_Konfiguracja)
-        If _Tabela.Rows.Count = 0 Then
+        If Tabela_Select("*", "INFORMATION_SCHEMA.COLUMNS", "(TABLE_NAME = N'" & _Nazwa_Tabeli & "') AND (TABLE_CATALOG = N'" & _Nazwa_Bazy & "') AND (TABLE_SCHEMA = N'" & _SCHEMA & "')", "", _Nazwa_Bazy = _Serwer_Konfiguracja).Rows.Count = 0 Then
             ' Dodanie
             drop_constraint(False, _SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Kolumna_IDENTITY, "PK")
 
@@ -1513,8 +1509,7 @@ Koniec:
         If _Nazwa_Bazy_SQL.Trim <> "" Then
             NazwaBazySQL = "[" & _Nazwa_Bazy_SQL & "]."
         End If
-        Dim _Tabela As DataTable = Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_DostepneMagTwr]')  ", "", False)
-        If _Tabela.Rows.Count = 0 Then
+        If Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_DostepneMagTwr]')  ", "", False).Rows.Count = 0 Then
             Dim Sql As String = ""
             Sql = Sql & "CREATE FUNCTION [dbo].[JK_DostepneMagTwr](@Data varchar(50), @MAG_ID int, @TWR_ID int) " & vbCrLf
             Sql = Sql & "RETURNS TABLE with encryption" & vbCrLf
@@ -1543,8 +1538,7 @@ Koniec:
         If _Nazwa_Bazy_SQL.Trim <> "" Then
             NazwaBazySQL = "[" & _Nazwa_Bazy_SQL & "]."
         End If
-        Dim _Tabela As DataTable = Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_DostepneMag]')  ", "", False)
-        If _Tabela.Rows.Count = 0 Then
+        If Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_DostepneMag]')  ", "", False).Rows.Count = 0 Then
             Dim Sql As String = ""
             Sql = Sql & "CREATE FUNCTION [dbo].[JK_DostepneMag](@Data varchar(50), @MAG_ID int) " & vbCrLf
             Sql = Sql & "RETURNS TABLE with encryption " & vbCrLf
@@ -1567,8 +1561,7 @@ Koniec:
         If _Nazwa_Bazy_SQL.Trim <> "" Then
             NazwaBazySQL = "[" & _Nazwa_Bazy_SQL & "]."
         End If
-        Dim _Tabela As DataTable = Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_DostepneNotMagTwr]')  ", "", False)
-        If _Tabela.Rows.Count = 0 Then
+        If Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_DostepneNotMagTwr]')  ", "", False).Rows.Count = 0 Then
             Dim Sql As String = ""
             Sql = Sql & "CREATE FUNCTION [dbo].[JK_DostepneNotMagTwr](@Data varchar(50), @MAG_ID int, @TWR_ID int) " & vbCrLf
             Sql = Sql & "RETURNS TABLE with encryption " & vbCrLf
@@ -1591,8 +1584,7 @@ Koniec:
         If _Nazwa_Bazy_SQL.Trim <> "" Then
             NazwaBazySQL = "[" & _Nazwa_Bazy_SQL & "]."
         End If
-        Dim _Tabela As DataTable = Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_DostepneTwr]')  ", "", False)
-        If _Tabela.Rows.Count = 0 Then
+        If Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_DostepneTwr]')  ", "", False).Rows.Count = 0 Then
             Dim Sql As String = ""
             Sql = Sql & "CREATE FUNCTION [dbo].[JK_DostepneTwr](@Data varchar(50), @Twr_ID int) " & vbCrLf
             Sql = Sql & "RETURNS TABLE with encryption " & vbCrLf
@@ -1614,8 +1606,7 @@ Koniec:
         If _Nazwa_Bazy_SQL.Trim <> "" Then
             NazwaBazySQL = "[" & _Nazwa_Bazy_SQL & "]."
         End If
-        Dim _Tabela As DataTable = Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_EAN_x]')  ", "", False)
-        If _Tabela.Rows.Count = 0 Then
+        If Tabela_Select("*", NazwaBazySQL & "sys.objects", "object_id = OBJECT_ID(N'" & NazwaBazySQL & "[dbo].[JK_EAN_x]')  ", "", False).Rows.Count = 0 Then
             Dim Sql As String = ""
             Sql = Sql & "CREATE  FUNCTION [dbo].[JK_EAN_x](@TwrID as int) " & vbCrLf
             Sql = Sql & "RETURNS NVARCHAR(max) with encryption " & vbCrLf
