@@ -106,14 +106,12 @@ Public Module Module_JK_Poczta
                 If _Do.Trim.Length > 0 Then
                     ' Entries are not trimmed. An empty entry, such as one after a trailing ";",
                     ' makes MailAddress throw and the function returns False.
-                    Dim _lista As String() = _Do.Split(";")
-                    For Each item As String In _lista
+                    For Each item As String In _Do.Split(";")
                         SMTPMail.To.Add(New System.Net.Mail.MailAddress(item))  'Dodanie odbiorcy
                     Next
                 End If
                 If _Dw.Trim.Length > 0 Then
-                    Dim _lista As String() = _Dw.Split(";")
-                    For Each item As String In _lista
+                    For Each item As String In _Dw.Split(";")
                         SMTPMail.CC.Add(New System.Net.Mail.MailAddress(item))  'dw
                     Next
                 End If
@@ -195,8 +193,7 @@ Public Module Module_JK_Poczta
         Try
             Using SMTPMail As New MailMessage 'Utworzenie nowej wiadomosci
             If _Do.Trim.Length > 0 Then
-                Dim _lista As String() = _Do.Split(";")
-                For Each item As String In _lista
+                For Each item As String In _Do.Split(";")
                     SMTPMail.To.Add(New System.Net.Mail.MailAddress(item))  'Dodanie odbiorcy
                 Next
             End If
