@@ -1057,8 +1057,7 @@ Public Module Module_JK_Funkcje
                                 zmiana = Asc(element)
 
                                 If Array.IndexOf(arrayOgonki, Asc(element)) > -1 Then
-                                    Dim parametr8 As Object = Chr(CP852(Array.IndexOf(arrayOgonki, Asc(element))))
-                                    zmiennaLiterki += parametr8
+                                    zmiennaLiterki += Chr(CP852(Array.IndexOf(arrayOgonki, Asc(element))))
                                 Else
                                     zmiennaLiterki += element
                                 End If
@@ -1086,8 +1085,7 @@ Public Module Module_JK_Funkcje
                                 zmiana = Asc(element)
 
                                 If Array.IndexOf(Mazovia, Asc(element)) > -1 Then
-                                    Dim parametr8 As Object = Chr(CP852(Array.IndexOf(Mazovia, Asc(element))))
-                                    zmiennaLiterki += parametr8
+                                    zmiennaLiterki += Chr(CP852(Array.IndexOf(Mazovia, Asc(element))))
                                 Else
                                     zmiennaLiterki += element
                                 End If
