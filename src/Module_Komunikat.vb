@@ -101,9 +101,9 @@ Module Module_Komunikat
                 Case _Button_Ikona.ICO_Dodaj : wiadomosc_.OK_Button.Image = My.Resources.PLUS
                 Case Else : wiadomosc_.OK_Button.Image = Nothing
             End Select
-            ' The button is shown when it has text or an icon value other than 0. With neither, it
+            ' The button is shown when it has text or an icon other than ICO_Brak. With neither, it
             ' stays hidden.
-            wiadomosc_.OK_Button.Visible = _Button_OK <> "" OrElse _Button_OK_ICO <> 0
+            wiadomosc_.OK_Button.Visible = _Button_OK <> "" OrElse _Button_OK_ICO <> _Button_Ikona.ICO_Brak
             '-----------------------------------------------------
             ' Ustaw przycisk Cancel
             '-----------------------------------------------------
@@ -116,7 +116,7 @@ Module Module_Komunikat
                 Case _Button_Ikona.ICO_Dodaj : wiadomosc_.NO_Button.Image = My.Resources.PLUS
                 Case Else : wiadomosc_.NO_Button.Image = Nothing
             End Select
-            wiadomosc_.NO_Button.Visible = _Button_Cancel <> "" OrElse _Button_Cancel_ICO <> 0
+            wiadomosc_.NO_Button.Visible = _Button_Cancel <> "" OrElse _Button_Cancel_ICO <> _Button_Ikona.ICO_Brak
             '-----------------------------------------------------
             ' Ustaw przycisk Inne (nadajemy ID by wiedzieć który wybrał użytkownik)
             '-----------------------------------------------------
@@ -136,7 +136,7 @@ Module Module_Komunikat
                     Case Else : wiadomosc_.Inne_Button.Image = Nothing
                 End Select
             End If
-            wiadomosc_.Inne_Button.Visible = _Button_Inne <> "" OrElse _Button_Inne_ICO <> 0 OrElse Not IsNothing(_Button_Inne_Wlasna_Ikona)
+            wiadomosc_.Inne_Button.Visible = _Button_Inne <> "" OrElse _Button_Inne_ICO <> _Button_Ikona.ICO_Brak OrElse Not IsNothing(_Button_Inne_Wlasna_Ikona)
             '-----------------------------------------------------
             ' Ustaw duży ikonę informacyjną
             '-----------------------------------------------------
