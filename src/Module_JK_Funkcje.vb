@@ -416,7 +416,7 @@ Public Module Module_JK_Funkcje
 
     Public Function JK_UnixTimestamp_to_DateTime(ByVal unixTime As Double) As DateTime
         Dim unixStart As New DateTime(1970, 1, 1, 0, 0, 0, 0, DateTimeKind.Utc)
-        Dim longTime As Long = (unixTime * 10000000)
+        Dim longTime As Long = (unixTime * TimeSpan.TicksPerSecond)
 
         Return New DateTime(unixStart.Ticks + longTime, DateTimeKind.Utc)
     End Function
@@ -424,7 +424,7 @@ Public Module Module_JK_Funkcje
         Dim unixStart As New DateTime(1970, 1, 1, 0, 0, 0, 0, DateTimeKind.Utc)
         Dim longTime As Long = (dateTime.ToUniversalTime() - unixStart).Ticks
 
-        Return (longTime / 10000000)
+        Return (longTime / TimeSpan.TicksPerSecond)
     End Function
 
 
