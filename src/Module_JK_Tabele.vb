@@ -1348,9 +1348,9 @@ Koniec:
         Else
             ' *** Sprawdzanie typu / wartosci domyślnych / null
             ' SQL Server shows a number default in double parentheses, ((0)), and other defaults in single ones, ('x') or (getdate()).
-            Dim _sprawdz_Nazwa_Kolumny As String = IIf(Mid(_Tabela.Rows(0).Item("WDomyslna").ToString.Trim, 1, 1) = "(", "(" & IIf(IsNumeric(_Wartosc_DEFAULT), "(" & _Wartosc_DEFAULT & ")", _Wartosc_DEFAULT) & ")", _Wartosc_DEFAULT)
+            Dim _sprawdz_Wartosc_DEFAULT As String = IIf(Mid(_Tabela.Rows(0).Item("WDomyslna").ToString.Trim, 1, 1) = "(", "(" & IIf(IsNumeric(_Wartosc_DEFAULT), "(" & _Wartosc_DEFAULT & ")", _Wartosc_DEFAULT) & ")", _Wartosc_DEFAULT)
             If _Tabela.Rows(0).Item("Obecny_Typ").ToString.Trim.ToUpper <> _Typ_Kolumny.Replace("[", "").Replace("]", "").Trim.ToUpper Or _Tabela.Rows(0).Item("IS_Nullable") <> IIf(_Czy_Mozna_NULL, "YES", "NO") Or
-                _Tabela.Rows(0).Item("WDomyslna").ToString.Trim <> _sprawdz_Nazwa_Kolumny Then
+                _Tabela.Rows(0).Item("WDomyslna").ToString.Trim <> _sprawdz_Wartosc_DEFAULT Then
 
                 ' Zmiana
                 ' Czy był DEFAULT ? trzeba dodać tymczasową i przenieść dane
