@@ -206,9 +206,9 @@ Module Module_JK_Tabele
                 Tabela_WykonajPolecenie_Baza(sDataBase, strSQL, _proba_Nr + 1)
             Else
 
-                Dim oDropTable_DT As DataTable = Tabela_WykonajPolecenie_ExecuteReader("SELECT state_desc FROM sys.databases WHERE name = N'" & Tekst_SQL(sDataBase) & "'", True, 0)
-                If oDropTable_DT IsNot Nothing AndAlso oDropTable_DT.Rows.Count > 0 Then
-                    Select Case oDropTable_DT.Rows(0)("state_desc")
+                Dim oStanBazy_DT As DataTable = Tabela_WykonajPolecenie_ExecuteReader("SELECT state_desc FROM sys.databases WHERE name = N'" & Tekst_SQL(sDataBase) & "'", True, 0)
+                If oStanBazy_DT IsNot Nothing AndAlso oStanBazy_DT.Rows.Count > 0 Then
+                    Select Case oStanBazy_DT.Rows(0)("state_desc")
                         Case "ONLINE"
                             JK_Module1._Bledy_Obsluga_Komunikatow_Catch("#CBłąd! " & Module_JK_Funkcje.Komunikat_Podziel(Mid(strSQL, 1, 50), "|") & " (próba " & _proba_Nr & " z 5 ) ", ex, JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga)
                             If _proba_Nr < 5 And (InStr(ex.Message.ToUpper, "TIMEOUT") > 0 Or InStr(ex.Message.ToUpper, "TIME OUT") > 0 Or InStr(ex.Message.ToUpper, "TIME-OUT") > 0 Or
@@ -261,9 +261,9 @@ Module Module_JK_Tabele
                 Tabela_WykonajPolecenie_Baza(_Nazwa_Bazy, Zapytanie, _proba_Nr + 1)
             Else
 
-                Dim oDropTable_DT As DataTable = Tabela_WykonajPolecenie_ExecuteReader("SELECT state_desc FROM sys.databases WHERE name = N'" & Tekst_SQL(_Nazwa_Bazy) & "'", True, 0)
-                If oDropTable_DT IsNot Nothing AndAlso oDropTable_DT.Rows.Count > 0 Then
-                    Select Case oDropTable_DT.Rows(0)("state_desc")
+                Dim oStanBazy_DT As DataTable = Tabela_WykonajPolecenie_ExecuteReader("SELECT state_desc FROM sys.databases WHERE name = N'" & Tekst_SQL(_Nazwa_Bazy) & "'", True, 0)
+                If oStanBazy_DT IsNot Nothing AndAlso oStanBazy_DT.Rows.Count > 0 Then
+                    Select Case oStanBazy_DT.Rows(0)("state_desc")
                         Case "ONLINE"
                             JK_Module1._Bledy_Obsluga_Komunikatow_Catch("#CBłąd! " & Module_JK_Funkcje.Komunikat_Podziel(Mid(Zapytanie, 1, 50), "|") & " (próba " & _proba_Nr & " z 5 ) ", ex, JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga)
                             If _proba_Nr < 5 And (InStr(ex.Message.ToUpper, "TIMEOUT") > 0 Or InStr(ex.Message.ToUpper, "TIME OUT") > 0 Or InStr(ex.Message.ToUpper, "TIME-OUT") > 0 Or
@@ -328,9 +328,9 @@ Module Module_JK_Tabele
                 Tabela_WykonajPolecenie_Baza(sDataBase, Zapytanie, _proba_Nr + 1)
             Else
 
-                Dim oDropTable_DT As DataTable = Tabela_WykonajPolecenie_ExecuteReader("SELECT state_desc FROM sys.databases WHERE name = N'" & Tekst_SQL(sDataBase) & "'", True, 0)
-                If oDropTable_DT IsNot Nothing AndAlso oDropTable_DT.Rows.Count > 0 Then
-                    Select Case oDropTable_DT.Rows(0)("state_desc")
+                Dim oStanBazy_DT As DataTable = Tabela_WykonajPolecenie_ExecuteReader("SELECT state_desc FROM sys.databases WHERE name = N'" & Tekst_SQL(sDataBase) & "'", True, 0)
+                If oStanBazy_DT IsNot Nothing AndAlso oStanBazy_DT.Rows.Count > 0 Then
+                    Select Case oStanBazy_DT.Rows(0)("state_desc")
                         Case "ONLINE"
                             JK_Module1._Bledy_Obsluga_Komunikatow_Catch("#CBłąd! " & Module_JK_Funkcje.Komunikat_Podziel(Mid(Zapytanie, 1, 50), "|") & " (próba " & _proba_Nr & " z 5 ) ", ex, JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga)
                             If _proba_Nr < 5 And (InStr(ex.Message.ToUpper, "TIMEOUT") > 0 Or InStr(ex.Message.ToUpper, "TIME OUT") > 0 Or InStr(ex.Message.ToUpper, "TIME-OUT") > 0 Or
@@ -432,9 +432,9 @@ Module Module_JK_Tabele
 
                     ' The state is read through this same function. When the server can't be reached that
                     ' read fails as well, so it is not read again from its own failure (retry number 6).
-                    Dim oDropTable_DT As DataTable = If(_proba_Nr > 5, Nothing, Tabela_WykonajPolecenie_ExecuteReader("SELECT state_desc FROM sys.databases WHERE name = N'" & Tekst_SQL(sDataBase) & "'", True, 6))
-                    If oDropTable_DT IsNot Nothing AndAlso oDropTable_DT.Rows.Count > 0 Then
-                        Select Case oDropTable_DT.Rows(0)("state_desc")
+                    Dim oStanBazy_DT As DataTable = If(_proba_Nr > 5, Nothing, Tabela_WykonajPolecenie_ExecuteReader("SELECT state_desc FROM sys.databases WHERE name = N'" & Tekst_SQL(sDataBase) & "'", True, 6))
+                    If oStanBazy_DT IsNot Nothing AndAlso oStanBazy_DT.Rows.Count > 0 Then
+                        Select Case oStanBazy_DT.Rows(0)("state_desc")
                             Case "ONLINE"
                                 JK_Module1._Bledy_Obsluga_Komunikatow_Catch("#CBłąd! " & Module_JK_Funkcje.Komunikat_Podziel(Mid(Zapytanie, 1, 50), "|") & " (próba " & _proba_Nr & " z 5 ) ", ex, JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga)
                                 If _proba_Nr < 5 And (InStr(ex.Message.ToUpper, "TIMEOUT") > 0 Or InStr(ex.Message.ToUpper, "TIME OUT") > 0 Or InStr(ex.Message.ToUpper, "TIME-OUT") > 0 Or
