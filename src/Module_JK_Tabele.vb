@@ -506,18 +506,18 @@ Module Module_JK_Tabele
     Public Function Tabela_WykonajPolecenie_P1(ByVal Zapytanie As String, ByVal _Czy_Konfiguracja As Boolean, ByVal _P1_Text As String,
 Optional ByVal _proba_Nr As Integer = 0) As Integer
         Module_JK_Licencja.JK_Czy_Demo_DLL("Tabela_WykonajPolecenie_P1")
-        Dim param7 As New SqlClient.SqlParameter("@_P1_Text", SqlDbType.NText)
-        param7.Value = _P1_Text
+        Dim param_P1_Text As New SqlClient.SqlParameter("@_P1_Text", SqlDbType.NText)
+        param_P1_Text.Value = _P1_Text
         Try
             If _Czy_Konfiguracja = True Then
                 Tabela_WykonajPolecenie_Konfiguracja_Command.CommandText = Zapytanie
                 Tabela_WykonajPolecenie_Konfiguracja_Command.Parameters.Clear()
-                Tabela_WykonajPolecenie_Konfiguracja_Command.Parameters.Add(param7)
+                Tabela_WykonajPolecenie_Konfiguracja_Command.Parameters.Add(param_P1_Text)
                 Tabela_WykonajPolecenie_P1 = Tabela_WykonajPolecenie_Konfiguracja_Command.ExecuteNonQuery
             Else
                 Tabela_WykonajPolecenie_Baza_Command.CommandText = Zapytanie
                 Tabela_WykonajPolecenie_Baza_Command.Parameters.Clear()
-                Tabela_WykonajPolecenie_Baza_Command.Parameters.Add(param7)
+                Tabela_WykonajPolecenie_Baza_Command.Parameters.Add(param_P1_Text)
                 Tabela_WykonajPolecenie_P1 = Tabela_WykonajPolecenie_Baza_Command.ExecuteNonQuery
             End If
 
