@@ -996,50 +996,50 @@ Optional ByVal _proba_Nr As Integer = 0) As Integer
 
     Public Function Tabela_CFG() As Boolean
         Tabela_CFG = False
-        Dim ________Server_baza As String = ""
+        Dim _Nazwa_Bazy As String = ""
         If _Wspolpraca_Z_Optima Then
-            ________Server_baza = Mid(Connection_Konfiguracja.ConnectionString, InStr(Connection_Konfiguracja.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
+            _Nazwa_Bazy = Mid(Connection_Konfiguracja.ConnectionString, InStr(Connection_Konfiguracja.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
         Else
-            ________Server_baza = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
+            _Nazwa_Bazy = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
         End If
-        ________Server_baza = ________Server_baza.Split(";")(0)
+        _Nazwa_Bazy = _Nazwa_Bazy.Split(";")(0)
 
 
-        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli CFG [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli CFG [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Aktualizacja tabeli CFG...", False)
-            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_ID") Then GoTo Koniec_Tabela
+            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_ID") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_Uzytkownik", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Uzytkownik", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_SessionID", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_SessionID", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_Profil", "[nvarchar](250)", True, "'Podstawowy'") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_Uwagi", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_Typ", "[nvarchar](50)", True, "'tekst'") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_Parametr", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_Wartosc", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_ListaWartosci", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_TS", "[datetime]", False, "getdate()") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_GrupaPar", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Profil", "[nvarchar](250)", True, "'Podstawowy'") Then GoTo Koniec_Tabela
             Application.DoEvents()
 
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_CFG", "CFG_Baza", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Uwagi", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Typ", "[nvarchar](50)", True, "'tekst'") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Parametr", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Wartosc", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_ListaWartosci", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_TS", "[datetime]", False, "getdate()") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_GrupaPar", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Baza", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
 
             Application.DoEvents()
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Zakończono aktualizację tabeli CFG.", False)
-            JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli CFG [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Tak", False)
+            JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli CFG [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Tak", False)
         End If
 
         Tabela_CFG = True
@@ -1065,29 +1065,29 @@ Koniec_Tabela:
 
     Public Function Tabeal_STAT() As Boolean
         Tabeal_STAT = False
-        Dim ________Server_baza As String = ""
+        Dim _Nazwa_Bazy As String = ""
         If Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji Then
-            ________Server_baza = Mid(Connection_Konfiguracja.ConnectionString, InStr(Connection_Konfiguracja.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
+            _Nazwa_Bazy = Mid(Connection_Konfiguracja.ConnectionString, InStr(Connection_Konfiguracja.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
         Else
-            ________Server_baza = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
+            _Nazwa_Bazy = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
         End If
-        ________Server_baza = ________Server_baza.Split(";")(0)
+        _Nazwa_Bazy = _Nazwa_Bazy.Split(";")(0)
 
-        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli STAT " & IIf(Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji, "KNF", "") & " [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli STAT " & IIf(Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji, "KNF", "") & " [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Aktualizacja tabeli STAT " & IIf(Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji, "KNF", "") & "...", False)
-            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_STAT", "STAT_ID") Then GoTo Koniec_Tabela
+            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_ID") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_STAT", "STAT_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_STAT", "STAT_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_STAT", "STAT_Godzina", "[datetime]", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Godzina", "[datetime]", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_STAT", "STAT_Komunikat", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Komunikat", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_STAT", "STAT_Status", "[int]", False, "") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Status", "[int]", False, "") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_STAT", "STAT_Identyfikator", "[nvarchar](250)", True, "") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Identyfikator", "[nvarchar](250)", True, "") Then GoTo Koniec_Tabela
             Application.DoEvents()
 
             Dim _SQL As String = ""
@@ -1120,7 +1120,7 @@ Koniec_Tabela:
             Tabela_WykonajPolecenie(_SQL, Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji)
 
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Zakończono aktualizację tabeli STAT " & IIf(Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji, "KNF", "") & ".", False)
-            JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli STAT " & IIf(Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji, "KNF", "") & " [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Tak", False)
+            JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli STAT " & IIf(Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji, "KNF", "") & " [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Tak", False)
         End If
 
         Tabela_STAT_Kasuj_Zapisy()
@@ -1130,96 +1130,96 @@ Koniec_Tabela:
     End Function
 
     Public Sub Tabeal_Komunikaty(Optional ByVal _Nazwa_Bazy_SQL As String = "")
-        Dim ________Server_baza As String = ""
+        Dim _Nazwa_Bazy As String = ""
         If Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji Then
-            ________Server_baza = Mid(Connection_Konfiguracja.ConnectionString, InStr(Connection_Konfiguracja.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
+            _Nazwa_Bazy = Mid(Connection_Konfiguracja.ConnectionString, InStr(Connection_Konfiguracja.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
         Else
-            ________Server_baza = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
+            _Nazwa_Bazy = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
         End If
-        ________Server_baza = ________Server_baza.Split(";")(0)
+        _Nazwa_Bazy = _Nazwa_Bazy.Split(";")(0)
 
 
-        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_Komunikaty [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_Komunikaty [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
 
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Aktualizacja tabeli JK_Komunikaty...", False)
-            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Komunikaty", "JK_Komunikaty_ID") Then GoTo Koniec_Tabela
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Komunikaty", "JK_Komunikaty_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_ID") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
 
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Komunikaty", "JK_Komunikaty_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Komunikaty", "JK_Komunikaty_Data", "[datetime]", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Data", "[datetime]", False, "''") Then GoTo Koniec_Tabela
 
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Komunikaty", "JK_Komunikaty_Komunikat", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Komunikaty", "JK_Komunikaty_Status", "[bit]", False, "0") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Komunikat", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Status", "[bit]", False, "0") Then GoTo Koniec_Tabela
 
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Komunikaty", "JK_Komunikaty_Identyfikator", "[int]", False, "0") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Identyfikator", "[int]", False, "0") Then GoTo Koniec_Tabela
 
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Zakończono aktualizację tabeli JK_Komunikaty.", False)
-            JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli JK_Komunikaty [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Tak", False)
+            JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli JK_Komunikaty [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Tak", False)
         End If
 Koniec_Tabela:
     End Sub
 
     Public Sub Tabela_JK_Operatorzy()
 
-        Dim ________Server_baza As String = ""
+        Dim _Nazwa_Bazy As String = ""
         If _Wspolpraca_Z_Optima Then
-            ________Server_baza = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
+            _Nazwa_Bazy = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
         Else
-            ________Server_baza = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
+            _Nazwa_Bazy = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
         End If
-        ________Server_baza = ________Server_baza.Split(";")(0)
+        _Nazwa_Bazy = _Nazwa_Bazy.Split(";")(0)
 
 
-        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_Operatorzy [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_Operatorzy [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Aktualizacja tabeli JK_Operatorzy...", False)
-            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "ID") Then GoTo Koniec_Tabela
+            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ID") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Operator", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Haslo", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Operator", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
 
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Param_1", "[bit]", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "ParamT_1", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Param_2", "[bit]", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "ParamT_2", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Param_3", "[bit]", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "ParamT_3", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Param_4", "[bit]", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "ParamT_4", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Param_5", "[bit]", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "ParamT_5", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Param_6", "[bit]", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "ParamT_6", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Param_7", "[bit]", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "ParamT_7", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Param_8", "[bit]", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "ParamT_8", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "Param_9", "[bit]", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Operatorzy", "ParamT_9", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Haslo", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
 
-            JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli JK_Operatorzy [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Tak", False)
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_1", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_1", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_2", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_2", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_3", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_3", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_4", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_4", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_5", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_5", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_6", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_6", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_7", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_7", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_8", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_8", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_9", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_9", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+
+            JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli JK_Operatorzy [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Tak", False)
 
             Tabela_WykonajPolecenie("delete from dbo.JK_Operatorzy where Aplikacja = '" & My.Application.Info.AssemblyName & "' and Operator = 'Admin'", False)
             'ID | Aplikacja | Operator | Haslo | Param_1 | ParamT_1 | Param_2 | ParamT_2 | Param_3 | ParamT_3 | Param_4 | ParamT_4 | Param_5 | ParamT_5 | Param_6 | ParamT_6 | Param_7 | ParamT_7 | Param_8 | ParamT_8 | Param_9 | ParamT_9
@@ -1251,45 +1251,45 @@ Koniec_Tabela:
         ' *** Tworzenie tabeli JK_Mapowania_Elem ***
         '****************************************************************
         JK_Mapowanie_Sprawdz_Tabele = False
-        Dim ________Server_baza As String = ""
+        Dim _Nazwa_Bazy As String = ""
         If Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji Or Tabela_w_KNF Then
-            ________Server_baza = Mid(Connection_Konfiguracja.ConnectionString, InStr(Connection_Konfiguracja.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
+            _Nazwa_Bazy = Mid(Connection_Konfiguracja.ConnectionString, InStr(Connection_Konfiguracja.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
         Else
-            ________Server_baza = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
+            _Nazwa_Bazy = Mid(Connection_Baza.ConnectionString, InStr(Connection_Baza.ConnectionString, "Initial Catalog=")).Replace("Initial Catalog=", "")
         End If
-        ________Server_baza = ________Server_baza.Split(";")(0)
+        _Nazwa_Bazy = _Nazwa_Bazy.Split(";")(0)
 
-        If JK_Form_Mapowanie_Module.Czy_Bylo_JK_Mapowanie_Sprawdz_Tabele <> ________Server_baza Or Wymus_Sprawdzenie Then
+        If JK_Form_Mapowanie_Module.Czy_Bylo_JK_Mapowanie_Sprawdz_Tabele <> _Nazwa_Bazy Or Wymus_Sprawdzenie Then
 
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli Mapowania [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania", "JK_Mapowania_ID") Then GoTo Koniec
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli Mapowania [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_ID") Then GoTo Koniec
 
                 'JK_Mapowania_ID | JK_Mapowania_Aplikacja | JK_Mapowania_Symbol | JK_Mapowania_Format | JK_Mapowania_KodowanieZnakow 
                 'JK_Mapowania_Separator | JK_Mapowania_Nazwa_Arkusza 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania", "JK_Mapowania_Aplikacja", "nvarchar(50)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania", "JK_Mapowania_Symbol", "nvarchar(250)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania", "JK_Mapowania_Format", "nvarchar(50)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania", "JK_Mapowania_KodowanieZnakow", "nvarchar(50)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania", "JK_Mapowania_Separator", "nvarchar(1)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania", "JK_Mapowania_Nazwa_Arkusza", "nvarchar(50)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania", "JK_Mapowania_Akronim_Bazy", "nvarchar(50)", False, "'" & _Serwer_Baza_Akronim & "'") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Aplikacja", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Symbol", "nvarchar(250)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Format", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_KodowanieZnakow", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Separator", "nvarchar(1)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Nazwa_Arkusza", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Akronim_Bazy", "nvarchar(50)", False, "'" & _Serwer_Baza_Akronim & "'") Then GoTo Koniec
 
-                JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli Mapowania [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Tak", False)
+                JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli Mapowania [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Tak", False)
             End If
 
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli Mapowania_Elem [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania_Elem", "JK_Mapowania_Elem_ID") Then GoTo Koniec
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli Mapowania_Elem [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_Elem_ID") Then GoTo Koniec
                 'JK_Mapowania_Elem_ID | JK_MapowaniaID | JK_Mapowania_WartoscLewa | JK_Mapowania_WartoscPrawa | JK_Mapowania_Dodatkowe
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania_Elem", "JK_MapowaniaID", "int", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania_Elem", "JK_Mapowania_WartoscLewa", "nvarchar(50)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania_Elem", "JK_Mapowania_WartoscPrawa", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_MapowaniaID", "int", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_WartoscLewa", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_WartoscPrawa", "nvarchar(50)", False, "") Then GoTo Koniec
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", ________Server_baza, "JK_Mapowania_Elem", "JK_Mapowania_Dodatkowe", "bit", False, "0") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_Dodatkowe", "bit", False, "0") Then GoTo Koniec
 
-                JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli Mapowania_Elem [" & ________Server_baza & "] " & My.Application.Info.Version.ToString, "Tak", False)
+                JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli Mapowania_Elem [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Tak", False)
             End If
 
-            JK_Form_Mapowanie_Module.Czy_Bylo_JK_Mapowanie_Sprawdz_Tabele = ________Server_baza
+            JK_Form_Mapowanie_Module.Czy_Bylo_JK_Mapowanie_Sprawdz_Tabele = _Nazwa_Bazy
 
             JK_Mapowanie_Sprawdz_Tabele = True
         Else
