@@ -336,7 +336,7 @@ Public Module Module_JK_Update
                     _Status.TSL_StatusBledow.Text = ""
                     _Status.TSB_Ok.Enabled = True
                 Else
-                    Dim Tab1 As String() = Wersja.ToString.Split(".")
+                    Dim Tab1 As String() = Wersja.Split(".")
                     Dim Tab2 As String() = (My.Application.Info.Version.ToString.Split("."))
 
                     If Format(CInt(Tab1(0)), "00000") + Format(CInt(Tab1(1)), "00000") + Format(CInt(Tab1(2)), "00000") + Format(CInt(Tab1(3)), "00000") > Format(CInt(Tab2(0)), "00000") + Format(CInt(Tab2(1)), "00000") + Format(CInt(Tab2(2)), "00000") + Format(CInt(Tab2(3)), "00000") Then
@@ -354,7 +354,7 @@ Public Module Module_JK_Update
                 End If
             Else
                 If Wersja <> "" Then
-                    Dim Tab1 As String() = Wersja.ToString.Split(".")
+                    Dim Tab1 As String() = Wersja.Split(".")
                     Dim Tab2 As String() = (My.Application.Info.Version.ToString.Split("."))
                     ' The empty version is already excluded by the enclosing If, so And here
                     ' cannot reach CInt with an empty part.
@@ -388,7 +388,7 @@ Public Module Module_JK_Update
                 _Status.TSL_StatusBledow.Text = ""
                 _Status.TSB_Ok.Enabled = True
             Else
-                Dim Tab1 As String() = Wersja.ToString.Split(".")
+                Dim Tab1 As String() = Wersja.Split(".")
                 Dim Tab2 As String() = (My.Application.Info.Version.ToString.Split("."))
 
                 If Format(CInt(Tab1(0)), "00000") + Format(CInt(Tab1(1)), "00000") + Format(CInt(Tab1(2)), "00000") + Format(CInt(Tab1(3)), "00000") > Format(CInt(Tab2(0)), "00000") + Format(CInt(Tab2(1)), "00000") + Format(CInt(Tab2(2)), "00000") + Format(CInt(Tab2(3)), "00000") Then
@@ -405,7 +405,7 @@ Public Module Module_JK_Update
                 End If
             End If
         Else
-            Dim Tab1 As String() = Wersja.ToString.Split(".")
+            Dim Tab1 As String() = Wersja.Split(".")
             Dim Tab2 As String() = (My.Application.Info.Version.ToString.Split("."))
             ' AndAlso stops before CInt when the version text is empty.
             If Wersja <> "" AndAlso Format(CInt(Tab1(0)), "00000") + Format(CInt(Tab1(1)), "00000") + Format(CInt(Tab1(2)), "00000") + Format(CInt(Tab1(3)), "00000") > Format(CInt(Tab2(0)), "00000") + Format(CInt(Tab2(1)), "00000") + Format(CInt(Tab2(2)), "00000") + Format(CInt(Tab2(3)), "00000") Then
