@@ -49,10 +49,10 @@ Public Module Module_LOG
         End If
         ' The file name carries the date, so after midnight the file is missing and a new one is
         ' opened.
-        If IsNothing(writeFileLOG) Or Not System.IO.File.Exists((JK_LastChar(Log_Sciezka, "\") & "LOG_" & My.Application.Info.AssemblyName & "_" & Format(Now(), "yyyy_MM_dd") & ".txt").ToString) Or Log_Sciezka.Trim.ToUpper <> writeFileLOG_Path_Old.Trim.ToUpper Then
+        If IsNothing(writeFileLOG) Or Not System.IO.File.Exists(JK_LastChar(Log_Sciezka, "\") & "LOG_" & My.Application.Info.AssemblyName & "_" & Format(Now(), "yyyy_MM_dd") & ".txt") Or Log_Sciezka.Trim.ToUpper <> writeFileLOG_Path_Old.Trim.ToUpper Then
             LOG_Zamknij_Plik()
             ' Append mode keeps earlier lines of the same day.
-            writeFileLOG = New System.IO.StreamWriter((JK_LastChar(Log_Sciezka, "\") & "LOG_" & My.Application.Info.AssemblyName & "_" & Format(Now(), "yyyy_MM_dd") & ".txt").ToString, True)
+            writeFileLOG = New System.IO.StreamWriter(JK_LastChar(Log_Sciezka, "\") & "LOG_" & My.Application.Info.AssemblyName & "_" & Format(Now(), "yyyy_MM_dd") & ".txt", True)
             writeFileLOG_Data = Format(Now(), "yyyy-MM-dd")
         End If
         ' Each line reads "localhost ; yyyy-MM-dd HH:mm:ss:fff ; text", with a colon before
