@@ -1454,7 +1454,7 @@ Public Module Module_JK_Funkcje
                         _WebClient_Microsoft_ACE_OLEDB_12_0_JK_Wait.Pokaz("czekaj...", FormStartPosition.CenterScreen, Nothing)
                         Application.DoEvents()
                         _WebClient_Microsoft_ACE_OLEDB_12_0 = New Net.WebClient
-                        _WebClient_Microsoft_ACE_OLEDB_12_0.DownloadFileAsync(New Uri("http://downloads.example/Pliki_Aplikacji/AccessDatabaseEngine_12_0_dla_aplikacji_GarlaTo.zip"), (JK_LastChar(fb.SelectedPath, "\") & "AccessDatabaseEngine_12_0_dla_aplikacji_GarlaTo.zip").ToString)
+                        _WebClient_Microsoft_ACE_OLEDB_12_0.DownloadFileAsync(New Uri("http://downloads.example/Pliki_Aplikacji/AccessDatabaseEngine_12_0_dla_aplikacji_GarlaTo.zip"), JK_LastChar(fb.SelectedPath, "\") & "AccessDatabaseEngine_12_0_dla_aplikacji_GarlaTo.zip")
 
                         Do Until Not _WebClient_Microsoft_ACE_OLEDB_12_0.IsBusy
                             Threading.Thread.Sleep(10)
