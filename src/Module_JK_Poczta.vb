@@ -82,7 +82,7 @@ Public Module Module_JK_Poczta
         If _Czy_Wysylka_Z_GarlaTo Then
             ' This path skips the demo check and the SMTP_Wylaczone switch. An empty recipient
             ' falls through to the final Return False.
-            If (_Do & "").ToString.Trim <> "" Then
+            If (_Do & "").Trim <> "" Then
                 Return jK_Wyslij_PoczteSMTP_GarlaTo(_Do, _Temat, _Wiadomosc, _Convert_RTF2Html, _Is_HTML, _Lista_Zalacznikow)
             End If
         Else
