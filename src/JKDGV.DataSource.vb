@@ -151,7 +151,7 @@ Partial Public Class JKDGV
         Dim _SortowanieHeader As String
         ' The stored value has the form "ASC~ColumnName". Any direction other than "ASC" sorts
         ' descending. The key uses "." separators, while the per-column keys use "#".
-        _SortowanieHeader = Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Sortowanie", "")
+        _SortowanieHeader = Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Sortowanie", "")
         If Not _SortowanieHeader.Trim = "" Then
 
             If _Header.Columns.Count > 0 Then
@@ -191,7 +191,7 @@ Partial Public Class JKDGV
         _Lista_Kolumn_Do_Pokazania = New List(Of String)
 
         'UWAGA Lista_Kolumn_Do_Pokazania (Przed_Dodaniem_Kolumn_Full._Cell_Column_Name) posortowana !! zwracane wartości DataColumName
-        'Musi być posortowana tak valrelio sortowane są kolumny
+        'Musi być posortowana tak jeżeli sortowane są kolumny
 
         If Not IsNothing(_Kolumny) Then
 
@@ -246,7 +246,7 @@ Partial Public Class JKDGV
             With Kolumna_Oddaj_KolumnaClass_ByDataColumnName(_Kolumny, _Column_Name)
                 ' A missing key is written with its default: _Pokaz_Column_CheckBox for the
                 ' checkbox column, or DomyslnieWidoczna for any other column.
-                _Visible = Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & _Column_Name & "#ColumnVisible",
+                _Visible = Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & _Column_Name & "#ColumnVisible",
                                                     IIf(_Column_Name = "Column_CheckBox", IIf(_Pokaz_Column_CheckBox, "1", "0"), IIf(.DomyslnieWidoczna, "1", "0")))
             End With
 

@@ -263,7 +263,7 @@ Partial Public Class JKDGV
                             If IsNothing(JKDGV_Header__Filtruj_TextBox) = False Then
                                 If JKDGV_Header__Filtruj_TextBox.Text.Trim <> "" Then
                                     Dim JKDGV_Header__Filtruj_TextBox_Filtr_List As New ArrayList
-                                    JKDGV_Header__Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", TopLevelControl.Name & "." & JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
+                                    JKDGV_Header__Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", TopLevelControl.Name & "." & JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
                                     For Each i In JKDGV_Header__Filtruj_TextBox_Filtr.Split("~")
                                         If i.Trim <> "" Then
                                             JKDGV_Header__Filtruj_TextBox_Filtr_List.Add(i.ToUpper)

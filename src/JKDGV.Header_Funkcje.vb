@@ -34,7 +34,7 @@ Partial Class JKDGV
             ' The key is TopLevelControl name # grid name without "JKDGV_Header" # column #
             ' "DisplayIndex". A missing key is written back as "999", which the Integer return
             ' then converts.
-            Dim _Value As String = Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name.Replace("JKDGV_Header", "") & "#" & _ColumnName & "#" & "DisplayIndex", "999")
+            Dim _Value As String = Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name.Replace("JKDGV_Header", "") & "#" & _ColumnName & "#" & "DisplayIndex", "999")
             Return _Value
 
         End Function

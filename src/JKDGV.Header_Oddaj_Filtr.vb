@@ -59,7 +59,7 @@ Partial Public Class JKDGV
 
                         If Not IsNothing(JKDGV_Header__Filtruj_TextBox) AndAlso JKDGV_Header__Filtruj_TextBox.Text.Trim <> "" Then
                             Dim Kolumny_listaFiltrow As New ArrayList
-                            JKDGV_Header__Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", Me.TopLevelControl.Name & "." & JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
+                            JKDGV_Header__Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", Me.TopLevelControl.Name & "." & JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
                             For Each _Kol_Filtr As String In JKDGV_Header__Filtruj_TextBox_Filtr.Split("~")
                                 If _Kol_Filtr.Trim <> "" Then
                                     Kolumny_listaFiltrow.Add(_Kol_Filtr.ToUpper)

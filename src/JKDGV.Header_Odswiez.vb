@@ -393,7 +393,7 @@ Partial Public Class JKDGV
             ' "Form1.dgvX.AutomatycznaWysokoscWierszy". The default "1" is written when the key is
             ' missing. The parent grid must already be on a form here, or TopLevelControl is
             ' Nothing.
-            Dim myAutomatycznaWysokoscWierszy As String = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".AutomatycznaWysokoscWierszy", "1").ToString.Trim
+            Dim myAutomatycznaWysokoscWierszy As String = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".AutomatycznaWysokoscWierszy", "1").ToString.Trim
             ' Only the exact value "0" turns automatic height off. Any other stored value turns it
             ' on.
             If myAutomatycznaWysokoscWierszy = "0" Then
@@ -415,7 +415,7 @@ Partial Public Class JKDGV
                 Me.Header_TSMI_AutomatycznaWysokoscWierszy.Checked = True
             End If
 
-            Dim myCieniujWiersze As String = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".CieniujWiersze", "1").ToString.Trim
+            Dim myCieniujWiersze As String = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".CieniujWiersze", "1").ToString.Trim
             If myCieniujWiersze = "0" Then
                 ' Shading is turned off by giving alternate rows the normal back color, so they
                 ' look like every other row.

@@ -141,7 +141,7 @@ Partial Public Class JKDGV
                     If Not IsNothing(JKDGV_Header__Filtruj_Button) = True Then JKDGV_Header__Filtruj_Button.Enabled = jestwartosc
                 End If
 
-                'VALRELIO JEST WŁÓCZONE WTEDY FILTRUJE CO JAKIŚ CZAS!!!...
+                'JEŻELI JEST WŁÓCZONE WTEDY FILTRUJE CO JAKIŚ CZAS!!!...
                 If JKDGV_Header__Filtruj_CheckBox_Autoszukanie.Checked = True Then Me.Odswiez()
 
             Else

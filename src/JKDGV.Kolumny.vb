@@ -320,7 +320,7 @@ Partial Public Class JKDGV
 
     Private Function Kolumna_Oddaj_DisplayIndex(_parent_DGV As DataGridView, ByVal _ColumnName As String) As Integer
         Dim kolumna_DisplayIndex As String
-        kolumna_DisplayIndex = CStr(JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name & "#" & _ColumnName & "#DisplayIndex", "999"))
+        kolumna_DisplayIndex = CStr(JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name & "#" & _ColumnName & "#DisplayIndex", "999"))
         ' A missing entry is written as "999" and sorts last. A non-numeric saved value makes CInt
         ' throw.
         Return CInt(kolumna_DisplayIndex)
@@ -333,7 +333,7 @@ Partial Public Class JKDGV
         Dim kolumna_Name As String
 
         For Each kolumna As DataGridViewColumn In _LocalDGV.Columns
-            kolumna_DisplayIndex = CStr(JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & kolumna.Name & "#DisplayIndex", "999"))
+            kolumna_DisplayIndex = CStr(JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & kolumna.Name & "#DisplayIndex", "999"))
             ' Sort key is the frozen flag, then the saved index padded to three digits, then "^"
             ' and the name. A frozen column saved at 5 named Cena gives "1005^Cena", so frozen
             ' columns sort first. An index above 999 breaks the fixed width.

@@ -258,7 +258,7 @@ Partial Public Class JKDGV
             ' The key is built as "<form name>.<grid name>.Filtrowanie", for example
             ' "Form1.dgv1.Filtrowanie". TopLevelControl is Nothing until the grid sits on a form,
             ' so the grid must already be placed on a form when a filter TextBox is passed.
-            Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Filtrowanie", "")
+            Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Filtrowanie", "")
 
         End If
 

@@ -177,7 +177,7 @@ Friend Class JK_DGV_CheckBoxList_Cell_EditingControl
             _AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.None
 
 
-            'VALRELIO SIĘ Z COMBO PRZECHODZI NA INNĄ KOLUMNĘ TO RYSUJE Z PRZESUNIĘCIEM COMBOBOXA WIĘC MUSZĘ GO CCHWILOWO SCROLLNĄĆ.
+            'JEŻELI SIĘ Z COMBO PRZECHODZI NA INNĄ KOLUMNĘ TO RYSUJE Z PRZESUNIĘCIEM COMBOBOXA WIĘC MUSZĘ GO CCHWILOWO SCROLLNĄĆ.
         End If
         ' Runs for header and footer grids too. The one-pixel scroll and back forces a horizontal
         ' redraw, and a failure is passed to oo().

@@ -62,7 +62,7 @@ Friend Class JK_DGV_ComboBox_Cell_EditingControl
         Me.Text_Typ_Email = Text_Typ_Email
         Me.Czy_Wartosc_Wymagana = Czy_Wartosc_Wymagana
         Me.Czy_ReadOnly = Czy_ReadOnly
-        'jeżeli będę chciał tego uzyć to a edytorze, edytor może tylko obrabiać tekst ale valrelio listowałem do BD to trzeba wtedy jakąś ID??? sory nawet konia z kopytami nie musze tego mówić
+        'jeżeli będę chciał tego uzyć to a edytorze, edytor może tylko obrabiać tekst ale jeżeli listowałem do BD to trzeba wtedy jakąś ID??? sory nawet konia z kopytami nie musze tego mówić
         Me.CurrentText = CurrentText
 
         _InitializeComponent = False
@@ -160,7 +160,7 @@ Friend Class JK_DGV_ComboBox_Cell_EditingControl
     ''' </summary>
     Private Sub dataGridViewControl_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dataGridViewControl.CellEndEdit
         If InStr(sender.Name, "_Header") = 0 AndAlso InStr(sender.Name, "_Footer") = 0 Then
-            'Valrelio skończę pisać to ustawiam
+            'Jeżeli skończę pisać to ustawiam
 
             Try
                 ' The header is looked up by the name grid name + "JKDGV_Header" in nested
@@ -190,7 +190,7 @@ Friend Class JK_DGV_ComboBox_Cell_EditingControl
             _AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.None
 
 
-            'VALRELIO SIĘ Z COMBO PRZECHODZI NA INNĄ KOLUMNĘ TO RYSUJE Z PRZESUNIĘCIEM COMBOBOXA WIĘC MUSZĘ GO CCHWILOWO SCROLLNĄĆ.
+            'JEŻELI SIĘ Z COMBO PRZECHODZI NA INNĄ KOLUMNĘ TO RYSUJE Z PRZESUNIĘCIEM COMBOBOXA WIĘC MUSZĘ GO CCHWILOWO SCROLLNĄĆ.
         End If
         ' Runs for every grid, including header and footer. The one-pixel scroll and back forces a
         ' horizontal redraw, and a failure is passed to oo().

@@ -16,7 +16,7 @@ Partial Public Class JKDGV_Class
             ' IIf evaluates every argument, so _KanalDGV.DGV_DomyslnieWidoczna is read even for
             ' Column_CheckBox. If _KanalDGV is Nothing, the Catch logs it and no visibility is
             ' changed. The key is Form#Grid#Column#ColumnVisible, and only "1" means visible.
-            Dim Kolumna_Vis As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV",
+            Dim Kolumna_Vis As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV",
                                                                           _LocalDGV.TopLevelControl.Name + "#" + _LocalDGV.Name + "#" & _Column_Name & "#ColumnVisible",
                                                                           IIf(_Column_Name = "Column_CheckBox", IIf(_Pokaz_Column_CheckBox, "1", "0"), IIf(_KanalDGV.DGV_DomyslnieWidoczna, "1", "0")))
 
@@ -46,7 +46,7 @@ Partial Public Class JKDGV_Class
             Dim _KanalDGV As Kolumny_Class.Kolumna_Class = _Kolumny_New.Oddaj_Kolumne(_Column_Name.ToUpper)
             ' IIf evaluates every argument, so _KanalDGV.DGV_DomyslnieWidoczna is read even for
             ' Column_CheckBox. A missing column definition lands in the Catch.
-            Dim Kolumna_Vis As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV",
+            Dim Kolumna_Vis As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV",
                                                 _LocalDGV.TopLevelControl.Name + "#" + _LocalDGV.Name + "#" & _Column_Name & "#ColumnVisible",
                                                         IIf(_Column_Name = "Column_CheckBox", IIf(_Pokaz_Column_CheckBox, "1", "0"), IIf(_KanalDGV.DGV_DomyslnieWidoczna, "1", "0")))
 

@@ -24,7 +24,7 @@ Partial Public Class JKDGV_Class
       If Not IsNothing(_Edytuj_Button) Then _Edytuj_Button.Enabled = False
 
     Else
-      ' Tutaj jest obsługany wszystko valrelio jest wiersz aktywny
+      ' Tutaj jest obsługany wszystko jeżeli jest wiersz aktywny
       _LastCurrentEditRowHeight = _LocalDGV.Rows(_LocalDGV.SelectedCells.Item(0).RowIndex).Height
 
       If Not IsNothing(_Kasuj_Button) Then _Kasuj_Button.Enabled = True
@@ -44,7 +44,7 @@ Partial Public Class JKDGV_Class
       ' e.g. "Form1#DGV1#Nazwa#ColumnVisible". The default passed in is "1" or "0": it comes from
       ' _Pokaz_Column_CheckBox for the checkbox column and from DGV_DomyslnieWidoczna for all
       ' other columns.
-      Dim KolumnaVisible As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & _Column_Name & "#ColumnVisible", IIf(_Column_Name = "Column_CheckBox", IIf(_Pokaz_Column_CheckBox = True, "1", "0"), IIf(MojaKolumna.DGV_DomyslnieWidoczna = True, "1", "0")))
+      Dim KolumnaVisible As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & _Column_Name & "#ColumnVisible", IIf(_Column_Name = "Column_CheckBox", IIf(_Pokaz_Column_CheckBox = True, "1", "0"), IIf(MojaKolumna.DGV_DomyslnieWidoczna = True, "1", "0")))
       ' The checkbox column ignores the stored value and always follows _Pokaz_Column_CheckBox.
       If _Column_Name = "Column_CheckBox" Then
         _LocalDGV.Columns(_Column_Name).Visible = _Pokaz_Column_CheckBox
@@ -72,7 +72,7 @@ Partial Public Class JKDGV_Class
     Try
       Dim MojaKolumna As Kolumny_Class.Kolumna_Class = _Kolumny_New.Oddaj_Kolumne(_Column_Name.ToUpper)
 
-      Dim KolumnaVisible As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & _Column_Name & "#ColumnVisible", IIf(_Column_Name = "Column_CheckBox", IIf(_Pokaz_Column_CheckBox = True, "1", "0"), IIf(MojaKolumna.DGV_DomyslnieWidoczna = True, "1", "0")))
+      Dim KolumnaVisible As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & _Column_Name & "#ColumnVisible", IIf(_Column_Name = "Column_CheckBox", IIf(_Pokaz_Column_CheckBox = True, "1", "0"), IIf(MojaKolumna.DGV_DomyslnieWidoczna = True, "1", "0")))
       If _Column_Name = "Column_CheckBox" Then
 
         _LocalDGV.Columns(_Column_Name).Visible = _Pokaz_Column_CheckBox

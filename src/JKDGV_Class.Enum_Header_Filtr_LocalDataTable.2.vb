@@ -210,7 +210,7 @@ Partial Public Class JKDGV_Class
                         ' The setting is read from the registry again for every header cell. The
                         ' key is built from the top-level form name and the parent grid name.
                         ' Column names are separated by "~", and blank entries are skipped.
-                        JKDGV_Header__Filtruj_TextBox_Filtr = Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", Me.TopLevelControl.Name & "." & JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
+                        JKDGV_Header__Filtruj_TextBox_Filtr = Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", Me.TopLevelControl.Name & "." & JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
                         For Each S In JKDGV_Header__Filtruj_TextBox_Filtr.Split("~")
                             If S.Trim <> "" Then pom_listFiltrowanie.Add(S.ToUpper)
                         Next

@@ -37,7 +37,7 @@ Partial Public Class JKDGV_Class
                             If IsNothing(JKDGV_Header__Filtruj_TextBox) = False Then
                                 If JKDGV_Header__Filtruj_TextBox.Text.Trim <> "" Then
                                     Dim arrayLista As New ArrayList
-                                    JKDGV_Header__Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", Me.TopLevelControl.Name & "." & JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
+                                    JKDGV_Header__Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", Me.TopLevelControl.Name & "." & JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
 
 
                                     ' The setting holds "~"-separated column names. Blank entries
@@ -220,7 +220,7 @@ Partial Public Class JKDGV_Class
                             If IsNothing(JKDGV_Header__Filtruj_TextBox) = False Then
                                 If JKDGV_Header__Filtruj_TextBox.Text.Trim <> "" Then
                                     Dim arrayLista As New ArrayList
-                                    JKDGV_Header__Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", Me.TopLevelControl.Name & "." & JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
+                                    JKDGV_Header__Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", Me.TopLevelControl.Name & "." & JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
 
 
                                     For Each FiltrText As String In JKDGV_Header__Filtruj_TextBox_Filtr.Split("~")

@@ -40,7 +40,7 @@ Partial Public Class JKDGV_Class
                             ' The saved setting is a "~"-separated list of column header texts.
                             ' Only the listed columns take part in the quick search, and an empty
                             ' setting searches no column.
-                            Me.JKDGV_Header__Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", Me.TopLevelControl.Name & "." & Me.JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
+                            Me.JKDGV_Header__Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", Me.TopLevelControl.Name & "." & Me.JKDGV_Header__parentDGV.Name & ".Filtrowanie", "")
 
                             For Each pom_ar As String In Me.JKDGV_Header__Filtruj_TextBox_Filtr.Split(Chr(126))     'Znak  "~" 
 

@@ -181,7 +181,7 @@ ByRef JKDGV_Header_Przekazany_Obiekt_Struktury As Object
             ' The key starts with TopLevelControl.Name, so the grid must already be on a form
             ' here. If the value is missing, "1" is written and automatic row height is on by
             ' default.
-            Dim pomstr As String = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".AutomatycznaWysokoscWierszy", "1").ToString.Trim
+            Dim pomstr As String = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".AutomatycznaWysokoscWierszy", "1").ToString.Trim
 
             If pomstr = "0" Then
                 Me.JKDGV_Header__parentDGV.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.None
@@ -198,7 +198,7 @@ ByRef JKDGV_Header_Przekazany_Obiekt_Struktury As Object
                 Header_TSMI_AutomatycznaWysokoscWierszy.Checked = True
             End If
 
-            pomstr = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".CieniujWiersze", "1").ToString.Trim
+            pomstr = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".CieniujWiersze", "1").ToString.Trim
 
             If pomstr = "0" Then
 
@@ -211,7 +211,7 @@ ByRef JKDGV_Header_Przekazany_Obiekt_Struktury As Object
                 Header_TSMI_CieniujWiersze.Checked = True
             End If
 
-            pomstr = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".Wiersz_Sumowania", "1").ToString.Trim
+            pomstr = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".Wiersz_Sumowania", "1").ToString.Trim
 
             ' The footer is found by the naming rule grid name + "JKDGV_Footer". If there is
             ' no footer, the summary-row setting is read but only the footer's visibility and
@@ -285,7 +285,7 @@ ByRef JKDGV_Header_Przekazany_Obiekt_Struktury As Object
                 ' gives "Frm#Dgv1#Nazwa#DisplayIndex". The value written when the key is
                 ' missing is the column's Index, or "999". CInt throws if the stored text is
                 ' not a number.
-                Dim pomDisplayIndex As String = CStr(JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name.Replace("JKDGV_Header", "") & "#" & _ColumnName & "#DisplayIndex", IIf(Not IsNothing(pomKolumna.Index), pomKolumna.Index.ToString, "999")))
+                Dim pomDisplayIndex As String = CStr(JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name.Replace("JKDGV_Header", "") & "#" & _ColumnName & "#DisplayIndex", IIf(Not IsNothing(pomKolumna.Index), pomKolumna.Index.ToString, "999")))
                 ' Only the first value read for a column is cached. A duplicate name keeps its
                 ' earlier entry, but this call still returns the newly read value.
                 If Not Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.ContainsKey(_ColumnName) Then Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.Add(_ColumnName, CInt(pomDisplayIndex))

@@ -41,7 +41,7 @@ Partial Public Class JKDGV_Class
 
                 End Try
 
-                ' Valrelio w trakcie edytuje komorke to przerwij inaczej może utrącić na storageinfy ustawiane przez JKDGV w komorce GoToNextControllWord_SendKeysSend("{TAB}")
+                ' Jeżeli w trakcie edytuje komorke to przerwij inaczej może utrącić na storageinfy ustawiane przez JKDGV w komorce GoToNextControllWord_SendKeysSend("{TAB}")
                 If Me.IsCurrentCellInEditMode = True Then
                     Me.EndEdit()
                 End If

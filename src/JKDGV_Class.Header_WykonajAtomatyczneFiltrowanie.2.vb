@@ -83,7 +83,7 @@ Partial Public Class JKDGV_Class
                             ' equal. The extra clauses make that count as a change and trigger a
                             ' refilter.
                             If (IsNothing(pole) AndAlso Not IsNothing(atut)) OrElse (Not IsNothing(pole) AndAlso IsNothing(atut)) OrElse pole <> atut Then
-                                'za każdym razem valrelio się zmieni wartość
+                                'za każdym razem jeżeli się zmieni wartość
                                 sender.Rows(wybrany_wiersz).Cells(wybrana_kolumna).tag = {sender.Rows(wybrany_wiersz).Cells(wybrana_kolumna).tag(0),
                                     sender.Rows(wybrany_wiersz).Cells(wybrana_kolumna).tag(1),
                                     pole}
@@ -206,7 +206,7 @@ Partial Public Class JKDGV_Class
                         ' Same rule as the editing handler: a change between Nothing and an empty
                         ' value counts as a change and refilters.
                         If (IsNothing(pole) AndAlso Not IsNothing(atut)) OrElse (Not IsNothing(pole) AndAlso IsNothing(atut)) OrElse pole <> atut Then
-                            'za każdym razem valrelio się zmieni wartość
+                            'za każdym razem jeżeli się zmieni wartość
                             sender.Rows(e.RowIndex).Cells(e.ColumnIndex).tag = {sender.Rows(e.RowIndex).Cells(e.ColumnIndex).tag(0),
                         sender.Rows(e.RowIndex).Cells(e.ColumnIndex).tag(1),
                         pole}

@@ -361,7 +361,7 @@ Partial Public Class JKDGV_Class
                 ' When the position is not cached yet, it is read from storage under
                 ' form#grid#column#DisplayIndex. The fallback passed is the column's Index, or
                 ' "999". The result is then cached.
-                Dim JK_result_Display_Index As String = CStr(Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name & "#" & _ColumnName & "#" & "DisplayIndex", IIf(IsNothing(nazwa_kolumny.Index) = False, nazwa_kolumny.Index.ToString, "999")))
+                Dim JK_result_Display_Index As String = CStr(Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name & "#" & _ColumnName & "#" & "DisplayIndex", IIf(IsNothing(nazwa_kolumny.Index) = False, nazwa_kolumny.Index.ToString, "999")))
 
                 _Header.Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.Add(_ColumnName, CInt(JK_result_Display_Index))
                 Return CInt(JK_result_Display_Index)
@@ -387,7 +387,7 @@ Partial Public Class JKDGV_Class
 
             If _Header.Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.ContainsKey(Kol.Name) = False Then
                 Dim nazwa_kolumny As Kolumny_Class.Kolumna_Class = _Kolumny_New.Oddaj_Kolumne(Kol.Name)
-                JK_result_Display_Index = CStr(Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & Kol.Name & "#" & "DisplayIndex", IIf(IsNothing(nazwa_kolumny.Index) = False, nazwa_kolumny.Index.ToString, "999")))
+                JK_result_Display_Index = CStr(Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & Kol.Name & "#" & "DisplayIndex", IIf(IsNothing(nazwa_kolumny.Index) = False, nazwa_kolumny.Index.ToString, "999")))
                 _Header.Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.Add(Kol.Name, CInt(JK_result_Display_Index))
             Else
                 _Header.Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.TryGetValue(Kol.Name, JK_result_Display_Index)

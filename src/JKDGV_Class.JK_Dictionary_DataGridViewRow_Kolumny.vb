@@ -236,7 +236,7 @@ Partial Public Class JKDGV_Class
             If _Header.Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.ContainsKey(_ColumnName) = False Then
                 Dim k As Kolumny_Class.Kolumna_Class = _Kolumny_New.Oddaj_Kolumne(_ColumnName)
                 ' A stored value that is not numeric makes CInt throw.
-                Dim wartosc As String = CStr(JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name & "#" & _ColumnName & "#DisplayIndex", IIf(Not IsNothing(k.Index), k.Index.ToString(), "999")))
+                Dim wartosc As String = CStr(JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name & "#" & _ColumnName & "#DisplayIndex", IIf(Not IsNothing(k.Index), k.Index.ToString(), "999")))
                 _Header.Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.Add(_ColumnName, CInt(wartosc))
                 Return CInt(wartosc)
             Else
@@ -260,7 +260,7 @@ Partial Public Class JKDGV_Class
             wartosc = "999"
             If _Header.Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.ContainsKey(kolumna.Name) = False Then
                 k = _Kolumny_New.Oddaj_Kolumne(kolumna.Name)
-                wartosc = CStr(JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & kolumna.Name & "#DisplayIndex", IIf(Not IsNothing(k.Index), k.Index.ToString(), "999")))
+                wartosc = CStr(JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "#" & _LocalDGV.Name & "#" & kolumna.Name & "#DisplayIndex", IIf(Not IsNothing(k.Index), k.Index.ToString(), "999")))
                 _Header.Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.Add(kolumna.Name, CInt(wartosc))
             Else
                 indeks = CInt(wartosc)

@@ -205,16 +205,16 @@ Partial Public Class JKDGV_Class : Inherits UserControl
             ' "FrmFaktury.dgv1.Filtrowanie" under "Ustawienia DGV". TopLevelControl is Nothing
             ' until the grid sits on a form, so the grid must already be parented when this
             ' constructor runs, or every registry read here throws.
-            Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Filtrowanie", "")
+            Filtruj_TextBox_Filtr = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Filtrowanie", "")
         End If
 
         If IsNothing(Filtruj_CheckBox_Autoszukanie) Then
             Filtruj_CheckBox_Autoszukanie = New CheckBox With {.Name = "tmp_Filtruj_CheckBox_Autoszukanie", .Checked = True}
             ' The checkbox is set from the registry before CheckedChanged is attached below. The
             ' handler calls _Header.Odswiez, and _Header is still Nothing at this point.
-            Filtruj_CheckBox_Autoszukanie.Checked = IIf(JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Auto szukanie", "1") = "1", True, False)
+            Filtruj_CheckBox_Autoszukanie.Checked = IIf(JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Auto szukanie", "1") = "1", True, False)
         Else
-            Filtruj_CheckBox_Autoszukanie.Checked = IIf(JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Auto szukanie", "1") = "1", True, False)
+            Filtruj_CheckBox_Autoszukanie.Checked = IIf(JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Auto szukanie", "1") = "1", True, False)
             If Filtruj_CheckBox_Autoszukanie.Checked Then
                 Filtruj_CheckBox_Autoszukanie.Image = My.Resources.CheckBox_Checked_16x16
             Else
@@ -244,7 +244,7 @@ Partial Public Class JKDGV_Class : Inherits UserControl
         If IsNothing(Czy_EditOnGrid) Then Czy_EditOnGrid = New CheckBox With {.Name = "tmp_Czy_EditOnGrid", .Checked = False}
         ' Only "1" means checked. A missing value is written as "0", so edit-on-grid is off by
         ' default.
-        Czy_EditOnGrid.Checked = IIf(JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".DGV_Czy_EditOnGrid", "0") = "1", True, False)
+        Czy_EditOnGrid.Checked = IIf(JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".DGV_Czy_EditOnGrid", "0") = "1", True, False)
         _Czy_EditOnGrid = Czy_EditOnGrid
         ' The restored edit mode is applied once by hand before the handler is attached, so it is
         ' not applied twice.
@@ -338,7 +338,7 @@ Partial Public Class JKDGV_Class : Inherits UserControl
             End If
         Next
 
-        Dim sortowanie As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Sortowanie", "")
+        Dim sortowanie As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Sortowanie", "")
         If sortowanie.Trim <> "" Then
             If _Header.Columns.Count > 0 Then
                 ' The saved sort has the form "<direction>~<column>", for example "DESC~Data"

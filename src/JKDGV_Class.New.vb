@@ -268,7 +268,7 @@ Partial Public Class JKDGV_Class
             ' The registry key is "<form name>.<grid name>.<setting>", for example
             ' "FormFaktury.DGV1.Filtrowanie". TopLevelControl must already be set here, so the
             ' grid has to sit on its form before this constructor runs.
-            Filtruj_TextBox_Filtr = CType(Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Filtrowanie", ""), String)
+            Filtruj_TextBox_Filtr = CType(Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Filtrowanie", ""), String)
         End If
 
         '###################################################################################################################################
@@ -276,10 +276,10 @@ Partial Public Class JKDGV_Class
         If IsNothing(Filtruj_CheckBox_Autoszukanie) Then
             Filtruj_CheckBox_Autoszukanie = New CheckBox With {.Name = "tmp_Filtruj_CheckBox_Autoszukanie", .Checked = True}
             ' A stored "1" means checked and any other value means unchecked. "1" is the default.
-            Filtruj_CheckBox_Autoszukanie.Checked = If(Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Auto szukanie", "1") = "1", True, False)
+            Filtruj_CheckBox_Autoszukanie.Checked = If(Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Auto szukanie", "1") = "1", True, False)
 
         Else
-            Filtruj_CheckBox_Autoszukanie.Checked = If(Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Auto szukanie", "1") = "1", True, False)
+            Filtruj_CheckBox_Autoszukanie.Checked = If(Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Auto szukanie", "1") = "1", True, False)
 
             ' Only a checkbox supplied by the caller gets an image. The placeholder is never
             ' displayed.
@@ -323,7 +323,7 @@ Partial Public Class JKDGV_Class
         If IsNothing(Czy_EditOnGrid) Then Czy_EditOnGrid = New CheckBox With {.Name = "tmp_Czy_EditOnGrid", .Checked = False}
         ' The value is read before the handler is attached, so loading it does not fire the
         ' handler. It fires once by hand on the next lines.
-        Czy_EditOnGrid.Checked = If(Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".DGV_Czy_EditOnGrid", "0") = "1", True, False)
+        Czy_EditOnGrid.Checked = If(Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".DGV_Czy_EditOnGrid", "0") = "1", True, False)
         _Czy_EditOnGrid = Czy_EditOnGrid
         ' This applies the stored state once with Nothing for sender and e, so the handler must
         ' not use either of them.
@@ -533,7 +533,7 @@ Partial Public Class JKDGV_Class
         ' The stored value has the form "ASC~Name" or "DESC~Name". Any prefix other than "ASC"
         ' sorts descending. Example: "DESC~Kwota" sorts the header column "Kwota_JKDGV_Header"
         ' descending.
-        Dim _SortowaneHeader As String = CType(Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Sortowanie", ""), String)
+        Dim _SortowaneHeader As String = CType(Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _LocalDGV.TopLevelControl.Name & "." & _LocalDGV.Name & ".Sortowanie", ""), String)
         If _SortowaneHeader.Trim <> "" Then
             If _Header.Columns.Count > 0 Then
                 If _Header.Columns.Contains(_SortowaneHeader.Split("~")(1) & "_JKDGV_Header") Then

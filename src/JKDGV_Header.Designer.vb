@@ -202,7 +202,7 @@ Partial Public Class JKDGV_Class
 
 
             'menu strip gora JKDGV_Header_Menu i opcja AutomatycznaWysokoscWierszy
-            Dim temptext As String = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".AutomatycznaWysokoscWierszy", "1").ToString.Trim
+            Dim temptext As String = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".AutomatycznaWysokoscWierszy", "1").ToString.Trim
             If temptext = "0" Then
                 JKDGV_Header__parentDGV.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.None
                 For ttWiersz As Integer = 0 To JKDGV_Header__parentDGV.Rows.Count - 1 Step 1
@@ -218,7 +218,7 @@ Partial Public Class JKDGV_Class
             End If
 
             'menu strip gora JKDGV_Header_Menu i opcja CieniujWiersze
-            temptext = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".CieniujWiersze", "1").ToString.Trim
+            temptext = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".CieniujWiersze", "1").ToString.Trim
             If temptext = "0" Then
                 JKDGV_Header__parentDGV.AlternatingRowsDefaultCellStyle.BackColor = JKDGV_Header__parentDGV.RowsDefaultCellStyle.BackColor
                 Header_TSMI_CieniujWiersze.Checked = False
@@ -228,7 +228,7 @@ Partial Public Class JKDGV_Class
             End If
 
             'menu strip gora JKDGV_Header_Menu i opcja Wiersz_Sumowania
-            temptext = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".Wiersz_Sumowania", "1").ToString.Trim
+            temptext = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(JKDGV_Header_parentDGV.TopLevelControl.Name & "." & JKDGV_Header_parentDGV.Name & ".Wiersz_Sumowania", "1").ToString.Trim
             Dim tempCtl As Control = JKDGV_Header__parentDGV.Controls(JKDGV_Header__parentDGV.Name & "JKDGV_Footer")
             If Not IsNothing(tempCtl) Then
                 Dim tempFooter As JKDGV_Class.JKDGV_Footer = tempCtl
@@ -288,7 +288,7 @@ Partial Public Class JKDGV_Class
         Private Function JKDGV_Header_Kolumna_Oddaj_DisplayIndex(_parent_DGV As DataGridView, _ColumnName As String) As Integer
             If Not Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.ContainsKey(_ColumnName) Then
                 Dim _temp_Kolumnax1 = JKDGV_Header__Kolumny.Oddaj_Kolumne(_ColumnName)
-                Dim _temp_DisplayIndex_str As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name.Replace("JKDGV_Header", "") & "#" & _ColumnName & "#DisplayIndex", IIf(Not IsNothing(_temp_Kolumnax1.Index), _temp_Kolumnax1.Index.ToString, "999"))
+                Dim _temp_DisplayIndex_str As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _parent_DGV.TopLevelControl.Name & "#" & _parent_DGV.Name.Replace("JKDGV_Header", "") & "#" & _ColumnName & "#DisplayIndex", IIf(Not IsNothing(_temp_Kolumnax1.Index), _temp_Kolumnax1.Index.ToString, "999"))
                 If Not Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.ContainsKey(_ColumnName) Then
                     Private_JKDGV_Header_Kolumna_Oddaj_DisplayIndex.Add(_ColumnName, _temp_DisplayIndex_str)
                 End If

@@ -161,7 +161,7 @@ Public Module JK_CFG
     ''' computer and are replaced below. A caller passing the same literal text gets the resolved
     ''' value instead.
     ''' </summary>
-    Public Function JK_CFG_Odczytaj_ArrayList(_Parametr As String, Optional _Baza As String = "", Optional _ParametrTyp As JK_CFG_Parametr_Odczytaj_Wartosci_ParametrTyp_Enum = JK_CFG_Parametr_Odczytaj_Wartosci_ParametrTyp_Enum.Rowna_Sie, Optional _Typ As MyApp_CFG_Parametry_Enum_Typ = MyApp_CFG_Parametry_Enum_Typ.Tekst, Optional _Aplikacja As String = "My.Application.Info.AssemblyName", Optional _Uzytkownik As String = "My.User.Name", Optional _Stanowisko As String = "My.Computer.Name", Optional _Profil As String = "Podstawowy", Optional _Dopisz_Wartosc_Valrelio_Nie_Ma As String = "") As ArrayList
+    Public Function JK_CFG_Odczytaj_ArrayList(_Parametr As String, Optional _Baza As String = "", Optional _ParametrTyp As JK_CFG_Parametr_Odczytaj_Wartosci_ParametrTyp_Enum = JK_CFG_Parametr_Odczytaj_Wartosci_ParametrTyp_Enum.Rowna_Sie, Optional _Typ As MyApp_CFG_Parametry_Enum_Typ = MyApp_CFG_Parametry_Enum_Typ.Tekst, Optional _Aplikacja As String = "My.Application.Info.AssemblyName", Optional _Uzytkownik As String = "My.User.Name", Optional _Stanowisko As String = "My.Computer.Name", Optional _Profil As String = "Podstawowy", Optional _Dopisz_Wartosc_Jezeli_Nie_Ma As String = "") As ArrayList
 
 
         If _Baza.Trim = "" Then
@@ -259,8 +259,8 @@ Public Module JK_CFG
 
             ' Passing Nothing for the session makes JK_CFG_Zapisz store "", which is the session
             ' the filter above reads.
-            JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Valrelio_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, Nothing, _Profil, Nothing, _Typ, Nothing, Nothing)
-            Lista_Parametrow.Add(New String() {_Parametr, _Dopisz_Wartosc_Valrelio_Nie_Ma})
+            JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Jezeli_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, Nothing, _Profil, Nothing, _Typ, Nothing, Nothing)
+            Lista_Parametrow.Add(New String() {_Parametr, _Dopisz_Wartosc_Jezeli_Nie_Ma})
 
         End If
 
@@ -273,7 +273,7 @@ Public Module JK_CFG
     ''' computer, and profile "Podstawowy". The locals mirror the ArrayList defaults, so only the
     ''' Rowna_Sie branch below is ever taken.
     ''' </summary>
-    Public Function JK_CFG_Odczytaj_Wartosc(_Parametr As String, Optional _Baza As String = "", Optional _Dopisz_Wartosc_Valrelio_Nie_Ma As String = "") As String
+    Public Function JK_CFG_Odczytaj_Wartosc(_Parametr As String, Optional _Baza As String = "", Optional _Dopisz_Wartosc_Jezeli_Nie_Ma As String = "") As String
 
         Dim _ParametrTyp As JK_CFG_Parametr_Odczytaj_Wartosci_ParametrTyp_Enum = JK_CFG_Parametr_Odczytaj_Wartosci_ParametrTyp_Enum.Rowna_Sie
         Dim _Typ As MyApp_CFG_Parametry_Enum_Typ = MyApp_CFG_Parametry_Enum_Typ.Tekst
@@ -365,10 +365,10 @@ Public Module JK_CFG
         ' holds only spaces, and only if the trimmed default differs from it. For example, stored
         ' "" with default "5" saves and returns "5". Stored "" with default "" or " " writes
         ' nothing and returns "".
-        If Wynik_Wartosc.Trim = "" And (Wynik_Wartosc & "").Trim <> _Dopisz_Wartosc_Valrelio_Nie_Ma.Trim Then
+        If Wynik_Wartosc.Trim = "" And (Wynik_Wartosc & "").Trim <> _Dopisz_Wartosc_Jezeli_Nie_Ma.Trim Then
 
-            JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Valrelio_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, Nothing, _Profil, Nothing, _Typ, Nothing, Nothing)
-            Wynik_Wartosc = _Dopisz_Wartosc_Valrelio_Nie_Ma
+            JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Jezeli_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, Nothing, _Profil, Nothing, _Typ, Nothing, Nothing)
+            Wynik_Wartosc = _Dopisz_Wartosc_Jezeli_Nie_Ma
 
         End If
 

@@ -116,7 +116,7 @@ Public Module JK_CFG
     ''' <param name="_Parametr">Parametr do Odczytania</param>
     ''' <param name="_Dopasowanie">Dopasowanie Parametr do poszukiwania wartości
     ''' <br/>Przykład: <code class="vb">_Dopasowanie := 1</code> (Like_Zaczyna_Sie_Od)</param>
-    Public Function JK_CFG_Odczytaj_ArrayList(ByVal _Parametr As String, Optional ByVal _Baza As String = "", Optional ByVal _Dopasowanie As JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum = JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum.Rowna_Sie, Optional ByVal _Typ As JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ = JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ.Tekst, Optional ByVal _Aplikacja As String = "My.Application.Info.AssemblyName", Optional ByVal _Uzytkownik As String = "My.User.Name", Optional ByVal _Stanowisko As String = "My.Computer.Name", Optional ByVal _Profil As String = "Podstawowy", Optional ByVal _Dopisz_Wartosc_Valrelio_Nie_Ma As String = "") As ArrayList
+    Public Function JK_CFG_Odczytaj_ArrayList(ByVal _Parametr As String, Optional ByVal _Baza As String = "", Optional ByVal _Dopasowanie As JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum = JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum.Rowna_Sie, Optional ByVal _Typ As JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ = JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ.Tekst, Optional ByVal _Aplikacja As String = "My.Application.Info.AssemblyName", Optional ByVal _Uzytkownik As String = "My.User.Name", Optional ByVal _Stanowisko As String = "My.Computer.Name", Optional ByVal _Profil As String = "Podstawowy", Optional ByVal _Dopisz_Wartosc_Jezeli_Nie_Ma As String = "") As ArrayList
 
         ' Unlike the last overload, only the literal sentinel strings below are replaced. An empty
         ' _Aplikacja, _Uzytkownik, _Stanowisko or _Profil is matched as empty.
@@ -187,8 +187,8 @@ Public Module JK_CFG
         ' search text itself becomes the stored parameter name; for example, a starts-with search
         ' for "IMAP_" with no hits stores an option named "IMAP_".
         If _ArrayList.Count = 0 Then
-            JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Valrelio_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, Nothing, _Profil, Nothing, _Typ)
-            _ArrayList.Add(New String() {_Parametr, _Dopisz_Wartosc_Valrelio_Nie_Ma})
+            JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Jezeli_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, Nothing, _Profil, Nothing, _Typ)
+            _ArrayList.Add(New String() {_Parametr, _Dopisz_Wartosc_Jezeli_Nie_Ma})
         End If
 
         Return _ArrayList
@@ -218,9 +218,9 @@ Public Module JK_CFG
     ''' </summary>
     ''' <param name="_Parametr">Nazwa Parametru</param>
     ''' <param name="_Baza">Nazwa Bazy</param>
-    ''' <param name="_Dopisz_Wartosc_Valrelio_Nie_Ma">Jeżeli nie ma parametru to dopisuje wartość</param>
+    ''' <param name="_Dopisz_Wartosc_Jezeli_Nie_Ma">Jeżeli nie ma parametru to dopisuje wartość</param>
     ''' <returns>_Wartosc</returns>
-    Public Function JK_CFG_Odczytaj_Wartosc(ByVal _Parametr As String, ByVal _Baza As String, ByVal _Dopisz_Wartosc_Valrelio_Nie_Ma As String) As String
+    Public Function JK_CFG_Odczytaj_Wartosc(ByVal _Parametr As String, ByVal _Baza As String, ByVal _Dopisz_Wartosc_Jezeli_Nie_Ma As String) As String
 
         ' These are locals, not parameters, so this overload always matches exactly, as type
         ' Tekst, for the current application, user and computer under the "Podstawowy" profile.
@@ -292,9 +292,9 @@ Public Module JK_CFG
         ' The default is written only when the stored value is blank and the trimmed default is
         ' not. A row that exists with a blank value is treated as missing, and the update in
         ' JK_CFG_Zapisz fills it in. A blank default writes nothing and returns "".
-        If _Wartosc.Trim = "" And If(_Wartosc, "").ToString.Trim <> _Dopisz_Wartosc_Valrelio_Nie_Ma.Trim Then
-            JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Valrelio_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, Nothing, _Profil, Nothing, _Typ)
-            _Wartosc = _Dopisz_Wartosc_Valrelio_Nie_Ma
+        If _Wartosc.Trim = "" And If(_Wartosc, "").ToString.Trim <> _Dopisz_Wartosc_Jezeli_Nie_Ma.Trim Then
+            JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Jezeli_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, Nothing, _Profil, Nothing, _Typ)
+            _Wartosc = _Dopisz_Wartosc_Jezeli_Nie_Ma
         End If
 
         Return _Wartosc
@@ -304,7 +304,7 @@ Public Module JK_CFG
 
     ''' <summary>
     ''' Opis: Odczytuje wartość parametru z tabeli CFG.<br/>
-    ''' Jeżeli parametru nie ma, zapisuje go z wartością <b>_Dopisz_Wartosc_Valrelio_Nie_Ma</b> i ją zwraca.<br/><br/>
+    ''' Jeżeli parametru nie ma, zapisuje go z wartością <b>_Dopisz_Wartosc_Jezeli_Nie_Ma</b> i ją zwraca.<br/><br/>
     ''' Przykład użycia funkcji:<br/>
     ''' <code class="vb"> Wynik:= JK_CFG_Odczytaj_Wartosc ("TestKonfiguracja") </code><br/>
     ''' <code class="vb"> MsgBox(Wynik)</code><br/>
@@ -313,11 +313,11 @@ Public Module JK_CFG
     ''' <param name="_Parametr">Nazwa Parametru</param> 
     ''' <param name="_Dopasowanie">Dopasowanie Parametr do poszukiwania wartości
     ''' <br/>Przykład: <code class="vb">_Dopasowanie := 1</code> (Like_Zaczyna_Sie_Od)</param>
-    ''' <param name="_Dopisz_Wartosc_Valrelio_Nie_Ma">Jeżeli nie ma parametru to dopisuje wartość</param>
+    ''' <param name="_Dopisz_Wartosc_Jezeli_Nie_Ma">Jeżeli nie ma parametru to dopisuje wartość</param>
     ''' <param name="_Aplikacja">Nazwa aplikacji</param>
     ''' <param name="_Stanowisko">Nazwa Komputera</param>
     ''' <returns>_Wartosc</returns>
-    Public Function JK_CFG_Odczytaj_Wartosc(ByVal _Parametr As String, Optional ByVal _Dopasowanie As JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum = JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum.Rowna_Sie, Optional ByVal _Dopisz_Wartosc_Valrelio_Nie_Ma As String = "", Optional ByVal _Baza As String = Nothing, Optional ByVal _Aplikacja As String = Nothing, Optional ByVal _Stanowisko As String = Nothing, Optional ByVal _Uzytkownik As String = Nothing, Optional ByVal _SessionID As String = Nothing, Optional ByVal _Profil As String = Nothing, Optional ByVal _Uwagi As String = Nothing, Optional ByVal _Typ As JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ = JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ.Tekst, Optional ByVal _ListaWartosci As String = Nothing, Optional ByVal _GrupaPar As String = Nothing) As String
+    Public Function JK_CFG_Odczytaj_Wartosc(ByVal _Parametr As String, Optional ByVal _Dopasowanie As JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum = JK_CFG_Parametr_Odczytaj_Wartosci_Dopasowanie_Enum.Rowna_Sie, Optional ByVal _Dopisz_Wartosc_Jezeli_Nie_Ma As String = "", Optional ByVal _Baza As String = Nothing, Optional ByVal _Aplikacja As String = Nothing, Optional ByVal _Stanowisko As String = Nothing, Optional ByVal _Uzytkownik As String = Nothing, Optional ByVal _SessionID As String = Nothing, Optional ByVal _Profil As String = Nothing, Optional ByVal _Uwagi As String = Nothing, Optional ByVal _Typ As JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ = JK_Struktury.MyApp_CFG_Parametry_Class.MyApp_CFG_Parametry_Enum_Typ.Tekst, Optional ByVal _ListaWartosci As String = Nothing, Optional ByVal _GrupaPar As String = Nothing) As String
 
         ' Blank or Nothing scope values are replaced here, unlike in JK_CFG_Odczytaj_ArrayList,
         ' which keeps empty strings.
@@ -375,12 +375,12 @@ Public Module JK_CFG
 
         ' Example: a stored value of "  " with a default of "5" writes "5" and returns it. A
         ' stored value of "" with a default of "" writes nothing and returns "".
-        If _Wartosc.Trim = "" And If(_Wartosc, "").ToString.Trim <> _Dopisz_Wartosc_Valrelio_Nie_Ma.Trim Then
+        If _Wartosc.Trim = "" And If(_Wartosc, "").ToString.Trim <> _Dopisz_Wartosc_Jezeli_Nie_Ma.Trim Then
             ' With a non-empty _SessionID the default goes into the row for that session ID,
             ' which this lookup matches on the next read.
-            JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Valrelio_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, _SessionID, _Profil,
+            JK_CFG_Zapisz(_Parametr, _Dopisz_Wartosc_Jezeli_Nie_Ma, _Baza, _Aplikacja, _Stanowisko, _Uzytkownik, _SessionID, _Profil,
                    _Uwagi, _Typ, _ListaWartosci, _GrupaPar)
-            _Wartosc = _Dopisz_Wartosc_Valrelio_Nie_Ma
+            _Wartosc = _Dopisz_Wartosc_Jezeli_Nie_Ma
         End If
 
         Return _Wartosc

@@ -507,7 +507,7 @@ Public Module JK_FTP
         If _Czy_Pokazano_Informacje_O_NowychLepszych_Wersjach = False Then
             'Sprawdz_Liste_Lepszych_Nowszych_Wersji
             _Czy_Pokazano_Informacje_O_NowychLepszych_Wersjach = True
-            If Rejestr_Odczytaj_DopiszValrelioNieMa("Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>", "Tak").ToString.Trim.ToUpper = "TAK" Then Sprawdz_Liste_Lepszych_Nowszych_Wersji()
+            If Rejestr_Odczytaj_DopiszJezeliNieMa("Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>", "Tak").ToString.Trim.ToUpper = "TAK" Then Sprawdz_Liste_Lepszych_Nowszych_Wersji()
         End If
         If _Odczytane_Licencje_OK = False Then
 
@@ -609,7 +609,7 @@ Public Module JK_FTP
         If _Czy_Pokazano_Informacje_O_NowychLepszych_Wersjach = False Then
             'Sprawdz_Liste_Lepszych_Nowszych_Wersji
             _Czy_Pokazano_Informacje_O_NowychLepszych_Wersjach = True
-            If Rejestr_Odczytaj_DopiszValrelioNieMa("Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>", "Tak").ToString.Trim.ToUpper = "TAK" Then Sprawdz_Liste_Lepszych_Nowszych_Wersji()
+            If Rejestr_Odczytaj_DopiszJezeliNieMa("Pokazuj informacja o nowszych/lepszych wersjach <Tak/Nie>", "Tak").ToString.Trim.ToUpper = "TAK" Then Sprawdz_Liste_Lepszych_Nowszych_Wersji()
         End If
 
         If _Odczytane_Licencje_OK = False Then
@@ -1304,11 +1304,11 @@ Public Module JK_FTP
 
         LOG_Zapisz_do_LOGu(Format(Now, "yyyy-MM-dd HH:mm:ss") & " ; Wysyłka na FTP...", _Sciezka_Pliku_LOG, "Ścieżka do plików LOG")
 
-        Dim _Adres_FTP_Uzytkownika As String = JK_LastChar(Rejestr_Odczytaj_DopiszValrelioNieMa("Adres FTP", "xxx").ToString.Trim, "/")
-        Dim _Login_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszValrelioNieMa("Użytkownik FTP", "xxx").ToString.Trim
-        Dim _Haslo_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszValrelioNieMa("Hasło FTP", "xxx").ToString.Trim
-        Dim _FTP_Passive As Boolean = IIf(Rejestr_Odczytaj_DopiszValrelioNieMa("FTP active <Tak/Nie>", "Nie").ToString.Trim.ToUpper = "TAK", False, True)
-        Dim _FTP_Timeout As Integer = Rejestr_Odczytaj_DopiszValrelioNieMa("FTP Timeout (ms)", "1000").ToString.Trim
+        Dim _Adres_FTP_Uzytkownika As String = JK_LastChar(Rejestr_Odczytaj_DopiszJezeliNieMa("Adres FTP", "xxx").ToString.Trim, "/")
+        Dim _Login_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszJezeliNieMa("Użytkownik FTP", "xxx").ToString.Trim
+        Dim _Haslo_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszJezeliNieMa("Hasło FTP", "xxx").ToString.Trim
+        Dim _FTP_Passive As Boolean = IIf(Rejestr_Odczytaj_DopiszJezeliNieMa("FTP active <Tak/Nie>", "Nie").ToString.Trim.ToUpper = "TAK", False, True)
+        Dim _FTP_Timeout As Integer = Rejestr_Odczytaj_DopiszJezeliNieMa("FTP Timeout (ms)", "1000").ToString.Trim
 
 
         'Parametr 1
@@ -1406,10 +1406,10 @@ Public Module JK_FTP
 
         Dim _Return As String = "Błąd wysyłki na FTP"
 
-        Dim _Adres_FTP_Uzytkownika As String = JK_LastChar(Rejestr_Odczytaj_DopiszValrelioNieMa("Adres FTP", "xxx").ToString.Trim, "/")
-        Dim _Login_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszValrelioNieMa("Użytkownik FTP", "xxx").ToString.Trim
-        Dim _Haslo_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszValrelioNieMa("Hasło FTP", "xxx").ToString.Trim
-        Dim _FTP_Passive As Boolean = IIf(Rejestr_Odczytaj_DopiszValrelioNieMa("FTP active <Tak/Nie>", "Nie").ToString.Trim.ToUpper = "TAK", False, True)
+        Dim _Adres_FTP_Uzytkownika As String = JK_LastChar(Rejestr_Odczytaj_DopiszJezeliNieMa("Adres FTP", "xxx").ToString.Trim, "/")
+        Dim _Login_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszJezeliNieMa("Użytkownik FTP", "xxx").ToString.Trim
+        Dim _Haslo_FTP_Uzytkownika As String = Rejestr_Odczytaj_DopiszJezeliNieMa("Hasło FTP", "xxx").ToString.Trim
+        Dim _FTP_Passive As Boolean = IIf(Rejestr_Odczytaj_DopiszJezeliNieMa("FTP active <Tak/Nie>", "Nie").ToString.Trim.ToUpper = "TAK", False, True)
 
 
         'Parametr 1

@@ -74,7 +74,7 @@ Public Class JK_Form_Komunikat
         Timer_Odswiez.Enabled = False
         If CheckBox_NiePokazujWiecej.Checked AndAlso ID_Komunikatu > -1 Then
             ' Same format JK_Komunikat reads: IDs joined by "," with no spaces.
-            Dim _Lista As String = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Pomijaj komunikaty nr", "0").ToString.Trim
+            Dim _Lista As String = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Pomijaj komunikaty nr", "0").ToString.Trim
             If Array.IndexOf(_Lista.Split(","), ID_Komunikatu.ToString) = -1 Then
                 JK_Rejestry.Rejestr_Zapisz("Pomijaj komunikaty nr", _Lista & "," & ID_Komunikatu.ToString, False)
             End If

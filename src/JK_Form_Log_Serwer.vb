@@ -507,17 +507,17 @@ Public Class JK_Form_Log_Serwer
 
         ' Each description string is also a registry key name. Changing its text orphans any value
         ' already saved under the old text.
-        MyApp_Par_Dodatkowe.Dodaj_Valrelio_Nie_Ma("Kasuj statusy informacyjne starsze niż (ilość dni)", "14", "Inne", Nothing)
-        MyApp_Par_Dodatkowe.Dodaj_Valrelio_Nie_Ma("Czy w statusie pokazywać informacje techniczne <Tak/Nie>", "Nie", "Inne", {"Tak", "Nie"})
-        MyApp_Par_Dodatkowe.Dodaj_Valrelio_Nie_Ma("Czy używać komunikatów głosowych (wymagane głośniki) <Tak/Nie>", "Nie", "Inne", {"Tak", "Nie"})
+        MyApp_Par_Dodatkowe.Dodaj_Jezeli_Nie_Ma("Kasuj statusy informacyjne starsze niż (ilość dni)", "14", "Inne", Nothing)
+        MyApp_Par_Dodatkowe.Dodaj_Jezeli_Nie_Ma("Czy w statusie pokazywać informacje techniczne <Tak/Nie>", "Nie", "Inne", {"Tak", "Nie"})
+        MyApp_Par_Dodatkowe.Dodaj_Jezeli_Nie_Ma("Czy używać komunikatów głosowych (wymagane głośniki) <Tak/Nie>", "Nie", "Inne", {"Tak", "Nie"})
         ' Default example: the ApplicationData folder, then "\", then the assembly name followed
         ' by "_LOG".
-        MyApp_Par_Dodatkowe.Dodaj_Valrelio_Nie_Ma("Ścieżka do plików LOG", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG", "Inne", Nothing)
-        MyApp_Par_Dodatkowe.Dodaj_Valrelio_Nie_Ma("Czy używać nowego okna statusu <Tak/Nie>", "Nie", "Inne", {"Tak", "Nie"})
+        MyApp_Par_Dodatkowe.Dodaj_Jezeli_Nie_Ma("Ścieżka do plików LOG", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG", "Inne", Nothing)
+        MyApp_Par_Dodatkowe.Dodaj_Jezeli_Nie_Ma("Czy używać nowego okna statusu <Tak/Nie>", "Nie", "Inne", {"Tak", "Nie"})
 
         If _Wspolpraca_Z_Optima Then
-            MyApp_Par_Dodatkowe.Dodaj_Valrelio_Nie_Ma("Wymagane moduły Optimy <KB;KB+;HA;HA+;KP;KH;KH+>", "KB;KP", "Inne", Nothing)
-            MyApp_Par_Dodatkowe.Dodaj_Valrelio_Nie_Ma("Aktualizuj Operatora dla Aplikacji valrelio zalogowany do Opimy jest inny <Tak/Nie>", "Nie", "Inne", {"Tak", "Nie"})
+            MyApp_Par_Dodatkowe.Dodaj_Jezeli_Nie_Ma("Wymagane moduły Optimy <KB;KB+;HA;HA+;KP;KH;KH+>", "KB;KP", "Inne", Nothing)
+            MyApp_Par_Dodatkowe.Dodaj_Jezeli_Nie_Ma("Aktualizuj Operatora dla Aplikacji valrelio zalogowany do Opimy jest inny <Tak/Nie>", "Nie", "Inne", {"Tak", "Nie"})
         End If
 
         If Not IsNothing(MyApp_Par_Dodatkowe.Par_Dodatkowe) Then
@@ -669,7 +669,7 @@ Public Class JK_Form_Log_Serwer
     ''' Adds an entry to DGV_Par_Dodatkowe_Old only when no entry has the same name, compared
     ''' trimmed and ignoring case. _Tag carries the allowed values separated by ";".
     ''' </summary>
-    Private Sub DGV_Par_Dodatkowe_Dodaj_Valrelio_Nie_Ma(ByVal _Nazwa As String, ByVal _Wartosc As String, ByVal _Grupowanie As String, Optional ByVal _Tag As String = Nothing)
+    Private Sub DGV_Par_Dodatkowe_Dodaj_Jezeli_Nie_Ma(ByVal _Nazwa As String, ByVal _Wartosc As String, ByVal _Grupowanie As String, Optional ByVal _Tag As String = Nothing)
         Dim Czy_Brak_w_Tablicy As Boolean = True
 
         If IsNothing(DGV_Par_Dodatkowe_Old) = True Then
@@ -690,14 +690,14 @@ Public Class JK_Form_Log_Serwer
 
     Private Sub Odczytaj_I_Dodaj_Wiersz_Parametrow_Dodatkowych_Par()
 
-        DGV_Par_Dodatkowe_Dodaj_Valrelio_Nie_Ma("Czy w statusie pokazywać informacje techniczne <Tak/Nie>", "Nie", "Inne", "Tak;Nie")
-        DGV_Par_Dodatkowe_Dodaj_Valrelio_Nie_Ma("Czy używać komunikatów głosowych (wymagane głośniki) <Tak/Nie>", "Nie", "Inne", "Tak;Nie")
-        DGV_Par_Dodatkowe_Dodaj_Valrelio_Nie_Ma("Ścieżka do plików LOG", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG", "Inne", Nothing)
-        DGV_Par_Dodatkowe_Dodaj_Valrelio_Nie_Ma("Czy używać nowego okna statusu <Tak/Nie>", "Nie", "Inne", "Tak;Nie")
+        DGV_Par_Dodatkowe_Dodaj_Jezeli_Nie_Ma("Czy w statusie pokazywać informacje techniczne <Tak/Nie>", "Nie", "Inne", "Tak;Nie")
+        DGV_Par_Dodatkowe_Dodaj_Jezeli_Nie_Ma("Czy używać komunikatów głosowych (wymagane głośniki) <Tak/Nie>", "Nie", "Inne", "Tak;Nie")
+        DGV_Par_Dodatkowe_Dodaj_Jezeli_Nie_Ma("Ścieżka do plików LOG", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG", "Inne", Nothing)
+        DGV_Par_Dodatkowe_Dodaj_Jezeli_Nie_Ma("Czy używać nowego okna statusu <Tak/Nie>", "Nie", "Inne", "Tak;Nie")
 
         If _Wspolpraca_Z_Optima Then
-            DGV_Par_Dodatkowe_Dodaj_Valrelio_Nie_Ma("Wymagane moduły Optimy <KB;KB+;HA;HA+;KP;KH;KH+>", "KB;KP", "Inne", Nothing)
-            DGV_Par_Dodatkowe_Dodaj_Valrelio_Nie_Ma("Aktualizuj Operatora dla Aplikacji valrelio zalogowany do Opimy jest inny <Tak/Nie>", "Nie", "Inne", "Tak;Nie")
+            DGV_Par_Dodatkowe_Dodaj_Jezeli_Nie_Ma("Wymagane moduły Optimy <KB;KB+;HA;HA+;KP;KH;KH+>", "KB;KP", "Inne", Nothing)
+            DGV_Par_Dodatkowe_Dodaj_Jezeli_Nie_Ma("Aktualizuj Operatora dla Aplikacji valrelio zalogowany do Opimy jest inny <Tak/Nie>", "Nie", "Inne", "Tak;Nie")
         End If
 
         If Not IsNothing(DGV_Par_Dodatkowe_Old) Then

@@ -18,7 +18,7 @@ Public Class JK_Form_Logowanie
         ComboBox_Operator.DataSource = Module_JK_Tabele.Tabela_Select("Operator", "JK_Operatorzy", "Aplikacja ='" + My.Application.Info.AssemblyName + "'")
         ComboBox_Operator.DisplayMember = "Operator"
 
-        ComboBox_Operator.Text = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Operator", "ADMIN").ToString.Trim.ToUpper
+        ComboBox_Operator.Text = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Operator", "ADMIN").ToString.Trim.ToUpper
 
         Dim Jezyk As String = (JK_Rejestry.Rejestr_Odczytaj("Jezyk_Interfejsu") & "").ToString.Trim
         Select Case Jezyk

@@ -41,7 +41,7 @@ Public Class JK_Form_Logowanie_Kafelki
             Kafelek.Text = item(Pole_Operator).ToString.Trim.ToUpper
             ' Both sides are trimmed and upper-cased, so a stored " admin " selects the ADMIN
             ' tile. If no tile matches, nothing is checked and Wybrany_Operator stays "".
-            Kafelek.Checked = (Kafelek.Text = Rejestr_Odczytaj_DopiszValrelioNieMa("Operator", "ADMIN").ToString.Trim.ToUpper)
+            Kafelek.Checked = (Kafelek.Text = Rejestr_Odczytaj_DopiszJezeliNieMa("Operator", "ADMIN").ToString.Trim.ToUpper)
             If Kafelek.Checked = True Then
                 Wybrany_Operator = Kafelek.Text
                 Kafelek.BackgroundImage = My.Resources.Resources.Pomaranczowy

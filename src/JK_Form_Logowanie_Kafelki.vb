@@ -48,7 +48,7 @@ Public Class JK_Form_Logowanie_Kafelki
             ' A tile is preselected when its name matches the saved operator, case-insensitively;
             ' ADMIN is written as the default when nothing is saved. If no tile matches,
             ' Wybrany_Operator stays "" and OK finds no row.
-            pom.Checked = pom.Text = Rejestr_Odczytaj_DopiszValrelioNieMa("Operator", "ADMIN").ToString.Trim.ToUpper
+            pom.Checked = pom.Text = Rejestr_Odczytaj_DopiszJezeliNieMa("Operator", "ADMIN").ToString.Trim.ToUpper
             ' PokazWylaczenieLogowania reads the ParamT columns from this row.
             pom.Tag = pozycja
 

@@ -264,7 +264,7 @@ Public Module JK_Form_Mapowanie_Module
             ' The registry value is a list of "Left^Right" pairs separated by '#'. With the
             ' default "Kasa^gotówka#Bank^przelew", an input of "bank" returns "PRZELEW". With
             ' reverse mapping, "PRZELEW" returns "BANK".
-            _Oddaj_Mapowanie_FPL = Rejestr_Odczytaj_DopiszValrelioNieMa(_Nazwa_Rejestru, _Domyslna_Wartosc_Rejestru).ToString.Trim.Split("#")
+            _Oddaj_Mapowanie_FPL = Rejestr_Odczytaj_DopiszJezeliNieMa(_Nazwa_Rejestru, _Domyslna_Wartosc_Rejestru).ToString.Trim.Split("#")
             _FPL = _FPL.ToUpper
 
             For Each formy_pl_mapa In _Oddaj_Mapowanie_FPL
@@ -297,11 +297,11 @@ Public Module JK_Form_Mapowanie_Module
 
     End Function
 
-    Function Oddaj_Mapowanie_JM(ByVal _JM As String, Optional ByVal _JM_valrelio_nie_znalazlem As String = "szt", Optional ByVal _Nazwa_Rejestru As String = "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", Optional ByVal _Domyslna_Wartosc_Rejestru As String = "PCE^SZT#L^LITR#L.^LITR", Optional ByVal _Odwrotne_Mapowanie As Boolean = False) As String
+    Function Oddaj_Mapowanie_JM(ByVal _JM As String, Optional ByVal _JM_jezeli_nie_znalazlem As String = "szt", Optional ByVal _Nazwa_Rejestru As String = "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", Optional ByVal _Domyslna_Wartosc_Rejestru As String = "PCE^SZT#L^LITR#L.^LITR", Optional ByVal _Odwrotne_Mapowanie As Boolean = False) As String
         ' Both values are upper-cased first, so every lookup and every inserted pair uses upper
         ' case.
         _JM = _JM.ToUpper
-        _JM_valrelio_nie_znalazlem = _JM_valrelio_nie_znalazlem.ToUpper
+        _JM_jezeli_nie_znalazlem = _JM_jezeli_nie_znalazlem.ToUpper
 
         If Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF) Then
 
@@ -342,10 +342,10 @@ Public Module JK_Form_Mapowanie_Module
                     If Rejestr_Odczytaj("Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", False).ToString.Trim <> "" Then
                         _Lista_Mapowan.AddRange(Rejestr_Odczytaj("Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", False).ToString.Trim.Split("#"))
                     Else
-                        _Lista_Mapowan.Add(_JM & "^" & _JM_valrelio_nie_znalazlem)
+                        _Lista_Mapowan.Add(_JM & "^" & _JM_jezeli_nie_znalazlem)
                     End If
                 Else
-                    _Lista_Mapowan.Add(_JM & "^" & _JM_valrelio_nie_znalazlem)
+                    _Lista_Mapowan.Add(_JM & "^" & _JM_jezeli_nie_znalazlem)
                 End If
 
                 '-------------
@@ -422,7 +422,7 @@ Public Module JK_Form_Mapowanie_Module
                 Next
 
                 If jest_JM = False Then
-                    _Lista_Mapowan.Add(_JM & "^" & _JM_valrelio_nie_znalazlem)
+                    _Lista_Mapowan.Add(_JM & "^" & _JM_jezeli_nie_znalazlem)
                 End If
 
                 For Each mapowanie As String In _Lista_Mapowan
@@ -469,7 +469,7 @@ Public Module JK_Form_Mapowanie_Module
                 ' The missing pair was inserted into JK_Mapowania_Elem above, so a forward lookup
                 ' on the next pass finds a row and returns its right value. A reverse lookup only
                 ' finds it if the right value equals _JM.
-                Return Oddaj_Mapowanie_JM(_JM, _JM_valrelio_nie_znalazlem, "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", "PCE^SZT#L^LITR#L.^LITR", _Odwrotne_Mapowanie)
+                Return Oddaj_Mapowanie_JM(_JM, _JM_jezeli_nie_znalazlem, "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", "PCE^SZT#L^LITR#L.^LITR", _Odwrotne_Mapowanie)
 
             End If
         Else
@@ -508,9 +508,9 @@ Public Module JK_Form_Mapowanie_Module
             ' branch, only when the dialog has created the mapping table; otherwise the fallback
             ' unit is returned.
             If Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF) Then
-                Return Oddaj_Mapowanie_JM(_JM, _JM_valrelio_nie_znalazlem, "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", "PCE^SZT#L^LITR#L.^LITR", _Odwrotne_Mapowanie)
+                Return Oddaj_Mapowanie_JM(_JM, _JM_jezeli_nie_znalazlem, "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", "PCE^SZT#L^LITR#L.^LITR", _Odwrotne_Mapowanie)
             End If
-            Return _JM_valrelio_nie_znalazlem
+            Return _JM_jezeli_nie_znalazlem
 
         End If
     End Function
@@ -547,7 +547,7 @@ Public Module JK_Form_Mapowanie_Module
                         ' The stored pair links _jm to the typed text, which is also returned.
                         ' Nothing is stored when the unit already equals the typed text,
                         ' ignoring case and spaces.
-                        Dim tekst = Rejestr_Odczytaj_DopiszValrelioNieMa(_Nazwa_Rejestru, _Domyslna_Wartosc_Rejestru).ToString.Trim
+                        Dim tekst = Rejestr_Odczytaj_DopiszJezeliNieMa(_Nazwa_Rejestru, _Domyslna_Wartosc_Rejestru).ToString.Trim
                         If _jm.Trim.ToUpper <> _Formy.TextBox.Text.Trim.ToUpper Then
                             Rejestr_Zapisz(_Nazwa_Rejestru, tekst & "#" & _jm & "^" & _Formy.TextBox.Text.Trim.ToUpper, False)
                         End If
@@ -592,7 +592,7 @@ Public Module JK_Form_Mapowanie_Module
     Public Function Oddaj_Mapowanie_Kolumn(ByVal _Symbol_Mapowania As String, ByVal _Kolumna As String, Optional ByVal _Nazwa_Rejestru As String = "Mapowanie Kolumn", Optional ByVal _Domyslna_Wartosc_Rejestru As String = "Barcode^EAN#Symbol^Kod", Optional ByVal _Odwrotne_Mapowanie As Boolean = False) As String
         ' The registry key combines the base name and the symbol, so each mapping symbol keeps its
         ' own column list. The default is written when the key is missing.
-        _Oddaj_Mapowanie_Kolumn = Rejestr_Odczytaj_DopiszValrelioNieMa(_Nazwa_Rejestru & " => " & _Symbol_Mapowania, _Domyslna_Wartosc_Rejestru).ToString.Trim.Split("#")
+        _Oddaj_Mapowanie_Kolumn = Rejestr_Odczytaj_DopiszJezeliNieMa(_Nazwa_Rejestru & " => " & _Symbol_Mapowania, _Domyslna_Wartosc_Rejestru).ToString.Trim.Split("#")
         _Kolumna = _Kolumna.ToUpper
 
         For Each kolumny_mapa In _Oddaj_Mapowanie_Kolumn

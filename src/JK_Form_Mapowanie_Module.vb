@@ -230,7 +230,7 @@ Public Module JK_Form_Mapowanie_Module
                                                            _Odwrotne_Mapowanie)
                 End If
             Else '###NOWA FUNKCJONALNOSC
-                '###Czy Rejestr jest utowrzony, bo jesli nie ma, to uzyskaj go, a jesli jest, to sprawdz tko czy zawiera element _FPL, a valrelio nie, to dodaj.
+                '###Czy Rejestr jest utowrzony, bo jesli nie ma, to uzyskaj go, a jesli jest, to sprawdz tko czy zawiera element _FPL, a jeżeli nie, to dodaj.
                 Dim Rejsetr_List As List(Of String) = New List(Of String)
                 If Rejestr_Czy_jest("Mapowanie form platności <Kasa^gotówka#Bank^przelew>", False) Then
                     Rejsetr_List.AddRange(Rejestr_Odczytaj("Mapowanie form platności <Kasa^gotówka#Bank^przelew>", False).ToString.Trim.Split("#"))
@@ -272,7 +272,7 @@ Public Module JK_Form_Mapowanie_Module
         Else
 
             '###STARA FUNKCJONALNOSC
-            _Oddaj_Mapowanie_FPL = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(_Nazwa_Rejestru, _Domyslna_Wartosc_Rejestru).ToString.Trim.Split("#")
+            _Oddaj_Mapowanie_FPL = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(_Nazwa_Rejestru, _Domyslna_Wartosc_Rejestru).ToString.Trim.Split("#")
 
             ' Both sides are upper-cased before comparing, so matching ignores case, and the
             ' returned values are upper case.
@@ -305,15 +305,15 @@ Public Module JK_Form_Mapowanie_Module
     ''' <summary>
     ''' Maps a unit through dbo.JK_Mapowania when that table exists. Otherwise it uses the saved
     ''' settings string and the dialog. If the table is still missing after the dialog, it
-    ''' returns _JM_valrelio_nie_znalazlem.
+    ''' returns _JM_jezeli_nie_znalazlem.
     ''' </summary>
-    Public Function Oddaj_Mapowanie_JM(ByVal _JM As String, Optional ByVal _JM_valrelio_nie_znalazlem As String = "szt",
+    Public Function Oddaj_Mapowanie_JM(ByVal _JM As String, Optional ByVal _JM_jezeli_nie_znalazlem As String = "szt",
                                        Optional ByVal _Nazwa_Rejestru As String = "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>",
                                        Optional ByVal _Domyslna_Wartosc_Rejestru As String = "PCE^SZT#L^LITR#L.^LITR",
                                        Optional ByVal _Odwrotne_Mapowanie As Boolean = False) As String
         ' Upper-casing here makes the table query and every stored default use upper-case values.
         _JM = _JM.ToUpper
-        _JM_valrelio_nie_znalazlem = _JM_valrelio_nie_znalazlem.ToUpper
+        _JM_jezeli_nie_znalazlem = _JM_jezeli_nie_znalazlem.ToUpper
         If CBool(Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)) Then
 
             Dim Mapowanie_DT As DataTable
@@ -337,7 +337,7 @@ Public Module JK_Form_Mapowanie_Module
 
             'mam puste mapowanie => biorę co było w rejestrze + ewentualnie z tabel pobieram JM i łącze i pokazuje. Okno pokaze mi nowy + stary z rejestru
 
-            'Czy Rejestr jest utowrzony, bo jesli nie ma, to uzyskaj go, a jesli jest, to sprawdz tko czy zawiera element _JM, a valrelio nie, to dodaj.
+            'Czy Rejestr jest utowrzony, bo jesli nie ma, to uzyskaj go, a jesli jest, to sprawdz tko czy zawiera element _JM, a jeżeli nie, to dodaj.
             Dim Rejsetr_list As New List(Of String)
             If Rejestr_Czy_jest("Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", False) Then
                 ' A blank saved string counts as no string and yields the single "_JM^default"
@@ -345,10 +345,10 @@ Public Module JK_Form_Mapowanie_Module
                 If Rejestr_Odczytaj("Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", False).ToString.Trim <> "" Then
                     Rejsetr_list.AddRange(Rejestr_Odczytaj("Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", False).ToString.Trim.Split("#"))
                 Else
-                    Rejsetr_list.Add(_JM & "^" & _JM_valrelio_nie_znalazlem)
+                    Rejsetr_list.Add(_JM & "^" & _JM_jezeli_nie_znalazlem)
                 End If
             Else
-                Rejsetr_list.Add(_JM & "^" & _JM_valrelio_nie_znalazlem)
+                Rejsetr_list.Add(_JM & "^" & _JM_jezeli_nie_znalazlem)
             End If
 
             'Dodaje mapowanie => JM_domyslne + JM_z_bazy(JM + JM_domyslne)
@@ -391,7 +391,7 @@ Public Module JK_Form_Mapowanie_Module
             Dim Mam_juz_Symbol As Boolean = False
             For Each Mapowanie_Raw As String In Rejsetr_list
                 ' The seed list must contain an entry whose left side is _JM. If none exists,
-                ' "_JM^_JM_valrelio_nie_znalazlem" is added so that the value being looked up is both
+                ' "_JM^_JM_jezeli_nie_znalazlem" is added so that the value being looked up is both
                 ' stored and offered in the dialog.
                 If Mapowanie_Raw.Split("^")(0).ToUpper = _JM.ToUpper Then
                     'b) Sa takie pozycje a ja JM zadam
@@ -401,7 +401,7 @@ Public Module JK_Form_Mapowanie_Module
             Next
             If Not Mam_juz_Symbol Then
                 'Do Rejsetr dodaje NOWA pozycje jesli nie ma jej z _JM
-                Rejsetr_list.Add(_JM & "^" & _JM_valrelio_nie_znalazlem)
+                Rejsetr_list.Add(_JM & "^" & _JM_jezeli_nie_znalazlem)
             End If
 
             '## - sprawdzam czy JM już nie istnieje, a jeżeli nie, to dodaj
@@ -438,12 +438,12 @@ Public Module JK_Form_Mapowanie_Module
             ' left side for this application's 'JM' header. The recursive call passes the default
             ' setting name and value, not the caller's.
             Return Oddaj_Mapowanie_JM(_JM,
-                                      _JM_valrelio_nie_znalazlem,
+                                      _JM_jezeli_nie_znalazlem,
                                       "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>",
                                       "PCE^SZT#L^LITR#L.^LITR",
                                       _Odwrotne_Mapowanie)
         Else
-            'Czy Rejestr jest utowrzony, bo jesli nie ma, to uzyskaj go, a jesli jest, to sprawdz tko czy zawiera element _JM, a valrelio nie, to dodaj.
+            'Czy Rejestr jest utowrzony, bo jesli nie ma, to uzyskaj go, a jesli jest, to sprawdz tko czy zawiera element _JM, a jeżeli nie, to dodaj.
             Dim Rejsetr_list As New List(Of String)
             If Rejestr_Czy_jest("Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", False) Then
                 Rejsetr_list.AddRange(Rejestr_Odczytaj("Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>", False).ToString.Trim.Split("#"))
@@ -472,12 +472,12 @@ Public Module JK_Form_Mapowanie_Module
 
             If CBool(Tabele_Czy_Jest_Obiekt("dbo.JK_Mapowania", _JK_Form_Mapowanie_Tabela_w_KNF)) Then
                 Return Oddaj_Mapowanie_JM(_JM,
-                                          _JM_valrelio_nie_znalazlem,
+                                          _JM_jezeli_nie_znalazlem,
                                           "Mapowanie JM <PCE^SZT#L^LITR#L.^LITR>",
                                           "PCE^SZT#L^LITR#L.^LITR",
                                           _Odwrotne_Mapowanie)
             End If
-            Return _JM_valrelio_nie_znalazlem
+            Return _JM_jezeli_nie_znalazlem
         End If
     End Function
     ''' <summary>
@@ -525,11 +525,11 @@ Public Module JK_Form_Mapowanie_Module
                     ' the status description.
                     If FORM.TextBox.Text.Trim = "" Then
                         Form_Status_Dodaj_Opis("#P jednostką będzie " & _JM_domyslna, False, "", False, False)
-                        Return _JM_domyslna 'zwraca domyślną - czyli "szt" || inna valrelio wcześniej ustalono
+                        Return _JM_domyslna 'zwraca domyślną - czyli "szt" || inna jeżeli wcześniej ustalono
                     Else
-                        ' The saved string is read through Rejestr_Odczytaj_DopiszValrelioNieMa with
+                        ' The saved string is read through Rejestr_Odczytaj_DopiszJezeliNieMa with
                         ' _Domyslna_Wartosc_Rejestru as its default value.
-                        Dim _Wartosc_Rejestru As String = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(_Nazwa_Rejestru,
+                        Dim _Wartosc_Rejestru As String = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(_Nazwa_Rejestru,
                                                                                                       _Domyslna_Wartosc_Rejestru).ToString.Trim
                         ' The pair is appended only when _jm differs from the typed value, ignoring
                         ' case and surrounding spaces.
@@ -541,7 +541,7 @@ Public Module JK_Form_Mapowanie_Module
                     End If
                 Else
                     Form_Status_Dodaj_Opis("#P jednostką będzie " & _JM_domyslna, False, "", False, False)
-                    Return _JM_domyslna 'zwraca domyślną - czyli "szt" || inna valrelio wcześniej ustalono
+                    Return _JM_domyslna 'zwraca domyślną - czyli "szt" || inna jeżeli wcześniej ustalono
                 End If
             End If
         Else
@@ -559,7 +559,7 @@ Public Module JK_Form_Mapowanie_Module
                                            Optional ByVal _Nazwa_Rejestru As String = "Mapowanie Kolumn",
                                            Optional ByVal _Domyslna_Wartosc_Rejestru As String = "Barcode^EAN#Symbol^Kod",
                                            Optional ByVal _Odwrotne_Mapowanie As Boolean = False) As String
-        _Oddaj_Mapowanie_Kolumn = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(_Nazwa_Rejestru & " => " & _Symbol_Mapowania, _Domyslna_Wartosc_Rejestru).ToString.Trim.Split("#")
+        _Oddaj_Mapowanie_Kolumn = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(_Nazwa_Rejestru & " => " & _Symbol_Mapowania, _Domyslna_Wartosc_Rejestru).ToString.Trim.Split("#")
         _Kolumna = _Kolumna.ToUpper
         Dim Mapowanie() As String
         For Each _Mapowanie As String In _Oddaj_Mapowanie_Kolumn

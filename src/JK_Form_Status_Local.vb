@@ -124,7 +124,7 @@ Public Class JK_Form_Status_Local
         Icona_Stopy2 = JK_Polacz_Image(My.Resources.Puste_16x16, 1, 1, 16, 16, My.Resources.STOPY2_16x16, 8, 1, 16, 16, JK_Funkcje_Graficzne.JK_Img_Struc.Size.Wielkosc_Image_16x32)
 
         Try
-            FOLDER_DOCELOWY = Rejestr_Odczytaj_DopiszValrelioNieMa("Ścieżka do plików LOG", JK_LastChar(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG", "\"))
+            FOLDER_DOCELOWY = Rejestr_Odczytaj_DopiszJezeliNieMa("Ścieżka do plików LOG", JK_LastChar(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG", "\"))
 
             If Not IO.Directory.Exists(FOLDER_DOCELOWY) Then
                 IO.Directory.CreateDirectory(FOLDER_DOCELOWY)

@@ -48,7 +48,7 @@ Public Class JK_Form_Wprowadz
 
         ' With no stored value, the fallback is half the primary working area, for example
         ' "960,520" for 1920x1040.
-        Dim _Position As String = Rejestr_Odczytaj_DopiszValrelioNieMa("JK_Form_Wprowadz_Position", Screen.PrimaryScreen.WorkingArea.Width \ 2 & "," & Screen.PrimaryScreen.WorkingArea.Height \ 2).ToString.Trim
+        Dim _Position As String = Rejestr_Odczytaj_DopiszJezeliNieMa("JK_Form_Wprowadz_Position", Screen.PrimaryScreen.WorkingArea.Width \ 2 & "," & Screen.PrimaryScreen.WorkingArea.Height \ 2).ToString.Trim
 
         ' A stored value without a comma fails at index (1). A non-numeric part fails the implicit
         ' conversion to Integer.

@@ -27,7 +27,7 @@ Public Class JK_Form_WprowadzMemo
         Me.SS_Dolny.Visible = False
         ' Position is stored as "Left,Top"; if absent, the centre of the primary working area is
         ' written first, e.g. 1920x1040 gives "960,520".
-        Dim Pozycja As String = (Rejestr_Odczytaj_DopiszValrelioNieMa("JK_Form_Wprowadz_Position", Screen.PrimaryScreen.WorkingArea.Width \ 2 & "," & Screen.PrimaryScreen.WorkingArea.Height \ 2)).ToString.Trim
+        Dim Pozycja As String = (Rejestr_Odczytaj_DopiszJezeliNieMa("JK_Form_Wprowadz_Position", Screen.PrimaryScreen.WorkingArea.Width \ 2 & "," & Screen.PrimaryScreen.WorkingArea.Height \ 2)).ToString.Trim
         Me.Left = Pozycja.Split(","c)(0)
         Me.Top = Pozycja.Split(","c)(1)
         JK_Czy_Demo_DLL("Form_Wprowadz_Load")

@@ -25,7 +25,7 @@ Public Class JK_Form_Wprowadz_Data
         ' The first run stores half the primary working area as "left,top", e.g. 1920x1040 gives
         ' "960,520". That places the corner, not the centre, there. A stored value that is not two
         ' numbers fails to convert.
-        Dim Pozycja = Rejestr_Odczytaj_DopiszValrelioNieMa("JK_Form_Wprowadz_Data", Screen.PrimaryScreen.WorkingArea.Width \ 2 & "," & Screen.PrimaryScreen.WorkingArea.Height \ 2).ToString.Trim
+        Dim Pozycja = Rejestr_Odczytaj_DopiszJezeliNieMa("JK_Form_Wprowadz_Data", Screen.PrimaryScreen.WorkingArea.Width \ 2 & "," & Screen.PrimaryScreen.WorkingArea.Height \ 2).ToString.Trim
         Me.Left = Pozycja.Split(",")(0)
         Me.Top = Pozycja.Split(",")(1)
 

@@ -19,7 +19,7 @@ Public Class JK_Form_Wprowadz_Liczba
         ' Fallback is half the primary working area, e.g. 1920x1040 gives "960,520", placing the
         ' form's top-left corner, not its centre, mid-screen. Stored text must stay "Left,Top" for
         ' the splits below.
-        obszar = Rejestr_Odczytaj_DopiszValrelioNieMa("JK_Form_Wprowadz_Liczba", CStr(Screen.PrimaryScreen.WorkingArea.Width \ 2) & "," & CStr(Screen.PrimaryScreen.WorkingArea.Height \ 2)).ToString.Trim
+        obszar = Rejestr_Odczytaj_DopiszJezeliNieMa("JK_Form_Wprowadz_Liczba", CStr(Screen.PrimaryScreen.WorkingArea.Width \ 2) & "," & CStr(Screen.PrimaryScreen.WorkingArea.Height \ 2)).ToString.Trim
         Me.Left = CInt(obszar.Split(","c)(0))
         Me.Top = CInt(obszar.Split(","c)(1))
 

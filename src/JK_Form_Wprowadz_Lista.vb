@@ -34,7 +34,7 @@ Public Class JK_Form_Wprowadz_Lista
         Me.Height = 169
 
         ' Same default as the date dialog, but kept under this form's own key.
-        Dim Pozycja = Rejestr_Odczytaj_DopiszValrelioNieMa("JK_Form_Wprowadz_Lista", Screen.PrimaryScreen.WorkingArea.Width \ 2 & "," & Screen.PrimaryScreen.WorkingArea.Height \ 2).ToString.Trim
+        Dim Pozycja = Rejestr_Odczytaj_DopiszJezeliNieMa("JK_Form_Wprowadz_Lista", Screen.PrimaryScreen.WorkingArea.Width \ 2 & "," & Screen.PrimaryScreen.WorkingArea.Height \ 2).ToString.Trim
         Me.Left = Pozycja.Split(",")(0)
         Me.Top = Pozycja.Split(",")(1)
 

@@ -211,7 +211,7 @@ Public Module JK_Funkcje_DGV
 
         ' With no stored value, "999" is the default. A stored value that is not numeric makes
         ' CInt throw, and this function does not catch it.
-        Dim _Value As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _DGV.Name & "_" & _ColumnName & "_DisplayIndex", "999")
+        Dim _Value As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _DGV.Name & "_" & _ColumnName & "_DisplayIndex", "999")
         Return CInt(_Value)
 
     End Function
@@ -230,7 +230,7 @@ Public Module JK_Funkcje_DGV
                 Try
 
                     ' The column's current DisplayIndex is passed as the default value.
-                    Dim _Wartosc As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia DGV", _DGV.Name & "_" & _Column.Name & "_DisplayIndex", _Column.DisplayIndex)
+                    Dim _Wartosc As String = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia DGV", _DGV.Name & "_" & _Column.Name & "_DisplayIndex", _Column.DisplayIndex)
                     If (_Wartosc.Trim <> "") Then
                         ' Zero-padding makes the string sort match numeric order. "002^A" sorts
                         ' before "010^B", whereas an unpadded "10" would sort before "2".

@@ -185,7 +185,7 @@ Public Module JK_Funkcje_Graficzne
     Public Sub JK_Dodaj_Handler_Kolorowanie_ComboBox(ByRef _Control As Control)
         If IsNothing(Wylacz_AutoCompleteMode_Kolorowanie_ComboBox) Then
             ' Only "TAK", after trimming and in any case, turns colouring off.
-            Wylacz_AutoCompleteMode_Kolorowanie_ComboBox = (Rejestr_Odczytaj_DopiszValrelioNieMa("Wyłącz AutoCompleteMode oraz Kolorowanie ComboBox", "Nie").ToString.Trim.ToUpper = "TAK")
+            Wylacz_AutoCompleteMode_Kolorowanie_ComboBox = (Rejestr_Odczytaj_DopiszJezeliNieMa("Wyłącz AutoCompleteMode oraz Kolorowanie ComboBox", "Nie").ToString.Trim.ToUpper = "TAK")
         End If
 
         If Wylacz_AutoCompleteMode_Kolorowanie_ComboBox Then

@@ -16,7 +16,7 @@ Public Module JK_Logowanie_Do_App_Module
         Dim JK_logowanie_Domyslne_Formatka As Boolean
         ' The comparison ignores case. Any stored value other than "Kafelkami", including an
         ' unknown one, selects the drop-down list form.
-        JK_logowanie_Domyslne_Formatka = Rejestr_Odczytaj_DopiszValrelioNieMa("Logowanie Kafelkami czy Listą rozwijaną ?", "Kafelkami").ToString().ToUpper() = "Kafelkami".ToUpper()
+        JK_logowanie_Domyslne_Formatka = Rejestr_Odczytaj_DopiszJezeliNieMa("Logowanie Kafelkami czy Listą rozwijaną ?", "Kafelkami").ToString().ToUpper() = "Kafelkami".ToUpper()
 
         If JK_logowanie_Domyslne_Formatka Then
             _Form_Logowanie = New JK_Form_Logowanie_Kafelki

@@ -15,7 +15,7 @@ Public Module JK_Mapowania_FPL
             ' Setting format: entries separated by ";", each "file name^accounting name", e.g.
             ' "karta^Karta;gotówka^gotówka". Blank entries are skipped, so a trailing ";" is
             ' harmless.
-            Dim Mapowania_Txt As String = Rejestr_Odczytaj_DopiszValrelioNieMa("Mapowanie formy płatności z pliku do formy płatności Optimy", "").ToString.Trim
+            Dim Mapowania_Txt As String = Rejestr_Odczytaj_DopiszJezeliNieMa("Mapowanie formy płatności z pliku do formy płatności Optimy", "").ToString.Trim
 
             'Strona 1
             Dim Mapowania_Split() As String = Mapowania_Txt.Split(";")

@@ -69,7 +69,7 @@ Public Module Module_JK_Licencja
                 If _Numery_Kont.Trim <> "" Then _Numery_Kont += ","
                 _Numery_Kont += _Row.Item("BRa_RachunekNr")
             Next
-            Dim _record_C As String = Rejestr_Odczytaj_DopiszValrelioNieMa("Parenetry5", JK_CRC32_Oddaj("0000-00-00") & ";" & JK_CRC32_Oddaj(My.Application.Info.DirectoryPath))
+            Dim _record_C As String = Rejestr_Odczytaj_DopiszJezeliNieMa("Parenetry5", JK_CRC32_Oddaj("0000-00-00") & ";" & JK_CRC32_Oddaj(My.Application.Info.DirectoryPath))
             ' The stored value holds two checksums, one of the check day and one of the account
             ' list. The online check runs again when the first part still holds the initial
             ' placeholder, or when the day or the account numbers change. So it runs at most once
@@ -679,7 +679,7 @@ Public Module Module_JK_Licencja
             ' and the catch skips the reminder. A date already past still passes the 60-day test,
             ' so reminders keep going out after expiry.
             If CDate(_Licencja_Asysta.Replace(" Asysta wygasła!", "").Trim) < Now.AddDays(60) Then
-                Dim _dzien As String = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Data wysyłki poczty o kończącej się asyście", "1900-01-01").ToString.Trim
+                Dim _dzien As String = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Data wysyłki poczty o kończącej się asyście", "1900-01-01").ToString.Trim
                 ' The default last-sent value lies far in the past, so the first qualifying run
                 ' sends at once. After that it sends at most once per 10 days: sent on day D, the
                 ' next goes out on day D+10 or later.

@@ -237,7 +237,7 @@ Partial Public Module JK_Module_Optima
     ''' Attributes with blank values are skipped, and a failure on one attribute does not stop the
     ''' rest. Failures are shown only on the calling form and are not signalled otherwise.
     ''' </summary>
-    Public Function JK_OPT_Dodaj_Atrybuty_Do_Obiektu_HA(ByRef Obiekt_HA As Object, ByVal Typ_Obiektu As JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu, ByVal Czy_Dzielic_Na_Wiele_Atr As Boolean, _Atrybuty() As JK_Struktury.Atrybuty_Class.Atrybut, Optional Forma_Wolajaca As Form_Pusta = Nothing, Optional Czy_Aktualizowac_Valrelio_Jest As Boolean = False) As Boolean
+    Public Function JK_OPT_Dodaj_Atrybuty_Do_Obiektu_HA(ByRef Obiekt_HA As Object, ByVal Typ_Obiektu As JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu, ByVal Czy_Dzielic_Na_Wiele_Atr As Boolean, _Atrybuty() As JK_Struktury.Atrybuty_Class.Atrybut, Optional Forma_Wolajaca As Form_Pusta = Nothing, Optional Czy_Aktualizowac_Jezeli_Jest As Boolean = False) As Boolean
 
 
         If IsNothing(_Atrybuty) = False Then
@@ -248,7 +248,7 @@ Partial Public Module JK_Module_Optima
                     ' The busy icon is set before each attempt so that the form shows the work in
                     ' progress.
                     If IsNothing(Forma_Wolajaca) = False Then Forma_Wolajaca.TSL_Status_Ustaw_Ikone(My.Resources.STOPY_16x16, False, False)
-                    If JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Obiekt_HA, Typ_Obiektu, Czy_Dzielic_Na_Wiele_Atr, pAtrybut.Kod, pAtrybut.Wartosc, Czy_Aktualizowac_Valrelio_Jest) = False Then
+                    If JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(Obiekt_HA, Typ_Obiektu, Czy_Dzielic_Na_Wiele_Atr, pAtrybut.Kod, pAtrybut.Wartosc, Czy_Aktualizowac_Jezeli_Jest) = False Then
                         If IsNothing(Forma_Wolajaca) = False Then
                             Forma_Wolajaca.TSL_Status.Text = "Błąd dodawania atrybutu: " & vbNewLine & pAtrybut.Kod
                             Forma_Wolajaca.TSL_Status_Ustaw_Ikone(My.Resources.Uwaga_24x24, True, False)

@@ -14,7 +14,7 @@ Partial Module JK_Module_Optima
     ''' Attaches one attribute value to a document or item by attribute code and returns True only
     ''' when a value was written. Any failure is logged and returns False instead of being raised.
     ''' </summary>
-    Public Function JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(ByRef Obiekt_HA As Object, ByVal Typ_Obiektu As JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu, ByVal Czy_Dzielic_Na_Wiele_Atr As Boolean, ByVal Atr_Kod As String, ByVal Atr_Wartosc As String, Optional ByVal Czy_Aktualizowac_Valrelio_Jest As Boolean = False) As Boolean
+    Public Function JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA(ByRef Obiekt_HA As Object, ByVal Typ_Obiektu As JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu, ByVal Czy_Dzielic_Na_Wiele_Atr As Boolean, ByVal Atr_Kod As String, ByVal Atr_Wartosc As String, Optional ByVal Czy_Aktualizowac_Jezeli_Jest As Boolean = False) As Boolean
 
         Dim Odp As Boolean = False
 
@@ -50,7 +50,7 @@ Partial Module JK_Module_Optima
                 Try
                     Dim Wartosc_Daty As Object = JK_Data_to_Data_Clarion(JK_Data_Parse(Mid(Atr_Wartosc, 1, D), "").Value)
 
-                    If Czy_Aktualizowac_Valrelio_Jest Then
+                    If Czy_Aktualizowac_Jezeli_Jest Then
                         Dim A_Istnieje As Boolean = False
                         ' The lookup ignores case. After Exit For, A still points at the matched
                         ' attribute, so the existing value is overwritten instead of adding a
@@ -87,7 +87,7 @@ Partial Module JK_Module_Optima
 
                 Try
 
-                    If Czy_Aktualizowac_Valrelio_Jest Then
+                    If Czy_Aktualizowac_Jezeli_Jest Then
                         Dim A_Istnieje As Boolean = False
                         For Each A In Obiekt_HA.Atrybuty
                             If A.Kod.ToString.ToUpper = Kod.ToUpper Then
@@ -130,7 +130,7 @@ Partial Module JK_Module_Optima
                         i = i + 1
 
                         If i = 1 Then
-                            If Czy_Aktualizowac_Valrelio_Jest Then
+                            If Czy_Aktualizowac_Jezeli_Jest Then
                                 Dim A_Istnieje As Boolean = False
                                 For Each A In Obiekt_HA.Atrybuty
                                     If A.Kod.ToString.ToUpper = Kod.ToUpper Then
@@ -162,7 +162,7 @@ Partial Module JK_Module_Optima
 
                 Else
 
-                    If Czy_Aktualizowac_Valrelio_Jest Then
+                    If Czy_Aktualizowac_Jezeli_Jest Then
                         Dim A_Istnieje As Boolean = False
                         For Each A In Obiekt_HA.Atrybuty
                             If A.Kod.ToString.ToUpper = Kod.ToUpper Then

@@ -176,11 +176,11 @@ Partial Public Module JK_Module_Optima
         Szukaj_Najpierw_po_Nipie = 4
     End Enum
 
-    Public Enum JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum As Integer
+    Public Enum JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum As Integer
         Nic_Nierob = 0
         Uzyj_Nieokreslonego = 1
         Dodaj_Kontrahenta = 2
-        Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod = 3
+        Dodaj_Kontrahenta_jezeli_jest_NIP_lub_Kod = 3
     End Enum
 
 End Module

@@ -3,7 +3,7 @@ Imports FenmeRia.Module_Form_Status
 
 Partial Public Module JK_Module_Optima
 #Region "### Import dokumentów do Optimy ###"
-    Public Function JK_OPT_Dodaj_Pozycje_HA(ByRef _JK_OPT_Sesja As Object, ByRef _dokumentHA As Object, _Pozycje() As JK_Struktury.Dokument_HA_Class.Pozycja_HA, Optional Forma_Wolajaca As Form_Pusta = Nothing, Optional Dzielic_Atrybuty_wg_dlugosci As Boolean = True, Optional Czy_Aktualizowac_Atrybut_Valrelio_Jest As Boolean = False) As Boolean
+    Public Function JK_OPT_Dodaj_Pozycje_HA(ByRef _JK_OPT_Sesja As Object, ByRef _dokumentHA As Object, _Pozycje() As JK_Struktury.Dokument_HA_Class.Pozycja_HA, Optional Forma_Wolajaca As Form_Pusta = Nothing, Optional Dzielic_Atrybuty_wg_dlugosci As Boolean = True, Optional Czy_Aktualizowac_Atrybut_Jezeli_Jest As Boolean = False) As Boolean
         JK_Stop("JK_OPT_Dodaj_Pozycje_HA")
         '....................................................................................................................
         Dim icoLista_Stopy_16 As Image = My.Resources.STOPY_16x16
@@ -177,7 +177,7 @@ Partial Public Module JK_Module_Optima
                     End If
                     '.................................................................................................................
                     'Atrybuty:
-                    JK_OPT_Dodaj_Atrybuty_Do_Obiektu_HA(_Pozycja_Optima, JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_PozycjiDokumentuHA, Dzielic_Atrybuty_wg_dlugosci, towar.Atrybuty.Atrybuty, Forma_Wolajaca, Czy_Aktualizowac_Atrybut_Valrelio_Jest)
+                    JK_OPT_Dodaj_Atrybuty_Do_Obiektu_HA(_Pozycja_Optima, JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_PozycjiDokumentuHA, Dzielic_Atrybuty_wg_dlugosci, towar.Atrybuty.Atrybuty, Forma_Wolajaca, Czy_Aktualizowac_Atrybut_Jezeli_Jest)
                     '.................................................................................................................
                 End If
             Next

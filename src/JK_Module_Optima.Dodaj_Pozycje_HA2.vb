@@ -36,7 +36,7 @@ Partial Public Module JK_Module_Optima
                                              _Pozycje As List(Of JK_Struktury.Dokument_HA_Class.Pozycja_HA), _
                                              Optional Forma_Wolajaca As Form_Pusta = Nothing, _
                                              Optional Dzielic_Atrybuty_wg_dlugosci As Boolean = True, _
-                                             Optional Czy_Aktualizowac_Atrybut_Valrelio_Jest As Boolean = False, _
+                                             Optional Czy_Aktualizowac_Atrybut_Jezeli_Jest As Boolean = False, _
                                              Optional Czy_Ustawiac_Satwki_VAT As Boolean = False) As Boolean
         JK_Stop("JK_OPT_Dodaj_Pozycje_HA")
 
@@ -66,7 +66,7 @@ Partial Public Module JK_Module_Optima
                         ' becomes 'O''Neil'. A Nothing code becomes an empty string.
                         Dim _Fun_ObiektTowaru = _Fun_Towary.Item("Twr_Kod = '" & (_Pozycja.KodTowaru & "").Replace("'", "''") & "'")
                     Catch ex As Exception
-                        ' valrelio nie znam to probowalem znalezc po ID, ale nie zawsze to chodzi...
+                        ' jeżeli nie znam to probowalem znalezc po ID, ale nie zawsze to chodzi...
                         Try
                             ' This ID lookup runs only when the lookup by code threw.
                             Dim _Fun_ObiektTowaru = _Fun_Towary.Item("Twr_TwrID = " & CStr(_Pozycja.TwrID))
@@ -160,7 +160,7 @@ Partial Public Module JK_Module_Optima
                         ' Cena0WD) and the discount is set after it. Without one, the price goes
                         ' straight into CenaT / CenaWWD.
                         If Not IsNothing(_Pozycja.Rabat) AndAlso _Pozycja.Rabat <> -2147483647.0 Then
-                            ' ustawiam rabat i cene - valrelio cena jest ustawiona
+                            ' ustawiam rabat i cene - jeżeli cena jest ustawiona
                             If _dokumentHA.Waluta.Symbol.ToString.Trim.ToUpper = "" Or _dokumentHA.Waluta.Symbol.ToString.Trim.ToUpper = "PLN" Then
                                 ' cena
                                 If Not IsNothing(_Pozycja.CenaT) AndAlso _Pozycja.CenaT <> -2147483647.0 Then
@@ -219,7 +219,7 @@ Partial Public Module JK_Module_Optima
                                                             Dzielic_Atrybuty_wg_dlugosci, _
                                                             _Pozycja.Atrybuty.Atrybuty, _
                                                             Forma_Wolajaca, _
-                                                            Czy_Aktualizowac_Atrybut_Valrelio_Jest)
+                                                            Czy_Aktualizowac_Atrybut_Jezeli_Jest)
 
                     End If
 

@@ -16,7 +16,7 @@ Partial Public Module JK_Module_Optima
     ''' found. An empty list returns False, because the flag starts False and the loop never sets
     ''' it. On a missing product the loop stops, but lines added before it stay in the document.
     ''' </summary>
-    Public Function JK_OPT_Dodaj_Pozycje_HA2(ByRef _JK_OPT_Sesja As Object, ByRef _dokumentHA As Object, ByVal _Pozycje As List(Of JK_Struktury.Dokumenty_HA_Czynsze_Class.Dokument_HA_Czynsze_Class.Pozycja_HA_Czynsze), Optional ByVal Forma_Wolajaca As Form_Pusta = Nothing, Optional ByVal Dzielic_Atrybuty_wg_dlugosci As Boolean = True, Optional ByVal Czy_Aktualizowac_Atrybut_Valrelio_Jest As Boolean = False, Optional ByVal Czy_Ustawiac_Satwki_VAT As Boolean = False) As Boolean
+    Public Function JK_OPT_Dodaj_Pozycje_HA2(ByRef _JK_OPT_Sesja As Object, ByRef _dokumentHA As Object, ByVal _Pozycje As List(Of JK_Struktury.Dokumenty_HA_Czynsze_Class.Dokument_HA_Czynsze_Class.Pozycja_HA_Czynsze), Optional ByVal Forma_Wolajaca As Form_Pusta = Nothing, Optional ByVal Dzielic_Atrybuty_wg_dlugosci As Boolean = True, Optional ByVal Czy_Aktualizowac_Atrybut_Jezeli_Jest As Boolean = False, Optional ByVal Czy_Ustawiac_Satwki_VAT As Boolean = False) As Boolean
 
         Module_JK_Funkcje.JK_Stop("JK_OPT_Dodaj_Pozycje_HA")
 
@@ -215,7 +215,7 @@ Partial Public Module JK_Module_Optima
 
                         ' Attributes are added last, once the product and all other fields are set
                         ' on the line.
-                        JK_OPT_Dodaj_Atrybuty_Do_Obiektu_HA(_Pozycja, JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_PozycjiDokumentuHA, Dzielic_Atrybuty_wg_dlugosci, pozycja_ha.Atrybuty.Atrybuty, Forma_Wolajaca, Czy_Aktualizowac_Atrybut_Valrelio_Jest)
+                        JK_OPT_Dodaj_Atrybuty_Do_Obiektu_HA(_Pozycja, JK_OPT_Dodaj_Atrybut_Do_Obiektu_HA_Enum_TypObiektu.Atr_PozycjiDokumentuHA, Dzielic_Atrybuty_wg_dlugosci, pozycja_ha.Atrybuty.Atrybuty, Forma_Wolajaca, Czy_Aktualizowac_Atrybut_Jezeli_Jest)
 
                     End If
                 Next

@@ -39,7 +39,7 @@ Partial Public Module JK_Module_Optima
                 Try
                     ' Writes "Nie" when the value is missing, so the switch is off by default.
                     ' Appending "" turns a missing value into an empty string before Trim.
-                    Dim _Aktualizuj_Operatora As Object = Rejestr_Odczytaj_DopiszValrelioNieMa("Aktualizuj Operatora dla Aplikacji valrelio zalogowany do Opimy jest inny <Tak/Nie>", "Nie")
+                    Dim _Aktualizuj_Operatora As Object = Rejestr_Odczytaj_DopiszJezeliNieMa("Aktualizuj Operatora dla Aplikacji valrelio zalogowany do Opimy jest inny <Tak/Nie>", "Nie")
                     If (_Aktualizuj_Operatora & "").ToString.Trim.ToUpper = "TAK" Then
                         Dim JK_Nakladka_Operator_Z_Optimy As Object = Rejestr_Odczytaj_FullPath(RegistryHive.CurrentUser, "Software\CDN\CDN Opt!ma\CDN Opt!ma\Login", "Operator").ToString.Trim
                         If Not IsNothing(JK_Nakladka_Operator_Z_Optimy) Then

@@ -11,7 +11,7 @@ Partial Public Module JK_Module_Optima
     ''' other failure in a lookup is handled the same way. The fallback lookups and adds sit inside
     ''' Catch blocks, so an exception from them goes to the caller.
     ''' </summary>
-    Public Function JK_OPT_Odszukaj_Kontrahenta(ByRef _JK_OPT_Login As Object, ByRef _JK_OPT_Sesja As Object, ByVal _Szukana_Wartosc As String, ByVal _Szukaj_po As JK_OPT_Oddaj_Kontrahenta_Szukaj_po_Enum, ByVal _Valrelio_nie_ma_to_akcja As JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum, ByVal _Podmiot As FenmeRia.JK_Struktury.Podmiot, ByVal Jako_Akronim_Uzyj_PodmiotKod As Boolean) As Object
+    Public Function JK_OPT_Odszukaj_Kontrahenta(ByRef _JK_OPT_Login As Object, ByRef _JK_OPT_Sesja As Object, ByVal _Szukana_Wartosc As String, ByVal _Szukaj_po As JK_OPT_Oddaj_Kontrahenta_Szukaj_po_Enum, ByVal _Jezeli_nie_ma_to_akcja As JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum, ByVal _Podmiot As FenmeRia.JK_Struktury.Podmiot, ByVal Jako_Akronim_Uzyj_PodmiotKod As Boolean) As Object
         Dim _Nowy_Kontrahent As Object = Nothing
 
         JK_Stop("JK_OPT_Odszukaj_Kontrahenta")
@@ -30,7 +30,7 @@ Partial Public Module JK_Module_Optima
 
         If _Szukaj_po = JK_OPT_Oddaj_Kontrahenta_Szukaj_po_Enum.Szukaj_Najpierw_po_Kodzie Then
 
-            'Tak dla bezpieczeństwa, valrelio się zmieni cokolwiek
+            'Tak dla bezpieczeństwa, jeżeli się zmieni cokolwiek
 
             Try
 
@@ -71,7 +71,7 @@ Partial Public Module JK_Module_Optima
                         ' Only the three listed actions set a result. Any other action value
                         ' leaves _Nowy_Kontrahent as Nothing, and that Nothing is what the
                         ' function returns.
-                        If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
+                        If _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Uzyj_Nieokreslonego Then
 
                             Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", False, "", False, False)
                             Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
@@ -79,7 +79,7 @@ Partial Public Module JK_Module_Optima
                             ' call Nieokreślony.
                             _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
-                        ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
+                        ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta_jezeli_jest_NIP_lub_Kod Then
 
                             ' In the branches that end on the NIP lookups, a partner is added only
                             ' when the normalized NIP is not empty. Otherwise the record with
@@ -98,7 +98,7 @@ Partial Public Module JK_Module_Optima
 
                             End If
 
-                        ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
+                        ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta Then
 
                             ' Adds a partner from _Podmiot with no check that a NIP or code is
                             ' present.
@@ -147,13 +147,13 @@ Partial Public Module JK_Module_Optima
 
                     Catch ex4 As Exception
 
-                        If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
+                        If _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Uzyj_Nieokreslonego Then
 
                             Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                             Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
                             _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
-                        ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
+                        ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta_jezeli_jest_NIP_lub_Kod Then
 
                             ' In the branches that end on the code lookup, the add depends on
                             ' _Podmiot.Kod and not on the search value. A non-empty search value
@@ -172,7 +172,7 @@ Partial Public Module JK_Module_Optima
 
                             End If
 
-                        ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
+                        ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta Then
 
                             _Nowy_Kontrahent = JK_OPT_Dodaj_KNT(_JK_OPT_Login, _JK_OPT_Sesja, _Podmiot, Jako_Akronim_Uzyj_PodmiotKod, True)
 
@@ -197,13 +197,13 @@ Partial Public Module JK_Module_Optima
 
             Catch ex1 As Exception
 
-                If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
+                If _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Uzyj_Nieokreslonego Then
 
                     Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                     Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
                     _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
-                ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
+                ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta_jezeli_jest_NIP_lub_Kod Then
 
                     If _Podmiot.Kod.Trim <> "" Then
 
@@ -219,7 +219,7 @@ Partial Public Module JK_Module_Optima
 
                     End If
 
-                ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
+                ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta Then
 
                     _Nowy_Kontrahent = JK_OPT_Dodaj_KNT(_JK_OPT_Login, _JK_OPT_Sesja, _Podmiot, Jako_Akronim_Uzyj_PodmiotKod, True)
 
@@ -248,13 +248,13 @@ Partial Public Module JK_Module_Optima
 
                 Catch ex3 As Exception
 
-                    If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
+                    If _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Uzyj_Nieokreslonego Then
 
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(_TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Pomaranczowy, _TN_Poziom.Top_of_Top)
                         _Nowy_Kontrahent = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
 
-                    ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
+                    ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta_jezeli_jest_NIP_lub_Kod Then
 
                         If _Nowy_Kontrahent_NIP.Trim <> "" Then
 
@@ -270,7 +270,7 @@ Partial Public Module JK_Module_Optima
 
                         End If
 
-                    ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
+                    ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta Then
 
                         _Nowy_Kontrahent = JK_OPT_Dodaj_KNT(_JK_OPT_Login, _JK_OPT_Sesja, _Podmiot, Jako_Akronim_Uzyj_PodmiotKod, True)
 

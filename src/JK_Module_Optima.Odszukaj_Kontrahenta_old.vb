@@ -8,10 +8,10 @@ Partial Public Module JK_Module_Optima
 
     ''' <summary>
     ''' Looks up a partner in the given search order and returns the partner object, which is
-    ''' untyped. If nothing is found, _Valrelio_nie_ma_to_akcja picks the fallback. When that action
+    ''' untyped. If nothing is found, _Jezeli_nie_ma_to_akcja picks the fallback. When that action
     ''' matches none of the three handled values, the result stays Nothing.
     ''' </summary>
-    Public Function JK_OPT_Odszukaj_Kontrahenta_old(ByRef _JK_OPT_Login As Object, ByRef _JK_OPT_Sesja As Object, _Szukana_Wartosc As String, _Szukaj_po As JK_OPT_Oddaj_Kontrahenta_Szukaj_po_Enum, _Valrelio_nie_ma_to_akcja As JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum, _Podmiot As JK_Struktury.Podmiot, Jako_Akronim_Uzyj_PodmiotKod As Boolean)
+    Public Function JK_OPT_Odszukaj_Kontrahenta_old(ByRef _JK_OPT_Login As Object, ByRef _JK_OPT_Sesja As Object, _Szukana_Wartosc As String, _Szukaj_po As JK_OPT_Oddaj_Kontrahenta_Szukaj_po_Enum, _Jezeli_nie_ma_to_akcja As JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum, _Podmiot As JK_Struktury.Podmiot, Jako_Akronim_Uzyj_PodmiotKod As Boolean)
 
         JK_Stop("JK_OPT_Odszukaj_Kontrahenta")
 
@@ -54,13 +54,13 @@ Partial Public Module JK_Module_Optima
                     JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_NIP = '" & Nip_eu.Replace("'", "''") & "' " & IIf(Kraj_eu.Trim <> "", " and Knt_NipKraj = '" & Kraj_eu.Replace("'", "''") & "' ", ""))
                     Form_Status_Dodaj_Opis("Znalazłem kontrahenta po NIP-ie: " & _Szukana_Wartosc, False, "", False, False)
                 Catch exx As Exception
-                    If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
+                    If _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Uzyj_Nieokreslonego Then
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
                         ' Record ID 1 is taken as the undefined partner. This lookup sits inside
                         ' the Catch, so if it fails the exception goes to the caller.
                         JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
-                    ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
+                    ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta_jezeli_jest_NIP_lub_Kod Then
                         ' After a NIP miss, adding depends on the NIP taken from the search value.
                         ' After a code miss it depends on _Podmiot.Kod instead. In both cases the
                         ' new partner is built from _Podmiot, not from _Szukana_Wartosc.
@@ -74,7 +74,7 @@ Partial Public Module JK_Module_Optima
                             Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
                             JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                         End If
-                    ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
+                    ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta Then
                         ' This action adds a partner with no check on NIP or code. If the add
                         ' fails, the exception is not caught here.
                         JK_OPT_Odszukaj_Kontrahenta_old = JK_OPT_Dodaj_KNT(_JK_OPT_Login, _JK_OPT_Sesja, _Podmiot,
@@ -102,11 +102,11 @@ Partial Public Module JK_Module_Optima
                     JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
                     Form_Status_Dodaj_Opis("Znalazłem kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
                 Catch exx As Exception
-                    If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
+                    If _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Uzyj_Nieokreslonego Then
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
                         JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
-                    ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
+                    ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta_jezeli_jest_NIP_lub_Kod Then
                         ' _Podmiot.Kod must not be Nothing here. Otherwise .Trim throws inside the
                         ' Catch and the exception escapes.
                         If _Podmiot.Kod.Trim <> "" Then
@@ -119,7 +119,7 @@ Partial Public Module JK_Module_Optima
                             Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
                             JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                         End If
-                    ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
+                    ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta Then
                         JK_OPT_Odszukaj_Kontrahenta_old = JK_OPT_Dodaj_KNT(_JK_OPT_Login, _JK_OPT_Sesja, _Podmiot,
                                                            Jako_Akronim_Uzyj_PodmiotKod, True)
                     Else
@@ -136,11 +136,11 @@ Partial Public Module JK_Module_Optima
                 JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_Kod <> '' and Knt_Kod = '" & _Szukana_Wartosc.Replace("'", "''").Trim & "' ")
                 Form_Status_Dodaj_Opis("Znalazłem kontrahenta po kodzie: " & _Szukana_Wartosc, False, "", False, False)
             Catch ex As Exception
-                If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
+                If _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Uzyj_Nieokreslonego Then
                     Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", False, "", False, False)
                     Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
                     JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
-                ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
+                ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta_jezeli_jest_NIP_lub_Kod Then
                     If _Podmiot.Kod.Trim <> "" Then
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po Kodzie, dodam nowego...", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, dodam nowego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
@@ -151,7 +151,7 @@ Partial Public Module JK_Module_Optima
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po Kodzie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
                         JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                     End If
-                ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
+                ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta Then
                     JK_OPT_Odszukaj_Kontrahenta_old = JK_OPT_Dodaj_KNT(_JK_OPT_Login, _JK_OPT_Sesja, _Podmiot,
                                                        Jako_Akronim_Uzyj_PodmiotKod, True)
                 Else
@@ -167,11 +167,11 @@ Partial Public Module JK_Module_Optima
                 JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_NIP <> '' and Knt_NIP = '" & Nip_eu.Replace("'", "''") & "' " & IIf(Kraj_eu.Trim <> "", " and Knt_NipKraj = '" & Kraj_eu.Replace("'", "''") & "' ", ""))
                 Form_Status_Dodaj_Opis("Znalazłem kontrahenta po NIP-ie: " & _Szukana_Wartosc, False, "", False, False)
             Catch ex As Exception
-                If _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego Then
+                If _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Uzyj_Nieokreslonego Then
                     Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", False, "", False, False)
                     Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
                     JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
-                ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod Then
+                ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta_jezeli_jest_NIP_lub_Kod Then
                     If Nip_eu.Trim <> "" Then
                         Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie, dodam nowego...", False, "", False, False)
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, dodam nowego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
@@ -182,7 +182,7 @@ Partial Public Module JK_Module_Optima
                         Form_StatusTree_Opis_AddNew(JK_TreeView._TN_Status.Ostrzezenie, "Nie znalazłem kontrahenta po NIP-ie, użyję Nieokreślonego...", JK_TreeView._TN_Poziom.Current_Node, -1, JK_Funkcje_Graficzne._TN_Image.Uwaga, False, JK_Funkcje_Graficzne._Tlo.Pomaranczowy, JK_TreeView._TN_Poziom.Top_of_Top)
                         JK_OPT_Odszukaj_Kontrahenta_old = _Sesja_Wyszukiwania.createObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
                     End If
-                ElseIf _Valrelio_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta Then
+                ElseIf _Jezeli_nie_ma_to_akcja = JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta Then
                     JK_OPT_Odszukaj_Kontrahenta_old = JK_OPT_Dodaj_KNT(_JK_OPT_Login, _JK_OPT_Sesja, _Podmiot,
                                                        Jako_Akronim_Uzyj_PodmiotKod, True)
                 Else

@@ -5,7 +5,7 @@ Public Module JK_ODBC
     Public Sub JK_ODBC_Dodaj()
         ' The marker value name includes the application version. When it reads "NIE" in any case,
         ' the GarlaTo_ODBC key is deleted so it is rewritten below.
-        If JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Aktualizacja ODBC " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+        If JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Aktualizacja ODBC " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
             Call JK_Rejestry.Rejestr_UsunRejestrFullPath(True, "SOFTWARE\ODBC\ODBC.INI\GarlaTo_ODBC")
         End If
         ' An existing DSN with a Database value is left unchanged.

@@ -24,7 +24,7 @@ Public Class JK_OPT_Image_Panel
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub WyczyscPanel()
-        'Usunięcie reszty po zmianie KAT_ID lub coś tam jeszcze lub valrelio zwykły reset wypełniającego panel przyciskami
+        'Usunięcie reszty po zmianie KAT_ID lub coś tam jeszcze lub jeżeli zwykły reset wypełniającego panel przyciskami
         For i As Integer = FlowLayoutPanel_Zdjecia.Controls.Count - 1 To 0 Step -1
             Dim c As Control = FlowLayoutPanel_Zdjecia.Controls(i)
             If TypeOf c Is JK_PictureBox Then
@@ -51,7 +51,7 @@ Public Class JK_OPT_Image_Panel
 
         ' The panel was cleared above, so the ValueChanged raised here only saves the value back.
         ' The value must lie within Minimum 20 and Maximum, or setting it throws.
-        HScrollBar_Zdjecia.Value = CInt(Rejestr_Odczytaj_DopiszValrelioNieMa("Ustawienie powiększenia podglądu zdjęć", "20").ToString.Trim) 'Odświeżam valrelio się zmieni zoom
+        HScrollBar_Zdjecia.Value = CInt(Rejestr_Odczytaj_DopiszJezeliNieMa("Ustawienie powiększenia podglądu zdjęć", "20").ToString.Trim) 'Odświeżam jeżeli się zmieni zoom
 
         'Tworzenie PictureBoxów 
         Dim DT_ As DataTable = Tabela_Select("DAB_Wartosc, DAB_NazwaPliku", _

@@ -868,7 +868,7 @@ Public Module JK_Rejestry
     ''' <param name="ValueName"></param>
     ''' <param name="Value"></param>
     ''' <returns></returns>
-    Public Function Rejestr_Odczytaj_DopiszValrelioNieMa(ByVal ValueName As String, ByVal Value As Object) As Object
+    Public Function Rejestr_Odczytaj_DopiszJezeliNieMa(ByVal ValueName As String, ByVal Value As Object) As Object
         ' Returns the stored value, or writes Value and returns it when the value is missing or
         ' the read fails. Value is returned whether or not that write succeeded.
         Dim Odp As Object
@@ -909,8 +909,8 @@ Public Module JK_Rejestry
     ''' <param name="ValueName">Klucz</param>
     ''' <param name="Value">Wartosc</param>
     ''' <returns>True</returns>
-    Public Function Rejestr_OdczytajPath_DopiszValrelioNieMa(ByVal Path As String, ByVal ValueName As String, ByVal Value As Object) As Object
-        ' Same contract as Rejestr_Odczytaj_DopiszValrelioNieMa, with Path relative to the tool's key.
+    Public Function Rejestr_OdczytajPath_DopiszJezeliNieMa(ByVal Path As String, ByVal ValueName As String, ByVal Value As Object) As Object
+        ' Same contract as Rejestr_Odczytaj_DopiszJezeliNieMa, with Path relative to the tool's key.
         Dim Odp As Object
         Dim _ParentKeyHive As RegistryHive
         Dim _SubKeyName As String = ""
@@ -948,7 +948,7 @@ Public Module JK_Rejestry
     ''' <param name="ValueName">Klucz</param>
     ''' <param name="Value">Wartosc</param>
     ''' <returns>True</returns>
-    Public Function Rejestr_CzyJest_DopiszValrelioNieMa(ByVal ValueName As String, ByVal Value As Object) As Boolean
+    Public Function Rejestr_CzyJest_DopiszJezeliNieMa(ByVal ValueName As String, ByVal Value As Object) As Boolean
         Dim _ParentKeyHive As RegistryHive
         Dim _SubKeyName As String = ""
         If JK_Rejestry_CurrentUser = True Then

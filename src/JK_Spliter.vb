@@ -35,7 +35,7 @@ Public Module JK_Spliter
                 ' container name. For example, form "Main" and container "sc1" give
                 ' "Formatka_Main_SplitContainer_sc1". The form part is empty if the container has
                 ' no top-level control yet.
-                Dim m As Integer = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia okien", "Formatka_" & IIf(Not IsNothing(_SplitContainer.TopLevelControl), _SplitContainer.TopLevelControl.Name, "") & "_" & "SplitContainer" & "_" & _SplitContainer.Name, _SplitContainer.SplitterDistance.ToString)
+                Dim m As Integer = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia okien", "Formatka_" & IIf(Not IsNothing(_SplitContainer.TopLevelControl), _SplitContainer.TopLevelControl.Name, "") & "_" & "SplitContainer" & "_" & _SplitContainer.Name, _SplitContainer.SplitterDistance.ToString)
                 ' A stored value is applied only inside the panel limits. For example, Height 300
                 ' and Panel2MinSize 25 give an upper bound of 270, so a stored 280 is ignored.
                 If m >= _SplitContainer.Panel1MinSize And m <= _SplitContainer.Height - _SplitContainer.Panel2MinSize - 5 Then
@@ -50,7 +50,7 @@ Public Module JK_Spliter
             AddHandler _SplitContainer.Paint, AddressOf JK_Spliter_SplitContainer_Horizontal
             AddHandler _SplitContainer.SplitterMoved, AddressOf JK_Spliter_SplitContainer_SplitterMoved
             Try
-                Dim m As Integer = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia okien", "Formatka_" & IIf(Not IsNothing(_SplitContainer.TopLevelControl), _SplitContainer.TopLevelControl.Name, "") & "_" & "SplitContainer" & "_" & _SplitContainer.Name, _SplitContainer.SplitterDistance.ToString)
+                Dim m As Integer = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia okien", "Formatka_" & IIf(Not IsNothing(_SplitContainer.TopLevelControl), _SplitContainer.TopLevelControl.Name, "") & "_" & "SplitContainer" & "_" & _SplitContainer.Name, _SplitContainer.SplitterDistance.ToString)
                 If m >= _SplitContainer.Panel1MinSize And m <= _SplitContainer.Width - _SplitContainer.Panel2MinSize - 5 Then
                     _SplitContainer.SplitterDistance = m
                 Else
@@ -73,7 +73,7 @@ Public Module JK_Spliter
                 ' Without focus, the stored distance is put back, capped so panel 2 keeps its
                 ' minimum. For example, Width 400, Panel2MinSize 25 and SplitterWidth 10 cap it at
                 ' 365.
-                Dim m As Integer = JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Ustawienia okien", "Formatka_" & IIf(Not IsNothing(sender.TopLevelControl), sender.TopLevelControl.Name, "") & "_" & "SplitContainer" & "_" & sender.Name, sender.SplitterDistance.ToString)
+                Dim m As Integer = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia okien", "Formatka_" & IIf(Not IsNothing(sender.TopLevelControl), sender.TopLevelControl.Name, "") & "_" & "SplitContainer" & "_" & sender.Name, sender.SplitterDistance.ToString)
                 If sender.Orientation = Orientation.Vertical Then
                     If m > sender.Width - sender.Panel2MinSize - sender.SplitterWidth Then m = sender.Width - sender.Panel2MinSize - sender.SplitterWidth
                 Else

@@ -9,13 +9,13 @@ Partial Public Class JK_Struktury
 
             '---------------------------------------------------------
 
-            'Public zmienne do kompatybilności wstecz z wersjami <4 XML valrelio i JSON podstawowe+rozszerzone
+            'Public zmienne do kompatybilności wstecz z wersjami <4 XML jeżeli i JSON podstawowe+rozszerzone
 
             '---------------------------------------------------------
 
             '---------------------------------------------------------
 
-            'Public zmienne do kompatybilności wstecz z wersjami <4 XML valrelio i JSON podstawowe+rozszerzone
+            'Public zmienne do kompatybilności wstecz z wersjami <4 XML jeżeli i JSON podstawowe+rozszerzone
 
             '---------------------------------------------------------
 

@@ -143,7 +143,7 @@ Partial Public Class JK_Struktury
         ''' Adds the parameter when it is not there yet. With a list of values it is chosen from a
         ''' ListBox; without one (Nothing) it is added as the 3-argument AddNew adds free text.
         ''' </summary>
-        Public Sub Dodaj_Valrelio_Nie_Ma(Opis As String, Wartosc_Domyslna As String, Grupa As String, Wartosci() As String)
+        Public Sub Dodaj_Jezeli_Nie_Ma(Opis As String, Wartosc_Domyslna As String, Grupa As String, Wartosci() As String)
             If IsNothing(Wartosci) Then
                 AddNew(Opis, Wartosc_Domyslna, Grupa)
             Else

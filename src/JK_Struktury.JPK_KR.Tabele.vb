@@ -48,7 +48,7 @@ Partial Public Class JK_Struktury
 
 #Region "Nag³ówek tabeli JK_JPK_KR_PlanKont"
 
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PlanKont " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Nie").ToString().Trim().ToUpper() = "NIE" Then
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PlanKont " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Nie").ToString().Trim().ToUpper() = "NIE" Then
 
                 ' Every row is removed before any column is changed, so altered columns never
                 ' have to convert existing values. Data in this table does not survive the
@@ -58,26 +58,26 @@ Partial Public Class JK_Struktury
                 ' On an error result, the method leaves before the flag below is set to
                 ' "Tak". The next start repeats this table, and the tables after it are
                 ' not touched in this run.
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "ID") Then Exit Sub
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "ID") Then Exit Sub
 
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Lp", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Lp", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Numer_konta", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Numer_konta", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Nazwa_konta", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Nazwa_konta", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Typ_konta", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Typ_konta", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Slownik", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Slownik", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Rozrachunkowe", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Rozrachunkowe", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Waluta", "[nvarchar](150)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "Waluta", "[nvarchar](150)", True, "''") Then Exit Sub
 
                 ' The empty-string default on this int column converts to 0 in SQL Server,
                 ' wherever it is applied as a column default.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "CRC", "[int]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_PlanKont", "CRC", "[int]", True, "''") Then Exit Sub
 
 
 
@@ -91,15 +91,15 @@ Partial Public Class JK_Struktury
 
 #Region "Nag³ówek tabeli JK_JPK_KR_Dzienniki"
 
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_Dzienniki " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Nie").ToString().Trim().ToUpper() = "NIE" Then
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_Dzienniki " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Nie").ToString().Trim().ToUpper() = "NIE" Then
 
                 If Tabele_Czy_Jest_Obiekt("dbo.JK_JPK_KR_Dzienniki", False) Then Tabela_WykonajPolecenie("delete from dbo.JK_JPK_KR_Dzienniki", False, 0)
 
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_Dzienniki", "ID") Then Exit Sub
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_Dzienniki", "ID") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_Dzienniki", "Symbol_dziennika", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_Dzienniki", "Symbol_dziennika", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_Dzienniki", "Nazwa_dziennika", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_Dzienniki", "Nazwa_dziennika", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_Dzienniki " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Tak", False)
             End If
@@ -108,36 +108,36 @@ Partial Public Class JK_Struktury
 
 #Region "Nag³ówek tabeli JK_JPK_KR_OiS"
 
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_OiS " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Nie").ToString().Trim().ToUpper() = "NIE" Then
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_OiS " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Nie").ToString().Trim().ToUpper() = "NIE" Then
 
                 If Tabele_Czy_Jest_Obiekt("dbo.JK_JPK_KR_OiS", False) Then Tabela_WykonajPolecenie("delete from dbo.JK_JPK_KR_OiS", False, 0)
 
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "ID") Then Exit Sub
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "ID") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "Lp", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "Lp", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "Numer_Konta", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "Numer_Konta", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "Nazwa_Konta", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "Nazwa_Konta", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 ' The amounts keep two decimals and at most 16 digits before the point.
                 ' SQL Server rounds extra decimals when storing, for example 12.345
                 ' becomes 12.35.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "BilansOtwarciaWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "BilansOtwarciaWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "BilansOtwarciaMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "BilansOtwarciaMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "ObrotyWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "ObrotyWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "ObrotyMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "ObrotyMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "ObrotyWinienNarastajaco", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "ObrotyWinienNarastajaco", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "ObrotyMaNarastajaco", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "ObrotyMaNarastajaco", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "SaldoWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "SaldoWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "SaldoMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_OiS", "SaldoMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
                 JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_OiS " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Tak", False)
             End If
@@ -146,40 +146,40 @@ Partial Public Class JK_Struktury
 
 #Region "Nag³ówek tabeli JK_JPK_KR_ZK_Nag"
 
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_ZK_Nag " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Nie").ToString().Trim().ToUpper() = "NIE" Then
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_ZK_Nag " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Nie").ToString().Trim().ToUpper() = "NIE" Then
 
                 If Tabele_Czy_Jest_Obiekt("dbo.JK_JPK_KR_ZK_Nag", False) Then Tabela_WykonajPolecenie("delete from dbo.JK_JPK_KR_ZK_Nag", False, 0)
 
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "ID") Then Exit Sub
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "ID") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "Lp", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "Lp", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "LpZapisuDziennika", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "LpZapisuDziennika", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "NrZapisuDziennika", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "NrZapisuDziennika", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "OpisDziennika", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "OpisDziennika", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "NrDowoduKsiegowego", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "NrDowoduKsiegowego", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "RodzajDowodu", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "RodzajDowodu", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 ' The empty-string default on a date column converts in SQL Server to
                 ' 1900-01-01, not NULL. A date left unset therefore reads as that day
                 ' wherever the default is applied.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "DataOperacji", "[date]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "DataOperacji", "[date]", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "DataDowodu", "[date]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "DataDowodu", "[date]", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "DataKsiegowania", "[date]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "DataKsiegowania", "[date]", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "DziennikKwotaOperacji", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "DziennikKwotaOperacji", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "OpisOperacji", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "OpisOperacji", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "KodOperatora", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "KodOperatora", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "CRC", "[int]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK_Nag", "CRC", "[int]", True, "''") Then Exit Sub
 
                 JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_ZK_Nag " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Tak", False)
             End If
@@ -188,7 +188,7 @@ Partial Public Class JK_Struktury
 
 #Region "Nag³ówek tabeli JK_JPK_KR_ZK"
 
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_ZK " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Nie").ToString().Trim().ToUpper() = "NIE" Then
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_ZK " & "[" & Tabela_Baza & "]" & " " & My.Application.Info.Version.ToString, "Nie").ToString().Trim().ToUpper() = "NIE" Then
 
                 If Tabele_Czy_Jest_Obiekt("dbo.JK_JPK_KR_ZK", False) Then Tabela_WykonajPolecenie("delete from dbo.JK_JPK_KR_ZK", False, 0)
 
@@ -210,42 +210,42 @@ Partial Public Class JK_Struktury
                 ' the table or the indexes do not exist yet. Its result is not checked.
                 Tabela_WykonajPolecenie(DropIdx1, False, 0)
 
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "ID") Then Exit Sub
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "ID") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "Lp", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "Lp", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 ' LpZapisu is an int, unlike the nvarchar Lp, so it sorts and compares
                 ' numerically.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "LpZapisu", "[int]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "LpZapisu", "[int]", True, "''") Then Exit Sub
 
                 ' NrZapisu has a bounded length because it is the key of the index built
                 ' below, and SQL Server does not accept nvarchar(max) as an index key
                 ' column.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "NrZapisu", "[nvarchar](50)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "NrZapisu", "[nvarchar](50)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KodKontaWinien", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KodKontaWinien", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KwotaWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KwotaWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KwotaWinienWaluta", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KwotaWinienWaluta", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KodWalutyWinien", "[nvarchar](50)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KodWalutyWinien", "[nvarchar](50)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "OpisZapisuWinien", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "OpisZapisuWinien", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KodKontaMa", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KodKontaMa", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KwotaMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KwotaMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KwotaMaWaluta", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KwotaMaWaluta", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KodWalutyMa", "[nvarchar](50)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "KodWalutyMa", "[nvarchar](50)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "OpisZapisuMa", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "OpisZapisuMa", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 ' CRC_Nag is the key of the JK_JPK_KR_ZK_CRC_Nag index built below.
                 ' Changing its type also requires the index drop above.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "CRC_Nag", "[int]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Tabela_Baza, "JK_JPK_KR_ZK", "CRC_Nag", "[int]", True, "''") Then Exit Sub
 
                 ' The indexes are rebuilt only after all columns have their final types. Each
                 ' CREATE is preceded by its own guarded DROP, so the batch can run again

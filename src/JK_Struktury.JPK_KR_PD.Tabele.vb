@@ -33,7 +33,7 @@ Partial Public Class JK_Struktury
             ' a result, another database or a new build counts as not yet prepared. The key text
             ' here must match the one written at the end of the step character for character;
             ' otherwise the step repeats on every call.
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PD_Znaczniki [" & Baza_Encoded & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PD_Znaczniki [" & Baza_Encoded & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
                 ' Emptying the table before anything else means a repeated run reloads the
                 ' dictionary instead of adding a second copy of every tag. The existence check
                 ' lets the first run on a fresh database pass, when there is no table yet.
@@ -41,22 +41,22 @@ Partial Public Class JK_Struktury
 
                 ' A failure here ends the whole Sub before the flag is written. The dictionary and
                 ' all four later tables stay unprepared until the next call.
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_Znaczniki", "ID") Then Exit Sub
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_Znaczniki", "ID") Then Exit Sub
 
                 ' ZOiS holds the number in front of the first '#' of each entry. It is declared
                 ' int, and the DataTable column below is Integer to match.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_Znaczniki", "ZOiS", "[int]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_Znaczniki", "ZOiS", "[int]", True, "''") Then Exit Sub
                 ' Znacznik is the text between the two '#' signs. Its width of 50 characters is a
                 ' hard limit: SqlBulkCopy rejects a string longer than its destination column, and
                 ' the whole load fails. Tags mix upper and lower case, as in B6AAIV3_uia_W.
                 ' Whether a lookup tells such cases apart depends on the column collation, which
                 ' this code does not set.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_Znaczniki", "Znacznik", "[nvarchar](50)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_Znaczniki", "Znacznik", "[nvarchar](50)", True, "''") Then Exit Sub
                 ' Descriptions run to several hundred characters and carry Polish letters and
                 ' dashes. The nvarchar type keeps them as Unicode, and max removes any length
                 ' limit. This column is not part of the index, so an unbounded type is allowed
                 ' here.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_Znaczniki", "Opis", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_Znaczniki", "Opis", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 ' The table is emptied again right before the load, once it and its columns are
                 ' known to exist. The bulk copy therefore always starts from zero rows, whichever
@@ -1246,7 +1246,7 @@ Partial Public Class JK_Struktury
 
             ' This step uses the same once-per-database-and-version guard as the dictionary step.
             ' It is reached only when the step above did not leave through Exit Sub.
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PD_PlanKont [" & Baza_Encoded & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PD_PlanKont [" & Baza_Encoded & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
                 ' Whenever this step runs, every row of this table is deleted. Its contents do not
                 ' survive the first call for a database or a change of program version. The same
                 ' holds for the three tables prepared after it. The existence check lets the first
@@ -1255,30 +1255,30 @@ Partial Public Class JK_Struktury
 
                 ' A failure here stops this step and the three after it. The flag stays Nie, so
                 ' the delete and all column calls run again on the next call.
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "ID") Then Exit Sub
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "ID") Then Exit Sub
 
                 ' Account number, name, type and the other text columns in this group are
                 ' nvarchar(max). None of them is indexed, so their width is not limited by any
                 ' index key.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Numer_konta", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Nazwa_konta", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Typ_konta", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Slownik", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Rozrachunkowe", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Waluta", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Numer_konta", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Nazwa_konta", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Typ_konta", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Slownik", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Rozrachunkowe", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Waluta", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 ' Kod_ZOiS is int, like JK_JPK_KR_PD_Znaczniki.ZOiS, so it can be compared with
                 ' the dictionary's group numbers without conversion.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Kod_ZOiS", "[int]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "Kod_ZOiS", "[int]", True, "''") Then Exit Sub
                 ' S_12_1 to S_12_3 are nvarchar(50), the same width as
                 ' JK_JPK_KR_PD_Znaczniki.Znacznik, so any dictionary tag fits in them.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "S_12_1", "[nvarchar](50)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "S_12_2", "[nvarchar](50)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "S_12_3", "[nvarchar](50)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "S_12_1", "[nvarchar](50)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "S_12_2", "[nvarchar](50)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "S_12_3", "[nvarchar](50)", True, "''") Then Exit Sub
 
                 ' CRC is int here; a column with the same name and type exists in
                 ' JK_JPK_KR_PD_ZK_Nag.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "CRC", "[int]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_PlanKont", "CRC", "[int]", True, "''") Then Exit Sub
                 ' Tak is written only after every column call above has succeeded. An early Exit
                 ' Sub leaves the flag at Nie, and the whole step, including its delete, repeats on
                 ' the next call.
@@ -1287,47 +1287,47 @@ Partial Public Class JK_Struktury
 
             ' This guard works the same way; the step is reached only when both steps above
             ' finished without Exit Sub.
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PD_OiS [" & Baza_Encoded & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PD_OiS [" & Baza_Encoded & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
                 ' As with the chart of accounts, all rows are deleted whenever this step runs, and
                 ' contents do not survive a change of program version.
                 If Tabele_Czy_Jest_Obiekt("dbo.JK_JPK_KR_PD_OiS", False) = True Then Tabela_WykonajPolecenie("delete from dbo.JK_JPK_KR_PD_OiS", False, 0)
 
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "ID") Then Exit Sub
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "ID") Then Exit Sub
 
                 ' Znacznik_ZOiS holds one character. The dictionary group numbers 1 to 8 fit; a
                 ' two-digit number would not.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "Znacznik_ZOiS", "[nvarchar](1)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "Znacznik_ZOiS", "[nvarchar](1)", True, "''") Then Exit Sub
 
                 ' The account columns are nvarchar(max) and unindexed, so their length is not
                 ' limited here.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "Numer_Konta", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "Nazwa_Konta", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "Numer_Konta_Parent", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "Numer_Konta", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "Nazwa_Konta", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "Numer_Konta_Parent", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 ' Amounts are decimal(18,2): up to 16 digits before the point and two after. SQL
                 ' Server rounds values with more decimals when they are stored. These columns get
                 ' '0' as their default text, where the text columns get an empty string.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "BilansOtwarciaWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "BilansOtwarciaMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "BilansOtwarciaWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "BilansOtwarciaMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
                 ' The period turnover columns and their running-total counterparts share the same
                 ' decimal(18,2) type and '0' default, so sums over them keep two decimal places.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "ObrotyWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "ObrotyMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "ObrotyWinienNarastajaco", "[decimal](18,2)", True, "'0'") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "ObrotyMaNarastajaco", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "ObrotyWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "ObrotyMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "ObrotyWinienNarastajaco", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "ObrotyMaNarastajaco", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
                 ' The balance columns use the same decimal(18,2) type and '0' default as the
                 ' turnover columns above.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "SaldoWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "SaldoMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "SaldoWinien", "[decimal](18,2)", True, "'0'") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "SaldoMa", "[decimal](18,2)", True, "'0'") Then Exit Sub
 
                 ' In this table S_12_1 to S_12_3 are nvarchar(max), while the same-named columns
                 ' of JK_JPK_KR_PD_PlanKont are nvarchar(50). Values moved from here into those
                 ' columns must stay within 50 characters.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "S_12_1", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "S_12_2", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "S_12_3", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "S_12_1", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "S_12_2", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_OiS", "S_12_3", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 ' Tak is written only after all columns of this table exist with their declared
                 ' types.
@@ -1336,43 +1336,43 @@ Partial Public Class JK_Struktury
 
             ' This is the same guard again; the step is reached only when the three steps above
             ' did not exit early.
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PD_ZK_Nag [" & Baza_Encoded & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PD_ZK_Nag [" & Baza_Encoded & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
                 ' All rows of this table are deleted whenever this step runs.
                 If Tabele_Czy_Jest_Obiekt("dbo.JK_JPK_KR_PD_ZK_Nag", False) = True Then Tabela_WykonajPolecenie("delete from dbo.JK_JPK_KR_PD_ZK_Nag", False, 0)
 
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "ID") Then Exit Sub
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "ID") Then Exit Sub
 
                 ' D_1 to D_5 are unindexed nvarchar(max) text columns.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_1", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_2", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_3", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_1", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_2", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_3", "[nvarchar](max)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_4", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_5", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_4", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_5", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 ' D_6 to D_8 are date columns, which store no time part; a DateTime written to
                 ' them loses its time of day.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_6", "[date]", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_7", "[date]", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_8", "[date]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_6", "[date]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_7", "[date]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_8", "[date]", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_9", "[nvarchar](max)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_10", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_9", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_10", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 ' D_11 is decimal(18,2), which holds two decimal places.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_11", "[decimal](18,2)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_12", "[nvarchar](max)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_11", "[decimal](18,2)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "D_12", "[nvarchar](max)", True, "''") Then Exit Sub
 
                 ' CRC is int, the same type as JK_JPK_KR_PD_ZK.CRC_Nag, and that column carries an
                 ' index in the step below.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "CRC", "[int]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK_Nag", "CRC", "[int]", True, "''") Then Exit Sub
 
                 ' Tak is written only after every column call of this step has succeeded.
                 JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PD_ZK_Nag [" & Baza_Encoded & "] " & My.Application.Info.Version.ToString, "Tak", False)
             End If
 
             ' Last step. It is reached only when all four steps above finished without Exit Sub.
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PD_ZK [" & Baza_Encoded & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_JPK_KR_PD_ZK [" & Baza_Encoded & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
                 ' All rows of this table are deleted whenever this step runs, before its indexes
                 ' are dropped.
                 If Tabele_Czy_Jest_Obiekt("dbo.JK_JPK_KR_PD_ZK", False) = True Then Tabela_WykonajPolecenie("delete from dbo.JK_JPK_KR_PD_ZK", False, 0)
@@ -1397,30 +1397,30 @@ Partial Public Class JK_Struktury
 
                 ' A failure here ends the Sub after the two indexes above were dropped. They stay
                 ' absent until the next call, which finds the flag still at Nie and rebuilds them.
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "ID") Then Exit Sub
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "ID") Then Exit Sub
 
                 ' Z_1 is the key of JK_JPK_KR_PD_ZK_NrZapisu, so it must stay a bounded nvarchar:
                 ' an nvarchar(max) column cannot be an index key column. At 256 characters it
                 ' takes at most 512 bytes, which is within the 900-byte limit SQL Server sets for
                 ' an index key.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_1", "[nvarchar](256)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_1", "[nvarchar](256)", True, "''") Then Exit Sub
                 ' Z_2 is twice as wide as Z_1 and is not indexed.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_2", "[nvarchar](512)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_3", "[nvarchar](256)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_2", "[nvarchar](512)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_3", "[nvarchar](256)", True, "''") Then Exit Sub
 
                 ' Z_4 and Z_5 are amounts with two decimal places.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_4", "[decimal](18,2)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_5", "[decimal](18,2)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_4", "[decimal](18,2)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_5", "[decimal](18,2)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_6", "[nvarchar](256)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_6", "[nvarchar](256)", True, "''") Then Exit Sub
                 ' Z_7 and Z_8 are amounts with two decimal places as well.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_7", "[decimal](18,2)", True, "''") Then Exit Sub
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_8", "[decimal](18,2)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_7", "[decimal](18,2)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_8", "[decimal](18,2)", True, "''") Then Exit Sub
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_9", "[nvarchar](256)", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "Z_9", "[nvarchar](256)", True, "''") Then Exit Sub
                 ' CRC_Nag is int, like JK_JPK_KR_PD_ZK_Nag.CRC, and is the key of
                 ' JK_JPK_KR_PD_ZK_CRC_Nag.
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "CRC_Nag", "[int]", True, "''") Then Exit Sub
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", Baza_Encoded, "JK_JPK_KR_PD_ZK", "CRC_Nag", "[int]", True, "''") Then Exit Sub
 
                 ' In the rebuild, each index is dropped again right before it is created. This
                 ' gives the same result whether or not the earlier drop ran, so the batch can also

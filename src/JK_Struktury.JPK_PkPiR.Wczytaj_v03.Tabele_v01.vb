@@ -288,192 +288,192 @@ Partial Public Class JK_Struktury
 
                 ' Creates the table with key column ID if it is missing. If creation fails, no
                 ' columns are attempted.
-                If Tabela_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
-                    "ID") = Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then Exit Sub
+                    "ID") = Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then Exit Sub
 
                 '------------
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_1",
                     "[int]",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     ' Columns are added or changed one at a time in this order. The first failure
                     ' leaves the rest untouched and returns silently, without calling JK_Stop.
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_2",
                     "[date]",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_3",
                     "[nvarchar](max)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_4",
                     "[nvarchar](max)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_5",
                     "[nvarchar](max)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_6",
                     "[nvarchar](max)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
                 ' decimal(18,4) keeps four fractional digits and fourteen integer digits, so the
                 ' largest value is 99999999999999.9999.
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_7",
                     "[decimal](18,4)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_8",
                     "[decimal](18,4)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_9",
                     "[decimal](18,4)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_10",
                     "[decimal](18,4)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_11",
                     "[decimal](18,4)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_12",
                     "[decimal](18,4)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_13",
                     "[decimal](18,4)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_14",
                     "[decimal](18,4)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_15",
                     "[decimal](18,4)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(
                     "dbo",
                     Nazwa_Bazy,
                     "JK_JPK_PkPiR_v01_Wiersze",
                     "K_16",
                     "[nvarchar](max)",
                     True,
-                    "''") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                    "''") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 

@@ -285,11 +285,11 @@ Partial Public Class JK_Struktury
             If IsNothing(Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Tabela) = True OrElse IsNothing(Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Pole_Update) = True OrElse IsNothing(Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Pole_Where) = True OrElse IsNothing(Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Czy_Zapisywac_Potwierdzenie) = True Then
                 ' Any value other than "Nie" (trimmed, any case) enables confirmation. The exact
                 ' text kept in the next field then chooses where it is written.
-                Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Czy_Zapisywac_Potwierdzenie = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Zapisz Potwierdzenie Poprawnego Importu", "Nie").ToString.Trim.ToUpper <> "NIE"
+                Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Czy_Zapisywac_Potwierdzenie = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Zapisz Potwierdzenie Poprawnego Importu", "Nie").ToString.Trim.ToUpper <> "NIE"
                 Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Czy_Zapisywac_Potwierdzenie_Gdzie = JK_Rejestry.Rejestr_Odczytaj("Zapisz Potwierdzenie Poprawnego Importu", False).ToString.Trim
-                Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Tabela = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Nazwa tabeli ze statusem importu (np. CDN.TraNag)", "CDN.TraNag")
-                Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Pole_Update = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Nazwa pola ze statusem importu (pole typu Boolean / Bit (1/0)) (np. In_Optima)", "In_Optima")
-                Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Pole_Where = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Nazwa pola z Numerem Pełnym Dokumentu do odszukania rekordu dla aktualizacji statusu (np. Trn_NumerPelny)", "Trn_NumerPelny")
+                Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Tabela = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Nazwa tabeli ze statusem importu (np. CDN.TraNag)", "CDN.TraNag")
+                Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Pole_Update = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Nazwa pola ze statusem importu (pole typu Boolean / Bit (1/0)) (np. In_Optima)", "In_Optima")
+                Potwierdzenie_Poprawnego_Importu_Dokumentu_Class_Pole_Where = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Nazwa pola z Numerem Pełnym Dokumentu do odszukania rekordu dla aktualizacji statusu (np. Trn_NumerPelny)", "Trn_NumerPelny")
             End If
 
             ' All three names must be non-empty even for the application-table mode, which never
@@ -365,18 +365,18 @@ Partial Public Class JK_Struktury
                 ' The registry marker is keyed by database name and application version, so the
                 ' schema steps run once per database per version. Any stored value other than
                 ' "Nie" skips them and reports the table as present.
-                If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_PPID [" & BazaDanych & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+                If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_PPID [" & BazaDanych & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
 
                     ' Each step runs only if the previous one did not return Blad_Dodawania. Any
                     ' failure leaves _Istnieje False, so the marker is not written and the whole
                     ' check runs again on the next call.
-                    If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania <> Tabela_Dodaj_Valrelio_Nie_Ma("dbo", BazaDanych, "JK_PPID", "JK_PPID_ID") Then
+                    If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania <> Tabela_Dodaj_Jezeli_Nie_Ma("dbo", BazaDanych, "JK_PPID", "JK_PPID_ID") Then
                         _Istnieje = True
-                        If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania <> Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", BazaDanych, "JK_PPID", "JK_PPID_Identyfikator", "[nvarchar](50)", False, "''") Then
+                        If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania <> Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", BazaDanych, "JK_PPID", "JK_PPID_Identyfikator", "[nvarchar](50)", False, "''") Then
                             _Istnieje = True
-                            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania <> Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", BazaDanych, "JK_PPID", "JK_PPID_Status", "[bit]", False, "'0'") Then
+                            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania <> Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", BazaDanych, "JK_PPID", "JK_PPID_Status", "[bit]", False, "'0'") Then
                                 _Istnieje = True
-                                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania <> Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", BazaDanych, "JK_PPID", "JK_PPID_Status_Opis", "[nvarchar](max)", True, "''") Then
+                                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania <> Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", BazaDanych, "JK_PPID", "JK_PPID_Status_Opis", "[nvarchar](max)", True, "''") Then
                                     _Istnieje = True
                                 Else
                                     _Istnieje = False

@@ -272,7 +272,7 @@ Partial Public Class JK_Struktury
 
             ' Only a registry value of "srednik", in any case, gives ";"; anything else gives ",".
             If _Separator_Grup.Trim = "" Then _Separator_Grup = IIf(Rejestr_Odczytaj("Separator grup <przecinek/srednik>", False).ToString.Trim.ToUpper = "srednik".ToUpper, ";", ",")
-            If _Sciezka_startowa_grupy.Trim = "" Then _Sciezka_startowa_grupy = Rejestr_Odczytaj_DopiszValrelioNieMa("Ścieżka startowa grupy do wysyłki (np. GRUPA GŁÓWNA\Rośliny\Kwiaty)", "GRUPA GŁÓWNA")
+            If _Sciezka_startowa_grupy.Trim = "" Then _Sciezka_startowa_grupy = Rejestr_Odczytaj_DopiszJezeliNieMa("Ścieżka startowa grupy do wysyłki (np. GRUPA GŁÓWNA\Rośliny\Kwiaty)", "GRUPA GŁÓWNA")
             Dim Separator As String = ""
             ' A value not listed leaves Separator empty and the columns run together.
             Select Case _Separator_Kolumn
@@ -321,7 +321,7 @@ Partial Public Class JK_Struktury
         Public Function Oddaj_Wsad_Pliku_Grup_OPT_XML(_Sciezka_startowa_grupy As String, _Separator_Grup As String, _Czy_Wysylac_Z_Grupy_Top As Boolean, _Czy_Separator_Grup_Na_Poczatku As Boolean, _Co_Zawiera_Sciezka_Grup As Co_Zawiera_Sciezka_Grup_Enum) As String 'OPT
 
             If _Separator_Grup.Trim = "" Then _Separator_Grup = IIf(Rejestr_Odczytaj("Separator grup <przecinek/srednik>", False).ToString.Trim.ToUpper = "srednik".ToUpper, ";", ",")
-            If _Sciezka_startowa_grupy.Trim = "" Then _Sciezka_startowa_grupy = Rejestr_Odczytaj_DopiszValrelioNieMa("Ścieżka startowa grupy do wysyłki (np. GRUPA GŁÓWNA\Rośliny\Kwiaty)", "GRUPA GŁÓWNA")
+            If _Sciezka_startowa_grupy.Trim = "" Then _Sciezka_startowa_grupy = Rejestr_Odczytaj_DopiszJezeliNieMa("Ścieżka startowa grupy do wysyłki (np. GRUPA GŁÓWNA\Rośliny\Kwiaty)", "GRUPA GŁÓWNA")
 
 
             Dim Gr As New Grupy_Class

@@ -32,84 +32,84 @@ Partial Public Class JK_Struktury
             ' Existing rows were deleted just above, so every preparation leaves this table empty
             ' and earlier data is lost. A failure here returns at once, and the columns and the
             ' Spisy table below are not touched.
-            If Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "ID") = Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+            If Tabela_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "ID") = Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                 Exit Sub
             End If
                 ' Each column step works the same way: on Blad_Dodawania the whole preparation
                 ' stops. Later columns and the Spisy table are then left as they were, and the
                 ' caller is not told because this is a Sub.
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_1", "[int]") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_1", "[int]") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_2", "[date]") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_2", "[date]") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_3", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_3", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_4", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_4", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_5", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_5", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_6", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_6", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
                 ' Amounts are decimal(18,4), which allows 14 digits before the point and 4 after.
                 ' The row structures hold amounts as Double, so stored values are rounded to four
                 ' places, e.g. 0.12345 becomes 0.1235.
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_7", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_7", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_8", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_8", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_9		
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_9", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_9", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_10
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_10", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_10", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_11
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_11", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_11", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_12
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_12", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_12", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_13
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_13", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_13", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_14
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_14", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_14", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_15
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_15", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_15", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
                 'K_16A
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_16A", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_16A", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_16B
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_16B", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_16B", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
                 'K_17
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_17", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Wiersze", "K_17", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
@@ -119,19 +119,19 @@ Partial Public Class JK_Struktury
 
             ' This is reached only when every row column above succeeded. A failure in the row
             ' table therefore leaves the Spisy table neither created nor extended.
-            If Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Spisy", "ID") = Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+            If Tabela_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Spisy", "ID") = Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                 Exit Sub
             End If
 
             'Lp | nvarchar max
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Spisy", "Lp", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Spisy", "Lp", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Spisy", "P_5A", "[date]") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Spisy", "P_5A", "[date]") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Spisy", "P_5B", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v02_Spisy", "P_5B", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
         End Sub
@@ -189,94 +189,94 @@ Partial Public Class JK_Struktury
 
             ' Rows are cleared before this check, so the table is always empty after preparation.
             ' A failure here also skips the v03 Spisy table.
-            If Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "ID") = Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+            If Tabela_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "ID") = Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                 Exit Sub
             End If
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_1", "[int]") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_1", "[int]") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_2", "[date]") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_2", "[date]") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
                 ' K_3A and K_3B correspond to K_3A_NrDowoduKsiegowego and K_3B_NrKSeF in
                 ' PKPIRWiersz_v03. They replace the single K_3 column of v02.
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_3A", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_3A", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_3B", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_3B", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
                 ' K_4A and K_4B correspond to K_4A_KodKraju and K_4B_NIP. In v02, K_4 holds the
                 ' counterparty name, so the same column prefix carries different content across
                 ' the two versions.
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_4A", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_4A", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_4B", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_4B", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
                 ' Name and address sit in K_5A and K_5B here, where v02 used K_4 and K_5.
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_5A", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_5A", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_5B", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
-                    Exit Sub
-                End If
-
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_6", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_5B", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_7", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_6", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_8", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_7", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
+                    Exit Sub
+                End If
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_8", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_9		
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_9", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_9", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_10
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_10", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_10", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_11
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_11", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_11", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_12
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_12", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_12", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_13
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_13", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_13", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_14
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_14", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_14", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_15
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_15", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_15", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
                 'K_16A
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_16A", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_16A", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
                 'K_16B
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_16B", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_16B", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
                 'K_17
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_17", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Wiersze", "K_17", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
@@ -285,18 +285,18 @@ Partial Public Class JK_Struktury
                 If Tabele_Czy_Jest_Obiekt("dbo.JK_JPK_PkPiR_v03_Spisy") Then Tabela_WykonajPolecenie("delete from dbo.JK_JPK_PkPiR_v03_Spisy")
 
             ' The v03 Spisy layout is identical to the v02 one. Only the table name differs.
-            If Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Spisy", "ID") = Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+            If Tabela_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Spisy", "ID") = Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                 Exit Sub
             End If
                 'Lp | nvarchar max
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Spisy", "Lp", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Spisy", "Lp", "[nvarchar](max)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
 
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Spisy", "P_5A", "[date]") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Spisy", "P_5A", "[date]") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
-                If Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Spisy", "P_5B", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then
+                If Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _BazaDanych, "JK_JPK_PkPiR_v03_Spisy", "P_5B", "[decimal](18,4)") = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then
                     Exit Sub
                 End If
         End Sub

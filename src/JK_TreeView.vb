@@ -242,15 +242,15 @@ Public Module JK_TreeView
     Public Sub Tabeal_Satus_Tree()
         ' Creates the status table and any missing columns. Existing ones are left as they are,
         ' and nothing is added if creating the table fails.
-        If Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_ID") = Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania Then Exit Sub
-        Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Aplikacja", "[nvarchar](50)", False, "")
-        Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Stanowisko", "[nvarchar](250)", False, "")
-        Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_ParentID", "[int]", False, "")
-        Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Godzina", "[datetime]", False, "")
-        Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Komunikat", "[nvarchar](max)", False, "")
-        Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Status", "[int]", False, "")
-        Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Ikona", "[nvarchar](50)", False, "")
-        Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Kolor", "[int]", False, "")
+        If Tabela_Dodaj_Jezeli_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_ID") = Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania Then Exit Sub
+        Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Aplikacja", "[nvarchar](50)", False, "")
+        Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Stanowisko", "[nvarchar](250)", False, "")
+        Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_ParentID", "[int]", False, "")
+        Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Godzina", "[datetime]", False, "")
+        Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Komunikat", "[nvarchar](max)", False, "")
+        Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Status", "[int]", False, "")
+        Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Ikona", "[nvarchar](50)", False, "")
+        Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma("dbo", _Serwer_Baza, "JK_StatusTree", "StatusTree_Kolor", "[int]", False, "")
     End Sub
 
 End Module

@@ -24,7 +24,7 @@ Public Module JK_Wielofirmowosc_Module
                 If Control_ComboBox_Bazy_Wielofirmowosc.Items.Count > 1 Then
                     ' The stored text is the display name saved when a base is opened
                     ' successfully.
-                    Dim Str As String = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("JK_OPT_Wielofirmowosc", ">=<")
+                    Dim Str As String = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("JK_OPT_Wielofirmowosc", ">=<")
                     If InStr(Str, ";") = 0 Then
                         Dim iPos As Integer = Control_ComboBox_Bazy_Wielofirmowosc.FindStringExact(Str)
                         If iPos < 0 Then
@@ -33,7 +33,7 @@ Public Module JK_Wielofirmowosc_Module
                             Control_ComboBox_Bazy_Wielofirmowosc.SelectedIndex = iPos ' I to jest Ok !
                         End If
                     Else
-                        Control_ComboBox_Bazy_Wielofirmowosc.SelectedIndex = 0  'Rejestr_Odczytaj_DopiszValrelioNieMa Zwraca';'
+                        Control_ComboBox_Bazy_Wielofirmowosc.SelectedIndex = 0  'Rejestr_Odczytaj_DopiszJezeliNieMa Zwraca';'
                     End If
                 Else
                     If Control_ComboBox_Bazy_Wielofirmowosc.Items.Count = 1 Then
@@ -53,7 +53,7 @@ Public Module JK_Wielofirmowosc_Module
             If Not (IsNothing(Control_ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc)) Then
                 ' With one entry nothing is done here, because the fill has already selected it.
                 If Control_ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.Items.Count > 1 Then
-                    Dim Str As String = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("JK_OPT_Wielofirmowosc", ">=<")
+                    Dim Str As String = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("JK_OPT_Wielofirmowosc", ">=<")
                     If InStr(Str, ";") = 0 Then
                         Dim iPos As Integer = Control_ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.FindStringExact(Str)
                         If iPos < 0 Then
@@ -62,7 +62,7 @@ Public Module JK_Wielofirmowosc_Module
                             Control_ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.SelectedIndex = iPos ' I to jest Ok !
                         End If
                     Else
-                        Control_ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.SelectedIndex = 0  'Rejestr_Odczytaj_DopiszValrelioNieMa Zwraca';'
+                        Control_ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.ComboBox.SelectedIndex = 0  'Rejestr_Odczytaj_DopiszJezeliNieMa Zwraca';'
                     End If
                 End If
 
@@ -99,7 +99,7 @@ Public Module JK_Wielofirmowosc_Module
                 JK_Funkcje_Graficzne.JK_Dodaj_Handler_Kolorowanie_ComboBox(TControl)
                 AddHandler Control_ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.SelectedIndexChanged, AddressOf ComboBox_Bazy_Wielofirmowosc_SelectedIndexChanged_TSCB_Wielofirmowosc
             End If
-            'Tutaj będziemy sprawdzali Licencję i valrelio jest Licencja Wielofirmowa to będziemy sprawdzali wszystkie Bazy za pomocą Licencji.
+            'Tutaj będziemy sprawdzali Licencję i jeżeli jest Licencja Wielofirmowa to będziemy sprawdzali wszystkie Bazy za pomocą Licencji.
             If _Licencja_WersjaNr < 999 Then  ' Licencja 999 to licencja DEMO, zatem tam są dostępne wszystkie Bazy z listy.
                 ' Baza_Guid is NULL when no database of that name exists on this server. ToString
                 ' then gives empty text, so the pair is sent as "NIP/".

@@ -764,7 +764,7 @@ Public Module Module_JK_Funkcje
     End Function
     Public Function MD5_File_Sum_Compare(ByVal filename As String, ByVal MD5_to_compare As String) As Boolean
         '********************************************************
-        'true zwraca valrelio plik i md5 sie zgadza
+        'true zwraca jeżeli plik i md5 sie zgadza
         '********************************************************
         Dim MD5_File As String 'w postaci string
         Using md5 As System.Security.Cryptography.MD5 = System.Security.Cryptography.MD5.Create()

@@ -90,7 +90,7 @@ Public Module Module_JK_Poczta
             ' On a fresh install the key is created as "True", so mail goes to the desktop client
             ' and True is returned without an SMTP send. Sender, CC and attachments are dropped on
             ' that path.
-            Rejestr_CzyJest_DopiszValrelioNieMa("SMTP_Wylaczone", "True")
+            Rejestr_CzyJest_DopiszJezeliNieMa("SMTP_Wylaczone", "True")
             If Rejestr_Odczytaj("SMTP_Wylaczone", False) = "True" Then
                 JK_Wyslij_Poczte(_Do, _Temat, _Wiadomosc, False)
                 _Bledy_Ostatni_Komunikat = ""

@@ -42,18 +42,18 @@ Module Module_JK_Tabele
     Private _Tabela_STAT_Co_Ile_Kasuj_Zapisy As Integer = -1
 
 
-    Public Enum Tabela_Dodaj_Valrelio_Nie_Ma_wynik
+    Public Enum Tabela_Dodaj_Jezeli_Nie_Ma_wynik
         Dodano_Tabele = 1
         Byla_Tabela = 2
         Blad_Dodawania = -1
     End Enum
-    Public Enum Tabele_DataBase_Dodaj_Valrelio_Nie_Ma_wynik
+    Public Enum Tabele_DataBase_Dodaj_Jezeli_Nie_Ma_wynik
         Dodano = 1
         JuzByla = 2
         Blad_Dodawania = -1
     End Enum
 
-    Public Enum Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik
+    Public Enum Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik
         Nie_Ustanowione_Connection = -3
         Dodano_Kolumne = 1
         Zmieniono_Kolumne = 2
@@ -124,10 +124,10 @@ Module Module_JK_Tabele
                 Module_LOG.LOG_Zapisz_do_LOGu("Koniec: Exec sp_msforeachtable 'SET QUOTED_IDENTIFIER ON; ALTER INDEX ALL ON [" & Schema & "].[" & Tabela & "] REBUILD'", "", "Ścieżka do plików LOG")
                 Czy_Byl_Index_Rebulid = True
             End If
-            Module_JK_Tabele.Tabela_Dodaj_Valrelio_Nie_Ma(Schema, Baza, Tabela, Kolumna_IDENTITY)
+            Module_JK_Tabele.Tabela_Dodaj_Jezeli_Nie_Ma(Schema, Baza, Tabela, Kolumna_IDENTITY)
             For Each ZEZ_Kolumna As Kolumna In Kolumny
 
-                Module_JK_Tabele.Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(Schema, Baza, Tabela, ZEZ_Kolumna.Nazwa, ZEZ_Kolumna.Typ, ZEZ_Kolumna.Czy_NULL, ZEZ_Kolumna.Wartosc_DEFAULT)
+                Module_JK_Tabele.Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(Schema, Baza, Tabela, ZEZ_Kolumna.Nazwa, ZEZ_Kolumna.Typ, ZEZ_Kolumna.Czy_NULL, ZEZ_Kolumna.Wartosc_DEFAULT)
             Next
 
         End Sub
@@ -618,7 +618,7 @@ Optional ByVal _proba_Nr As Integer = 0) As Integer
 
 
         If IsNothing(Czy_Pokazac_Okno_Logowania_Do_App_CFG) Then
-            Czy_Pokazac_Okno_Logowania_Do_App_CFG = (JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Czy pokazać okno logowania do aplikacji", "Tak").ToString.Trim.ToUpper = "TAK")
+            Czy_Pokazac_Okno_Logowania_Do_App_CFG = (JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Czy pokazać okno logowania do aplikacji", "Tak").ToString.Trim.ToUpper = "TAK")
         End If
 
         If _Czy_Jest_SQL AndAlso Czy_Pokazac_Okno_Logowania_Do_App_CFG AndAlso Czy_Pokazac_Okno_Logowania_Do_App Then
@@ -669,7 +669,7 @@ Optional ByVal _proba_Nr As Integer = 0) As Integer
             End If
 
 
-            If Not System.IO.Directory.Exists(JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Ścieżka do plików LOG", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG")) Then
+            If Not System.IO.Directory.Exists(JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Ścieżka do plików LOG", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG")) Then
 
                 Try
                     System.IO.Directory.CreateDirectory(JK_Rejestry.Rejestr_Odczytaj("Ścieżka do plików LOG", False))
@@ -768,7 +768,7 @@ Optional ByVal _proba_Nr As Integer = 0) As Integer
                 End If
 
 
-                If Not System.IO.Directory.Exists(JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Ścieżka do plików LOG", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG")) Then
+                If Not System.IO.Directory.Exists(JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Ścieżka do plików LOG", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG")) Then
                     Try
                         System.IO.Directory.CreateDirectory(JK_Rejestry.Rejestr_Odczytaj("Ścieżka do plików LOG", False))
                     Catch ex1 As Exception
@@ -813,7 +813,7 @@ Optional ByVal _proba_Nr As Integer = 0) As Integer
                 End If
             End If
 
-            If Not System.IO.Directory.Exists(JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Ścieżka do plików LOG", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG")) Then
+            If Not System.IO.Directory.Exists(JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Ścieżka do plików LOG", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG")) Then
                 Try
                     System.IO.Directory.CreateDirectory(JK_Rejestry.Rejestr_Odczytaj("Ścieżka do plików LOG", False))
                 Catch ex1 As Exception
@@ -871,8 +871,8 @@ Optional ByVal _proba_Nr As Integer = 0) As Integer
         End If
 
         If _Forma_Wolajaca.Tag = True Then
-            Dim _Licencje_Akceptacja_L As Boolean = (JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Parametry L", "Nie").ToString.Trim.ToUpper = "TAK")
-            Dim _Licencje_Akceptacja_G As Boolean = (JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Parametry G", "Nie").ToString.Trim.ToUpper = "TAK")
+            Dim _Licencje_Akceptacja_L As Boolean = (JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Parametry L", "Nie").ToString.Trim.ToUpper = "TAK")
+            Dim _Licencje_Akceptacja_G As Boolean = (JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Parametry G", "Nie").ToString.Trim.ToUpper = "TAK")
 
             If _Licencje_Akceptacja_L = False Or JK_Rejestry.Rejestr_Czy_jest("Parametry L data", False) = False Then
                 _Licencje_Akceptacja_L = Module_JK_Licencja.JK_Licencja_Akceptacja()
@@ -894,7 +894,7 @@ Optional ByVal _proba_Nr As Integer = 0) As Integer
 
         '*******
         If __Blokada_nowego_okna_statusu = False Then
-            JK_Module1._Czy_Uzywac_Nowe_Okno_Statusu = (JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Czy używać nowego okna statusu <Tak/Nie>", "Nie").ToString.Trim.ToUpper = "TAK")
+            JK_Module1._Czy_Uzywac_Nowe_Okno_Statusu = (JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Czy używać nowego okna statusu <Tak/Nie>", "Nie").ToString.Trim.ToUpper = "TAK")
         Else
             JK_Module1._Czy_Uzywac_Nowe_Okno_Statusu = False
         End If
@@ -1005,37 +1005,37 @@ Optional ByVal _proba_Nr As Integer = 0) As Integer
         _Nazwa_Bazy = _Nazwa_Bazy.Split(";")(0)
 
 
-        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli CFG [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+        If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli CFG [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Aktualizacja tabeli CFG...", False)
-            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_ID") Then GoTo Koniec_Tabela
+            If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_ID") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Uzytkownik", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Uzytkownik", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_SessionID", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_SessionID", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Profil", "[nvarchar](250)", True, "'Podstawowy'") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Uwagi", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Typ", "[nvarchar](50)", True, "'tekst'") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Parametr", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Wartosc", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_ListaWartosci", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_TS", "[datetime]", False, "getdate()") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_GrupaPar", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Profil", "[nvarchar](250)", True, "'Podstawowy'") Then GoTo Koniec_Tabela
             Application.DoEvents()
 
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Baza", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Uwagi", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Typ", "[nvarchar](50)", True, "'tekst'") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Parametr", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Wartosc", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_ListaWartosci", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_TS", "[datetime]", False, "getdate()") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_GrupaPar", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_CFG", "CFG_Baza", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
 
             Application.DoEvents()
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Zakończono aktualizację tabeli CFG.", False)
@@ -1073,21 +1073,21 @@ Koniec_Tabela:
         End If
         _Nazwa_Bazy = _Nazwa_Bazy.Split(";")(0)
 
-        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli STAT " & IIf(Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji, "KNF", "") & " [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+        If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli STAT " & IIf(Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji, "KNF", "") & " [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Aktualizacja tabeli STAT " & IIf(Module_Form_Status.Form_Status_Uzyj_Bazy_Konfiguracji, "KNF", "") & "...", False)
-            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_ID") Then GoTo Koniec_Tabela
+            If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_ID") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Godzina", "[datetime]", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Godzina", "[datetime]", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Komunikat", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Komunikat", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Status", "[int]", False, "") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Status", "[int]", False, "") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Identyfikator", "[nvarchar](250)", True, "") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_STAT", "STAT_Identyfikator", "[nvarchar](250)", True, "") Then GoTo Koniec_Tabela
             Application.DoEvents()
 
             Dim _SQL As String = ""
@@ -1139,19 +1139,19 @@ Koniec_Tabela:
         _Nazwa_Bazy = _Nazwa_Bazy.Split(";")(0)
 
 
-        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_Komunikaty [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+        If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_Komunikaty [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
 
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Aktualizacja tabeli JK_Komunikaty...", False)
-            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_ID") Then GoTo Koniec_Tabela
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_ID") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
 
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Data", "[datetime]", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Stanowisko", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Data", "[datetime]", False, "''") Then GoTo Koniec_Tabela
 
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Komunikat", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Status", "[bit]", False, "0") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Komunikat", "[nvarchar](max)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Status", "[bit]", False, "0") Then GoTo Koniec_Tabela
 
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Identyfikator", "[int]", False, "0") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Komunikaty", "JK_Komunikaty_Identyfikator", "[int]", False, "0") Then GoTo Koniec_Tabela
 
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Zakończono aktualizację tabeli JK_Komunikaty.", False)
             JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli JK_Komunikaty [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Tak", False)
@@ -1170,53 +1170,53 @@ Koniec_Tabela:
         _Nazwa_Bazy = _Nazwa_Bazy.Split(";")(0)
 
 
-        If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_Operatorzy [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+        If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli JK_Operatorzy [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
             JK_Form_Aktualizacja_Tabel_Module.JK_Form_Aktualizacja_Tabel_AddInfo("Aktualizacja tabeli JK_Operatorzy...", False)
-            If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ID") Then GoTo Koniec_Tabela
+            If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ID") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Aplikacja", "[nvarchar](50)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Operator", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
-            Application.DoEvents()
-
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Haslo", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Operator", "[nvarchar](250)", False, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
 
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_1", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Haslo", "[nvarchar](max)", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_1", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_1", "[bit]", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_2", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_1", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_2", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_2", "[bit]", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_3", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_2", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_3", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_3", "[bit]", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_4", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_3", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_4", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_4", "[bit]", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_5", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_4", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_5", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_5", "[bit]", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_6", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_5", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_6", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_6", "[bit]", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_7", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_6", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_7", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_7", "[bit]", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_8", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_7", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_8", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_8", "[bit]", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_9", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_8", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
-            If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_9", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "Param_9", "[bit]", True, "''") Then GoTo Koniec_Tabela
+            Application.DoEvents()
+            If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Operatorzy", "ParamT_9", "[nvarchar](250)", True, "''") Then GoTo Koniec_Tabela
             Application.DoEvents()
 
             JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli JK_Operatorzy [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Tak", False)
@@ -1261,30 +1261,30 @@ Koniec_Tabela:
 
         If JK_Form_Mapowanie_Module.Czy_Bylo_JK_Mapowanie_Sprawdz_Tabele <> _Nazwa_Bazy Or Wymus_Sprawdzenie Then
 
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli Mapowania [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_ID") Then GoTo Koniec
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli Mapowania [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_ID") Then GoTo Koniec
 
                 'JK_Mapowania_ID | JK_Mapowania_Aplikacja | JK_Mapowania_Symbol | JK_Mapowania_Format | JK_Mapowania_KodowanieZnakow 
                 'JK_Mapowania_Separator | JK_Mapowania_Nazwa_Arkusza 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Aplikacja", "nvarchar(50)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Symbol", "nvarchar(250)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Format", "nvarchar(50)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_KodowanieZnakow", "nvarchar(50)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Separator", "nvarchar(1)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Nazwa_Arkusza", "nvarchar(50)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Akronim_Bazy", "nvarchar(50)", False, "'" & _Serwer_Baza_Akronim & "'") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Aplikacja", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Symbol", "nvarchar(250)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Format", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_KodowanieZnakow", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Separator", "nvarchar(1)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Nazwa_Arkusza", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania", "JK_Mapowania_Akronim_Bazy", "nvarchar(50)", False, "'" & _Serwer_Baza_Akronim & "'") Then GoTo Koniec
 
                 JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli Mapowania [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Tak", False)
             End If
 
-            If JK_Rejestry.Rejestr_OdczytajPath_DopiszValrelioNieMa("Aktualizacje tabel", "Aktualizacja tabeli Mapowania_Elem [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
-                If Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_Elem_ID") Then GoTo Koniec
+            If JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Aktualizacje tabel", "Aktualizacja tabeli Mapowania_Elem [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Nie").ToString.Trim.ToUpper = "NIE" Then
+                If Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_Elem_ID") Then GoTo Koniec
                 'JK_Mapowania_Elem_ID | JK_MapowaniaID | JK_Mapowania_WartoscLewa | JK_Mapowania_WartoscPrawa | JK_Mapowania_Dodatkowe
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_MapowaniaID", "int", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_WartoscLewa", "nvarchar(50)", False, "") Then GoTo Koniec
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_WartoscPrawa", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_MapowaniaID", "int", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_WartoscLewa", "nvarchar(50)", False, "") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_WartoscPrawa", "nvarchar(50)", False, "") Then GoTo Koniec
 
-                If Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_Dodatkowe", "bit", False, "0") Then GoTo Koniec
+                If Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania = Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma("dbo", _Nazwa_Bazy, "JK_Mapowania_Elem", "JK_Mapowania_Dodatkowe", "bit", False, "0") Then GoTo Koniec
 
                 JK_Rejestry.Rejestr_ZapiszPath("Aktualizacje tabel", "Aktualizacja tabeli Mapowania_Elem [" & _Nazwa_Bazy & "] " & My.Application.Info.Version.ToString, "Tak", False)
             End If
@@ -1299,8 +1299,8 @@ Koniec_Tabela:
 Koniec:
     End Function
 
-    Public Function Tabela_Dodaj_Valrelio_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Kolumna_IDENTITY As String) As Tabela_Dodaj_Valrelio_Nie_Ma_wynik
-        Tabela_Dodaj_Valrelio_Nie_Ma = Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+    Public Function Tabela_Dodaj_Jezeli_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Kolumna_IDENTITY As String) As Tabela_Dodaj_Jezeli_Nie_Ma_wynik
+        Tabela_Dodaj_Jezeli_Nie_Ma = Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
         If _Ustanowione_Connection = False Then
             Exit Function
         End If
@@ -1319,21 +1319,21 @@ Koniec:
             _SQL &= ") ON [PRIMARY] " & vbCrLf
             Tabela_WykonajPolecenie(_SQL, _Nazwa_Bazy = _Serwer_Konfiguracja)
             If JK_Module1._Bledy_Ostatni_Komunikat = "" Then
-                Tabela_Dodaj_Valrelio_Nie_Ma = Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Dodano_Tabele
+                Tabela_Dodaj_Jezeli_Nie_Ma = Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Dodano_Tabele
             Else
                 Blad_Aktualizacji_Tabel("#CBłąd! => " & JK_Module1._Bledy_Ostatni_Komunikat)
-                Tabela_Dodaj_Valrelio_Nie_Ma = Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+                Tabela_Dodaj_Jezeli_Nie_Ma = Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
             End If
         Else
             ' Nie dodanie
-            Tabela_Dodaj_Valrelio_Nie_Ma = Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Byla_Tabela
+            Tabela_Dodaj_Jezeli_Nie_Ma = Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Byla_Tabela
         End If
     End Function
 
-    Public Function Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Nazwa_Kolumny As String, ByVal _Typ_Kolumny As String, Optional ByVal _Czy_Mozna_NULL As Boolean = True, Optional ByVal _Wartosc_DEFAULT As String = "") As Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik
-        Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+    Public Function Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Nazwa_Kolumny As String, ByVal _Typ_Kolumny As String, Optional ByVal _Czy_Mozna_NULL As Boolean = True, Optional ByVal _Wartosc_DEFAULT As String = "") As Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik
+        Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
         If _Ustanowione_Connection = False Then
-            Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Nie_Ustanowione_Connection
+            Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Nie_Ustanowione_Connection
             Exit Function
         End If
 
@@ -1342,7 +1342,7 @@ Koniec:
                                                  "(TABLE_NAME = N'" & _Nazwa_Tabeli & "') AND (TABLE_CATALOG = N'" & _Nazwa_Bazy & "') AND (TABLE_SCHEMA = N'" & _SCHEMA & "') and (COLUMN_NAME = '" & _Nazwa_Kolumny & "') ", "", _Nazwa_Bazy = _Serwer_Konfiguracja)
         If _Tabela.Rows.Count = 0 Then
             ' Dodanie
-            Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma(_SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Nazwa_Kolumny, _Typ_Kolumny, _Czy_Mozna_NULL, _Wartosc_DEFAULT)
+            Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma(_SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Nazwa_Kolumny, _Typ_Kolumny, _Czy_Mozna_NULL, _Wartosc_DEFAULT)
             Exit Function
 
         Else
@@ -1355,41 +1355,41 @@ Koniec:
                 ' Zmiana
                 ' Czy był DEFAULT ? trzeba dodać tymczasową i przenieść dane
 
-                Dim RES As Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma(_SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, "TMP_TMP_" & _Nazwa_Kolumny, _Typ_Kolumny, True, _Wartosc_DEFAULT)
+                Dim RES As Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma(_SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, "TMP_TMP_" & _Nazwa_Kolumny, _Typ_Kolumny, True, _Wartosc_DEFAULT)
                 If RES >= 0 Then
                     If Tabela_WykonajPolecenie("update " & _Nazwa_Bazy & "." & _SCHEMA & "." & _Nazwa_Tabeli & " set TMP_TMP_" & _Nazwa_Kolumny & " = " & _Nazwa_Kolumny & " ;", _Nazwa_Bazy = _Serwer_Konfiguracja) > -1 Then
                         If Tabela_WykonajPolecenie("ALTER TABLE " & _Nazwa_Tabeli & "  ALTER COLUMN TMP_TMP_" & _Nazwa_Kolumny & " " & _Typ_Kolumny & " " & IIf(_Czy_Mozna_NULL, "NULL", "NOT NULL") & " ;", _Nazwa_Bazy = _Serwer_Konfiguracja) = -1 Then
                             drop_constraint(False, _SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Nazwa_Kolumny, "DF")
                             If drop_column(False, _SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Nazwa_Kolumny) = -1 Then
                                 If Tabela_WykonajPolecenie("sp_RENAME '" & _Nazwa_Tabeli & ".TMP_TMP_" & _Nazwa_Kolumny & "', '" & _Nazwa_Kolumny & "' , 'COLUMN' ;", _Nazwa_Bazy = _Serwer_Konfiguracja) = -1 Then
-                                    Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Zmieniono_Kolumne
+                                    Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Zmieniono_Kolumne
                                 Else
                                     Blad_Aktualizacji_Tabel("sp_RENAME...")
-                                    Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+                                    Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
                                 End If
                             Else
                                 Blad_Aktualizacji_Tabel("ALTER TABLE (1)...")
-                                Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+                                Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
                             End If
 
                         Else
                             drop_constraint(True, _SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Nazwa_Kolumny, "DF")
                             drop_column(True, _SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Nazwa_Kolumny)
                             Blad_Aktualizacji_Tabel("ALTER TABLE (2)...")
-                            Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+                            Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
                         End If
                     Else
                         drop_constraint(True, _SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Nazwa_Kolumny, "DF")
                         drop_column(True, _SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Nazwa_Kolumny)
                         Blad_Aktualizacji_Tabel("update...")
-                        Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+                        Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
                     End If
                 Else
                     Blad_Aktualizacji_Tabel("Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma (wynik: " & RES & " )")
-                    Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = RES
+                    Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma = RES
                 End If
             Else
-                Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Nic_Nie_Zmieniono
+                Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Nic_Nie_Zmieniono
 
             End If
         End If
@@ -1405,10 +1405,10 @@ Koniec:
 
     End Sub
 
-    Public Function Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Nazwa_Kolumny As String, ByVal _Typ_Kolumny As String, ByVal _Czy_Mozna_NULL As Boolean, Optional ByVal _Wartosc_DEFAULT As String = "") As Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik
-        Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+    Public Function Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Nazwa_Kolumny As String, ByVal _Typ_Kolumny As String, ByVal _Czy_Mozna_NULL As Boolean, Optional ByVal _Wartosc_DEFAULT As String = "") As Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik
+        Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
         If _Ustanowione_Connection = False Then
-            Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Nie_Ustanowione_Connection
+            Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Nie_Ustanowione_Connection
             Exit Function
         End If
 
@@ -1425,9 +1425,9 @@ Koniec:
             drop_constraint(False, _SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Nazwa_Kolumny, "DF")
             Tabela_WykonajPolecenie(" ALTER TABLE " & _Nazwa_Tabeli & " ADD " & _Nazwa_Kolumny & " " & _Typ_Kolumny & IIf(_Czy_Mozna_NULL, " NULL ", " NOT NULL ") & " " & IIf(_Wartosc_DEFAULT.Trim <> "", " CONSTRAINT [DF_" & _Sprawdz_Nazwa_Tabeli_Input & "_" & _Nazwa_Kolumny & "]  DEFAULT (" & _Wartosc_DEFAULT & ") ", "") & " ;", _Nazwa_Bazy = _Serwer_Konfiguracja)
             If JK_Module1._Bledy_Ostatni_Komunikat = "" Then
-                Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Dodano_Kolumne
+                Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Dodano_Kolumne
             Else
-                Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+                Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
             End If
         Else
 
@@ -1446,21 +1446,21 @@ Koniec:
 
                 End If
                 If JK_Module1._Bledy_Ostatni_Komunikat = "" Then
-                    Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Zmieniono_Kolumne
+                    Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Zmieniono_Kolumne
                 Else
-                    Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+                    Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
                 End If
                 Exit Function
             Else
-                Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Nic_Nie_Zmieniono
+                Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Nic_Nie_Zmieniono
             End If
         End If
     End Function
 
-    Public Function Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Nazwa_Kolumny As String, ByVal _Typ_Kolumny As String, ByVal _computed_column As String) As Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik
-        Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+    Public Function Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma(ByVal _SCHEMA As String, ByVal _Nazwa_Bazy As String, ByVal _Nazwa_Tabeli As String, ByVal _Nazwa_Kolumny As String, ByVal _Typ_Kolumny As String, ByVal _computed_column As String) As Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik
+        Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
         If _Ustanowione_Connection = False Then
-            Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Nie_Ustanowione_Connection
+            Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Nie_Ustanowione_Connection
             Exit Function
         End If
 
@@ -1476,9 +1476,9 @@ Koniec:
             drop_constraint(False, _SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Nazwa_Kolumny, "DF")
             Tabela_WykonajPolecenie("ALTER TABLE " & _Nazwa_Tabeli & " ADD " & _Nazwa_Kolumny & " AS (" & _computed_column & ") PERSISTED  ;", _Nazwa_Bazy = _Serwer_Konfiguracja)
             If JK_Module1._Bledy_Ostatni_Komunikat = "" Then
-                Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Dodano_Kolumne
+                Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Dodano_Kolumne
             Else
-                Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+                Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
             End If
         Else
             drop_constraint(False, _SCHEMA, _Nazwa_Bazy, _Nazwa_Tabeli, _Nazwa_Kolumny, "DF")
@@ -1486,9 +1486,9 @@ Koniec:
 
             Tabela_WykonajPolecenie("ALTER TABLE " & _Nazwa_Tabeli & " ADD " & _Nazwa_Kolumny & " AS (" & _computed_column & ") PERSISTED  ;", _Nazwa_Bazy = _Serwer_Konfiguracja)
             If JK_Module1._Bledy_Ostatni_Komunikat = "" Then
-                Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Zmieniono_Kolumne
+                Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Zmieniono_Kolumne
             Else
-                Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma = Tabela_Kolumna_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+                Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma = Tabela_Kolumna_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
             End If
         End If
 
@@ -1654,7 +1654,7 @@ Koniec:
             Return False
         End If
     End Function
-    Public Function Tabele_DataBase_Dodaj_Valrelio_Nie_Ma(ByVal NazwaBazy As String) As Tabele_DataBase_Dodaj_Valrelio_Nie_Ma_wynik
+    Public Function Tabele_DataBase_Dodaj_Jezeli_Nie_Ma(ByVal NazwaBazy As String) As Tabele_DataBase_Dodaj_Jezeli_Nie_Ma_wynik
 
         Try
             Dim zapytanie As String = "if not  exists(SELECT * FROM master.dbo.sysdatabases WHERE ( name  = N'" & Tekst_SQL(NazwaBazy) & "' ) ) begin; " &
@@ -1663,10 +1663,10 @@ Koniec:
             If _Test_Tabela.Rows.Count > 0 Then
                 Return _Test_Tabela.Rows(0).Item(0)
             Else
-                Return Tabele_DataBase_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+                Return Tabele_DataBase_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
             End If
         Catch ex As Exception
-            Return Tabele_DataBase_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania
+            Return Tabele_DataBase_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania
         End Try
 
     End Function

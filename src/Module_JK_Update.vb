@@ -46,7 +46,7 @@ Public Module Module_JK_Update
 
         If _Komunikaty_Czy_Mozna_Juz_Pokazac = True Then
             If _Czy_Jest_SQL = True Then
-                If _Komunikaty_Czy_Pokazano = False Then      '/////////// VALRELIO STARTUJE PROGRAM
+                If _Komunikaty_Czy_Pokazano = False Then      '/////////// JEŻELI STARTUJE PROGRAM
                     ' The callback runs on a thread-pool thread, so the check is marshalled to the
                     ' first open form. With no form open nothing runs, and no new timer is
                     ' scheduled in this branch.
@@ -531,7 +531,7 @@ Public Module Module_JK_Update
             Nazwa_Pliku &= _My_Application.Info.Version.ToString.Trim & "_"        ' Numer Wersji Programu
             Nazwa_Pliku &= Format(Now, "yyyy-MM-dd_HH.mm.ss")
 
-            _Tekst = JK_LastChar(_Tekst, ";") & JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Serwer Licencji", "1").ToString.Trim & ";"
+            _Tekst = JK_LastChar(_Tekst, ";") & JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Serwer Licencji", "1").ToString.Trim & ";"
             Dim kk As Integer = 0
             ' Up to 10 attempts with 100 ms pauses. If the address is still empty, the record is
             ' uploaded with an empty field.

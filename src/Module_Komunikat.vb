@@ -44,7 +44,7 @@ Module Module_Komunikat
         ' The registry value holds comma-separated message IDs the user chose to mute. Only the
         ' whole string is trimmed, so entries are compared as exact strings, and a space after a
         ' comma stops that ID from matching.
-        Dim tbl_Lista_Komunikatow() As String = JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa("Pomijaj komunikaty nr", "0").ToString.Trim.Split(",")
+        Dim tbl_Lista_Komunikatow() As String = JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa("Pomijaj komunikaty nr", "0").ToString.Trim.Split(",")
         If Array.IndexOf(tbl_Lista_Komunikatow, _ID_Komunikatu.ToString) > -1 Then
             ' A muted message is never shown. The caller's default comes back converted to this
             ' enum, and a default like Cancel (2) matches no member.

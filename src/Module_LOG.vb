@@ -24,7 +24,7 @@ Public Module Module_LOG
         ' The registry is read only once, while the cached path is empty and the default key name
         ' is used. A missing key is created with a folder under ApplicationData named after the
         ' assembly.
-        If writeFileLOG_Path_Old.Trim = "" And _Nazwa_Klucza_Rejestru.Trim.ToUpper = "Ścieżka do plików LOG".Trim.ToUpper Then writeFileLOG_Path_Old = CStr(JK_Rejestry.Rejestr_Odczytaj_DopiszValrelioNieMa(_Nazwa_Klucza_Rejestru, JK_LastChar(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG", "\")))
+        If writeFileLOG_Path_Old.Trim = "" And _Nazwa_Klucza_Rejestru.Trim.ToUpper = "Ścieżka do plików LOG".Trim.ToUpper Then writeFileLOG_Path_Old = CStr(JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(_Nazwa_Klucza_Rejestru, JK_LastChar(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG", "\")))
         Dim Log_Sciezka As String = ""
         If _Sciezka_Do_LOG.Trim <> "" Then Log_Sciezka = JK_LastChar(_Sciezka_Do_LOG.Trim.ToUpper, "\") Else Log_Sciezka = writeFileLOG_Path_Old
 

@@ -3,7 +3,7 @@ Imports FenmeRia
 ''' <summary>
 ''' The table side of JPK: the JPK tables of JK_Struktury.JPK_KR_PD.Tabele.vb,
 ''' JK_Struktury.JPK_KR.Tabele.vb, JK_Struktury.JPK_PkPiR.Wczytaj_v03.Tabele_v01.vb and JK_Struktury_Core_JK_JPK.vb created through the program's table calls
-''' (Tabela_Dodaj_Valrelio_Nie_Ma / Tabela_Kolumna_Zmien_Dodaj_Valrelio_Nie_Ma), the tag
+''' (Tabela_Dodaj_Jezeli_Nie_Ma / Tabela_Kolumna_Zmien_Dodaj_Jezeli_Nie_Ma), the tag
 ''' dictionary of JPK_KR_PD loaded by SqlBulkCopy and read back, and the export of Optima's
 ''' product groups (Grupy_Class) from CDN.TwrGrupy.
 ''' </summary>

@@ -37,7 +37,7 @@ Public Class OptimaKontrahenciTests
 
         Dim Znaleziony As Object = JK_Module_Optima.JK_OPT_Odszukaj_Kontrahenta(JK_Module_Optima.JK_OPT_Login, JK_Module_Optima.JK_OPT_Sesja, "123 456 32 18",
             JK_Module_Optima.JK_OPT_Oddaj_Kontrahenta_Szukaj_po_Enum.Szukaj_Najpierw_po_Kodzie,
-            JK_Module_Optima.JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Uzyj_Nieokreslonego, Podmiot("", "", "1234563218", "Alfa"), True)
+            JK_Module_Optima.JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Uzyj_Nieokreslonego, Podmiot("", "", "1234563218", "Alfa"), True)
 
         Assert.Equal("ALFA", Znaleziony.Akronim)
     End Sub
@@ -51,7 +51,7 @@ Public Class OptimaKontrahenciTests
 
         Dim Dodany As Object = JK_Module_Optima.JK_OPT_Odszukaj_Kontrahenta(JK_Module_Optima.JK_OPT_Login, JK_Module_Optima.JK_OPT_Sesja, "5260250274",
             JK_Module_Optima.JK_OPT_Oddaj_Kontrahenta_Szukaj_po_Enum.Szukaj_Najpierw_po_Kodzie,
-            JK_Module_Optima.JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod, Nowy, True)
+            JK_Module_Optima.JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta_jezeli_jest_NIP_lub_Kod, Nowy, True)
 
         Assert.Equal("NOWY", Dodany.Akronim)
         Dim Zapisany = Kontrahent("NOWY")
@@ -72,7 +72,7 @@ Public Class OptimaKontrahenciTests
 
         Dim Wynik As Object = JK_Module_Optima.JK_OPT_Odszukaj_Kontrahenta(JK_Module_Optima.JK_OPT_Login, JK_Module_Optima.JK_OPT_Sesja, "",
             JK_Module_Optima.JK_OPT_Oddaj_Kontrahenta_Szukaj_po_Enum.Szukaj_Najpierw_po_Kodzie,
-            JK_Module_Optima.JK_OPT_Oddaj_Kontrahenta_akcja_valrelio_nie_ma_Enum.Dodaj_Kontrahenta_valrelio_jest_NIP_lub_Kod, Podmiot("", "", "", "Bez NIP-u"), True)
+            JK_Module_Optima.JK_OPT_Oddaj_Kontrahenta_akcja_jezeli_nie_ma_Enum.Dodaj_Kontrahenta_jezeli_jest_NIP_lub_Kod, Podmiot("", "", "", "Bez NIP-u"), True)
 
         ' The unspecified contractor (ID 1) stands in; nothing is added.
         Assert.Equal(1, Wynik.ID)

@@ -60,9 +60,9 @@ Public Class PocztaTests
     Public Sub Without_the_SMTP_switch_mail_goes_to_the_desktop_client()
         Using R As New Rejestr_Testu
             R.Usun("SMTP_Wylaczone")
-            Assert.False(JK_Rejestry.Rejestr_CzyJest_DopiszValrelioNieMa("SMTP_Wylaczone", "True"))
+            Assert.False(JK_Rejestry.Rejestr_CzyJest_DopiszJezeliNieMa("SMTP_Wylaczone", "True"))
             Assert.Equal("True", JK_Rejestry.Rejestr_Odczytaj("SMTP_Wylaczone"))
-            Assert.True(JK_Rejestry.Rejestr_CzyJest_DopiszValrelioNieMa("SMTP_Wylaczone", "False"))
+            Assert.True(JK_Rejestry.Rejestr_CzyJest_DopiszJezeliNieMa("SMTP_Wylaczone", "False"))
             Assert.Equal("True", JK_Rejestry.Rejestr_Odczytaj("SMTP_Wylaczone"))
         End Using
     End Sub

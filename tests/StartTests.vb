@@ -116,7 +116,7 @@ Public Class StartTests
             Assert.False(Glowna.Visible)
             ' Without the connection a table is not added, and its caller stops before marking the
             ' table's update done.
-            Assert.Equal(Module_JK_Tabele.Tabela_Dodaj_Valrelio_Nie_Ma_wynik.Blad_Dodawania, Module_JK_Tabele.Tabela_Dodaj_Valrelio_Nie_Ma("dbo", SqlSerwer.Baza_Firmy, "JK_Operatorzy", "ID"))
+            Assert.Equal(Module_JK_Tabele.Tabela_Dodaj_Jezeli_Nie_Ma_wynik.Blad_Dodawania, Module_JK_Tabele.Tabela_Dodaj_Jezeli_Nie_Ma("dbo", SqlSerwer.Baza_Firmy, "JK_Operatorzy", "ID"))
         End Using
     End Sub
 

@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 ''' <summary>
 ''' The program's data behind the start: choosing the company database
 ''' (JK_Wielofirmowosc_Module over CDN.Bazy), settings in JK_CFG, and the upgrade of the mapping
-''' tables (JK_Mapowanie_Sprawdz_Tabele with the Tabela_*_Dodaj_Valrelio_Nie_Ma functions).
+''' tables (JK_Mapowanie_Sprawdz_Tabele with the Tabela_*_Dodaj_Jezeli_Nie_Ma functions).
 ''' </summary>
 <Collection("SQL")>
 Public Class TabeleTests
