@@ -36,12 +36,12 @@ Public Module JK_Spliter
                 ' "Formatka_Main_SplitContainer_sc1". The form part is empty if the container has
                 ' no top-level control yet.
                 Dim m As Integer = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia okien", "Formatka_" & IIf(Not IsNothing(_SplitContainer.TopLevelControl), _SplitContainer.TopLevelControl.Name, "") & "_" & "SplitContainer" & "_" & _SplitContainer.Name, _SplitContainer.SplitterDistance.ToString)
-                ' A stored value is applied only inside the panel limits. For example, Height 300
+                ' A stored value is applied only inside the panel limits. For example, Width 300
                 ' and Panel2MinSize 25 give an upper bound of 270, so a stored 280 is ignored.
-                If m >= _SplitContainer.Panel1MinSize And m <= _SplitContainer.Height - _SplitContainer.Panel2MinSize - 5 Then
+                If m >= _SplitContainer.Panel1MinSize And m <= _SplitContainer.Width - _SplitContainer.Panel2MinSize - 5 Then
                     _SplitContainer.SplitterDistance = m
                 Else
-                    m = (_SplitContainer.Height - _SplitContainer.Panel2MinSize - 5 - _SplitContainer.Panel1MinSize) \ 2
+                    m = (_SplitContainer.Width - _SplitContainer.Panel2MinSize - 5 - _SplitContainer.Panel1MinSize) \ 2
                 End If
             Catch s As Exception
                 Exit Sub
@@ -51,10 +51,10 @@ Public Module JK_Spliter
             AddHandler _SplitContainer.SplitterMoved, AddressOf JK_Spliter_SplitContainer_SplitterMoved
             Try
                 Dim m As Integer = JK_Rejestry.Rejestr_OdczytajPath_DopiszJezeliNieMa("Ustawienia okien", "Formatka_" & IIf(Not IsNothing(_SplitContainer.TopLevelControl), _SplitContainer.TopLevelControl.Name, "") & "_" & "SplitContainer" & "_" & _SplitContainer.Name, _SplitContainer.SplitterDistance.ToString)
-                If m >= _SplitContainer.Panel1MinSize And m <= _SplitContainer.Width - _SplitContainer.Panel2MinSize - 5 Then
+                If m >= _SplitContainer.Panel1MinSize And m <= _SplitContainer.Height - _SplitContainer.Panel2MinSize - 5 Then
                     _SplitContainer.SplitterDistance = m
                 Else
-                    m = (_SplitContainer.Width - _SplitContainer.Panel2MinSize - 5 - _SplitContainer.Panel1MinSize) \ 2
+                    m = (_SplitContainer.Height - _SplitContainer.Panel2MinSize - 5 - _SplitContainer.Panel1MinSize) \ 2
                 End If
             Catch ex As Exception
                 Exit Sub

@@ -327,9 +327,17 @@ Public Class KontrolkiTests
             Dim s As New SplitContainer With {.Name = "SC_Test", .Dock = DockStyle.Fill, .Orientation = Orientation.Vertical}
             Pokaz(s)
             JK_Rejestry.Rejestr_ZapiszPath("Ustawienia okien", "Formatka_" & _Okno.Name & "_SplitContainer_SC_Test", "120", False)
+            ' Side by side in a wide, low container and stacked in a narrow, tall one: each saved
+            ' distance fits along its own direction only.
+            Dim Obok = Pokaz(New SplitContainer With {.Name = "SC_Test_Obok", .Size = New Size(450, 150), .Orientation = Orientation.Vertical})
+            Dim Pod = Pokaz(New SplitContainer With {.Name = "SC_Test_Pod", .Size = New Size(150, 350), .Orientation = Orientation.Horizontal})
+            JK_Rejestry.Rejestr_ZapiszPath("Ustawienia okien", "Formatka_" & _Okno.Name & "_SplitContainer_SC_Test_Obok", "400", False)
+            JK_Rejestry.Rejestr_ZapiszPath("Ustawienia okien", "Formatka_" & _Okno.Name & "_SplitContainer_SC_Test_Pod", "300", False)
             JK_Spliter.JK_Spliters_Ustawienia_Początkowe(_Okno)
             Assert.Equal(120, s.SplitterDistance)
             Assert.Equal(10, s.SplitterWidth)
+            Assert.Equal(400, Obok.SplitterDistance)
+            Assert.Equal(300, Pod.SplitterDistance)
             ' The user drags it (the splitter has the focus then).
             s.Focus()
             s.SplitterDistance = 150
@@ -337,7 +345,9 @@ Public Class KontrolkiTests
             Assert.Equal("150", JK_Rejestry.Rejestr_OdczytajPath("Ustawienia okien", "Formatka_" & _Okno.Name & "_SplitContainer_SC_Test"))
         Finally
             Using k = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("GarlaTo\" & GetType(JKDGV_Class).Assembly.GetName().Name & "\Ustawienia okien", True)
-                If k IsNot Nothing Then k.DeleteValue("Formatka_" & _Okno.Name & "_SplitContainer_SC_Test", False)
+                For Each Nazwa In {"SC_Test", "SC_Test_Obok", "SC_Test_Pod"}
+                    If k IsNot Nothing Then k.DeleteValue("Formatka_" & _Okno.Name & "_SplitContainer_" & Nazwa, False)
+                Next
             End Using
         End Try
     End Sub
