@@ -44,9 +44,9 @@ Public Class JK_ProgressBar_w_Text
         ' bar white.
         If Value > 0 AndAlso MaxValue > Value Then
             Dim recta As Rectangle = e.ClipRectangle
-            ' Fill width is Width / MaxValue rounded to a whole number, times Value. For example,
+            ' Fill width is Width / MaxValue times Value, rounded to a whole number. For example,
             ' Width 500 and MaxValue 100 give 5 px per step, so Value 37 fills 185 px.
-            recta.Width = CInt(((Me.Width * 100) / MaxValue) / 100) * Value
+            recta.Width = CInt(Me.Width / MaxValue * Value)
             e.Graphics.FillRectangle(Brushes.GreenYellow, recta)
         End If
         If Value = MaxValue Then

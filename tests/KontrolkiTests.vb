@@ -195,6 +195,13 @@ Public Class KontrolkiTests
             b.DrawToBitmap(bmp, New Rectangle(0, 0, 200, 30))
             Assert.Equal(Color.GreenYellow.ToArgb, bmp.GetPixel(40, 15).ToArgb)
             Assert.Equal(Color.White.ToArgb, bmp.GetPixel(160, 15).ToArgb)
+            ' Thousands of records on the bar: half of them done fill half of it.
+            b.MaxValue = 3000
+            b.Value = 1500
+            b.DrawToBitmap(bmp, New Rectangle(0, 0, 200, 30))
+            Assert.Equal(Color.GreenYellow.ToArgb, bmp.GetPixel(40, 15).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(160, 15).ToArgb)
+            b.MaxValue = 100
         End Using
         b.Value = b.MaxValue - 1
         b.AutoIncrement = True
