@@ -44,7 +44,7 @@ Public Class JK_Pobieranie_Aplikacji_Class
                     _WebClient_Pobieranie_Nowej_Wersji_Aplikacji = New WebClient
                     _Blad_Pobierania = Nothing
                     _Pobieranie_Zakonczone = False
-                    _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri("http://mirror1.app-updates.example/Aplikacje_GarlaTo/Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(_Lokacja, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z").ToString)
+                    _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri("https://mirror1.app-updates.example/Aplikacje_GarlaTo/Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(_Lokacja, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z").ToString)
                     Do While _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.IsBusy OrElse Not _Pobieranie_Zakonczone
                         Threading.Thread.Sleep(10)
                         Application.DoEvents()
@@ -59,7 +59,7 @@ Public Class JK_Pobieranie_Aplikacji_Class
                         _WebClient_Pobieranie_Nowej_Wersji_Aplikacji = New WebClient
                         _Blad_Pobierania = Nothing
                         _Pobieranie_Zakonczone = False
-                        _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri("http://mirror2.app-updates.example/Aplikacje_GarlaTo/Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(_Lokacja, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z").ToString)
+                        _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.DownloadFileAsync(New Uri("https://mirror2.app-updates.example/Aplikacje_GarlaTo/Starsze_wersje_Aplikacji/" & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z"), (JK_LastChar(_Lokacja, "\") & Aplikacja_Do_Pobrania & "_v" & Wersja_Aplikacji_Do_Pobrania & ".7z").ToString)
                         Do While _WebClient_Pobieranie_Nowej_Wersji_Aplikacji.IsBusy OrElse Not _Pobieranie_Zakonczone
                             Threading.Thread.Sleep(10)
                             Application.DoEvents()
