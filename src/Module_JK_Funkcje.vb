@@ -1437,12 +1437,18 @@ Public Module Module_JK_Funkcje
     Private Sub downloader_DownloadProgressChanged(sender As Object, e As Net.DownloadProgressChangedEventArgs) Handles _WebClient_Microsoft_ACE_OLEDB_12_0.DownloadProgressChanged
         _WebClient_Microsoft_ACE_OLEDB_12_0_JK_Wait.Ustaw_Tekst(e.ProgressPercentage & " %")
     End Sub
+    Private _WebClient_Microsoft_ACE_OLEDB_12_0_Blad As Exception = Nothing
+    Private _WebClient_Microsoft_ACE_OLEDB_12_0_Zakonczone As Boolean = False
+    Private Sub downloader_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles _WebClient_Microsoft_ACE_OLEDB_12_0.DownloadFileCompleted
+        _WebClient_Microsoft_ACE_OLEDB_12_0_Blad = e.Error
+        _WebClient_Microsoft_ACE_OLEDB_12_0_Zakonczone = True
+    End Sub
 
 
     Public Sub Obsluga_Bledu_Microsoft_ACE_OLEDB_12_0(ByVal ex_Message As String)
         If InStr(ex_Message.ToUpper, ("Microsoft.ACE.OLEDB.12.0").ToUpper) > 0 Then
 
-            If JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga, "Błąd", ex_Message & "||Proszę pobrać i zainstalować dodatek:||http://downloads.example/Pliki_Aplikacji/AccessDatabaseEngine_12_0_dla_aplikacji_GarlaTo.zip", "rozpocznij pobieranie", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, True, -1, DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing) = JK_Komunikat_DialogResult_Enum.Button_Ok Then
+            If JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga, "Błąd", ex_Message & "||Proszę pobrać i zainstalować dodatek:||https://downloads.example/Pliki_Aplikacji/AccessDatabaseEngine_12_0_dla_aplikacji_GarlaTo.zip", "rozpocznij pobieranie", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, True, -1, DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing) = JK_Komunikat_DialogResult_Enum.Button_Ok Then
                 Dim fb As New FolderBrowserDialog
                 fb.ShowNewFolderButton = True
                 fb.Description = "Wskaż lokalizację do zapisu pliku AccessDatabaseEngine_12_0_dla_aplikacji_GarlaTo.zip"
@@ -1454,19 +1460,22 @@ Public Module Module_JK_Funkcje
                         _WebClient_Microsoft_ACE_OLEDB_12_0_JK_Wait.Pokaz("czekaj...", FormStartPosition.CenterScreen, Nothing)
                         Application.DoEvents()
                         _WebClient_Microsoft_ACE_OLEDB_12_0 = New Net.WebClient
-                        _WebClient_Microsoft_ACE_OLEDB_12_0.DownloadFileAsync(New Uri("http://downloads.example/Pliki_Aplikacji/AccessDatabaseEngine_12_0_dla_aplikacji_GarlaTo.zip"), JK_LastChar(fb.SelectedPath, "\") & "AccessDatabaseEngine_12_0_dla_aplikacji_GarlaTo.zip")
+                        _WebClient_Microsoft_ACE_OLEDB_12_0_Zakonczone = False
+                        _WebClient_Microsoft_ACE_OLEDB_12_0.DownloadFileAsync(New Uri("https://downloads.example/Pliki_Aplikacji/AccessDatabaseEngine_12_0_dla_aplikacji_GarlaTo.zip"), JK_LastChar(fb.SelectedPath, "\") & "AccessDatabaseEngine_12_0_dla_aplikacji_GarlaTo.zip")
 
-                        Do Until Not _WebClient_Microsoft_ACE_OLEDB_12_0.IsBusy
+                        Do Until Not _WebClient_Microsoft_ACE_OLEDB_12_0.IsBusy AndAlso _WebClient_Microsoft_ACE_OLEDB_12_0_Zakonczone
                             Threading.Thread.Sleep(10)
                             Application.DoEvents()
                         Loop
                         Application.DoEvents()
+                        If _WebClient_Microsoft_ACE_OLEDB_12_0_Blad IsNot Nothing Then Throw _WebClient_Microsoft_ACE_OLEDB_12_0_Blad
                         Diagnostics.Process.Start("explorer.exe", JK_LastChar(fb.SelectedPath, "\"))
                         _WebClient_Microsoft_ACE_OLEDB_12_0_JK_Wait.Ukryj()
                         Application.DoEvents()
 
 
                     Catch ex As Exception
+                        _WebClient_Microsoft_ACE_OLEDB_12_0_JK_Wait.Ukryj()
                         JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Czerwony, JK_Funkcje_Graficzne._Ikona.ICO_Uwaga, "", "Błąd pobierania pliku:||" & ex.Message, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_OK, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, True, -1, DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.ICO_Brak, Nothing)
                     End Try
                 End If
