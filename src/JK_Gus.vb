@@ -106,10 +106,9 @@ Public Module JK_Gus
                 Podmiot1.Adres.Gmina = Oddaj_Dane("Gmina", result)
                 Podmiot1.Adres.Gmina = Oddaj_Dane("Gmina", result)
                 Podmiot1.Adres.Gmina = Oddaj_Dane("Gmina", result)
-                Return Podmiot1
-            Else
-                Dim wylogowano As Boolean = usluga.Wyloguj(key)
+                Obsluga_GUS_Jeden = Podmiot1
             End If
+            Dim wylogowano As Boolean = usluga.Wyloguj(key)
         End Using
         usluga.Close()
     End Function
@@ -254,10 +253,9 @@ Public Module JK_Gus
                         temp_Res.Add(Podmiot1)
                     End If
                 Next
-                Return temp_Res
-            Else
-                Dim wylogowano As Boolean = usluga.Wyloguj(key)
+                Obsluga_GUS_Wiele = temp_Res
             End If
+            Dim wylogowano As Boolean = usluga.Wyloguj(key)
         End Using
         usluga.Close()
     End Function

@@ -35,6 +35,7 @@ Module Gus
                 End If
             Case "Wyloguj"
                 Wynik = Sesje.Remove(Parametr(Zadanie, "pIdentyfikatorSesji")).ToString.ToLower
+                Console.WriteLine("Wyloguj " & Wynik)   ' zapis dla testów: czy sesja była otwarta
             Case "GetValue"
                 Select Case Parametr(Zadanie, "pNazwaParametru")
                     Case "StatusSesji" : Wynik = If(Jest_Sesja, "1", "0")
