@@ -12,7 +12,7 @@ Public Module JK_Biala_Lista_Module
         Dim RequestId As String
         Dim RachunkiBankowe As Dictionary(Of String, String)
         Dim CzynnyVAT As String
-        Dim NIPy As Dictionary(Of String, String)
+        Dim NIPy As Dictionary(Of String, String) ' NIP -> statusVat of its entry (Obsluga_Biala_Lista_Wiele)
     End Structure
 
     ''' <summary>
@@ -68,6 +68,15 @@ Public Module JK_Biala_Lista_Module
                         End If
 
                         _Wynik.RachunkiBankowe.Add(_Nip, accountNumbersX.Trim.Replace("""", ""))
+
+                        Dim statusVatE As String = ""
+                        If InStr(_Element, """statusVat"":""") > 0 Then
+                            statusVatE = Mid(_Element, InStr(_Element, """statusVat"":""") + Len("""statusVat"":"""))
+                            statusVatE = Mid(statusVatE, 1, InStr(statusVatE, """") - 1)
+                        End If
+                        _Wynik.NIPy.Add(_Nip, statusVatE)
+                        ' CzynnyVAT keeps the status read above only when every entry has it.
+                        If statusVatE <> _Wynik.CzynnyVAT Then _Wynik.CzynnyVAT = ""
                     End If
                 Next
 

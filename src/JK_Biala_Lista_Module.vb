@@ -12,7 +12,7 @@ Public Module JK_Biala_Lista_Module
         Public RequestId As String
         Public RachunkiBankowe As Dictionary(Of String, String)
         Public CzynnyVAT As String
-        Public NIPy As Dictionary(Of String, String)
+        Public NIPy As Dictionary(Of String, String) ' NIP -> statusVat of its entry (Obsluga_Biala_Lista_Wiele)
     End Structure
     Public Function Obsluga_Biala_Lista_Wiele(ByVal _Szukane_Nipy() As String) As Obsluga_Biala_Lista_Wiele_Class
 
@@ -85,6 +85,15 @@ Public Module JK_Biala_Lista_Module
                         End If
 
                         _Odp.RachunkiBankowe.Add(_ID, Rachunki_Bankowe.Trim.Replace("""", ""))
+
+                        Dim Status_VAT As String = ""
+                        If InStr(_Wezel, """statusVat"":""") > 0 Then
+                            Status_VAT = Mid(_Wezel, InStr(_Wezel, """statusVat"":""") + Len("""statusVat"":"""))
+                            Status_VAT = Mid(Status_VAT, 1, InStr(Status_VAT, """") - 1)
+                        End If
+                        _Odp.NIPy.Add(_ID, Status_VAT)
+                        ' CzynnyVAT keeps the status read above only when every entry has it.
+                        If Status_VAT <> _Odp.CzynnyVAT Then _Odp.CzynnyVAT = ""
                     End If
 
                 Next

@@ -15,6 +15,17 @@ Public Class BialaListaTests
     End Sub
 
     <Fact>
+    Public Sub NIPs_of_different_VAT_statuses_keep_each_their_own()
+        Using S As Serwer = Serwer.Uslugi(), Demo = Okna_Wczytane.Zamykaj_Okno_Demo()
+            Dim Odp = JK_Biala_Lista_Module.Obsluga_Biala_Lista_Wiele({"5261000036", "5261002779"})
+            Assert.Equal("Czynny", Odp.NIPy("5261000036"))
+            Assert.Equal("Zwolniony", Odp.NIPy("5261002779"))
+            ' No one status stands for the whole batch.
+            Assert.Equal("", Odp.CzynnyVAT)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub A_NIP_not_on_the_white_list_gets_no_accounts()
         Using S As Serwer = Serwer.Uslugi(), Demo = Okna_Wczytane.Zamykaj_Okno_Demo()
             Dim Odp = JK_Biala_Lista_Module.Obsluga_Biala_Lista_Wiele({"5261000036", "1111111111"})
