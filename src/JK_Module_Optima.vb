@@ -106,9 +106,9 @@ Partial Public Module JK_Module_Optima
                 Dim s As String = myAssemblyName.FullName
                 Dim cTable() As String = s.Split(",")
                 Dim Version As String = cTable(1).Split("=")(1)
-                Dim Wersja As String = IIf(Version.Split(CChar("."))(0).Trim = "0", "", Version.Split(CChar("."))(0)) &
-                                       IIf(Version.Split(CChar("."))(1).Trim = "0", "", Version.Split(CChar("."))(1)) &
-                                       IIf(Version.Split(CChar("."))(2).Trim = "0", "", Version.Split(CChar("."))(2)) &
+                Dim Wersja As String = Version.Split(CChar("."))(0) &
+                                       Version.Split(CChar("."))(1) &
+                                       Version.Split(CChar("."))(2) &
                                        IIf(Version.Split(CChar("."))(3).Trim = "0", "", Version.Split(CChar("."))(3))
                 If Wersja <> _Application_Version.Split(CChar("."))(0) & _Application_Version.Split(CChar("."))(1) & _Application_Version.Split(CChar("."))(2) Then
                     Dim _Optima_Version As String = cTable(1).Split("=")(1)
@@ -143,9 +143,9 @@ Partial Public Module JK_Module_Optima
                 Dim s As String = myAssemblyName.FullName
                 Dim cTable() As String = s.Split(",")
                 Dim Version As String = cTable(1).Split("=")(1)
-                Dim Wersja As String = IIf(Version.Split(CChar("."))(0).Trim = "0", "", Version.Split(CChar("."))(0)) &
-                                       IIf(Version.Split(CChar("."))(1).Trim = "0", "", Version.Split(CChar("."))(1)) &
-                                       IIf(Version.Split(CChar("."))(2).Trim = "0", "", Version.Split(CChar("."))(2)) &
+                Dim Wersja As String = Version.Split(CChar("."))(0) &
+                                       Version.Split(CChar("."))(1) &
+                                       Version.Split(CChar("."))(2) &
                                        IIf(Version.Split(CChar("."))(3).Trim = "0", "", Version.Split(CChar("."))(3))
                 If Wersja <> CStr(My.Application.Info.Version.Major) & CStr(My.Application.Info.Version.Minor) & CStr(My.Application.Info.Version.Build) Then
                     Dim _Optima_Version As String = cTable(1).Split("=")(1)

@@ -100,6 +100,8 @@ Public Class OptimaLogowanieTests
 
         Assert.False(JK_Module_Optima.Sprawdz_Wersje_Optimy())
         Assert.Contains("Ty posiadasz Optimę w wersji 2023.70.0.0", Komunikat)
+        ' A program made for that release (its build part is 0) is accepted.
+        Assert.True(JK_Module_Optima.Sprawdz_Wersje_Optimy("2023.70.0.0"))
     End Sub
 
 End Class
