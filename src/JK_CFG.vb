@@ -42,12 +42,13 @@ Public Module JK_CFG
 
 
         ' An empty _Baza takes the selected company database, so the active combo box must have an
-        ' item selected. JK_OPT_Wielofirmowosc_Czy_Nowa decides which combo box is read.
+        ' item selected. JK_OPT_Wielofirmowosc_Czy_Nowa decides which combo box is read. Without the
+        ' older combo box (no window has set it up) it is the connected company database.
         If _Baza.Trim = "" Then
             If JK_OPT_Wielofirmowosc_Czy_Nowa Then
                 _Baza = Control_ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.SelectedItem.Value
             Else
-                _Baza = Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value
+                _Baza = If(IsNothing(Control_ComboBox_Bazy_Wielofirmowosc), _Serwer_Baza, Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value)
             End If
         End If
 
@@ -124,7 +125,7 @@ Public Module JK_CFG
             If JK_OPT_Wielofirmowosc_Czy_Nowa Then
                 _Baza = Control_ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.SelectedItem.Value
             Else
-                _Baza = Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value
+                _Baza = If(IsNothing(Control_ComboBox_Bazy_Wielofirmowosc), _Serwer_Baza, Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value)
             End If
         End If
 
@@ -236,7 +237,7 @@ Public Module JK_CFG
             If JK_OPT_Wielofirmowosc_Czy_Nowa Then
                 _Baza = Control_ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.SelectedItem.Value
             Else
-                _Baza = Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value
+                _Baza = If(IsNothing(Control_ComboBox_Bazy_Wielofirmowosc), _Serwer_Baza, Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value)
             End If
         End If
 
@@ -331,7 +332,7 @@ Public Module JK_CFG
             If JK_OPT_Wielofirmowosc_Czy_Nowa Then
                 _Baza = Control_ComboBox_Bazy_Wielofirmowosc_TSCB_Wielofirmowosc.SelectedItem.Value
             Else
-                _Baza = Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value
+                _Baza = If(IsNothing(Control_ComboBox_Bazy_Wielofirmowosc), _Serwer_Baza, Control_ComboBox_Bazy_Wielofirmowosc.SelectedItem.value)
             End If
         End If
 
