@@ -16,8 +16,7 @@ Partial Public Class Form_JK_DGV_Kolumny_Cfg
                 GroupBox_DGV_Display_Format.Enabled = False
                 GroupBox_Kolumna_Typ_Liczba.Enabled = False
                 GroupBox_CellAlignment.Enabled = False
-            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.BOOL_Image
-            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Lista_Values_From_SQL, JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Lista_Values_From_Values_List
+            Case JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.BOOL_Image, JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Lista_Values_From_SQL, JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Lista_Values_From_Values_List
                 GroupBox_Kolumna_Typ_CheckBox.Enabled = False
                 GroupBox_Kolumna_Typ_Lista.Enabled = True
                 GroupBox_DGV_Display_Format.Enabled = False

@@ -173,6 +173,26 @@ Public Class GridDialogiTests
     End Sub
 
     <Fact>
+    Public Sub Column_definition_window_leaves_no_group_of_the_previous_type_on_for_the_image_flag_type()
+        Dim liczba_po_liczbie, liczba_po_obrazku, format_po_obrazku As Boolean
+        Using f As New Form_JK_DGV_Kolumny_Cfg(GridTests.Kolumny())
+            Okna.Gdy_Otwarte(Of Form_JK_DGV_Kolumny_Cfg)(
+                Sub(o)
+                    o.ComboBox_DGV_Typ_Kolumny.SelectedIndex = JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.Liczba_Naturalna
+                    liczba_po_liczbie = o.GroupBox_Kolumna_Typ_Liczba.Enabled
+                    o.ComboBox_DGV_Typ_Kolumny.SelectedIndex = JKDGV_Class.Kolumny_Class.Kolumna_Class.Type_of_Data.BOOL_Image
+                    liczba_po_obrazku = o.GroupBox_Kolumna_Typ_Liczba.Enabled
+                    format_po_obrazku = o.GroupBox_DGV_Display_Format.Enabled
+                    o.Close()
+                End Sub)
+            f.ShowDialog()
+        End Using
+        Assert.True(liczba_po_liczbie)
+        Assert.False(liczba_po_obrazku)
+        Assert.False(format_po_obrazku)
+    End Sub
+
+    <Fact>
     Public Sub Column_definition_window_adds_a_column_with_the_typed_caption_to_the_callers_list()
         Dim k = GridTests.Kolumny()
         Using f As New Form_JK_DGV_Kolumny_Cfg(k)
