@@ -33,7 +33,7 @@ Partial Public Class JKDGV_Class
     ''' plus "_JKDGV_Header", for example "Cena" becomes "Cena_JKDGV_Header".
     ''' </summary>
     Public Sub Ustaw_HeaderText_Kolumny(_Kolumna_Name As String, _HeaderText As String)
-        _Kolumny_New.Zmien_Parametry_Kolumny(_LocalDGV, _Kolumna_Name, Nothing, Nothing, Nothing, Nothing, Nothing, _HeaderText, Nothing, False, Nothing, Nothing)
+        _Kolumny_New.Zmien_Parametry_Kolumny(_LocalDGV, _Kolumna_Name, Nothing, Nothing, Nothing, Nothing, Nothing, _HeaderText, Nothing, Nothing, Nothing, Nothing)
         _Header.Columns(_Kolumna_Name & "_JKDGV_Header").HeaderText = _HeaderText
     End Sub
 

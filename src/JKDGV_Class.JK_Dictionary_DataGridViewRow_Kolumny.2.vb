@@ -147,7 +147,7 @@ Partial Public Class JKDGV_Class
         ''' Each Nothing argument leaves that setting unchanged. _DGV_Zablokuj_Pokazanie_Kolumny is
         ''' a plain Boolean, so leaving it out passes False, and that value is then applied.
         ''' </summary>
-        Public Sub Zmien_Parametry_Kolumny(_DGV As DataGridView, Column_Alias As String, Optional _DGV_DomyslnieWidoczna As Nullable(Of Boolean) = Nothing, Optional _DGV_WrapMode As Nullable(Of Boolean) = Nothing, Optional _DGV_TylkoDoOdczytu As Nullable(Of Boolean) = Nothing, Optional _DGV_Display_Format As String = Nothing, Optional _SQL_DataColumn_Select As String = Nothing, Optional _DGV_ColumnHeaderText As String = Nothing, Optional _DGV_DefaultCellStyle_NullValue As Object = Nothing, Optional _DGV_Zablokuj_Pokazanie_Kolumny As Boolean = Nothing, Optional _DGV_Typ_Kolumny As Nullable(Of DGV_Typ_Kolumny_Enum) = Nothing, Optional _SQL_DataColumn_Typ_Danych As Nullable(Of Kolumny_Class.Kolumna_Class.SQL_DataColumn_Typ_Danych_Enum) = Nothing)
+        Public Sub Zmien_Parametry_Kolumny(_DGV As DataGridView, Column_Alias As String, Optional _DGV_DomyslnieWidoczna As Nullable(Of Boolean) = Nothing, Optional _DGV_WrapMode As Nullable(Of Boolean) = Nothing, Optional _DGV_TylkoDoOdczytu As Nullable(Of Boolean) = Nothing, Optional _DGV_Display_Format As String = Nothing, Optional _SQL_DataColumn_Select As String = Nothing, Optional _DGV_ColumnHeaderText As String = Nothing, Optional _DGV_DefaultCellStyle_NullValue As Object = Nothing, Optional _DGV_Zablokuj_Pokazanie_Kolumny As Nullable(Of Boolean) = Nothing, Optional _DGV_Typ_Kolumny As Nullable(Of DGV_Typ_Kolumny_Enum) = Nothing, Optional _SQL_DataColumn_Typ_Danych As Nullable(Of Kolumny_Class.Kolumna_Class.SQL_DataColumn_Typ_Danych_Enum) = Nothing)
             If IsNothing(Kolumny) = False Then
                 Try
                     ' FindIndex returns -1 for an unknown alias. Kolumny.Item(-1) then throws, and
@@ -212,8 +212,8 @@ Partial Public Class JKDGV_Class
                     End If
                     If IsNothing(_DGV_Zablokuj_Pokazanie_Kolumny) = False Then
 
-                        If nazwa_kolumny.DGV_Zablokuj_Pokazanie_Kolumny <> _DGV_Zablokuj_Pokazanie_Kolumny Then
-                            nazwa_kolumny.DGV_Zablokuj_Pokazanie_Kolumny = _DGV_Zablokuj_Pokazanie_Kolumny
+                        If nazwa_kolumny.DGV_Zablokuj_Pokazanie_Kolumny <> _DGV_Zablokuj_Pokazanie_Kolumny.Value Then
+                            nazwa_kolumny.DGV_Zablokuj_Pokazanie_Kolumny = _DGV_Zablokuj_Pokazanie_Kolumny.Value
                         End If
 
 

@@ -69,7 +69,7 @@ Partial Public Class JKDGV_Class
                                     Optional _SQL_DataColumn_Select As String = Nothing,
                                     Optional _DGV_ColumnHeaderText As String = Nothing,
                                     Optional _DGV_DefaultCellStyle_NullValue As Object = Nothing,
-                                    Optional _DGV_Zablokuj_Pokazanie_Kolumny As Boolean = Nothing,
+                                    Optional _DGV_Zablokuj_Pokazanie_Kolumny As Boolean? = Nothing,
                                     Optional _DGV_Typ_Kolumny As DGV_Typ_Kolumny_Enum? = Nothing,
                                     Optional _SQL_DataColumn_Typ_Danych As Kolumna_Class.SQL_DataColumn_Typ_Danych_Enum? = Nothing)
             ' With no column list, nothing is changed and no message is shown.
@@ -139,8 +139,8 @@ Partial Public Class JKDGV_Class
                                     _DGV.Columns(t.SQL_DataColumn_Alias).DefaultCellStyle)
                     End If
                     If Not IsNothing(_DGV_Zablokuj_Pokazanie_Kolumny) Then
-                        If t.DGV_Zablokuj_Pokazanie_Kolumny <> _DGV_Zablokuj_Pokazanie_Kolumny Then
-                            t.DGV_Zablokuj_Pokazanie_Kolumny = _DGV_Zablokuj_Pokazanie_Kolumny
+                        If t.DGV_Zablokuj_Pokazanie_Kolumny <> _DGV_Zablokuj_Pokazanie_Kolumny.Value Then
+                            t.DGV_Zablokuj_Pokazanie_Kolumny = _DGV_Zablokuj_Pokazanie_Kolumny.Value
                         End If
                     End If
                     ' This write-back of the copied structure is required; without it every field

@@ -68,7 +68,7 @@ Partial Public Class JKDGV_Class
     ''' contain a column named the same as the data column with "_JKDGV_Header" appended.
     ''' </summary>
     Sub Ustaw_HeaderText_Kolumny(ByVal _Kolumna_Name As String, ByVal _HeaderText As String)
-        _Kolumny_New.Zmien_Parametry_Kolumny(_LocalDGV, _Kolumna_Name, Nothing, Nothing, Nothing, Nothing, Nothing, _HeaderText, Nothing, False, Nothing, Nothing)
+        _Kolumny_New.Zmien_Parametry_Kolumny(_LocalDGV, _Kolumna_Name, Nothing, Nothing, Nothing, Nothing, Nothing, _HeaderText, Nothing, Nothing, Nothing, Nothing)
         _Header.Columns(_Kolumna_Name & "_JKDGV_Header").HeaderText = _HeaderText
     End Sub
 

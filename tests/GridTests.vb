@@ -365,6 +365,26 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub A_new_caption_keeps_the_columns_lock_on_showing_it()
+        Dim k = Kolumny()
+        Dim kw = k.Oddaj_Kolumne("Kwota")
+        kw.DGV_Zablokuj_Pokazanie_Kolumny = True
+        k.Kolumny(1) = kw
+        Using o = Otworz("Form_Test_Grid_Podpis", k)
+            Try
+                o.G.Ustaw_HeaderText_Kolumny("Kwota", "Kwota netto")
+                Assert.Equal("Kwota netto", k.Oddaj_Kolumne("Kwota").DGV_ColumnHeaderText)
+                Assert.True(k.Oddaj_Kolumne("Kwota").DGV_Zablokuj_Pokazanie_Kolumny)
+                ' The hidden ID column the grid adds is locked too, and a caption leaves it so.
+                k.Zmien_Parametry_Kolumny(o.DGV, "Column_ID_AutoIncrement", _DGV_ColumnHeaderText:="ID")
+                Assert.True(k.Oddaj_Kolumne("Column_ID_AutoIncrement").DGV_Zablokuj_Pokazanie_Kolumny)
+            Finally
+                Wyczysc_Rejestr(o.F.Name)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Cells_are_coloured_by_the_column_conditions()
         Dim k = Kolumny()
         Dim kw = k.Oddaj_Kolumne("Kwota")
