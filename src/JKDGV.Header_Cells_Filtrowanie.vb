@@ -342,7 +342,7 @@ Partial Public Class JKDGV
                 Next
 
                 Return IIf(sAnd.Trim <> "", " ( " & sAnd.Trim & " ) ", "") &
-                       IIf(sOr.Trim <> "", IIf(sAnd.Trim <> "", " or ", "") & " ( " & sOr.Trim & " ) ", "")
+                       IIf(sOr.Trim <> "", IIf(sAnd.Trim <> "", " and ", "") & " ( " & sOr.Trim & " ) ", "")
 
             End If
 

@@ -127,7 +127,7 @@ nast_linia1:
                     End If
                 Next
                 Return IIf(sql.Trim <> "", " ( " & sql.Trim & " ) ", "") & _
-             IIf(sql_Filtruj_Header_Text.Trim <> "", IIf(sql.Trim <> "", " or ", "") & " ( " & sql_Filtruj_Header_Text.Trim & " ) ", "")
+             IIf(sql_Filtruj_Header_Text.Trim <> "", IIf(sql.Trim <> "", " and ", "") & " ( " & sql_Filtruj_Header_Text.Trim & " ) ", "")
 
             End If
 

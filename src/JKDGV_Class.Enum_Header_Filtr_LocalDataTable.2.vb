@@ -312,10 +312,10 @@ Partial Public Class JKDGV_Class
             Next
 
             ' Each header cell condition is joined with "and", and the quick-search terms with
-            ' "or", so the quick search widens the result rather than narrowing it. For example,
-            ' "A and B" with "C or D" gives " ( A and B )  or  ( C or D ) ". The result is empty
-            ' when neither part has a condition.
-            pom_Filtr = IIf(pom_Filtr1.Trim <> "", " ( " & pom_Filtr1.Trim & " ) ", "") & IIf(pom_Filtr2.Trim <> "", (IIf(pom_Filtr1.Trim <> "", " or ", "") & " ( " & pom_Filtr2.Trim & " ) "), "")
+            ' "or", and the two groups with "and", so the quick search narrows what the header
+            ' filters leave. For example, "A and B" with "C or D" gives " ( A and B )  and  ( C or
+            ' D ) ". The result is empty when neither part has a condition.
+            pom_Filtr = IIf(pom_Filtr1.Trim <> "", " ( " & pom_Filtr1.Trim & " ) ", "") & IIf(pom_Filtr2.Trim <> "", (IIf(pom_Filtr1.Trim <> "", " and ", "") & " ( " & pom_Filtr2.Trim & " ) "), "")
 
             Return pom_Filtr
 

@@ -142,10 +142,10 @@ Partial Public Class JKDGV_Class
 
                 Next
                 ' Column filters are ANDed and search matches are ORed, then the two groups are
-                ' joined by OR. For example, cells on A and B plus a search over C and D give "( A
-                ' and B ) or ( C or D )", so a row passes if it meets every column filter or
+                ' joined by AND. For example, cells on A and B plus a search over C and D give "( A
+                ' and B ) and ( C or D )", so a row passes if it meets every column filter and
                 ' matches the search in any listed column.
-                _return = IIf(pom_wynik.Trim <> "", " ( " & pom_wynik.Trim & " ) ", "") & IIf(pom_wynik3.Trim <> "", IIf(pom_wynik.Trim <> "", " or ", "") & " ( " & pom_wynik3.Trim & " ) ", "")
+                _return = IIf(pom_wynik.Trim <> "", " ( " & pom_wynik.Trim & " ) ", "") & IIf(pom_wynik3.Trim <> "", IIf(pom_wynik.Trim <> "", " and ", "") & " ( " & pom_wynik3.Trim & " ) ", "")
             End If
 
             Return _return
@@ -296,7 +296,7 @@ Partial Public Class JKDGV_Class
                         End If
                     End If
                 Next
-                _return = IIf(pom_wynik.Trim <> "", " ( " & pom_wynik.Trim & " ) ", "") & IIf(pom_wynik3.Trim <> "", IIf(pom_wynik.Trim <> "", " or ", "") & " ( " & pom_wynik3.Trim & " ) ", "")
+                _return = IIf(pom_wynik.Trim <> "", " ( " & pom_wynik.Trim & " ) ", "") & IIf(pom_wynik3.Trim <> "", IIf(pom_wynik.Trim <> "", " and ", "") & " ( " & pom_wynik3.Trim & " ) ", "")
             End If
 
             Return _return

@@ -138,10 +138,10 @@ Partial Public Class JKDGV_Class
 
                 Next  'Petla Each
                 ' Header-row conditions are joined with AND, and quick-search conditions with OR.
-                ' The two groups are then joined with OR, so a row passes if it meets every header
-                ' filter or matches the search text in any listed column. Example: "(A and B) or
+                ' The two groups are then joined with AND, so a row passes if it meets every header
+                ' filter and matches the search text in any listed column. Example: "(A and B) and
                 ' (C or D)".
-                Result = IIf(Filtr1.Trim <> "", " ( " & Filtr1.Trim & " ) ", "") & IIf(Filtr2.Trim <> "", IIf(Filtr1.Trim <> "", " or ", "") & " ( " & Filtr2.Trim & " ) ", "")
+                Result = IIf(Filtr1.Trim <> "", " ( " & Filtr1.Trim & " ) ", "") & IIf(Filtr2.Trim <> "", IIf(Filtr1.Trim <> "", " and ", "") & " ( " & Filtr2.Trim & " ) ", "")
 
                 'Oddaje filtr w formacie SQL, zwraca : CONVERT(nvarchar (max) , (" & _JKDGV_Kolumna & ")) like '%" & _JKDGV_Wartosc & "%'                 
             End If

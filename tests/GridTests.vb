@@ -214,6 +214,10 @@ Public Class GridTests
                 o.Filtruj.PerformClick()
                 Application.DoEvents()
                 Assert.Empty(o.Wartosci("Nazwa"))
+                ' The search narrows what the filter row leaves: "a" is in every name.
+                o.TB.Text = "a"
+                Wpisz_Filtr(o, "Nazwa", "ta")
+                Assert.Equal({"Beta", "Delta"}, o.Wartosci("Nazwa"))
             Finally
                 Wyczysc_Rejestr(o.F.Name)
             End Try

@@ -56,6 +56,12 @@ Public Class Grid_SQLTests
                 Application.DoEvents()
                 Assert.Equal({"Beta", "Delta", "Zeta"}, o.Wartosci("Nazwa"))
                 Assert.Equal(26D, CDec(GridTests.Stopka(o, "Kwota")))
+                ' A search in the names, as picked for this grid, narrows what the filter row leaves.
+                JK_Rejestry.Rejestr_ZapiszPath("Ustawienia DGV", o.F.Name & "." & o.DGV.Name & ".Filtrowanie", "Nazwa")
+                o.TB.Text = "el"
+                o.Filtruj.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"Delta"}, o.Wartosci("Nazwa"))
                 Assert.Empty(Komunikaty)
             Finally
                 GridTests.Wyczysc_Rejestr(o.F.Name)
