@@ -22,29 +22,33 @@ Public Class JK_Form_Poczta_SMTP_Ustawienia
 
     Private Sub Button_OK_Click(sender As Object, e As EventArgs) Handles Button_OK.Click
         JK_Rejestry.Rejestr_Zapisz("SMTP_Wylaczone", CheckBox_ProstaWysylka.Checked, False)
-        JK_Rejestry.Rejestr_Zapisz("SMTP_eMail", TextBox_eMail.Text.Trim, False)
-        JK_Rejestry.Rejestr_Zapisz("SMTP_Login", TextBox_Login.Text.Trim, False)
-        ' The password is wrapped in a 10-character date prefix and an 8-character time suffix,
-        ' then passed twice through JK_Kr; loading undoes both calls and strips 10 leading and 8
-        ' trailing characters, so the formats and the call count must stay in step.
-        JK_Rejestry.Rejestr_Zapisz("SMTP_Pass", Module_JK_Funkcje.JK_Kr(Module_JK_Funkcje.JK_Kr(Format(Now, "yyyy@MM=dd") &
-                                   TextBox_Haslo.Text.Trim() & Format(Now, "HH#mm@ss"), True, ""), True, ""), False)
-        JK_Rejestry.Rejestr_Zapisz("SMTP_Host", TextBox_Host.Text.Trim, False)
+        ' Simple sending clears and disables the account fields, so they are saved only when it
+        ' is off; the stored account stays for when SMTP sending is switched back on.
+        If Not CheckBox_ProstaWysylka.Checked Then
+            JK_Rejestry.Rejestr_Zapisz("SMTP_eMail", TextBox_eMail.Text.Trim, False)
+            JK_Rejestry.Rejestr_Zapisz("SMTP_Login", TextBox_Login.Text.Trim, False)
+            ' The password is wrapped in a 10-character date prefix and an 8-character time suffix,
+            ' then passed twice through JK_Kr; loading undoes both calls and strips 10 leading and 8
+            ' trailing characters, so the formats and the call count must stay in step.
+            JK_Rejestry.Rejestr_Zapisz("SMTP_Pass", Module_JK_Funkcje.JK_Kr(Module_JK_Funkcje.JK_Kr(Format(Now, "yyyy@MM=dd") &
+                                       TextBox_Haslo.Text.Trim() & Format(Now, "HH#mm@ss"), True, ""), True, ""), False)
+            JK_Rejestry.Rejestr_Zapisz("SMTP_Host", TextBox_Host.Text.Trim, False)
 
-        JK_Rejestry.Rejestr_Zapisz("Service Provider Name (SPN)", TextBox_SPN.Text.Trim, False)
+            JK_Rejestry.Rejestr_Zapisz("Service Provider Name (SPN)", TextBox_SPN.Text.Trim, False)
 
-        ' Loading treats only "TAK", in any case, as checked.
-        JK_Rejestry.Rejestr_Zapisz("SMTP_uwierzytelnienia_klienta", IIf(CheckBox_Uwierzytelnienia_Klienta.Checked,
-                               "TAK", "NIE"), False)
-        JK_Rejestry.Rejestr_Zapisz("SMTP_SSL", IIf(CheckBox_SSL.Checked, "TAK", "NIE"), False)
-        JK_Rejestry.Rejestr_Zapisz("SMTP_port", NumericUpDown1.Value, False)
+            ' Loading treats only "TAK", in any case, as checked.
+            JK_Rejestry.Rejestr_Zapisz("SMTP_uwierzytelnienia_klienta", IIf(CheckBox_Uwierzytelnienia_Klienta.Checked,
+                                   "TAK", "NIE"), False)
+            JK_Rejestry.Rejestr_Zapisz("SMTP_SSL", IIf(CheckBox_SSL.Checked, "TAK", "NIE"), False)
+            JK_Rejestry.Rejestr_Zapisz("SMTP_port", NumericUpDown1.Value, False)
+        End If
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
 
     Private Sub CheckBox_ProstaWysylka_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_ProstaWysylka.CheckedChanged
-        ' The fields are cleared, so pressing OK now writes empty values over the stored account
-        ' data.
+        ' The fields are cleared on screen only; OK does not save them while this is ticked, so
+        ' the stored account data stays.
         If CheckBox_ProstaWysylka.Checked Then
             TextBox_eMail.Text = ""
             TextBox_Haslo.Text = ""

@@ -53,6 +53,25 @@ Public Class PocztaTests
                 Assert.Equal(2525D, f.NumericUpDown1.Value)
                 Assert.Equal("biuro", Pole(f, "TextBox_Login").Text)
             End Using
+            ' Ticking simple sending and pressing OK keeps the account for when it is unticked.
+            Using f = Otworz_Ustawienia(
+                Sub(o)
+                    o.CheckBox_ProstaWysylka.Checked = True
+                    Okna.Kliknij(o, "Button_OK")
+                End Sub)
+                Assert.Equal(DialogResult.OK, f.DialogResult)
+            End Using
+            Assert.Equal("True", JK_Rejestry.Rejestr_Odczytaj("SMTP_Wylaczone"))
+            Using f = Otworz_Ustawienia(
+                Sub(o)
+                    o.CheckBox_ProstaWysylka.Checked = False
+                    o.Close()
+                End Sub)
+                Assert.Equal("Hasło#1", Pole(f, "TextBox_Haslo").Text)
+                Assert.Equal("127.0.0.1", Pole(f, "TextBox_Host").Text)
+                Assert.Equal(2525D, f.NumericUpDown1.Value)
+                Assert.Equal("biuro", Pole(f, "TextBox_Login").Text)
+            End Using
         End Using
     End Sub
 
