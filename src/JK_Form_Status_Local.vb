@@ -26,7 +26,7 @@ Public Class JK_Form_Status_Local
     Private Const SEPARATOR_TEKSTOWY As String = "``"
     ''' <summary>
     ''' Stands in for line breaks so each entry stays on one physical line. Only the message field
-    ''' is turned back on reading.
+    ''' and the header field are turned back on reading.
     ''' </summary>
     Private Const ZNACZNIK_NOWEJ_LINII As String = "##nowalinia##"
 
@@ -251,12 +251,13 @@ Public Class JK_Form_Status_Local
 
         Dim Aktualny_Czas As String = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
         ' Field 4 holds the header, or the text when there is no header.
-        Dim Caly_Komunikat As String = If(String.IsNullOrEmpty(Tresc_Nag), Tresc_Komunikatu, Tresc_Nag)
+        Dim Caly_Komunikat As String = If(String.IsNullOrEmpty(Tresc_Nag), Tresc_Komunikatu, Tresc_Nag).Replace(Environment.NewLine, ZNACZNIK_NOWEJ_LINII).Replace(vbLf, ZNACZNIK_NOWEJ_LINII)
         ' CRLF is replaced before lone LF. The other order would leave a stray CR in the line.
         Dim TrescLiniiSanitized As String = Tresc_Komunikatu.Replace(Environment.NewLine, ZNACZNIK_NOWEJ_LINII).Replace(vbLf, ZNACZNIK_NOWEJ_LINII)
+        Dim NagLiniiSanitized As String = (Tresc_Nag & "").Replace(Environment.NewLine, ZNACZNIK_NOWEJ_LINII).Replace(vbLf, ZNACZNIK_NOWEJ_LINII)
 
         ' 1. Składamy wiersz z separatorami i wrzucamy go do kolejki asynchronicznej
-        Dim WierszLogu As String = $"{ID_Wpisu}{SEPARATOR_TEKSTOWY}{Aktualny_Czas}{SEPARATOR_TEKSTOWY}{Status_Wpisu}{SEPARATOR_TEKSTOWY}{TrescLiniiSanitized}{SEPARATOR_TEKSTOWY}{Caly_Komunikat}{SEPARATOR_TEKSTOWY}{Tresc_Nag}"
+        Dim WierszLogu As String = $"{ID_Wpisu}{SEPARATOR_TEKSTOWY}{Aktualny_Czas}{SEPARATOR_TEKSTOWY}{Status_Wpisu}{SEPARATOR_TEKSTOWY}{TrescLiniiSanitized}{SEPARATOR_TEKSTOWY}{Caly_Komunikat}{SEPARATOR_TEKSTOWY}{NagLiniiSanitized}"
 
         ' Line layout is ID``time``status``text``header-or-text``header, e.g. 7``yyyy-MM-dd
         ' HH:mm:ss``1``Disk full``Copy``Copy. A value containing "``" shifts the fields after it
@@ -523,7 +524,7 @@ Public Class JK_Form_Status_Local
                             .STAT_ID = cz(0),
                             .STAT_Godzina = cz(1),
                             .STAT_Status = cz(2),
-                            .STAT_Komunikat = cz(3).Replace(ZNACZNIK_NOWEJ_LINII, Environment.NewLine), .STAT_Komunikat_Nag = cz(5)
+                            .STAT_Komunikat = cz(3).Replace(ZNACZNIK_NOWEJ_LINII, Environment.NewLine), .STAT_Komunikat_Nag = cz(5).Replace(ZNACZNIK_NOWEJ_LINII, Environment.NewLine)
                         }
 
                         ' Zliczanie błędów i ostrzeżeń
@@ -1055,6 +1056,7 @@ Public Class JK_Form_Status_Local
         End If
 
         Dim komunikatSanitized As String = nowyKomunikat.Replace(Environment.NewLine, ZNACZNIK_NOWEJ_LINII).Replace(vbLf, ZNACZNIK_NOWEJ_LINII)
+        historiaPoprzednika = historiaPoprzednika.Replace(Environment.NewLine, ZNACZNIK_NOWEJ_LINII).Replace(vbLf, ZNACZNIK_NOWEJ_LINII)
         ' The line reuses the original ID, so a reload replaces the original entry with this one.
         ' When no node was found, both header fields are empty and the reloaded entry sits at the
         ' root.

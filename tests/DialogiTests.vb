@@ -511,7 +511,7 @@ Public Class DialogiTests
 
     ''' <summary>
     ''' Aktualizuj_Status marks a message done; rebuilding the tree from the log (as the filters do)
-    ''' keeps the updated message in its group.
+    ''' keeps the updated message in its group, also for a group whose text has line breaks.
     ''' </summary>
     <Fact>
     Public Sub Status_Local_keeps_an_updated_message_in_its_group_after_reloading()
@@ -521,17 +521,21 @@ Public Class DialogiTests
         JK_Rejestry.Rejestr_Zapisz("Ścieżka do plików LOG", folder)
         Module_Form_Status.STAT_Identyfikator = "test_" & Guid.NewGuid.ToString("N")
         Try
-            Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo(), f As New JK_Form_Status_Local
+            ' A log line the reload cannot read shows a message box; closing it lets the test fail, not hang.
+            Using b = Okna.Bezpiecznik(), d = Okna.Zamykaj_Okno_Demo(), m = Okna.Zawsze_Gdy_Otwarte(Of Form)(Sub(o) If o.GetType().Name = "MessageBoxForm" Then o.Close()),
+                  f As New JK_Form_Status_Local
                 f.Show()
                 Dim import_ = f.ZapiszKomunikatDoPlikuTekstowego("#SImport faktur", "")
                 Dim zapis = f.ZapiszKomunikatDoPlikuTekstowego("#SZapisuję FV/1", "Import faktur")
                 Application.DoEvents()
                 f.Aktualizuj_Status(zapis, "Zapisano FV/1")
                 Assert.Equal(3, CInt(f.TreeView1.Nodes.Find(zapis.ToString, True).Single().Tag))
+                Dim eksport = f.ZapiszKomunikatDoPlikuTekstowego("#SEksport" & Environment.NewLine & "FV/1", "")
+                Dim wyslano = f.ZapiszKomunikatDoPlikuTekstowego("#ZWysłano FV/1", "Eksport" & Environment.NewLine & "FV/1")
 
                 Dim plik As String = JK_Form_Status_Local_Module.JK_Form_Status_Local_Module_SciezkaPlikuLogu
                 Dim start As Date = Now
-                Do Until IO.File.Exists(plik) AndAlso IO.File.ReadAllLines(plik).Length = 3 OrElse (Now - start).TotalSeconds > 5
+                Do Until IO.File.Exists(plik) AndAlso IO.File.ReadAllLines(plik).Length = 5 OrElse (Now - start).TotalSeconds > 5
                     Threading.Thread.Sleep(50)
                 Loop
                 f.CheckBox_PokazBledy.Checked = True
@@ -541,6 +545,9 @@ Public Class DialogiTests
                 Assert.EndsWith("] Zapisano FV/1", wezel.Text)
                 Assert.NotNull(wezel.Parent)
                 Assert.Equal(import_.ToString, wezel.Parent.Name)
+                Dim wyslane As TreeNode = f.TreeView1.Nodes.Find(wyslano.ToString, True).Single()
+                Assert.Equal(eksport.ToString, wyslane.Parent.Name)
+                Assert.EndsWith("] Eksport" & Environment.NewLine & "FV/1", wyslane.Parent.Text)
                 f.Close()
             End Using
         Finally
