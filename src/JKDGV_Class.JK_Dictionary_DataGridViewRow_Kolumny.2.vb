@@ -144,8 +144,7 @@ Partial Public Class JKDGV_Class
         End Function
 
         ''' <summary>
-        ''' Each Nothing argument leaves that setting unchanged. _DGV_Zablokuj_Pokazanie_Kolumny is
-        ''' a plain Boolean, so leaving it out passes False, and that value is then applied.
+        ''' Each Nothing argument leaves that setting unchanged.
         ''' </summary>
         Public Sub Zmien_Parametry_Kolumny(_DGV As DataGridView, Column_Alias As String, Optional _DGV_DomyslnieWidoczna As Nullable(Of Boolean) = Nothing, Optional _DGV_WrapMode As Nullable(Of Boolean) = Nothing, Optional _DGV_TylkoDoOdczytu As Nullable(Of Boolean) = Nothing, Optional _DGV_Display_Format As String = Nothing, Optional _SQL_DataColumn_Select As String = Nothing, Optional _DGV_ColumnHeaderText As String = Nothing, Optional _DGV_DefaultCellStyle_NullValue As Object = Nothing, Optional _DGV_Zablokuj_Pokazanie_Kolumny As Nullable(Of Boolean) = Nothing, Optional _DGV_Typ_Kolumny As Nullable(Of DGV_Typ_Kolumny_Enum) = Nothing, Optional _SQL_DataColumn_Typ_Danych As Nullable(Of Kolumny_Class.Kolumna_Class.SQL_DataColumn_Typ_Danych_Enum) = Nothing)
             If IsNothing(Kolumny) = False Then
