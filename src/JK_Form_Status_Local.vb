@@ -250,11 +250,11 @@ Public Class JK_Form_Status_Local
         ID_Wpisu = CInt(OstatnieUzyteID)
 
         Dim Aktualny_Czas As String = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
-        ' Field 4 holds the header, or the text when there is no header.
-        Dim Caly_Komunikat As String = If(String.IsNullOrEmpty(Tresc_Nag), Tresc_Komunikatu, Tresc_Nag).Replace(Environment.NewLine, ZNACZNIK_NOWEJ_LINII).Replace(vbLf, ZNACZNIK_NOWEJ_LINII)
         ' CRLF is replaced before lone LF. The other order would leave a stray CR in the line.
         Dim TrescLiniiSanitized As String = Tresc_Komunikatu.Replace(Environment.NewLine, ZNACZNIK_NOWEJ_LINII).Replace(vbLf, ZNACZNIK_NOWEJ_LINII)
         Dim NagLiniiSanitized As String = (Tresc_Nag & "").Replace(Environment.NewLine, ZNACZNIK_NOWEJ_LINII).Replace(vbLf, ZNACZNIK_NOWEJ_LINII)
+        ' Field 4 holds the header, or the text when there is no header.
+        Dim Caly_Komunikat As String = If(String.IsNullOrEmpty(Tresc_Nag), TrescLiniiSanitized, NagLiniiSanitized)
 
         ' 1. Składamy wiersz z separatorami i wrzucamy go do kolejki asynchronicznej
         Dim WierszLogu As String = $"{ID_Wpisu}{SEPARATOR_TEKSTOWY}{Aktualny_Czas}{SEPARATOR_TEKSTOWY}{Status_Wpisu}{SEPARATOR_TEKSTOWY}{TrescLiniiSanitized}{SEPARATOR_TEKSTOWY}{Caly_Komunikat}{SEPARATOR_TEKSTOWY}{NagLiniiSanitized}"
