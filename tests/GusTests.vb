@@ -2,15 +2,6 @@ Imports FenmeRia
 
 Public Class GusTests
 
-    ''' <summary>Whether the stand-in logged the look-up's session out (it writes "Wyloguj true" then; waits at most 5 s).</summary>
-    Private Shared Function Wylogowano(S As Serwer) As Boolean
-        Dim Koniec As Date = Now.AddSeconds(5)
-        Do Until S.Log.ToString.Contains("Wyloguj true") OrElse Now > Koniec
-            Threading.Thread.Sleep(50)
-        Loop
-        Return S.Log.ToString.Contains("Wyloguj true")
-    End Function
-
     <Fact>
     Public Sub Looks_up_one_company_by_NIP()
         Using S As Serwer = Serwer.Uslugi(), Demo = Okna_Wczytane.Zamykaj_Okno_Demo()
@@ -19,7 +10,7 @@ Public Class GusTests
             Assert.Equal("141003118", P.Regon)
             Assert.Equal("Kraków", P.Adres.Miasto)
             Assert.Equal("30-107", P.Adres.KodPocztowy)
-            Assert.True(Wylogowano(S), S.Log.ToString)
+            Assert.True(UpdateTests.Czekaj(Function() S.Log.ToString.Contains("Wyloguj true")), S.Log.ToString)
         End Using
     End Sub
 
@@ -31,7 +22,7 @@ Public Class GusTests
             Dim Lista As List(Of JK_Struktury.Podmiot) = JK_Gus.JK_GUS_PobierzDaneWielePodstawowe(Nipy, JK_Gus.ParWyszukiwaniaWiele.Nipy)
             Assert.Equal(Nipy, Lista.Select(Function(p) p.Nip).ToArray)
             Assert.Equal("TESTOWE BIURO RACHUNKOWE SPÓŁKA JAWNA", Lista(1).Nazwa)
-            Assert.True(Wylogowano(S), S.Log.ToString)
+            Assert.True(UpdateTests.Czekaj(Function() S.Log.ToString.Contains("Wyloguj true")), S.Log.ToString)
         End Using
     End Sub
 

@@ -3,7 +3,7 @@ Imports FenmeRia
 Public Class UpdateTests
 
     ''' <summary>Lets the program's windows and downloads run until the condition holds (at most 20 s).</summary>
-    Private Shared Function Czekaj(Of T)(Warunek As Func(Of T)) As T
+    Friend Shared Function Czekaj(Of T)(Warunek As Func(Of T)) As T
         Dim Koniec As Date = Now.AddSeconds(20)
         Dim Wynik As T = Warunek()
         Do While (IsNothing(Wynik) OrElse Wynik.Equals(False)) AndAlso Now < Koniec
