@@ -244,7 +244,7 @@ Public Class JK_Form_Status_Local
 
         End Select
 
-        ' The counter is seeded at Load from the last ID in the log, so IDs continue across runs.
+        ' The counter is seeded at Load from the largest ID in the log, so IDs continue across runs.
         ' With an empty file the first ID is 1.
         OstatnieUzyteID += 1
         ID_Wpisu = CInt(OstatnieUzyteID)
@@ -766,7 +766,7 @@ Public Class JK_Form_Status_Local
     End Sub
 
     ''' <summary>
-    ''' Odczytuje ID z ostatniego wiersza pliku logu (z ponowieniami przy blokadzie pliku).
+    ''' Odczytuje największe ID z pliku logu (z ponowieniami przy blokadzie pliku).
     ''' </summary>
     Public Function PobierzOstatnieUzyteIDZPliku(pelnaSciezkaPliku As String) As Integer
 
@@ -794,52 +794,25 @@ Public Class JK_Form_Status_Local
                         Exit While
                     End If
 
-                    fs.Seek(0, SeekOrigin.End)
-
-                    ' Scans backwards byte by byte from the last byte. Searching for byte 10 works
-                    ' in UTF-8 because that byte never occurs inside a multi-byte character.
-                    Dim pozycja As Long = fs.Position - 1
-                    While pozycja > 0
-
-                        fs.Position = pozycja
-                        Dim znak As Integer = fs.ReadByte()
-
-                        If znak = 10 AndAlso pozycja < fs.Length - 1 Then  ' 10 = '\n'
-                            Exit While
-                        End If
-
-                        pozycja -= 1
-                    End While
-
-                    ' No earlier newline means the file holds one line. Reading from position 0
-                    ' lets the StreamReader skip a UTF-8 byte order mark.
-                    If pozycja <= 0 Then
-                        fs.Position = 0
-                    End If
-
+                    ' Every line is read and the largest ID kept, because a line written by
+                    ' Aktualizuj_Status reuses an older ID and may be the last one.
                     Using czytnik As New StreamReader(fs, System.Text.Encoding.UTF8)
 
                         Dim zawartoscLinii As String = czytnik.ReadLine()
-
-                        If Not String.IsNullOrEmpty(zawartoscLinii) AndAlso zawartoscLinii.Trim().Length > 0 Then
+                        While zawartoscLinii IsNot Nothing
 
                             Dim indexSeparatora As Integer = zawartoscLinii.IndexOf(SEPARATOR_TEKSTOWY)
 
-                            ' The ID must be the non-empty text before the first separator.
-                            If indexSeparatora > 0 Then
-                                Dim potencjalneID As String = zawartoscLinii.Substring(0, indexSeparatora)
-                                ' On a non-numeric ID, TryParse sets ostatnieID to 0 and
-                                ' odczytaneID stays False. The file is then re-read up to 10
-                                ' times, and 0 is returned without a message.
-                                If Integer.TryParse(potencjalneID, ostatnieID) Then
-                                    odczytaneID = True
-                                End If
+                            ' The ID must be the non-empty text before the first separator. Lines
+                            ' without a numeric ID are skipped.
+                            Dim potencjalneID As Integer
+                            If indexSeparatora > 0 AndAlso Integer.TryParse(zawartoscLinii.Substring(0, indexSeparatora), potencjalneID) Then
+                                ostatnieID = Math.Max(ostatnieID, potencjalneID)
                             End If
 
-                        Else
-                            ostatnieID = 0
-                            odczytaneID = True
-                        End If
+                            zawartoscLinii = czytnik.ReadLine()
+                        End While
+                        odczytaneID = True
 
                     End Using
 
