@@ -1002,11 +1002,11 @@ Public Class JK_Form_Status_Local
 
             ' Zachowanie znacznika czasu z tekstu węzła
             Dim stareNaglowkiKomunikatu As String = ""
-            ' Any text starting with "[" and containing "]" counts as prefixed. The prefix runs up
-            ' to "]" plus one more character, e.g. "[yyyy-MM-dd HH:mm:ss] Copy" keeps "[yyyy-MM-dd
+            ' Any text starting with "[" and containing "] " counts as prefixed. The prefix runs up
+            ' to and including the first "] ", e.g. "[yyyy-MM-dd HH:mm:ss] Copy" keeps "[yyyy-MM-dd
             ' HH:mm:ss] ".
-            If wezelDoAktualizacji.Text.StartsWith("[") AndAlso wezelDoAktualizacji.Text.Contains("]") Then
-                stareNaglowkiKomunikatu = wezelDoAktualizacji.Text.Substring(0, wezelDoAktualizacji.Text.IndexOf("]") + 2)
+            If wezelDoAktualizacji.Text.StartsWith("[") AndAlso wezelDoAktualizacji.Text.Contains("] ") Then
+                stareNaglowkiKomunikatu = wezelDoAktualizacji.Text.Substring(0, wezelDoAktualizacji.Text.IndexOf("] ") + 2)
             Else
                 stareNaglowkiKomunikatu = $"[{czasAktualizacji}] "
             End If
@@ -1024,7 +1024,7 @@ Public Class JK_Form_Status_Local
             ' prefix), so a reload puts the updated entry back into that group.
             If wezelDoAktualizacji.Parent IsNot Nothing Then
                 historiaPoprzednika = wezelDoAktualizacji.Parent.Text
-                If historiaPoprzednika.StartsWith("[") AndAlso historiaPoprzednika.Contains("]") Then historiaPoprzednika = historiaPoprzednika.Substring(historiaPoprzednika.IndexOf("]") + 2)
+                If historiaPoprzednika.StartsWith("[") AndAlso historiaPoprzednika.Contains("] ") Then historiaPoprzednika = historiaPoprzednika.Substring(historiaPoprzednika.IndexOf("] ") + 2)
             End If
         End If
 
