@@ -872,6 +872,8 @@ Public Class JK_Form_Status_Local
             Else
                 LadujPlikiTekstoweDoTreeView(1)
             End If
+        ElseIf CheckBox_PokazOstrzezenia.Checked Then
+            LadujPlikiTekstoweDoTreeView(2)
         End If
 
         If Not CheckBox_PokazAll.Checked And Not CheckBox_PokazBledy.Checked And Not CheckBox_PokazOstrzezenia.Checked Then
@@ -889,6 +891,8 @@ Public Class JK_Form_Status_Local
             Else
                 LadujPlikiTekstoweDoTreeView(2)
             End If
+        ElseIf CheckBox_PokazBledy.Checked Then
+            LadujPlikiTekstoweDoTreeView(1)
         End If
 
         If Not CheckBox_PokazAll.Checked And Not CheckBox_PokazBledy.Checked And Not CheckBox_PokazOstrzezenia.Checked Then
