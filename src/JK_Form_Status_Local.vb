@@ -927,15 +927,15 @@ Public Class JK_Form_Status_Local
 
             Button_Ukryj_Pokaz.Image = My.Resources.Zwin_16x16
 
-            ' "Show all" is checked first, then errors, then warnings. -12 is used only when none
-            ' is checked.
+            ' "Show all" is checked first, then errors alone, then warnings alone. -12 is used when
+            ' errors and warnings are both checked, or none is.
             If CheckBox_PokazAll.Checked Then
                 LadujPlikiTekstoweDoTreeView(-1)
 
-            ElseIf CheckBox_PokazBledy.Checked Then
+            ElseIf CheckBox_PokazBledy.Checked AndAlso Not CheckBox_PokazOstrzezenia.Checked Then
                 LadujPlikiTekstoweDoTreeView(1)
 
-            ElseIf CheckBox_PokazOstrzezenia.Checked Then
+            ElseIf CheckBox_PokazOstrzezenia.Checked AndAlso Not CheckBox_PokazBledy.Checked Then
                 LadujPlikiTekstoweDoTreeView(2)
             Else
                 LadujPlikiTekstoweDoTreeView(-12)
