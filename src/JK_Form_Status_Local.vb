@@ -974,10 +974,10 @@ Public Class JK_Form_Status_Local
         If CheckBox_PokazAll.Checked Then
             LadujPlikiTekstoweDoTreeView(-1)
 
-        ElseIf CheckBox_PokazBledy.Checked Then
+        ElseIf CheckBox_PokazBledy.Checked AndAlso Not CheckBox_PokazOstrzezenia.Checked Then
             LadujPlikiTekstoweDoTreeView(1)
 
-        ElseIf CheckBox_PokazOstrzezenia.Checked Then
+        ElseIf CheckBox_PokazOstrzezenia.Checked AndAlso Not CheckBox_PokazBledy.Checked Then
             LadujPlikiTekstoweDoTreeView(2)
         Else
             LadujPlikiTekstoweDoTreeView(-12)
