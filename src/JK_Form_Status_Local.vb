@@ -413,9 +413,11 @@ Public Class JK_Form_Status_Local
     End Sub
 
     ' Rekurencyjne wyszukiwanie liścia lub grupy po tekście
+    ' A node loaded from the file or updated shows its text after a "[yyyy-MM-dd HH:mm:ss] "
+    ' prefix; the text after the prefix is matched too.
     Private Function ZnajdzWezelPoTekscie(nodes As TreeNodeCollection, tekstDoZnalezienia As String) As TreeNode
         For Each wezel As TreeNode In nodes
-            If wezel.Text = tekstDoZnalezienia Then
+            If wezel.Text = tekstDoZnalezienia OrElse (wezel.Text.StartsWith("[") AndAlso wezel.Text.Contains("] ") AndAlso wezel.Text.Substring(wezel.Text.IndexOf("] ") + 2) = tekstDoZnalezienia) Then
                 Return wezel
             End If
             Dim znaleziony As TreeNode = ZnajdzWezelPoTekscie(wezel.Nodes, tekstDoZnalezienia)
