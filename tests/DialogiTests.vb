@@ -457,7 +457,8 @@ Public Class DialogiTests
 
     ''' <summary>
     ''' JK_Form_Status_Local writes each message to this run's log file; a message with a header
-    ''' goes under the message of that text, and the error filter rebuilds the tree from the file.
+    ''' goes under the message of that text, also after a reload, and the error and warning
+    ''' filters, alone or together, rebuild the tree from the file.
     ''' </summary>
     <Fact>
     Public Sub Status_Local_logs_to_the_file_and_filters_errors_from_it()
@@ -497,6 +498,22 @@ Public Class DialogiTests
                 Assert.Equal(1, Module_Form_Status.Form_Status_Bledow)
                 Assert.Equal(1, Module_Form_Status.Form_Status_Ostrzezen)
 
+                ' Unchecking errors leaves warnings only; showing the list again keeps errors and
+                ' warnings both.
+                Dim nazwy = Function() f.TreeView1.Nodes.Find(import_.ToString, False).Single().Nodes.Cast(Of TreeNode)().Select(Function(n) n.Name)
+                f.CheckBox_PokazOstrzezenia.Checked = True
+                f.CheckBox_PokazBledy.Checked = False
+                Assert.Equal({nip.ToString}, nazwy())
+                f.CheckBox_PokazBledy.Checked = True
+                Okna.Kliknij(f, "Button_Ukryj_Pokaz") : Okna.Kliknij(f, "Button_Ukryj_Pokaz")
+                Assert.Equal({brak.ToString, nip.ToString}, nazwy())
+                Okna.Kliknij(f, "Button_Ukryj_Pokaz") : Okna.Kliknij(f, "Button_pokazListe")
+                Assert.Equal({brak.ToString, nip.ToString}, nazwy())
+                ' A message logged after the reload goes under the reloaded message of its header.
+                Dim brak3 = f.ZapiszKomunikatDoPlikuTekstowego("#CBrak kontrahenta FV/3", "Import faktur")
+                Application.DoEvents()
+                Assert.Equal(import_.ToString, f.TreeView1.Nodes.Find(brak3.ToString, True).Single().Parent?.Name)
+
                 f.Close()
             End Using
         Finally
@@ -511,7 +528,8 @@ Public Class DialogiTests
 
     ''' <summary>
     ''' Aktualizuj_Status marks a message done; rebuilding the tree from the log (as the filters do)
-    ''' keeps the updated message in its group, also for a group whose text has line breaks.
+    ''' keeps the updated message in its group, also for a group whose text has line breaks or
+    ''' square brackets. The next run's ID counter starts above every ID in the log.
     ''' </summary>
     <Fact>
     Public Sub Status_Local_keeps_an_updated_message_in_its_group_after_reloading()
@@ -548,6 +566,20 @@ Public Class DialogiTests
                 Dim wyslane As TreeNode = f.TreeView1.Nodes.Find(wyslano.ToString, True).Single()
                 Assert.Equal(eksport.ToString, wyslane.Parent.Name)
                 Assert.EndsWith("] Eksport" & Environment.NewLine & "FV/1", wyslane.Parent.Text)
+
+                ' A message in square brackets, and a message under it, can be updated; update lines
+                ' ending the log do not take the next run's ID counter back to an ID in use.
+                Dim fv3 = f.ZapiszKomunikatDoPlikuTekstowego("#S[FV/3]", "")
+                Dim zapis3 = f.ZapiszKomunikatDoPlikuTekstowego("#SZapisuję FV/3", "[FV/3]")
+                Application.DoEvents()
+                f.Aktualizuj_Status(zapis3, "Zapisano FV/3")
+                f.Aktualizuj_Status(fv3, "[FV/3] zapisana")
+                Assert.EndsWith("] [FV/3] zapisana", f.TreeView1.Nodes.Find(fv3.ToString, True).Single().Text)
+                start = Now
+                Do Until IO.File.Exists(plik) AndAlso IO.File.ReadAllLines(plik).Length = 9 OrElse (Now - start).TotalSeconds > 5
+                    Threading.Thread.Sleep(50)
+                Loop
+                Assert.Equal(zapis3, f.PobierzOstatnieUzyteIDZPliku(plik))
                 f.Close()
             End Using
         Finally
