@@ -394,22 +394,24 @@ Public Module Module_JK_JPK_VAT3
 
                                 End If
 
-                                ' A rate matching none of these cases writes no K_ element for the
-                                ' row. Its VAT still counts in the total below.
+                                ' A rate between the listed ones goes to the nearest of them, as a
+                                ' rate derived from small rounded amounts is skewed: 0.01 VAT on
+                                ' 0.10 net gives 10, written as 8%. Only a negative rate writes no
+                                ' K_ element for the row.
                                 Select Case vat
 
                                     Case 0 ' 0%
                                         swEtykieta.WriteLine("<tns:K_13>" & Math.Round(CDbl(JK_Null(id_row.Item(_Pole_Netto), 0).ToString.Replace(".", ",")), 2, MidpointRounding.AwayFromZero).ToString.Replace(",", ".") & "</tns:K_13>")
 
-                                    Case 5 ' 5%
+                                    Case 1 To 6 ' 5%
                                         swEtykieta.WriteLine("<tns:K_15>" & Math.Round(CDbl(JK_Null(id_row.Item(_Pole_Netto), 0).ToString.Replace(".", ",")), 2, MidpointRounding.AwayFromZero).ToString.Replace(",", ".") & "</tns:K_15>")
                                         swEtykieta.WriteLine("<tns:K_16>" & Math.Round(CDbl(JK_Null(id_row.Item(_Pole_Vat), 0).ToString.Replace(".", ",")), 2, MidpointRounding.AwayFromZero).ToString.Replace(",", ".") & "</tns:K_16>")
 
-                                    Case 7, 8 ' 7% lub 8%
+                                    Case 7 To 15 ' 7% lub 8%
                                         swEtykieta.WriteLine("<tns:K_17>" & Math.Round(CDbl(JK_Null(id_row.Item(_Pole_Netto), 0).ToString.Replace(".", ",")), 2, MidpointRounding.AwayFromZero).ToString.Replace(",", ".") & "</tns:K_17>")
                                         swEtykieta.WriteLine("<tns:K_18>" & Math.Round(CDbl(JK_Null(id_row.Item(_Pole_Vat), 0).ToString.Replace(".", ",")), 2, MidpointRounding.AwayFromZero).ToString.Replace(",", ".") & "</tns:K_18>")
 
-                                    Case 22, 23 ' 22% lub 23%
+                                    Case Is >= 16 ' 22% lub 23%
                                         swEtykieta.WriteLine("<tns:K_19>" & Math.Round(CDbl(JK_Null(id_row.Item(_Pole_Netto), 0).ToString.Replace(".", ",")), 2, MidpointRounding.AwayFromZero).ToString.Replace(",", ".") & "</tns:K_19>")
                                         swEtykieta.WriteLine("<tns:K_20>" & Math.Round(CDbl(JK_Null(id_row.Item(_Pole_Vat), 0).ToString.Replace(".", ",")), 2, MidpointRounding.AwayFromZero).ToString.Replace(",", ".") & "</tns:K_20>")
 

@@ -100,6 +100,8 @@ Public Class JPK_VAT3Tests
         t.Rows.Add("Moja Firma", "FV/2/2024", "31.01.2024", "50.50", "2.53", "1234563218", "", "Jan", "Nowak", "Kraków", "")
         t.Rows.Add("Moja Firma", "FV/3/2024", "13.02.2024", "100.00", "23.00", "1234563218", "Po okresie", "", "", "", "")
         t.Rows.Add("Moja Firma", "FV/4/2024", "20.01.2024", "10.00", "0.00", "1234563218", "Bez VAT", "", "", "", "")
+        ' 8% of 0.10 rounds to 0.01, so VAT / net gives 10%, which is no listed rate.
+        t.Rows.Add("Moja Firma", "FV/5/2024", "21.01.2024", "0.10", "0.01", "1234563218", "Drobne", "", "", "", "")
 
         ' Receipts (rows without a NIP) are skipped; the rate comes from VAT / net.
         Dim xml As XDocument = Eksportuj(Sub(f) JK_JPK_VAT3_Zapisz_PLIK_Jedna_Stawka_VAT(True, f, "2024-01-01", "2024-01-31", "styczeń", t,
@@ -107,7 +109,7 @@ Public Class JPK_VAT3Tests
 
         Assert.Equal("Moja Firma", xml.Root.Element(tns + "Podmiot1").Element(tns + "PelnaNazwa").Value)
         Dim wiersze = xml.Root.Elements(tns + "SprzedazWiersz").ToList()
-        Assert.Equal({"FV/1/2024", "FV/2/2024"}, wiersze.Select(Function(w) w.Element(tns + "DowodSprzedazy").Value))
+        Assert.Equal({"FV/1/2024", "FV/2/2024", "FV/5/2024"}, wiersze.Select(Function(w) w.Element(tns + "DowodSprzedazy").Value))
 
         Assert.Equal("526-025-02-74", wiersze(0).Element(tns + "NrKontrahenta").Value)
         Assert.Equal("Kowalski   Syn", wiersze(0).Element(tns + "NazwaKontrahenta").Value)
@@ -120,10 +122,12 @@ Public Class JPK_VAT3Tests
         Assert.Equal("50.5", wiersze(1).Element(tns + "K_15").Value)
         Assert.Equal("2.53", wiersze(1).Element(tns + "K_16").Value)
         Assert.Null(wiersze(1).Element(tns + "K_19"))
+        Assert.Equal("0.1", wiersze(2).Element(tns + "K_17")?.Value)
+        Assert.Equal("0.01", wiersze(2).Element(tns + "K_18")?.Value)
 
         Dim ctrl As XElement = xml.Root.Element(tns + "SprzedazCtrl")
-        Assert.Equal("2", ctrl.Element(tns + "LiczbaWierszySprzedazy").Value)
-        Assert.Equal("25.53", ctrl.Element(tns + "PodatekNalezny").Value)
+        Assert.Equal("3", ctrl.Element(tns + "LiczbaWierszySprzedazy").Value)
+        Assert.Equal("25.54", ctrl.Element(tns + "PodatekNalezny").Value)
     End Sub
 
     <Fact>
