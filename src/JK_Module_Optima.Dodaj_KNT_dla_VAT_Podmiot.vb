@@ -133,8 +133,8 @@ Partial Public Module JK_Module_Optima
                         Return _JK_OPT_Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_KntID = " & KntKartoteka.id & " ")
                     End Try
                 Catch ex As Exception
-                    Form_Status_Dodaj_Opis("#PBłąd dodawania kontrahenta: " & _Podmiot.Nazwa1 & " , NIP: " & KntKartoteka.NipE & "|Użyję kontrahenta: !NIEOKREŚLONY!")
-                    Form_StatusTree_Opis_AddNew(_TN_Status.Blad, "Błąd dodawania kontrahenta: " & _Podmiot.Nazwa1 & " , NIP: " & KntKartoteka.NipE & "|Użyję kontrahenta: !NIEOKREŚLONY!", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Czerwony, _TN_Poziom.Top_of_Top)
+                    Form_Status_Dodaj_Opis("#PBłąd dodawania kontrahenta: " & _Podmiot.Nazwa1 & " , NIP: " & _Podmiot.Nip_Kraj & _Podmiot.Nip & "|Użyję kontrahenta: !NIEOKREŚLONY!")
+                    Form_StatusTree_Opis_AddNew(_TN_Status.Blad, "Błąd dodawania kontrahenta: " & _Podmiot.Nazwa1 & " , NIP: " & _Podmiot.Nip_Kraj & _Podmiot.Nip & "|Użyję kontrahenta: !NIEOKREŚLONY!", _TN_Poziom.Current_Node, -1, _TN_Image.Uwaga, False, _Tlo.Czerwony, _TN_Poziom.Top_of_Top)
                     Return JK_OPT_Dodaj_KNT_dla_VAT(JK_OPT_Login, JK_OPT_Sesja, _DokumentVAT_CDN, True, _Podmiot)
                 End Try
             End If

@@ -174,6 +174,21 @@ Public Class OptimaKontrahenciTests
     End Sub
 
     <Fact>
+    Public Sub VAT_document_keeps_the_unspecified_contractor_when_no_session_can_be_opened()
+        Assert.True(Zaloguj())
+        Dim Dokument As Object = JK_Module_Optima.JK_OPT_Sesja.CreateObject("CDN.RejestryVAT").AddNew
+        ' The operator's login has ended: a session of it can no longer be opened.
+        Dim Login As Object = JK_Module_Optima.JK_OPT_Login
+        JK_Module_Optima.Wylogowanie(Nothing, True)
+
+        Dim Knt As Object = JK_Module_Optima.JK_OPT_Dodaj_KNT_dla_VAT(Login, JK_Module_Optima.JK_OPT_Sesja, Dokument, False, Podmiot("", "PL", "5260250274", "Firma Sp. z o.o."))
+
+        Assert.Equal(1, Knt.ID)
+        Assert.Equal(1, Dokument.PodID)
+        Assert.Equal("Firma Sp. z o.o.", Dokument.Nazwa1)
+    End Sub
+
+    <Fact>
     Public Sub Party_and_payer_data_are_set_on_a_VAT_document()
         Assert.True(Zaloguj())
         Dim Dokument As Object = JK_Module_Optima.JK_OPT_Sesja.CreateObject("CDN.RejestryVAT").AddNew
