@@ -130,6 +130,9 @@ Partial Public Module JK_Module_Optima
                     ' This is the ID of the last line added. With an empty list, Pozycja_Dokumentu
                     ' is still Nothing, so reading ID throws, and the catch below returns -1.
                     Wynik.new_ID = Pozycja_Dokumentu.ID
+                    ' A product missing after earlier lines were added stops the import too, so the
+                    ' result reports the failure instead of the lines added so far.
+                    If Czy_sie_udało = False Then Wynik.za = "#CNie znalazłem towaru! Przerwano import." : Wynik.new_ID = -1
                 Else
                     Wynik.za = "#CDokument NIE jest w BUFORZE!"
                     Wynik.new_ID = -1

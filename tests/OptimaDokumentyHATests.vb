@@ -152,6 +152,7 @@ Public Class OptimaDokumentyHATests
         Assert.Equal(Element.ID, Wynik.new_ID)
         Assert.Equal("t", Element.JM)
         Assert.Equal(2.5, Element.IloscJM)
+
     End Sub
 
     <Fact>
@@ -168,6 +169,12 @@ Public Class OptimaDokumentyHATests
         Assert.Equal(-1, Wynik.new_ID)
         Assert.StartsWith("#CBłąd (dodaj_pozycje_dokumentuHA)", Wynik.za)
         Assert.Contains("dodaj_pozycje_dokumentuHA", Komunikat)
+
+        ' Unknown after a known one: the import stops there and is reported as failed too.
+        Wynik = New JK_Module_Optima.JK_OPT_przeksztalczenia_dokumentow().dodaj_pozycje_dokumentuHA(JK_Module_Optima.JK_OPT_Sesja, Nowa_Faktura(),
+            {New JK_Struktury.Dokument_HA_Class.Pozycja_HA With {.KodTowaru = "T1", .Ilosc = 1}, New JK_Struktury.Dokument_HA_Class.Pozycja_HA With {.KodTowaru = "XX", .Ilosc = 1}})
+        Assert.Equal(-1, Wynik.new_ID)
+        Assert.StartsWith("#C", Wynik.za)
     End Sub
 
     <Fact>
