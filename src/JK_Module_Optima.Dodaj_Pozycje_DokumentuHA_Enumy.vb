@@ -52,8 +52,9 @@ Partial Public Module JK_Module_Optima
                             ' Apostrophes are doubled so a product code containing one stays a
                             ' single literal inside the filter text. A failed lookup is caught
                             ' here and stops the loop, so no further lines are added after the
-                            ' first missing product.
-                            t = Towar.Item("Twr_Kod = '" & Replace(pozycja.KodTowaru, "'", "''") & "'")
+                            ' first missing product. A line given by product ID is not looked up
+                            ' by its code, as the ID takes precedence below.
+                            If pozycja.TwrID = 0 Then t = Towar.Item("Twr_Kod = '" & Replace(pozycja.KodTowaru, "'", "''") & "'")
                         Catch ex As Exception
                             Form_Status_Dodaj_Opis("#C     nie znalazłem towaru: " & pozycja.KodTowaru & " ; Przerywam import!", False, "", False, False)
                             Czy_sie_udało = False : Exit For

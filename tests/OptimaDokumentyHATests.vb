@@ -153,6 +153,10 @@ Public Class OptimaDokumentyHATests
         Assert.Equal("t", Element.JM)
         Assert.Equal(2.5, Element.IloscJM)
 
+        ' A position given by the product's ID, with no code, takes that product.
+        Dim Po_ID As New JK_Struktury.Dokument_HA_Class.Pozycja_HA With {.TwrID = Wiersze("SELECT Twr_TwrID FROM CDN.Towary WHERE Twr_Kod = 'T1'")(0)(0), .KodTowaru = "", .Ilosc = 1}
+        Assert.Equal("Dodano pozycje dokumentu.", New JK_Module_Optima.JK_OPT_przeksztalczenia_dokumentow().dodaj_pozycje_dokumentuHA(JK_Module_Optima.JK_OPT_Sesja, Dokument, {Po_ID}).za)
+        Assert.Equal("T1", CType(Dokument, CDN.DokumentHaMag).Elementy.Lista(1).TowarKod)
     End Sub
 
     <Fact>
