@@ -142,34 +142,36 @@ Partial Public Module JK_Module_Optima
 
             ' False fills the buyer fields and True fills the payer fields.
             If _Czy_Platnik = False Then
-                rDokument_VAT.Nazwa1 = _Podmiot.Nazwa1.ToString.Trim
-                rDokument_VAT.Nazwa2 = _Podmiot.Nazwa2.ToString.Trim
-                rDokument_VAT.Nazwa3 = _Podmiot.Nazwa3.ToString.Trim
-                rDokument_VAT.PodAdres.Ulica = _Podmiot.Adres.Ulica.ToString.Trim
-                rDokument_VAT.PodAdres.NrDomu = _Podmiot.Adres.NrDomu.ToString.Trim
-                rDokument_VAT.PodAdres.NrLokalu = _Podmiot.Adres.NrLokalu.ToString.Trim
-                rDokument_VAT.PodAdres.KodPocztowyZKreska = _Podmiot.Adres.KodPocztowy.ToString.Trim
-                rDokument_VAT.PodAdres.Miasto = _Podmiot.Adres.Miasto.ToString.Trim
-                rDokument_VAT.PodAdres.Kraj = _Podmiot.Adres.Kraj.ToString.Trim
-                rDokument_VAT.PodAdres.Dodatkowe = _Podmiot.Adres.AdresDodatkowy.ToString.Trim
+                rDokument_VAT.Nazwa1 = If(_Podmiot.Nazwa1, "").Trim
+                rDokument_VAT.Nazwa2 = If(_Podmiot.Nazwa2, "").Trim
+                rDokument_VAT.Nazwa3 = If(_Podmiot.Nazwa3, "").Trim
+                rDokument_VAT.PodAdres.Ulica = If(_Podmiot.Adres.Ulica, "").Trim
+                rDokument_VAT.PodAdres.NrDomu = If(_Podmiot.Adres.NrDomu, "").Trim
+                rDokument_VAT.PodAdres.NrLokalu = If(_Podmiot.Adres.NrLokalu, "").Trim
+                rDokument_VAT.PodAdres.KodPocztowyZKreska = If(_Podmiot.Adres.KodPocztowy, "").Trim
+                rDokument_VAT.PodAdres.Miasto = If(_Podmiot.Adres.Miasto, "").Trim
+                rDokument_VAT.PodAdres.Kraj = If(_Podmiot.Adres.Kraj, "").Trim
+                rDokument_VAT.PodAdres.Dodatkowe = If(_Podmiot.Adres.AdresDodatkowy, "").Trim
             Else
-                rDokument_VAT.PlatnikNazwa1 = _Podmiot.Nazwa1.ToString.Trim
-                rDokument_VAT.PlatnikNazwa2 = _Podmiot.Nazwa2.ToString.Trim
-                rDokument_VAT.PlatnikNazwa3 = _Podmiot.Nazwa3.ToString.Trim
-                rDokument_VAT.PlatnikAdres.Ulica = _Podmiot.Adres.Ulica.ToString.Trim
-                rDokument_VAT.PlatnikAdres.NrDomu = _Podmiot.Adres.NrDomu.ToString.Trim
-                rDokument_VAT.PlatnikAdres.NrLokalu = _Podmiot.Adres.NrLokalu.ToString.Trim
-                rDokument_VAT.PlatnikAdres.KodPocztowyZKreska = _Podmiot.Adres.KodPocztowy.ToString.Trim
-                rDokument_VAT.PlatnikAdres.Miasto = _Podmiot.Adres.Miasto.ToString.Trim
-                rDokument_VAT.PlatnikAdres.Kraj = _Podmiot.Adres.Kraj.ToString.Trim
-                rDokument_VAT.PlatnikAdres.Dodatkowe = _Podmiot.Adres.AdresDodatkowy.ToString.Trim
+                rDokument_VAT.PlatnikNazwa1 = If(_Podmiot.Nazwa1, "").Trim
+                rDokument_VAT.PlatnikNazwa2 = If(_Podmiot.Nazwa2, "").Trim
+                rDokument_VAT.PlatnikNazwa3 = If(_Podmiot.Nazwa3, "").Trim
+                rDokument_VAT.PlatnikAdres.Ulica = If(_Podmiot.Adres.Ulica, "").Trim
+                rDokument_VAT.PlatnikAdres.NrDomu = If(_Podmiot.Adres.NrDomu, "").Trim
+                rDokument_VAT.PlatnikAdres.NrLokalu = If(_Podmiot.Adres.NrLokalu, "").Trim
+                rDokument_VAT.PlatnikAdres.KodPocztowyZKreska = If(_Podmiot.Adres.KodPocztowy, "").Trim
+                rDokument_VAT.PlatnikAdres.Miasto = If(_Podmiot.Adres.Miasto, "").Trim
+                rDokument_VAT.PlatnikAdres.Kraj = If(_Podmiot.Adres.Kraj, "").Trim
+                rDokument_VAT.PlatnikAdres.Dodatkowe = If(_Podmiot.Adres.AdresDodatkowy, "").Trim
             End If
+            Return True
 
         Catch ex As Exception
 
-            ' Exceptions are swallowed, so fields assigned before the failure stay set on the
-            ' document. Nazwa1 to Nazwa3 and the address fields throw here when they are Nothing.
-            oo()
+            ' Fields assigned before the failure stay set on the document; a missing name part or
+            ' address field is filled in as empty and does not fail.
+            Module_Form_Status.Form_Status_Dodaj_Opis("#PBłąd (JK_OPT_Podstaw_dane_Podmiotu_dla_VAT) " & ex.Message, False, "", False, False)
+            Return False
 
         End Try
 

@@ -194,9 +194,12 @@ Public Class OptimaKontrahenciTests
         Dim Dokument As Object = JK_Module_Optima.JK_OPT_Sesja.CreateObject("CDN.RejestryVAT").AddNew
         Dim Platnik = Podmiot("", "PL", "1234563218", "Płatnik S.A.")
         Platnik.Adres.Miasto = "Kraków"
+        ' A payer with no second name part and no additional address.
+        Platnik.Nazwa2 = Nothing
+        Platnik.Adres.AdresDodatkowy = Nothing
 
-        JK_Module_Optima.JK_OPT_Podstaw_dane_Podmiotu_dla_VAT(Dokument, Podmiot("", "PL", "5260250274", "Nabywca Sp. z o.o."), False)
-        JK_Module_Optima.JK_OPT_Podstaw_dane_Podmiotu_dla_VAT(Dokument, Platnik, True)
+        Assert.True(JK_Module_Optima.JK_OPT_Podstaw_dane_Podmiotu_dla_VAT(Dokument, Podmiot("", "PL", "5260250274", "Nabywca Sp. z o.o."), False))
+        Assert.True(JK_Module_Optima.JK_OPT_Podstaw_dane_Podmiotu_dla_VAT(Dokument, Platnik, True))
         JK_Module_Optima.JK_OPT_Sesja.Save()
 
         Dim Zapisany As DataRow = Assert.Single(Wiersze("SELECT * FROM CDN.VatNag").Cast(Of DataRow))
