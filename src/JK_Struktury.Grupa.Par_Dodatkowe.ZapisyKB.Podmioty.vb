@@ -441,11 +441,7 @@ Partial Public Class JK_Struktury
             Kontrahent = 1
             Bank = 2
             Pracownik = 3
-            ''' <summary>
-            ''' Shares the value 3 with Pracownik, so a stored or compared value cannot tell an
-            ''' employee from a partner.
-            ''' </summary>
-            Wspolnik = 3   'Używane w przypadku pracownik vs wspólnik spółki dla Wypłat HA
+            Wspolnik = 4   'Używane w przypadku pracownik vs wspólnik spółki dla Wypłat HA
             Urzad = 5
         End Enum
 
