@@ -9,17 +9,17 @@ Imports System.Net.Mail
 ''' Setup dialog. Each field is filled from this application's own registry key first, then from the
 ''' first matching key found in other applications, and only then from a built-in default. Saving is
 ''' allowed only after the user has opened both the Powiadomienia tab and the Dodatkowe parametry
-''' tab.
+''' tab, except on the AUTOINSTALL start, which saves without a user.
 ''' </summary>
 Public Class JK_Form_Log_Serwer
     ''' <summary>
-    ''' Set only by TabControl1_SelectedIndexChanged. Until it is True, both the test button and the
-    ''' save button just switch to the Dodatkowe parametry tab.
+    ''' Set by TabControl1_SelectedIndexChanged, and by Load before the AUTOINSTALL save. Until it
+    ''' is True, both the test button and the save button just switch to the Dodatkowe parametry tab.
     ''' </summary>
     Private Czy_Byly_DodatkoweParametry As Boolean = False
     ''' <summary>
-    ''' Set only by TabControl1_SelectedIndexChanged. Until it is True, both the test button and the
-    ''' save button just switch to the Powiadomienia tab.
+    ''' Set by TabControl1_SelectedIndexChanged, and by Load before the AUTOINSTALL save. Until it
+    ''' is True, both the test button and the save button just switch to the Powiadomienia tab.
     ''' </summary>
     Private Czy_Byly_Powiadomienia As Boolean = False
     Private Sub Form_Log_Serwer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -355,13 +355,16 @@ Public Class JK_Form_Log_Serwer
 
         ' With the AUTOINSTALL command line, the connection is tested passing False where the
         ' button passes True, and the save handler is then called directly. A direct call ignores
-        ' Button_Zapisz.Enabled, but the handler's own tab and address checks still apply.
+        ' Button_Zapisz.Enabled, and no user visits the tabs, so both tab flags are set first; the
+        ' handler's own address check still applies.
         If _Czy_Jest_SQL AndAlso Command() = "AUTOINSTALL" Then
             JK_ProgressBar1.Visible = True
             JK_ProgressBar1.Refresh()
             Me.Refresh()
             Me.Button_Zapisz.Enabled = Ustal_Connection_TEST(Me.TextBox_Serwer.Text.Trim, Me.RadioButton_NT.Checked, Me.TextBox_User.Text.Trim, Me.TextBox_Haslo.Text.Trim, Me.TextBox_Baza.Text.Trim, Me.TextBox_Baza_KNF.Text.Trim, False, Me.TextBox_Baza_Akronim.Text.Trim)
             JK_ProgressBar1.Visible = False
+            Czy_Byly_Powiadomienia = True
+            Czy_Byly_DodatkoweParametry = True
             Button_Zapisz_Click(sender, e)
             Exit Sub
         End If
