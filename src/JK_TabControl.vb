@@ -29,8 +29,8 @@ Public Class JK_TabControl
     End Sub
 
     ''' <summary>
-    ''' Hiding the checked page first checks the first other visible, unchecked page. If there is
-    ''' none, the page stays visible.
+    ''' Hiding the checked page first checks the first other visible, unchecked page and shows its
+    ''' panel. If there is none, the page stays visible.
     ''' </summary>
     Public Sub JK_TabControl_Page_Visibled(_TabIndex As Integer, _Visibled As Boolean)
         If _Visibled = True Then
@@ -40,6 +40,7 @@ Public Class JK_TabControl
                 For Each TabPage In JK_TabControl_TabPages
                     If TabPage.RadioButton.Visible = True And TabPage.RadioButton.Checked = False Then
                         TabPage.RadioButton.Checked = True
+                        RadioButton_Click(TabPage.RadioButton, EventArgs.Empty)
                         JK_TabControl_TabPages(_TabIndex).RadioButton.Visible = False
                         Return
                     End If

@@ -118,6 +118,9 @@ Public Class KontrolkiTests
         Assert.False(druga.RadioButton.Visible)
         Assert.False(druga.RadioButton.Checked)
         Assert.True(t.JK_TabControl_TabPages(0).RadioButton.Checked OrElse t.JK_TabControl_TabPages(2).RadioButton.Checked)
+        ' The page checked in its place shows its panel, and the hidden page's panel goes.
+        Assert.False(druga.Panel.Visible)
+        Assert.True(t.JK_TabControl_TabPages.Single(Function(p) p.RadioButton.Checked).Panel.Visible)
     End Sub
 
     ''' <summary>Stands for the window that owns a JK_Panel and takes its messages.</summary>
