@@ -198,6 +198,9 @@ Friend Class JK_DGV_SubDGV_Cell
 
                 Call OdswiezDane(rowIndex, Me.ColumnIndex)
 
+                ' Placed in the cell as CellPainting places it on later paints: one pixel less than
+                ' the cell on each axis.
+                __DataGridView.Bounds = New Rectangle(cellBounds.X, cellBounds.Y, cellBounds.Width - 1, cellBounds.Height - 1)
                 Me.DataGridView.Controls.Add(__DataGridView)
                 __DataGridView.Visible = True
 

@@ -74,7 +74,7 @@ Public Class Grid_SQLTests
         S.Wykonaj(SqlSerwer.Baza_Firmy, "IF OBJECT_ID('dbo.Test_Grid_Dokumenty') IS NOT NULL DROP TABLE dbo.Test_Grid_Dokumenty")
         S.Wykonaj(SqlSerwer.Baza_Firmy, "IF OBJECT_ID('dbo.Test_Grid_Pozycje') IS NOT NULL DROP TABLE dbo.Test_Grid_Pozycje")
         S.Wykonaj(SqlSerwer.Baza_Firmy, "CREATE TABLE dbo.Test_Grid_Dokumenty (Numer nvarchar(20) NOT NULL, Pozycje int NOT NULL)")
-        S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO dbo.Test_Grid_Dokumenty (Numer, Pozycje) VALUES ('FA/1', 2), ('FA/2', 1)")
+        S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO dbo.Test_Grid_Dokumenty (Numer, Pozycje) VALUES ('FA/1', 2), ('FA/2', 1)" & String.Concat(Enumerable.Range(3, 12).Select(Function(i) ", ('FB/" & i & "', 0)")))
         S.Wykonaj(SqlSerwer.Baza_Firmy, "CREATE TABLE dbo.Test_Grid_Pozycje (Numer nvarchar(20) NOT NULL, Towar nvarchar(50) NOT NULL)")
         S.Wykonaj(SqlSerwer.Baza_Firmy, "INSERT INTO dbo.Test_Grid_Pozycje (Numer, Towar) VALUES ('FA/1', 'śruba'), ('FA/1', 'nakrętka'), ('FA/2', 'O''Ring')")
         ' The column "Pozycje" shows in each row a sub-grid of the document's items: the rows of
@@ -102,6 +102,13 @@ Public Class Grid_SQLTests
                              End Function
                 Assert.Equal({"nakrętka", "śruba"}, towary(0))
                 Assert.Equal({"O'Ring"}, towary(1))
+                ' When the grid grows, the rows it shows for the first time get their sub-grids inside their cells at once.
+                Dim poza_komorka As New List(Of String)
+                AddHandler o.DGV.ControlAdded, Sub(z, e) If Not o.DGV.GetCellDisplayRectangle(kol, CInt(e.Control.Name.Split("_"c)(1)), False).Contains(e.Control.Bounds) Then poza_komorka.Add(e.Control.Name)
+                o.DGV.Height = 600
+                o.DGV.Refresh()
+                Assert.True(o.DGV.Controls.ContainsKey("SubDGV_" & (o.DGV.Rows.Count - 1) & "_" & kol))
+                Assert.Empty(poza_komorka)
                 Assert.Empty(Komunikaty)
             Finally
                 GridTests.Wyczysc_Rejestr(o.F.Name)
