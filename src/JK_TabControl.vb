@@ -53,10 +53,11 @@ Public Class JK_TabControl
 
     ''' <summary>
     ''' All buttons share FlowLayoutPanel, so checking one unchecks the rest. Panels follow Checked
-    ''' only in RadioButton_Click.
+    ''' only in RadioButton_Click, which is called here too.
     ''' </summary>
     Public Sub JK_TabControl_Page_Select(_TabIndex As Integer)
         JK_TabControl_TabPages(_TabIndex).RadioButton.Checked = True
+        RadioButton_Click(JK_TabControl_TabPages(_TabIndex).RadioButton, EventArgs.Empty)
     End Sub
 
     ''' <summary>

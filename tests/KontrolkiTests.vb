@@ -121,6 +121,10 @@ Public Class KontrolkiTests
         ' The page checked in its place shows its panel, and the hidden page's panel goes.
         Assert.False(druga.Panel.Visible)
         Assert.True(t.JK_TabControl_TabPages.Single(Function(p) p.RadioButton.Checked).Panel.Visible)
+        ' A page chosen from code shows its panel in place of the one shown before.
+        t.JK_TabControl_Page_Select(2)
+        Assert.True(t.JK_TabControl_TabPages(2).Panel.Visible)
+        Assert.False(t.JK_TabControl_TabPages(0).Panel.Visible)
     End Sub
 
     ''' <summary>Stands for the window that owns a JK_Panel and takes its messages.</summary>
