@@ -204,7 +204,7 @@ Partial Public Class JK_Struktury
             Oddaj_ID_Dokumentu_By_NumerPelny = -1
             '#############################################################################################################################
             '#############################################################################################################################
-            For i = 0 To Dokumenty_HA_Czynsze.Count - 1
+            For i = 0 To Lenght() - 1
                 ' Every stored document needs a non-Nothing NumerPelny, and so does the argument;
                 ' otherwise Trim throws.
                 If Dokumenty_HA_Czynsze(i).NumerPelny.Trim.ToUpper = _NumerPelny.Trim.ToUpper Then

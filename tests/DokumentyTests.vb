@@ -99,8 +99,9 @@ Public Class DokumentyTests
         Assert.Equal("GTU_12;TP;", fa.JPK_Kod_Oddaj_Kody(";"))
 
         Dim lista As New Czynsze
-        ' A look-up in the empty list adds no empty document.
+        ' Look-ups in the empty list add no empty document and find nothing.
         lista.Oddaj_Dokument_By_GUID(Guid.NewGuid)
+        Assert.Equal(-1, lista.Oddaj_ID_Dokumentu_By_NumerPelny("FV/1"))
         lista.AddNew(fa)
         Assert.Equal(1, lista.Lenght())
     End Sub
