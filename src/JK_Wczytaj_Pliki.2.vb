@@ -86,7 +86,7 @@ Module JK_Wczytaj_Pliki
                                     Dim _Wiersz As String = sr.ReadLine()
                                     ' Splitting ignores quotes, so a separator inside a quoted
                                     ' value also splits it.
-                                    Dim _Kolumny() As String = _Wiersz.Split(_Separator_Kolumn_CSV.Trim)
+                                    Dim _Kolumny() As String = _Wiersz.Split(_Separator_Kolumn_CSV.Trim(" "c))
 
                                     Dim dr As DataRow
 
@@ -149,7 +149,7 @@ Module JK_Wczytaj_Pliki
                                     ' remaining columns as DBNull.
                                     Do While Not sr.EndOfStream
                                         _Wiersz = sr.ReadLine()
-                                        _Kolumny = _Wiersz.Split(_Separator_Kolumn_CSV.Trim)
+                                        _Kolumny = _Wiersz.Split(_Separator_Kolumn_CSV.Trim(" "c))
                                         dr = dtthr.NewRow()
                                         For i = 0 To _Kolumny.Length - 1
                                             dr(i) = _Kolumny(i)
@@ -230,7 +230,7 @@ Module JK_Wczytaj_Pliki
                         Using sr As New System.IO.StreamReader(_Nazwa_Pliku, _malgo, True)
                             If Not sr.EndOfStream Then
                                 Dim _Wiersz As String = sr.ReadLine()
-                                Dim _Kolumny() As String = _Wiersz.Split(_Separator_Kolumn_CSV.Trim)
+                                Dim _Kolumny() As String = _Wiersz.Split(_Separator_Kolumn_CSV.Trim(" "c))
 
                                 Dim dr As DataRow
                                 If _Naglowki_kolumn Then
@@ -281,7 +281,7 @@ Module JK_Wczytaj_Pliki
 
                                 Do While Not sr.EndOfStream
                                     _Wiersz = sr.ReadLine()
-                                    _Kolumny = _Wiersz.Split(_Separator_Kolumn_CSV.Trim)
+                                    _Kolumny = _Wiersz.Split(_Separator_Kolumn_CSV.Trim(" "c))
                                     dr = dtthr.NewRow()
                                     For i = 1 To _Kolumny.Length
                                         dr(i - 1) = _Kolumny(i - 1)

@@ -94,7 +94,7 @@ Public Module JK_Wczytaj_Pliki
                                     Dim _line As String = SR.ReadLine
                                     ' This is a plain split: a separator inside quotes still cuts
                                     ' the field, and quotes are removed only from header names.
-                                    Dim _lines As String() = _line.Split(_Separator_Kolumn_CSV.Trim)
+                                    Dim _lines As String() = _line.Split(_Separator_Kolumn_CSV.Trim(" "c))
 
                                     If _Naglowki_kolumn Then
 
@@ -152,7 +152,7 @@ Public Module JK_Wczytaj_Pliki
 
                                     While Not SR.EndOfStream
                                         _line = SR.ReadLine
-                                        _lines = _line.Split(_Separator_Kolumn_CSV.Trim)
+                                        _lines = _line.Split(_Separator_Kolumn_CSV.Trim(" "c))
 
                                         ' A line with more fields than there are columns throws,
                                         ' and the whole load then returns Nothing. A shorter line
@@ -250,7 +250,7 @@ Public Module JK_Wczytaj_Pliki
                             If Not SR.EndOfStream Then
 
                                 Dim _line As String = SR.ReadLine
-                                Dim _lines As String() = _line.Split(_Separator_Kolumn_CSV.Trim)
+                                Dim _lines As String() = _line.Split(_Separator_Kolumn_CSV.Trim(" "c))
 
                                 If _Naglowki_kolumn Then
                                     For Each key As String In _lines
@@ -302,7 +302,7 @@ Public Module JK_Wczytaj_Pliki
 
                                 While Not SR.EndOfStream
                                     _line = SR.ReadLine
-                                    _lines = _line.Split(_Separator_Kolumn_CSV.Trim)
+                                    _lines = _line.Split(_Separator_Kolumn_CSV.Trim(" "c))
 
                                     ' As above, a line with more fields than columns throws and
                                     ' makes the whole load return Nothing.

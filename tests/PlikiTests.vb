@@ -119,6 +119,12 @@ Public Class PlikiTests
         Assert.Equal(2, t.Rows.Count)
         Assert.Equal("T1", t.Rows(0)(0))
         Assert.Equal("Nakrętka", t.Rows(1)(1))
+
+        ' A tab separator is kept, not trimmed away.
+        plik = Zapisz("tab.txt", "T1" & vbTab & "Śruba" & vbCrLf & "T2" & vbTab & "Nakrętka" & vbCrLf, Encoding.UTF8)
+        t = JK_Wczytaj_Pliki.Wczytaj_Plik_do_DataTab(plik, JK_Form_Mapowanie_Module.JK_Form_Mapowanie_Format.TXT,
+                                                   JK_CRC32_Module._Encoding_Enum._UTF8, False, vbTab, "", 10)
+        Assert.Equal("Nakrętka", t.Rows(1)(1))
     End Sub
 
     <Fact>
@@ -137,6 +143,12 @@ Public Class PlikiTests
                                                                                         JK_CRC32_Module._Encoding_Enum._UTF8, True, " , ", "", 10)
         Assert.Equal({"Kod", "Nazwa"}, t.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
         Assert.Equal("Śruba", Assert.Single(t.Rows.Cast(Of DataRow)).Item("Nazwa"))
+
+        ' A tab separator is kept, not trimmed away.
+        Okna.Wybierz_Sciezke(Zapisz("tab.csv", "Kod" & vbTab & "Nazwa" & vbCrLf & "T1" & vbTab & "Śruba" & vbCrLf, Encoding.UTF8))
+        t = JK_Wczytaj_Pliki.Wczytaj_Plik_do_DataTab_with_OpenFileDialog(_Katalog, JK_Form_Mapowanie_Module.JK_Form_Mapowanie_Format.CSV,
+                                                                       JK_CRC32_Module._Encoding_Enum._UTF8, True, vbTab, "", 10)
+        Assert.Equal({"Kod", "Nazwa"}, t.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
     End Sub
 
 End Class
