@@ -21,31 +21,31 @@ Public Module Module_LOG
     End Sub
     Public Sub LOG_Zapisz_do_LOGu(_Tekst As String, Optional _Sciezka_Do_LOG As String = "", Optional _Nazwa_Klucza_Rejestru As String = "Ścieżka do plików LOG")
         JK_Czy_Demo_DLL("LOG_Zapisz_do_LOGu")
-        ' The registry is read only once, while the cached path is empty and the default key name
-        ' is used. A missing key is created with a folder under ApplicationData named after the
-        ' assembly.
+        ' The default key is read only once, while the cached path is empty; another key is read
+        ' on every call and not cached. A missing key is created with a folder under
+        ' ApplicationData named after the assembly.
         If writeFileLOG_Path_Old.Trim = "" And _Nazwa_Klucza_Rejestru.Trim.ToUpper = "Ścieżka do plików LOG".Trim.ToUpper Then writeFileLOG_Path_Old = CStr(JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(_Nazwa_Klucza_Rejestru, JK_LastChar(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG", "\")))
         Dim Log_Sciezka As String = ""
-        If _Sciezka_Do_LOG.Trim <> "" Then Log_Sciezka = JK_LastChar(_Sciezka_Do_LOG.Trim.ToUpper, "\") Else Log_Sciezka = writeFileLOG_Path_Old
+        If _Sciezka_Do_LOG.Trim <> "" Then Log_Sciezka = JK_LastChar(_Sciezka_Do_LOG.Trim.ToUpper, "\") Else Log_Sciezka = If(_Nazwa_Klucza_Rejestru.Trim.ToUpper = "Ścieżka do plików LOG".Trim.ToUpper, writeFileLOG_Path_Old, CStr(JK_Rejestry.Rejestr_Odczytaj_DopiszJezeliNieMa(_Nazwa_Klucza_Rejestru, JK_LastChar(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\" & My.Application.Info.AssemblyName & "_LOG", "\"))))
 
         ' A missing folder prompts the user. On cancel, the registered program path is saved as
-        ' the log path if it exists.
+        ' the log path (under the key in use) if it exists.
         If Not System.IO.Directory.Exists(JK_LastChar(Log_Sciezka, "\")) Then
             Dim BrowserForFolder As New FolderBrowserDialog
             BrowserForFolder.ShowNewFolderButton = True
             BrowserForFolder.Description = "Wskaż lokalizację folderu z plikami LOG dla aplikacji " & My.Application.Info.AssemblyName
             BrowserForFolder.SelectedPath = "c:\"
             If BrowserForFolder.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                LOG_Ustaw_Sciezke_Do_Pliku(BrowserForFolder.SelectedPath)
+                JK_Rejestry.Rejestr_Zapisz(_Nazwa_Klucza_Rejestru, BrowserForFolder.SelectedPath, False)
             Else
-                If JK_Rejestry.Rejestr_Czy_jest("Ścieżka do programu", False) Then LOG_Ustaw_Sciezke_Do_Pliku(JK_Rejestry.Rejestr_Odczytaj("Ścieżka do programu", False).ToString.Trim)
+                If JK_Rejestry.Rejestr_Czy_jest("Ścieżka do programu", False) Then JK_Rejestry.Rejestr_Zapisz(_Nazwa_Klucza_Rejestru, JK_Rejestry.Rejestr_Odczytaj("Ścieżka do programu", False).ToString.Trim, False)
             End If
-            Log_Sciezka = CStr(JK_Rejestry.Rejestr_Odczytaj("Ścieżka do plików LOG", False).Trim.ToUpper)
+            Log_Sciezka = CStr(JK_Rejestry.Rejestr_Odczytaj(_Nazwa_Klucza_Rejestru, False).Trim.ToUpper)
             If Not System.IO.Directory.Exists(JK_LastChar(Log_Sciezka, "\")) Then Exit Sub
-            ' The chosen folder becomes the cached path; the open file is closed so the next line goes there.
+            ' The chosen folder becomes the cached path of the default key; the open file is closed so the next line goes there.
             LOG_Zamknij_Plik()
             writeFileLOG = Nothing
-            writeFileLOG_Path_Old = Log_Sciezka
+            If _Nazwa_Klucza_Rejestru.Trim.ToUpper = "Ścieżka do plików LOG".Trim.ToUpper Then writeFileLOG_Path_Old = Log_Sciezka
         End If
         ' The file name carries the date, so after midnight the file is missing and a new one is
         ' opened.

@@ -142,4 +142,25 @@ Public Class UtilitiesTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Log_call_with_its_own_registry_key_writes_to_the_folder_of_that_key()
+        Dim Pole As Reflection.FieldInfo = GetType(Module_LOG).GetField("writeFileLOG_Path_Old", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim Bylo As Object = Pole.GetValue(Nothing)
+        Dim Katalog As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "LOG_" & Guid.NewGuid().ToString("N"))).FullName
+        Using R As New Rejestr_Testu
+            R.Ustaw("Ścieżka do plików LOG testu", Katalog)
+            ' The default key's folder is already cached.
+            Pole.SetValue(Nothing, Path.GetTempPath())
+            Try
+                Module_LOG.LOG_Zapisz_do_LOGu("Wpis (test)", "", "Ścieżka do plików LOG testu")
+                Assert.Single(Directory.GetFiles(Katalog))
+            Finally
+                Module_LOG.LOG_Zamknij_Plik()
+                Module_LOG.writeFileLOG = Nothing
+                Pole.SetValue(Nothing, Bylo)
+                Directory.Delete(Katalog, True)
+            End Try
+        End Using
+    End Sub
+
 End Class
