@@ -556,7 +556,7 @@ Partial Public Class JK_Struktury
         Public Function Oddaj_ID_Dokumentu_By_NumerPelny(_NumerPelny As String) As Integer
             Oddaj_ID_Dokumentu_By_NumerPelny = -1
             ' Returns the position in Dokumenty_HA, or -1 when no NumerPelny matches.
-            For i = 0 To Me.Dokumenty_HA.Count - 1
+            For i = 0 To Lenght() - 1
                 If Me.Dokumenty_HA.Item(i).NumerPelny.Trim.ToUpper = _NumerPelny.Trim.ToUpper Then
                     Oddaj_ID_Dokumentu_By_NumerPelny = i
                     Exit For

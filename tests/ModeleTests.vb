@@ -23,6 +23,7 @@ Public Class ModeleTests
         Assert.NotEqual(Guid.Empty, fa.Pozycje(1).GUID)
 
         Dim dokumenty As New JK_Struktury.Dokumenty_HA_Class
+        Assert.Equal(-1, dokumenty.Oddaj_ID_Dokumentu_By_NumerPelny("FS/1/2024"))
         dokumenty.AddNew(New JK_Struktury.Dokument_HA_Class With {.NumerPelny = "FS/0/2024"})
         dokumenty.AddNew(fa)
         Assert.Equal(2, dokumenty.Lenght())
