@@ -848,7 +848,8 @@ Public Class JK_Form_Status_Local
 
     ''' <summary>
     ''' Unchecking the last checked box re-checks "show all", which reloads everything. The Checked
-    ''' changes below raise the other boxes' handlers in turn.
+    ''' changes below raise the other boxes' handlers in turn; with "show all" checked they reload
+    ''' nothing.
     ''' </summary>
     Private Sub CheckBox_PokazAll_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_PokazAll.CheckedChanged
         If CheckBox_PokazAll.Checked Then
@@ -874,7 +875,7 @@ Public Class JK_Form_Status_Local
             Else
                 LadujPlikiTekstoweDoTreeView(1)
             End If
-        ElseIf CheckBox_PokazOstrzezenia.Checked Then
+        ElseIf CheckBox_PokazOstrzezenia.Checked AndAlso Not CheckBox_PokazAll.Checked Then
             LadujPlikiTekstoweDoTreeView(2)
         End If
 
@@ -893,7 +894,7 @@ Public Class JK_Form_Status_Local
             Else
                 LadujPlikiTekstoweDoTreeView(2)
             End If
-        ElseIf CheckBox_PokazBledy.Checked Then
+        ElseIf CheckBox_PokazBledy.Checked AndAlso Not CheckBox_PokazAll.Checked Then
             LadujPlikiTekstoweDoTreeView(1)
         End If
 
