@@ -575,10 +575,7 @@ Public Class DialogiTests
                 f.Aktualizuj_Status(zapis3, "Zapisano FV/3")
                 f.Aktualizuj_Status(fv3, "[FV/3] zapisana")
                 Assert.EndsWith("] [FV/3] zapisana", f.TreeView1.Nodes.Find(fv3.ToString, True).Single().Text)
-                start = Now
-                Do Until IO.File.Exists(plik) AndAlso IO.File.ReadAllLines(plik).Length = 9 OrElse (Now - start).TotalSeconds > 5
-                    Threading.Thread.Sleep(50)
-                Loop
+                UpdateTests.Czekaj(Function() IO.File.ReadAllLines(plik).Length = 9)
                 Assert.Equal(zapis3, f.PobierzOstatnieUzyteIDZPliku(plik))
                 f.Close()
             End Using
